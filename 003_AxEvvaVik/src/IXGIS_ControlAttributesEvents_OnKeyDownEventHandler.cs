@@ -1,0 +1,7 @@
+namespace AxEvvaVik
+{
+    /// <summary>
+    /// The handler gets the sender and one object holding the event's arguments.
+    /// </summary>
+    public delegate void IXGIS_ControlAttributesEvents_OnKeyDownEventHandler(object sender, IXGIS_ControlAttributesEvents_OnKeyDownEvent e);
+}

@@ -1,0 +1,7 @@
+namespace AxEvvaVik
+{
+    /// <summary>
+    /// Legend handlers read the event's arguments from the single e object.
+    /// </summary>
+    public delegate void IXGIS_ControlLegendEvents_OnHelpEventHandler(object sender, IXGIS_ControlLegendEvents_OnHelpEvent e);
+}

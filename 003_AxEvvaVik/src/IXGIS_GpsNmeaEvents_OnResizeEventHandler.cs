@@ -1,0 +1,7 @@
+namespace AxEvvaVik
+{
+    /// <summary>
+    /// Setting e.translated here is copied back to the COM caller.
+    /// </summary>
+    public delegate void IXGIS_GpsNmeaEvents_OnResizeEventHandler(object sender, IXGIS_GpsNmeaEvents_OnResizeEvent e);
+}

@@ -1,0 +1,7 @@
+namespace AxEvvaVik
+{
+    /// <summary>
+    /// Viewer handlers receive the sender and one object holding all arguments.
+    /// </summary>
+    public delegate void IXGIS_ViewerWndEvents_OnBeforePrintEventHandler(object sender, IXGIS_ViewerWndEvents_OnBeforePrintEvent e);
+}

@@ -1,0 +1,471 @@
+Partial Public Module modRotinasAcquaNetComum
+
+#Region "Idioma"
+
+    '+-------------------------------------------------------------------------------------------
+    '   Inicialização do vetor de textos do idioma
+    '+-------------------------------------------------------------------------------------------
+    Private Sub AcqMontaIdioma()
+        ' ReDim without Preserve throws away the previous table, so each call rebuilds it from
+        ' scratch for the current language and calculation interval. Every entry starts as
+        ' Nothing, so a text that the chosen branch doesn't assign reads as Nothing, not as a
+        ' leftover from an earlier language. The bound 201 is the highest index (202 slots). A new
+        ' text above 201 needs this bound raised first, or the assignment throws
+        ' IndexOutOfRangeException.
+        ReDim TxtIdioma(201)
+
+        ' If AcqQualIdioma matches none of the three cases, nothing below runs. Every text then
+        ' stays Nothing and AcqNomeMeses keeps whatever value it had before.
+        Select Case AcqQualIdioma
+            Case AcqIdioma.AcqPrt
+                ' Twelve three-letter abbreviations run together in calendar order with no
+                ' separator, 36 characters in all. Month n starts at character 3*(n-1)+1, so March
+                ' ("mar") is characters 7 to 9. A replacement must keep exactly three characters
+                ' per month so these positions still hold.
+                AcqNomeMeses = "janfevmarabrmaijunjulagosetoutnovdez"
+                ' This branch assigns every index from 0 to 201. It is therefore the complete list
+                ' of what each number means.
+                TxtIdioma(0) = "Erro na rotina"
+                TxtIdioma(1) = "As regiões de cópia e cola não possuem formatos compatíveis. Assim a cola poderá ser feita de forma incorreta."
+                TxtIdioma(2) = "Cota (m)"
+                TxtIdioma(3) = "Área (km²)"
+                ' Texts ending in a space (26 to 29, 34, 36 and 38 to 41) are followed by a name
+                ' or number, so the space keeps the two apart. Keep the trailing space in every
+                ' translation.
+                TxtIdioma(4) = "Volume (Mm³)"
+                TxtIdioma(5) = "Valor"
+                TxtIdioma(6) = "EH"
+                TxtIdioma(7) = "dia"
+                TxtIdioma(8) = "hora"
+                TxtIdioma(9) = "ano"
+                TxtIdioma(10) = "mês"
+                TxtIdioma(11) = "Nome do nó de lançamento"
+                TxtIdioma(12) = "Fração de lançamento"
+                TxtIdioma(13) = "Para efetuar os cálculos é necessário que exista pelo menos um reservatório."
+                TxtIdioma(14) = "Para efetuar os cálculos é necessário que exista pelo menos uma demanda."
+                ' The spaces on both sides let this sit between two values, as in "Calculando
+                ' horizonte " + 3 + " de " + 10.
+                TxtIdioma(15) = "Para efetuar os cálculos é necessário que exista pelo menos um link."
+                TxtIdioma(16) = "Para efetuar os cálculos é obrigatório salvar a rede do AcquaNet. Deseja salvar a rede agora?"
+                TxtIdioma(17) = "Andamento do cálculo..."
+                TxtIdioma(18) = "Iniciando o cálculo..."
+                TxtIdioma(19) = "Montando o arquivo de dados:"
+                TxtIdioma(20) = "Subsistema"
+                TxtIdioma(21) = "Valor"
+                TxtIdioma(22) = "fronteira"
+                TxtIdioma(23) = "Montando o arquivo de dados: definições gerais"
+                TxtIdioma(24) = "Montando o arquivo de dados: elementos"
+                TxtIdioma(25) = "Montando o arquivo de dados: dados temporais"
+                TxtIdioma(26) = "Montando o arquivo de dados: reservatório "
+                TxtIdioma(27) = "Montando o arquivo de dados: demanda "
+                TxtIdioma(28) = "Montando o arquivo de dados: nó de passagem "
+                TxtIdioma(29) = "Montando o arquivo de dados: link "
+                TxtIdioma(30) = "Preparando o cálculo..."
+                TxtIdioma(31) = "Calculando..."
+                TxtIdioma(32) = "Não existe solução possível utilizando o algoritmo Out-of-Kilter."
+                TxtIdioma(33) = "Lendo os resultados:"
+                TxtIdioma(34) = "Lendo os resultados: ano "
+                TxtIdioma(35) = "Salvando resultados:"
+                TxtIdioma(36) = "Calculando horizonte "
+                ' Built from 57 now, so it carries the unit for the interval that was current when
+                ' the table was filled.
+                TxtIdioma(37) = " de "
+                TxtIdioma(38) = "Salvando resultados: reservatório "
+                TxtIdioma(39) = "Salvando resultados: demanda "
+                TxtIdioma(40) = "Salvando resultados: nós de passagem "
+                TxtIdioma(41) = "Salvando resultados: link "
+                TxtIdioma(42) = "Salvando resultados: estados hidrológicos"
+                TxtIdioma(43) = "Arquivo"
+                TxtIdioma(44) = "gravado com sucesso."
+                TxtIdioma(45) = "Arquivos da rede do AcquaNet"
+                TxtIdioma(46) = "Salva arquivo da rede do AcquaNet"
+                TxtIdioma(47) = "O nome escolhido para o arquivo da rede do AcquaNet é inválido porque pertence ao PelsaVex-AcquaNet."
+                ' The two literals are joined with & into a single entry. The line break only
+                ' keeps the source readable.
+                TxtIdioma(48) = "A função objetivo é linear por partes e/ou o intervalo de cálculo é mensal. Nessas condições o cálculo será efetuado sem considerar o amortecimento nos links. " &
+                            "Deseja calcular assim mesmo?"
+                TxtIdioma(49) = "Vazão (m³/s)"
+                TxtIdioma(50) = "Probabilidade de ser maior ou igual (%)"
+                TxtIdioma(51) = "Tempo"
+                TxtIdioma(52) = "Temp (°C)"
+                TxtIdioma(53) = "Coli (N/100 ml)"
+                TxtIdioma(54) = "Conc (mg/l)"
+                TxtIdioma(55) = "Meses"
+                TxtIdioma(56) = "Série"
+                ' TxtIdioma(57) must be set before entries 59, 63, 66, 82 and 96, because they
+                ' copy it into their text at this moment. A later change to AcqIntervalo leaves
+                ' them unchanged until this routine runs again. If the interval is none of the
+                ' three cases, 57 stays Nothing. The & below then treats it as an empty string, so
+                ' the result reads like "Tempo máximo de esvaziamento ()".
+                Select Case AcqTkG.AcqIntervalo
+                    Case IntervaloCalc.Mes
+                        TxtIdioma(57) = "mês(es)"
+                    Case IntervaloCalc.Dia
+                        TxtIdioma(57) = "dia(s)"
+                    Case IntervaloCalc.Hora
+                        TxtIdioma(57) = "hora(s)"
+                End Select
+                TxtIdioma(58) = "Reservatórios"
+                ' With a daily interval this becomes "Tempo máximo abaixo do volume meta
+                ' (dia(s))". With an hourly one it ends in "(hora(s))".
+                TxtIdioma(59) = "Tempo máximo abaixo do volume meta (" & TxtIdioma(57) & ")"
+                TxtIdioma(60) = "Frequência abaixo do volume meta (%)"
+                TxtIdioma(61) = "Volume acumulado vertido (Mm³)"
+                TxtIdioma(62) = "Frequência com que houve vertimento (%)"
+                TxtIdioma(63) = "Tempo máximo de esvaziamento (" & TxtIdioma(57) & ")"
+                TxtIdioma(64) = "Frequência de esvaziamento (%)"
+                TxtIdioma(65) = "Demandas"
+                ' Uses the same interval unit as 57, so K is expressed in the calculation time
+                ' step.
+                TxtIdioma(66) = "Tempo máximo abaixo da demanda necessária (" & TxtIdioma(57) & ")"
+                TxtIdioma(67) = "Frequência abaixo da demanda necessária (%)"
+                TxtIdioma(68) = "Volume acumulado dos déficits (Mm³)"
+                ' Entries 99, 100 and 101 are fragments of one message that brackets two version
+                ' values. 100 begins with ". " and 101 with " ou seja", so they must stay in this
+                ' order with their leading punctuation and spaces.
+                TxtIdioma(69) = "Vazão média fornecida (m³/s)"
+                TxtIdioma(70) = "Passagens"
+                TxtIdioma(71) = "Vazão afluente média (m³/s)"
+                TxtIdioma(72) = "Vazão afluente máxima (m³/s)"
+                TxtIdioma(73) = "Vazão afluente mínima (m³/s)"
+                TxtIdioma(74) = "Vazão efluente média (m³/s)"
+                TxtIdioma(75) = "Vazão efluente máxima (m³/s)"
+                TxtIdioma(76) = "Vazão efluente mínima (m³/s)"
+                TxtIdioma(77) = "Links"
+                TxtIdioma(78) = "Vazão média (m³/s)"
+                TxtIdioma(79) = "Vazão máxima (m³/s)"
+                TxtIdioma(80) = "Vazão mínima (m³/s)"
+                TxtIdioma(81) = "Reservatórios do solo"
+                TxtIdioma(82) = "Tempo máximo abaixo do armazenamento meta (" & TxtIdioma(57) & ")"
+                TxtIdioma(83) = "Frequência abaixo do armazenamento meta (%)"
+                TxtIdioma(84) = "Valores"
+                TxtIdioma(85) = "Volume máximo (Mm³)"
+                TxtIdioma(86) = "Volume mínimo (Mm³)"
+                ' Same wording as 90 and 91 under separate indices. A change to one text doesn't
+                ' carry over to the other.
+                TxtIdioma(87) = "Volume inicial (Mm³)"
+                TxtIdioma(88) = "Nó inicial"
+                TxtIdioma(89) = "Nó final"
+                TxtIdioma(90) = "Comprimento geográfico (km)"
+                TxtIdioma(91) = "Comprimento de cálculo (km)"
+                TxtIdioma(92) = "Capacidade mínima (m³/s)"
+                TxtIdioma(93) = "Custo unitário"
+                TxtIdioma(94) = "Coeficiente de perda"
+                TxtIdioma(95) = "Amortece no link"
+                TxtIdioma(96) = "Tempo de deslocamento K (" & TxtIdioma(57) & ")"
+                TxtIdioma(97) = "Coeficiente de amortecimento X"
+                TxtIdioma(98) = "Amortece"
+                TxtIdioma(99) = "A topologia que está sendo aberta possui banco de dados com versão "
+                TxtIdioma(100) = ". A versão do banco de dados de topologia instalado é "
+                TxtIdioma(101) = " ou seja, você está abrindo um banco mais novo, criado em uma versão mais atualizada do PelsaVex-AcquaNet. Em função disso a topologia não será aberta. " &
+                     "Recomenda-se sair do programa e atualizar o PelsaVex-AcquaNet."
+                TxtIdioma(102) = "Coliformes (N/100ml)"
+                TxtIdioma(103) = "Fósforo (mg/l)"
+                TxtIdioma(104) = "DBO (mg/l)"
+                TxtIdioma(105) = "OD (mg/l)"
+                TxtIdioma(106) = "TDS (mg/l)"
+                TxtIdioma(107) = "Algas (mgChla/l)"
+                TxtIdioma(108) = "Nitrogênio (mg/l)"
+                TxtIdioma(109) = "Amônia (mg/l)"
+                TxtIdioma(110) = "Nitrito (mg/l)"
+                TxtIdioma(111) = "Nitrato (mg/l)"
+                TxtIdioma(112) = "Temperatura (°C)"
+                TxtIdioma(113) = "Coliformes"
+                TxtIdioma(114) = "Fósforo"
+                TxtIdioma(115) = "DBO"
+                TxtIdioma(116) = "Nitrogênio"
+                TxtIdioma(117) = "Comprimento geográfico (km)"
+                TxtIdioma(118) = "Comprimento de cálculo (km)"
+                TxtIdioma(119) = "Base menor (m)"
+                TxtIdioma(120) = "Declividade do canal (m/m)"
+                TxtIdioma(121) = "n de Manning"
+                TxtIdioma(122) = "Velocidade (m/s)"
+                TxtIdioma(123) = "Classificação do rio"
+                TxtIdioma(124) = "Altitude da bacia (m)"
+                TxtIdioma(125) = "T1"
+                TxtIdioma(126) = "T2"
+                TxtIdioma(127) = "Coeficiente de decaimento de coliformes (1/dia)"
+                TxtIdioma(128) = "Coeficiente de decaimento do fósforo (1/dia)"
+                TxtIdioma(129) = "Taxa de decaimento da DBO (1/dia)"
+                TxtIdioma(130) = "Taxa de sedimentação da DBO (1/dia)"
+                TxtIdioma(131) = "Fórmula do coeficiente de reaeração"
+                TxtIdioma(132) = "Coeficiente de reaeração (1/dia)"
+                TxtIdioma(133) = "Demanda de oxigênio do sedimento (g/m² dia)"
+                TxtIdioma(134) = "Taxa de crescimento máximo das algas (1/dia)"
+                TxtIdioma(135) = "Taxa de respiração das algas (1/dia)"
+                TxtIdioma(136) = "Velocidade de sedimentação do fitoplâncton (m/dia)"
+                TxtIdioma(137) = "Produção de oxigênio pelo crescimento das algas"
+                TxtIdioma(138) = "Consumo de oxigênio pela respiração das algas"
+                TxtIdioma(139) = "Presença de nitrogênio (mg N/mg A)"
+                TxtIdioma(140) = "Presença de fósforo (mg P/mg A)"
+                TxtIdioma(141) = "Fator da luz disponível para fotossíntese"
+                TxtIdioma(142) = "Profundidade do disco de Secchi (m)"
+                TxtIdioma(143) = "Intensidade média da luz do dia (ly/dia)"
+                TxtIdioma(144) = "Intensidade da luz para o desenvolvimento ótimo das algas (ly/dia)"
+                TxtIdioma(145) = "Taxa de reação do nitrogênio orgânico (1/dia)"
+                TxtIdioma(146) = "Taxa de reação da amônia (1/dia)"
+                TxtIdioma(147) = "Taxa de reação do nitrito (1/dia)"
+                TxtIdioma(148) = "Coeficiente do fator de nitrificação"
+                TxtIdioma(149) = "Coeficiente de meia saturação do nitrogênio"
+                TxtIdioma(150) = "Coeficiente de meia saturação do fósforo"
+                TxtIdioma(151) = "Especial"
+                ' Entries 183 to 188 are fixed unit and interval names that don't depend on
+                ' AcqIntervalo. Entry 57 is the only unit label chosen from the current interval.
+                TxtIdioma(152) = "Classe 1"
+                TxtIdioma(153) = "Classe 2"
+                TxtIdioma(154) = "Classe 3"
+                TxtIdioma(155) = "Classe 4"
+                TxtIdioma(156) = "Churchill et al."
+                TxtIdioma(157) = "O'Connor e Dobbins"
+                TxtIdioma(158) = "Owens et al."
+                TxtIdioma(159) = "Langbien e Durum"
+                TxtIdioma(160) = "Manual"
+                TxtIdioma(161) = "Total de nós"
+                TxtIdioma(162) = "Salvando e compactando rede AcquaNet..."
+                TxtIdioma(163) = "Demanda média necessária (m³/s)"
+                TxtIdioma(164) = "Vazão média fornecida (% da demanda média necessária)"
+                TxtIdioma(165) = "Algoritmo verificado. Deseja ler e salvar os resultados?"
+                TxtIdioma(166) = "Vazão média fornecida quando ocorrem falhas (m³/s)"
+                TxtIdioma(167) = "Vazão mínima fornecida (m³/s)"
+                TxtIdioma(168) = "Elemento"
+                TxtIdioma(169) = "Prioridade"
+                TxtIdioma(170) = "Provavelmente a rede escolhida não foi criada pelo PelsaVex-AcquaNet"
+                TxtIdioma(171) = "Intervalo de cálculo"
+                TxtIdioma(172) = "Data inicial"
+                TxtIdioma(173) = "Duração do cálculo"
+                TxtIdioma(174) = "Horizonte de cálculo"
+                TxtIdioma(175) = "Tipo de simulação"
+                TxtIdioma(176) = "Opção de cálculo"
+                TxtIdioma(177) = "Número de estados hidrológicos"
+                TxtIdioma(178) = "Os projetos abaixo possuem diferenças que impedem a análise/comparação:"
+                TxtIdioma(179) = "As diferenças são:"
+                TxtIdioma(180) = "Rede"
+                TxtIdioma(181) = "Nome da rede"
+                TxtIdioma(182) = "Algoritmo de otimização"
+                TxtIdioma(183) = "ano(s)"
+                TxtIdioma(184) = "dia(s)"
+                TxtIdioma(185) = "hora(s)"
+                TxtIdioma(186) = "mensal"
+                TxtIdioma(187) = "diário"
+                TxtIdioma(188) = "horário"
+                TxtIdioma(189) = "Simulação Contínua"
+                TxtIdioma(190) = "Calibração"
+                TxtIdioma(191) = "Estados Hidrológicos"
+                TxtIdioma(192) = "Out-of-Kilter"
+                TxtIdioma(193) = "PCX"
+                TxtIdioma(194) = "Planejamento Tático"
+                TxtIdioma(195) = "Variáveis constantes no tempo"
+                TxtIdioma(196) = "Lendo dados de entrada do banco de dados..."
+                TxtIdioma(197) = "Rodada"
+                TxtIdioma(198) = "Probabilidade"
+                TxtIdioma(199) = "mês/ano"
+                TxtIdioma(200) = "Déficit (m³/s)"
+                TxtIdioma(201) = "Probabilidade (%)"
+            ' Indices carry the same meaning in every language. Index i here must hold the
+            ' translation of Portuguese index i, because this table is read by number. This branch
+            ' assigns only part of the indices, and the rest stay Nothing.
+            Case AcqIdioma.AcqEng
+                ' Same fixed layout as the Portuguese string: 36 characters, three per month. Here
+                ' May is characters 13 to 15 ("may").
+                AcqNomeMeses = "janfebmaraprmayjunjulaugsepoctnovdec"
+                TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(2) = "Elevation (m)"
+                TxtIdioma(3) = "Area (km²)"
+                TxtIdioma(4) = "Storage (Mm³)"
+                TxtIdioma(5) = "Value"
+                TxtIdioma(6) = "HS"
+                TxtIdioma(9) = "year"
+                TxtIdioma(10) = "month"
+                TxtIdioma(13) = "To effect the calculations it´s necessary that at least one reservoir exists."
+                TxtIdioma(14) = "To effect the calculations it´s necessary that at least one demand exists."
+                TxtIdioma(15) = "To effect the calculations it´s necessary that at least one link exists."
+                TxtIdioma(17) = "Calculation progress..."
+                TxtIdioma(18) = "Initiating the calculation..."
+                TxtIdioma(19) = "Assembling the data file:"
+                TxtIdioma(20) = "Subsystem"
+                TxtIdioma(21) = "Value"
+                TxtIdioma(22) = "borders"
+                TxtIdioma(23) = "Mounting the data file: general definitions"
+                TxtIdioma(24) = "Mounting the data file: elements"
+                TxtIdioma(25) = "Mounting the data file: temporal data"
+                TxtIdioma(26) = "Mounting the data file: reservoir "
+                TxtIdioma(27) = "Mounting the data file: demand "
+                TxtIdioma(28) = "Mounting the data file: passage "
+                TxtIdioma(29) = "Mounting the data file: link "
+                TxtIdioma(30) = "Preparing the calculation..."
+                TxtIdioma(31) = "Calculating..."
+                TxtIdioma(32) = "There is no possible solution using the Out-of-Kilter algorithm."
+                TxtIdioma(33) = "Reading the results:"
+                TxtIdioma(34) = "Reading the results: year "
+                TxtIdioma(35) = "Saving results:"
+                TxtIdioma(36) = "Calculating horizon "
+                TxtIdioma(37) = " of "
+                TxtIdioma(38) = "Saving results: reservoir "
+                TxtIdioma(39) = "Saving results: demand "
+                TxtIdioma(40) = "Saving results: passage "
+                TxtIdioma(41) = "Saving results: link "
+                TxtIdioma(42) = "Saving results: hydrological states"
+                TxtIdioma(49) = "Flow (m³/s)"
+                TxtIdioma(50) = "Probability of being higher than or equal to (%)"
+                TxtIdioma(51) = "Time"
+                TxtIdioma(55) = "Months"
+                TxtIdioma(56) = "Serie"
+                ' As in the Portuguese branch, 57 must be set before 59, 63 and 66 copy it below.
+                Select Case AcqTkG.AcqIntervalo
+                    Case IntervaloCalc.Mes
+                        ' Unlike the day and hour labels, this one has no "(s)" suffix.
+                        TxtIdioma(57) = "months"
+                    Case IntervaloCalc.Dia
+                        TxtIdioma(57) = "day(s)"
+                    Case IntervaloCalc.Hora
+                        TxtIdioma(57) = "hour(s)"
+                End Select
+                TxtIdioma(58) = "Reservoirs"
+                ' The English unit label from 57 is copied in here. An unmatched interval leaves
+                ' empty parentheses.
+                TxtIdioma(59) = "Maximum time below goal storage (" & TxtIdioma(57) & ")"
+                TxtIdioma(60) = "Frequency below goal storage (%)"
+                TxtIdioma(61) = "Shed accumulated storage (Mm³)"
+                TxtIdioma(62) = "Shedding frequency (%)"
+                TxtIdioma(63) = "Maximum emptying time (" & TxtIdioma(57) & ")"
+                TxtIdioma(64) = "Emptying frequency (%)"
+                TxtIdioma(65) = "Demands"
+                TxtIdioma(66) = "Maximum time below necessary demand (" & TxtIdioma(57) & ")"
+                TxtIdioma(67) = "Frequency below necessary demand (%)"
+                TxtIdioma(68) = "Deficit accumulated storage (Mm³)"
+                TxtIdioma(69) = "Supplied average flow (m³/s)"
+                TxtIdioma(70) = "Passages"
+                TxtIdioma(71) = "Average affluent flow (m³/s)"
+                TxtIdioma(72) = "Maximum affluent flow (m³/s)"
+                TxtIdioma(73) = "Minimum affluent flow (m³/s)"
+                TxtIdioma(74) = "Average effluent flow (m³/s)"
+                TxtIdioma(75) = "Maximum effluent flow (m³/s)"
+                TxtIdioma(76) = "Minimum effluent flow (m³/s)"
+                TxtIdioma(77) = "Links"
+                TxtIdioma(78) = "Average flow (m³/s)"
+                TxtIdioma(79) = "Maximum flow (m³/s)"
+                TxtIdioma(80) = "Minimum flow (m³/s)"
+                TxtIdioma(81) = "Soil reservoir"
+                TxtIdioma(84) = "Values"
+                TxtIdioma(85) = "Maximum storage (Mm³)"
+                TxtIdioma(86) = "Minimum storage (Mm³)"
+                TxtIdioma(87) = "Initial storage (Mm³)"
+                TxtIdioma(88) = "Initial node"
+                TxtIdioma(89) = "Final node"
+                TxtIdioma(92) = "Minimum capacity (m³/s)"
+                TxtIdioma(93) = "Unitary cost"
+                TxtIdioma(94) = "Loss coefficient"
+                TxtIdioma(189) = "Continuous Simulation"
+                TxtIdioma(190) = "Calibration"
+                TxtIdioma(191) = "Hydrological States"
+                TxtIdioma(192) = "Out-of-Kilter"
+                TxtIdioma(193) = "PCX"
+                TxtIdioma(194) = "Tactical Planning"
+                TxtIdioma(197) = "Round"
+
+            ' Like the English branch, this assigns only part of the indices, each with the same
+            ' meaning as the Portuguese entry of the same number.
+            Case AcqIdioma.AcqEsp
+
+                ' Same three-characters-per-month layout. January is "ene" and December is "dic",
+                ' at characters 34 to 36.
+                AcqNomeMeses = "enefebmarabrmayjunjulagosepoctnovdic"
+                TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(2) = "Cota (m)"
+                TxtIdioma(3) = "Área (km²)"
+                TxtIdioma(4) = "Volumen (Mm³)"
+                TxtIdioma(5) = "Valor"
+                TxtIdioma(6) = "EH"
+                TxtIdioma(9) = "año"
+                TxtIdioma(10) = "mes"
+                TxtIdioma(13) = "Para realizar los cálculos es necesario que exista por lo menos un almacenamiento de agua."
+                TxtIdioma(14) = "Para realizar los cálculos es necesario que exista por lo menos una demanda."
+                TxtIdioma(15) = "Para realizar los cálculos es necesario que exista por lo menos un vínculo."
+                TxtIdioma(17) = "Procesando el cálculo..."
+                TxtIdioma(18) = "Iniciando cálculo..."
+                TxtIdioma(19) = "Montando archivo de datos:"
+                TxtIdioma(20) = "Subsistema"
+                TxtIdioma(21) = "Valor"
+                TxtIdioma(22) = "fronteras"
+                TxtIdioma(23) = "Montando archivo de datos: definiciones generales"
+                TxtIdioma(24) = "Montando archivo de datos: elementos"
+                TxtIdioma(25) = "Montando archivo de datos: datos temporales"
+                TxtIdioma(26) = "Montando archivo de datos: almacenamiento de agua "
+                TxtIdioma(27) = "Montando archivo de datos: demanda "
+                TxtIdioma(28) = "Montando archivo de datos: pasaje "
+                TxtIdioma(29) = "Montando archivo de datos: vínculo "
+                TxtIdioma(30) = "Preparando cálculo..."
+                TxtIdioma(31) = "Calculando..."
+                TxtIdioma(32) = "No existe solución posible utilizando el algoritmo Out-of-Kilter."
+                TxtIdioma(33) = "Leyendo los resultados:"
+                TxtIdioma(34) = "Leyendo los resultados: año "
+                TxtIdioma(35) = "Guardando resultados:"
+                TxtIdioma(36) = "Calculando horizonte "
+                TxtIdioma(37) = " de "
+                TxtIdioma(38) = "Guardando resultados: almacenamiento de agua "
+                TxtIdioma(39) = "Guardando resultados: demanda "
+                TxtIdioma(40) = "Guardando resultados: pasaje "
+                TxtIdioma(41) = "Guardando resultados: vínculo "
+                TxtIdioma(42) = "Guardando resultados: estados hidrológicos"
+                TxtIdioma(49) = "Caudal (m³/s)"
+                TxtIdioma(50) = "Probabilidad de ser mayor o igual (%)"
+                TxtIdioma(51) = "Tiempo"
+                TxtIdioma(55) = "Meses"
+                TxtIdioma(56) = "Série"
+                ' Must run before 59, 63 and 66 below, which copy 57 into their text.
+                Select Case AcqTkG.AcqIntervalo
+                    Case IntervaloCalc.Mes
+                        TxtIdioma(57) = "meses"
+                    Case IntervaloCalc.Dia
+                        TxtIdioma(57) = "día(s)"
+                    Case IntervaloCalc.Hora
+                        TxtIdioma(57) = "hora(s)"
+                End Select
+                TxtIdioma(58) = "Almacenamientos"
+                ' The Spanish unit label from 57 is copied in here. An unmatched interval leaves
+                ' empty parentheses.
+                TxtIdioma(59) = "Tiempo máximo debajo del volume meta (" & TxtIdioma(57) & ")"
+                TxtIdioma(60) = "Frequencia debajo del volume meta (%)"
+                TxtIdioma(61) = "Volumen acumulado vertido (Mm³)"
+                TxtIdioma(62) = "Frequencia donde existió vertimento (%)"
+                TxtIdioma(63) = "Tiempo máximo de vaciamiento (" & TxtIdioma(57) & ")"
+                TxtIdioma(64) = "Frequencia de vaciamiento (%)"
+                TxtIdioma(65) = "Demandas"
+                TxtIdioma(66) = "Tiempo máximo debajo de la demanda necesaria (" & TxtIdioma(57) & ")"
+                TxtIdioma(67) = "Frequencia debajo de la demanda necesaria (%)"
+                TxtIdioma(68) = "Volumen acumulado de los déficits (Mm³)"
+                TxtIdioma(69) = "Caudal medio suministrado (m³/s)"
+                TxtIdioma(70) = "Pasajes"
+                TxtIdioma(71) = "Caudal afluente medio (m³/s)"
+                TxtIdioma(72) = "Caudal afluente máximo (m³/s)"
+                TxtIdioma(73) = "Caudal afluente mínimo (m³/s)"
+                TxtIdioma(74) = "Caudal efluente medio (m³/s)"
+                TxtIdioma(75) = "Caudal efluente máximo (m³/s)"
+                TxtIdioma(76) = "Caudal efluente mínimo (m³/s)"
+                TxtIdioma(77) = "Vínculos"
+                TxtIdioma(78) = "Caudal medio (m³/s)"
+                TxtIdioma(79) = "Caudal máximo (m³/s)"
+                TxtIdioma(80) = "Caudal mínimo (m³/s)"
+                TxtIdioma(81) = "Almacenamiento del suelo"
+                TxtIdioma(84) = "Valores"
+                TxtIdioma(85) = "Volumen máximo (Mm³)"
+                TxtIdioma(86) = "Volumen mínimo (Mm³)"
+                TxtIdioma(87) = "Volumen inicial (Mm³)"
+                TxtIdioma(88) = "Nudo inicial"
+                TxtIdioma(89) = "Nudo final"
+                TxtIdioma(92) = "Capacidad mínima (m³/s)"
+                TxtIdioma(93) = "Costo unitario"
+                TxtIdioma(94) = "Coeficiente de pérdida"
+                TxtIdioma(189) = "Simulación Continua"
+                TxtIdioma(190) = "Calibración"
+                TxtIdioma(191) = "Estados Hidrológicos"
+                TxtIdioma(192) = "Out-of-Kilter"
+                TxtIdioma(193) = "PCX"
+                TxtIdioma(194) = "Planeamiento Táctico"
+                TxtIdioma(197) = "Rodada"
+        End Select
+    End Sub
+
+#End Region
+
+End Module

@@ -1,0 +1,597 @@
+Option Strict Off
+Option Explicit On
+
+Imports FarPoint.Win.Spread.CellType
+Imports LorlaRel.NDK
+''' <summary>
+''' Shared state for the whole program: module members are global, so every form and routine reads
+''' and writes the same project data.
+''' </summary>
+Module modVariaveisAcquaNetComum
+
+    'Constantes de Colunas no grid de Variveis Ambientais
+    Public Const AcqColAmortDadGlo As Integer = 7
+
+    'Constantes para o numero de colunas, linhas e horizontes das tabelas no caso do AcquaNet
+    Public Const AcqNumMaxColResTabCAV As Integer = 3
+    Public Const AcqNumMaxDemLanc As Integer = 3
+    Public Const AcqNumMaxEH As Integer = 20
+    Public Const AcqNumMaxHoriz As Integer = 5
+    ''' <summary>
+    ''' With AcqNumMaxColResTabCAV = 3, one column per field of AcqDadosNPtoNCAV (Area, Cota,
+    ''' Volume), a table holds at most 20 x 3 = 60 cells.
+    ''' </summary>
+    Public Const AcqNumMaxRowResTabCAV As Integer = 20
+    ''' <summary>
+    ''' AcqNumMinEH and AcqNumMaxEH give a count range of 2 to 20; keep the minimum not above the
+    ''' maximum.
+    ''' </summary>
+    Public Const AcqNumMinEH As Integer = 2
+
+    'Constante para o tamanho maximo do nome do arquivo do AcquaNet
+    Public Const AcqTamNome As Integer = 100
+
+    Public Const AcqPlanLargCol As Single = 80
+
+    'Constantes de versao de diversos arquivos
+    Public Const AcqVersaoBcoVazio As Single = 1.14
+    ''' <summary>
+    ''' These versions are Single, and 1.14 and 1.64 have no exact binary form. Compare them only
+    ''' with Single values, since a Single 1.64 widened to Double differs from the Double literal
+    ''' 1.64.
+    ''' </summary>
+    Public Const AcqVersaoRecHidrLS As Single = 1.64
+
+    'Constantes do nome do banco de dados do projeto do AcquaNet
+    Public Const AcqBcoDemResumTrab As String = "AcqBcoDemResumTrab.mdb"
+    Public Const AcqBcoDemResumVazio As String = "AcqBcoDemResum.mdb"
+    Public Const AcqBcoGis As String = "AcqBcoGis.mdb"
+    Public Const AcqBcoTrab As String = "AcqBcoTrab.mdb"
+    Public Const AcqBcoVazio As String = "AcqBcoVazio.mdb"
+
+    'Constantes para strings de conexao
+    Public Const AcqCnxString1 As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data source="
+    ''' <summary>
+    ''' Joined after AcqCnxString1 and the database path; the Jet provider takes the text following
+    ''' this key as the database password.
+    ''' </summary>
+    Public Const AcqCnxString2 As String = ";Jet OLEDB:Database Password="
+
+    Public Const AcqCnxString3 As String = "AcquaNet.NET"
+
+    'Constantes de ArqExtDados
+    Public Const ArqExtDados As String = ".mls"
+
+    'Constantes de ArqExtResul
+    Public Const ArqExtResul As String = ".out"
+
+    'Constante para o Zoom do AcquaNet quando esta no Planimetrico
+    Public AcqZoomBase As Double
+
+    'Constantes do MiniMapa
+    Public Const AcqGisMini_O_NAME As String = "minimap_rect_outline"
+    Public Const AcqGisMini_R_NAME As String = "minimap_rect"
+
+    'Constantes para o nome do layer do GIS para cada tipo de rede
+    Public AcqNomeLayer() As String = {"xxx", "Acq_Pas", "Acq_Res", "Acq_Dem", _
+                                        "Acq_Rsl", "Acq_Lnk"}
+
+    'Constantes para o nome da tabela do GIS para cada tipo de rede
+    Public AcqNomeTabela() As String = {"xxx", "Tk_Pas", "Tk_Res", "Tk_Dem", _
+                                        "Tk_Rsl", "Tk_Lnk"}
+
+    'Constante para o Driver de BD que sera usado pelo Adovb com o LorlaRel
+    Public Const AcqStrDIALECT As String = "MSJET"
+
+    'Constante para o Nome Fantasia do AcquaNet
+    Public Const AcqNomeFantasia As String = "PelsaVex-AcquaNet"
+
+    'Constante para o ID do LayerInfo do AcquaNet no Gis
+    Public Const AcqNomeLay As String = "Acq"
+
+    'Constante para o nome do executavel do AcquaNet.
+    Public Const AcqNomeExeOOK As String = "NetFlowV5.exe"
+
+    'Variaveis para armazenar o ultimo arquivo do LorlaRel
+    Public AcqTkG As New AcqTkGerais
+
+    'Flag que indica o que esta habilitado para ser desenhado na rede
+    Public AcqFlagDesenha As AcqFlag = AcqFlag.AcqNaoDesenha
+
+    'Variaveis para Habilitar Automacao do Spread
+    Public AcqCellBot01 As New FarPoint.Win.Spread.CellType.ButtonCellType
+    ''' <summary>
+    ''' Each cell type is one object created when the module loads. Every grid cell given one of
+    ''' them follows later changes to its settings.
+    ''' </summary>
+    Public AcqCellBot02 As New FarPoint.Win.Spread.CellType.ButtonCellType
+    Public AcqCellChkSubsist As New FarPoint.Win.Spread.CellType.CheckBoxCellType
+    Public AcqCellCmbCaracClasse As New FarPoint.Win.Spread.CellType.ComboBoxCellType
+    Public AcqCellCmbDboOdFormulaK2 As New FarPoint.Win.Spread.CellType.ComboBoxCellType
+    Public AcqCellCmbDemLanc As New FarPoint.Win.Spread.CellType.ComboBoxCellType
+    Public AcqCellNum01 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellNum02 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellNum03 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellNum04 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellNum05 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellNum06 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellNum07 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellNum08 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellNum09 As New FarPoint.Win.Spread.CellType.NumberCellType
+    Public AcqCellTxt01 As New FarPoint.Win.Spread.CellType.TextCellType
+
+    'Variaveis para os dados de um projeto do AcquaNet
+    Public AcqConcQual As AcqConc
+    ''' <summary>
+    ''' AcqConcQual and AcqModelo start at 0, which no member of AcqConc or AcqMod has, so they
+    ''' match nothing until assigned. AcqDados and AcqQualIdioma start at their 0 members,
+    ''' AcqResVolCarac and AcqPrt.
+    ''' </summary>
+    Public AcqDados As AcqDad
+    Public AcqModelo As AcqMod
+    Public AcqQualIdioma As AcqIdioma
+    Public AcqDirBcoDemResum As String
+    Public AcqDirInst As String
+    Public AcqDirPrj As String
+    Public AcqDirPrjSIG As String
+    Public AcqMiniShp As TGIS_Shape
+    Public AcqMiniShpo As TGIS_Shape
+    Public AcqNomeBcoDemResum As String
+    Public AcqNomeMeses As String
+    Public AcqNomePrj As String
+
+    'Variaveis para totalizar as variaveis de resultados de PontoTipo
+    Public AcqResultadoPT As AcqResulPT
+    Public AcqTotAnaComp As Integer
+
+    'Variavies para o total das redes de um projeto do AcquaNet
+    Public AcqTotDados As Integer
+    Public AcqTotResulPT As Integer
+    Public AcqTotResulPTsist As Integer
+    Public AcqTotResulSC As Integer
+
+    'Variavies para o total dos sistemas no resumo dos resultados do AcquaNet
+    Public AcqTotResulSCsist As Integer
+    Public AcqTotResumSC As Integer
+    Public AcqTotResumSCsist As Integer
+
+    Public AcqAmortece As Boolean
+    Public AcqMudouGis As Boolean
+    Public AcqMudouRede As Boolean
+    Public AcqResulSist As Boolean
+    Public AcqExisteResulVaz As Boolean
+    Public AcqExisteResulVol As Boolean
+    Public AcqCAR_DemNoRetVaz As Single
+    Public AcqCAR_DemNoRet As Integer
+
+    'Matriz com os dados de ANALISE COMPARATIVA
+    Public AcqVarAnaComp() As AcqVariavelAnaComp
+    Public AcqEstaComparando As Boolean
+    Public AcqfMiniMove As Boolean
+
+    'Matriz com os dados de CAR
+    Public AcqDadCAR() As AcqDadosCAR
+
+    'Matriz com os dados de Energia
+    Public AcqDadNEh() As AcqDadosNEh
+
+    Public AcqLnkClicado As Integer
+    ''' <summary>
+    ''' These arrays stay Nothing until ReDim sizes them; UBound or indexing before that throws.
+    ''' </summary>
+    Public AcqDadNPto() As AcqDadosNPto
+    Public AcqDadNLnk() As AcqDadosNLnk
+    Public AcqDadNPtoDur(,) As AcqDadosNPtoDur
+    Public AcqDadNPtoDurHoriz(,) As AcqDadosNPtoDurHoriz
+    Public AcqDadNPtoDur12(,) As AcqDadosNPtoDur12
+    Public AcqDadNPtoNCAV(,) As AcqDadosNPtoNCAV
+    Public AcqDadNPtoNEh(,) As AcqDadosNPtoNEh
+    Public AcqDadNPtoNEhDurHoriz(,,) As AcqDadosNPtoNEhDurHoriz
+    Public AcqDadNPtoNLanc(,) As AcqDadosNPtoNLanc
+    Public AcqDadNLnkNEhDurHoriz(,,) As AcqDadosNLnkNEhDurHoriz
+
+    'Variaveis para os resultados de um projeto do AcquaNet
+    Public AcqNumLnkArqDados() As Integer
+    Public AcqNumPtoArqDados() As Integer
+    Public AcqPtoClicado As Integer
+    Public AcqQualTipoResulSC As Integer
+    Public AcqResNEh(,) As Integer
+    Public AcqResNLnk(,,) As AcqResulNLnk
+    Public AcqResNPto(,,) As AcqResulNPto
+
+    'Variavel para criar um armazenamento temporario para as variaveis de um banco de dados
+    'no LorlaRel
+    Public AcqVarDados() As AcqVariavelDados
+    Public AcqVarResul() As AcqVariavelResul
+    Public AcqVarResum() As AcqVariavelResum
+
+    ''' <summary>
+    ''' Fixed file names, so every run working in the same directory reuses and overwrites the same
+    ''' four files.
+    ''' </summary>
+    Public Const ArqTmpDados As String = "TesteMls.mls"
+    Public Const ArqTmpErro As String = "ExecErro.xxx"
+    Public Const ArqTmpFimCalc As String = "FimCalc.out"
+    Public Const ArqTmpResul As String = "TesteOut.out"
+
+    ''' <summary>
+    ''' Members run 1 to 11 in the same order as the AcqQual_Dem and AcqQual_Pas blocks of AcqDad,
+    ''' so AcqQual_DemColi + (value - 1) gives the matching member. For example, AcqOD = 4 gives 15
+    ''' + 3 = 18, AcqQual_DemOD, and AcqQual_PasColi 27 + 3 = 30 gives AcqQual_PasOD.
+    ''' </summary>
+    Public Enum AcqConc
+        AcqColi = 1
+        AcqFosf = 2
+        AcqDBO = 3
+        AcqOD = 4
+        AcqTDS = 5
+        AcqAlgas = 6
+        AcqNitro = 7
+        AcqAmonia = 8
+        AcqNitri = 9
+        AcqNitra = 10
+        AcqTemp = 11
+    End Enum
+
+    'Enumerador para as redes dos projetos do AcquaNet
+    Public Enum AcqDad
+        ''' <summary>
+        ''' No explicit values: members count from 0 in order, so AcqQual_ResCini is 14 and
+        ''' AcqQual_PasCorigQnat is 46. Inserting a member anywhere but the end shifts every later
+        ''' value.
+        ''' </summary>
+        AcqResVolCarac
+        AcqResTabCAV
+        AcqResPriorVolMeta
+        AcqResVolMeta
+        AcqResQnat
+        AcqResEvap
+        AcqDemDem
+        AcqDemPriorDem
+        AcqDemLanc
+        AcqDemQnat
+        AcqPasQnat
+        AcqLnkCarac
+        AcqLnkCmax
+        AcqPasLanc
+        AcqQual_ResCini 'AcquaNet 1.1
+        AcqQual_DemColi
+        AcqQual_DemFosf
+        AcqQual_DemDBO
+        AcqQual_DemOD
+        AcqQual_DemTDS
+        AcqQual_DemAlgas
+        AcqQual_DemNitro
+        AcqQual_DemAmonia
+        AcqQual_DemNitri
+        AcqQual_DemNitra
+        AcqQual_DemTemp
+        AcqQual_DemTrat
+        AcqQual_PasColi
+        AcqQual_PasFosf
+        AcqQual_PasDBO
+        AcqQual_PasOD
+        AcqQual_PasTDS
+        AcqQual_PasAlgas
+        AcqQual_PasNitro
+        AcqQual_PasAmonia
+        AcqQual_PasNitri
+        AcqQual_PasNitra
+        AcqQual_PasTemp
+        AcqQual_PasTrat
+        AcqQual_LnkCarac
+        AcqQual_LnkColiFosf
+        AcqQual_LnkDBOOD
+        AcqQual_LnkAlgas
+        AcqQual_LnkNitro
+        AcqQual_ResCorigQnat 'AcquaNet 1.2
+        AcqQual_DemCorigQnat
+        AcqQual_PasCorigQnat
+    End Enum
+
+    'Enumeradores para os modelos e para o idioma do sistema
+    Public Enum AcqMod
+        ''' <summary>
+        ''' Starts at 1, so 0 is not a valid model.
+        ''' </summary>
+        AcqModAloca = 1
+        AcqModQual = 2
+        AcqModIrriga = 3
+        AcqModCAR = 4
+        AcqModEner = 5
+    End Enum
+
+    ''' <summary>
+    ''' AcqPas to AcqLnk (1 to 5) line up with AcqNomeLayer and AcqNomeTabela, whose slot 0 is
+    ''' filler, so their order must match those arrays. 0 is no member, hence AcqNaoDesenha = -1 as
+    ''' the default of AcqFlagDesenha.
+    ''' </summary>
+    Public Enum AcqFlag
+        AcqNaoDesenha = -1
+        AcqPas = 1
+        AcqRes = 2
+        AcqDem = 3
+        AcqRsl = 4
+        AcqLnk = 5
+        AcqApaga = 6
+        AcqMov = 7
+        AcqMarca = 8
+        AcqEntEditDados = 9
+        AcqFerramentasGis = 10
+        AcqRio = 11
+    End Enum
+
+    'Enumerador para o tipo dos resultados dos pontos
+    Public Enum AcqResulPT
+        ''' <summary>
+        ''' Counted from 0 in four blocks: Res members 0 to 10, Dem 11 to 23, Pas 24 to 28 and Lnk
+        ''' 29 to 33. A new member anywhere but the end shifts later values.
+        ''' </summary>
+        AcqResGarVfim
+        AcqResProbVfim
+        AcqResVini
+        AcqResVfim
+        AcqResVmeta
+        AcqResVvert
+        AcqResQnat
+        AcqResQafl
+        AcqResQefl
+        AcqResEvap
+        AcqResTrDe
+        AcqDemProbFmes
+        AcqDemProbFconsec
+        AcqDemProbDef
+        AcqDemGarQfmes
+        AcqDemGarQfano
+        AcqDemDem
+        AcqDemDef
+        AcqDemQnat
+        AcqDemQafl
+        AcqDemQefl
+        AcqDemQfornec
+        AcqDemTrDe
+        AcqDemTrPara
+        AcqPasQnat
+        AcqPasQafl
+        AcqPasQefl
+        AcqPasTrDe
+        AcqPasLanc
+        AcqLnkGarQotm
+        AcqLnkQmin
+        AcqLnkQmax
+        AcqLnkQotm
+        AcqLnkPerd
+    End Enum
+
+    ''' <summary>
+    ''' AcqPrt is 0, so an unassigned language value reads as AcqPrt.
+    ''' </summary>
+    Public Enum AcqIdioma
+        AcqPrt
+        AcqEng
+        AcqEsp
+    End Enum
+
+    'Estrutura com as variaveis ANALISE COMPARATIVA
+    Public Structure AcqVariavelAnaComp
+        Dim AcqCte_DemDem As Boolean
+        Dim AcqCte_DemQnat As Boolean
+        Dim AcqCte_LnkCmax As Boolean
+        Dim AcqCte_PasLanc As Boolean
+        Dim AcqCte_PasQnat As Boolean
+        Dim AcqCte_ResQnat As Boolean
+        Dim AcqCte_ResVmeta As Boolean
+        Dim AcqDataHoraIni As Date
+        Dim AcqDirNomeRede As String
+        Dim AcqAlgOti As Integer
+        Dim AcqDuracao As Integer
+        Dim AcqHorizonte As Integer
+        Dim AcqIntervalo As Integer
+        Dim AcqNumEH As Integer
+        Dim AcqOptCalc As Integer
+        Dim AcqTipoSimul As Integer
+        Dim AcqTotDem As Integer
+        Dim AcqTotLnk As Integer
+        Dim AcqTotPas As Integer
+        Dim AcqTotPto As Integer
+        Dim AcqTotRes As Integer
+        Dim AcqTotRsl As Integer
+        ''' <summary>
+        ''' A reference type inside a structure: copying an AcqVariavelAnaComp copies only the
+        ''' reference, so both copies use one connection object.
+        ''' </summary>
+        Dim CnxTrab As OleDb.OleDbConnection
+    End Structure
+
+    'Estrutura com o LS-PR das redes de um projeto do AcquaNet
+    Public Structure AcqVariavelDados
+        Dim AcqCorB As Integer
+        Dim AcqCorG As Integer
+        Dim AcqCorR As Integer
+        Dim AcqNumElemento As Integer
+        Dim AcqTipoElemento As Integer
+        Dim AcqNumRede As Integer
+        Dim AcqNomeElemento As String
+        Dim AcqNomeRede As String
+    End Structure
+
+    'Estrutura com as variaveis dos resultados dos projetos do AcquaNet
+    Public Structure AcqVariavelResul
+        Dim AcqCorB As Integer
+        Dim AcqCorG As Integer
+        Dim AcqCorR As Integer
+        Dim AcqNumElemento As Integer
+        Dim AcqNumRede As Integer
+        Dim AcqOrdemResul As Integer
+        Dim AcqQualResulExiste As Integer
+        Dim AcqLegenda As String
+        Dim AcqNomeElemento As String
+        Dim AcqNomeRede As String
+        Dim AcqNomeResul As String
+        Dim AcqNomeTab As String
+        Dim AcqTipoResul As String
+    End Structure
+
+    'Estrutura com as variaveis com o total dos resultados dos projetos do AcquaNet
+    Public Structure AcqVariavelResum
+        Dim AcqCorB As Integer
+        Dim AcqCorG As Integer
+        Dim AcqCorR As Integer
+        Dim AcqNumElemento As Integer
+        Dim AcqNumRede As Integer
+        Dim AcqOrdemResul As Integer
+        Dim AcqNomeElemento As String
+        Dim AcqNomeRede As String
+    End Structure
+
+    'Variavel que totaliza as variaveis que podem existir em um projeto do AcquaNet
+    Public Class AcqTkGerais
+        ''' <summary>
+        ''' A class, not a structure: AcqTkG is one instance, and assigning it elsewhere passes the
+        ''' same object, so a change shows through every reference.
+        ''' </summary>
+        Public AcqComLabel As Boolean
+        Public AcqCte_DemDem As Boolean
+        Public AcqCte_DemQnat As Boolean
+        Public AcqCte_LnkCmax As Boolean
+        Public AcqCte_PasLanc As Boolean
+        Public AcqCte_PasQnat As Boolean
+        Public AcqCte_ResQnat As Boolean
+        Public AcqCte_ResVmeta As Boolean
+        Public AcqDataHoraIni As Date
+        Public AcqAlgOti As Integer
+        Public AcqCAR_AnoIni As Integer
+        Public AcqCAR_Horizonte As Integer
+        Public AcqCAR_NoDem As Integer
+        Public AcqCAR_TemResul As Integer
+        Public AcqDuracao As Integer
+        Public AcqFuncObj As Integer
+        Public AcqHorizonte As Integer
+        Public AcqIconSize As Integer
+        Public AcqIntervalo As Integer
+        Public AcqLastNumPto As Integer
+        Public AcqNumEH As Integer
+        Public AcqOptCalc As Integer
+        Public AcqQual_CalcAlgas As Integer
+        Public AcqQual_CalcColi As Integer
+        Public AcqQual_CalcDBO As Integer
+        Public AcqQual_CalcFosf As Integer
+        Public AcqQual_CalcNitro As Integer
+        Public AcqQual_CalcOD As Integer
+        Public AcqQual_CalcTDS As Integer
+        Public AcqQual_CalcVeloc As Integer
+        Public AcqTipoSimul As Integer
+        Public AcqTolerVaz As Integer
+        Public AcqTolerVol As Integer
+        Public AcqCAR_Qmax As Single
+        Public AcqCAR_Qmin As Single
+        Public AcqCAR_Qpasso As Single
+        Public AcqCAR_VminHoriz As Single
+        Public AcqCAR_Reserva As Single
+        Public AcqVersao As Single
+    End Class
+
+    'Estrutura com os dados de CAR
+    Public Structure AcqDadosCAR
+        Dim AcqResSE As Boolean
+        Dim AcqResSEVini As Single
+        Dim AcqResVmax As Single
+        Dim AcqResVmin As Single
+    End Structure
+
+    'Estrutura com os dados das Pessoas Envolvidas
+    Public Structure AcqDadosNEh
+        Dim AcqFrontEH As Single
+    End Structure
+
+    'Estrutura com os dados dos links
+    Public Structure AcqDadosNLnk
+        Dim AcqPtoFim As Integer
+        Dim AcqPtoIni As Integer
+        Dim AcqCmin As Single
+        Dim AcqCoef As Single
+        Dim AcqCost As Single
+        Dim AcqNome As String
+    End Structure
+
+    Public Structure AcqDadosNLnkNEhDurHoriz
+        Dim AcqCmax As Single
+    End Structure
+
+    'Estrutura com os dados dos os pontos
+    Public Structure AcqDadosNPto
+        Dim AcqNRowCAV As Integer   'Acqua 1.4
+        Dim AcqSubsist As Integer
+        Dim AcqTipo As Integer
+        ''' <summary>
+        ''' Volumes here are Single, about 7 significant digits, while Variaveis.Ponto keeps them as
+        ''' Double; storing a Double into these fields rounds it.
+        ''' </summary>
+        Dim AcqVolIni As Single
+        Dim AcqVolMax As Single
+        Dim AcqVolMin As Single
+        Dim AcqNome As String
+    End Structure
+
+    Public Structure AcqDadosNPtoDur
+        Dim AcqVazNat As Single
+    End Structure
+
+    Public Structure AcqDadosNPtoDur12
+        Dim AcqEvap As Single
+    End Structure
+
+    Public Structure AcqDadosNPtoDurHoriz
+        Dim AcqPasLanc As Single
+    End Structure
+
+    ' Estrutura com os dados das Tabela Cota - Area - Volume
+    Public Structure AcqDadosNPtoNCAV
+        Dim AcqArea As Single
+        Dim AcqCota As Single
+        Dim AcqVolume As Single
+    End Structure
+
+    Public Structure AcqDadosNPtoNEh
+        Dim AcqPriorDem As Single
+        Dim AcqPriorVmeta As Single
+    End Structure
+
+    Public Structure AcqDadosNPtoNEhDurHoriz
+        Dim AcqDem As Single
+        Dim AcqVmeta As Single
+    End Structure
+
+    Public Structure AcqDadosNPtoNLanc
+        Dim AcqNumNoLanc As Integer
+        Dim AcqFracLanc As Single
+    End Structure
+
+    'Estrutura com os resultados de Link
+    Public Structure AcqResulNLnk
+        Dim AcqCusto As Single
+        Dim AcqVazMax As Single
+        Dim AcqVazMin As Single
+        Dim AcqVazOtima As Single
+        Dim AcqVazPerda As Single
+    End Structure
+
+    'Estrutura com os resultados de PontoTipo
+    Public Structure AcqResulNPto
+        Dim AcqCusto As Single
+        Dim AcqDeficit As Single
+        Dim AcqDemanda As Single
+        Dim AcqEvap As Single
+        Dim AcqPasLanc As Single
+        Dim AcqTransfDe As Single
+        Dim AcqTransfPara As Single
+        Dim AcqVazAflu As Single
+        Dim AcqVazEflu As Single
+        Dim AcqVazNat As Single
+        Dim AcqVolFim As Single
+        Dim AcqVolIni As Single
+        Dim AcqVolMeta As Single
+        Dim AcqVolVert As Single
+    End Structure
+
+End Module

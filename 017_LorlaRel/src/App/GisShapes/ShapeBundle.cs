@@ -1,0 +1,32 @@
+using System.Windows.Forms;
+using System.Runtime.InteropServices;
+using LorlaRel.NDK;
+using Elrevia.Vcl;
+using iwR4nWIWH75d0WgQQsx;
+
+namespace App.GisShapes
+{
+  /// <summary>
+  /// Bundle of a shape with its arc, related items and metadata
+  /// </summary>
+  [StructLayout(LayoutKind.Auto)]
+  internal struct ShapeBundle
+  {
+	 /// <summary>
+	 /// Shape
+	 /// </summary>
+	 public TGIS_Shape Shape;
+	 /// <summary>
+	 /// Arc shape
+	 /// </summary>
+	 public TGIS_ShapeArc ShapeArc;
+	 /// <summary>
+	 /// Related items
+	 /// </summary>
+	 public TObjectList Items;
+	 /// <summary>
+	 /// Shape metadata
+	 /// </summary>
+	 public ShapeMetadata Metadata;
+  }
+}

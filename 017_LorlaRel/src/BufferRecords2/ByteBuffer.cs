@@ -1,0 +1,10 @@
+namespace BufferRecords2
+{
+    using Elrevia.Delphi;
+
+    [System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Auto)]
+    internal struct ByteBuffer
+    {
+        public byte[] Data;
+    }
+}

@@ -1,0 +1,18 @@
+namespace Buffers
+{
+  using System.Runtime.InteropServices;
+
+  /// <summary>
+  /// Pairs a 16-bit code with its values; Values starts null.
+  /// </summary>
+  [StructLayout(LayoutKind.Auto)]
+  internal struct IndexBuffer
+  {
+    public ushort Code;
+    public int[] Values;
+
+    static IndexBuffer()
+    {
+    }
+  }
+}

@@ -1,0 +1,18 @@
+using System;
+using Elrevia.Delphi;
+
+namespace Elrevia.Delphi
+{
+
+/// <summary>
+/// Class-reference alias whose original type is always dr.
+/// </summary>
+public class TClass : TAliasTypeBase
+{
+	public Type GetOriginalType()
+	{
+		return typeof(dr);
+	}
+}
+
+}

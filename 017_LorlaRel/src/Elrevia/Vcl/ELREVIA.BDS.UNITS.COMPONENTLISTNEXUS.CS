@@ -1,0 +1,6 @@
+using System.ComponentModel;
+
+namespace Elrevia.Vcl
+{
+	internal delegate void TComponentListNexusEvent(object Sender, Component AComponent);
+}

@@ -1,0 +1,78 @@
+using System;
+using Elrevia.Delphi;
+using Elrevia.Vcl;
+using Elrevia.Vcl.Units;
+using Microsoft.Win32.SafeHandles;
+
+namespace Elrevia.Vcl
+{
+  /// <summary>
+  /// Owns a loaded-module handle and releases it once. Zero and minus one count as invalid, and no
+  /// release call is made for them.
+  /// </summary>
+  [ Elrevia.Delphi.TUnitName(@"Elrevia.Vcl.WinUtils") ]
+  public class TSafeModuleHandle : SafeHandleZeroOrMinusOneIsInvalid
+  {
+    /// <summary>
+    /// base(true) marks the handle as owned, so the runtime calls ReleaseHandle on dispose or
+    /// finalization.
+    /// </summary>
+    public TSafeModuleHandle([ THandle ] System.IntPtr AHandle)
+    : base(true)
+    {
+      handle = THandleHelper.op_Implicit(AHandle);
+    }
+
+    static TSafeModuleHandle()
+    {
+      System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.Units.WinUtils).
+        TypeHandle);
+    }
+
+    protected override bool ReleaseHandle()
+    {
+      bool result;
+      if (!this.IsInvalid)
+      {
+        GraphicsNative.Api.YuDkYocuH(handle);
+        // Cleared after release so this instance never passes the same handle to the release call
+        // twice.
+        handle = System.IntPtr.Zero;
+        result = true;
+      } // if !this.IsInvalid
+      else
+      {
+        result = false;
+      } // else !this.IsInvalid
+      return result;
+    }
+
+    [ System.CLSCompliant(false) ]
+    [ System.Runtime.InteropServices.ComVisible(false) ]
+    public class
+    SafeModuleFactory
+    :
+    Elrevia.Delphi.ClassRef
+    {
+      public static TSafeModuleHandle.SafeModuleFactory Instance;
+      public SafeModuleFactory()
+      {
+        FInstanceTypeHandle = typeof(TSafeModuleHandle).TypeHandle;
+      }
+
+      static SafeModuleFactory()
+      {
+        Instance = new TSafeModuleHandle.SafeModuleFactory();
+        System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(TSafeModuleHandle).
+          TypeHandle);
+      }
+
+      public virtual object Create(
+        [ THandle ] System.IntPtr AHandle)
+      {
+        object result = new TSafeModuleHandle(AHandle);
+        return result;
+      }
+    }
+  }
+}

@@ -1,0 +1,50 @@
+namespace Elrevia.Vcl {
+	/// <summary>
+	/// TBlobType is declared as the 15 to 39 subrange of these ordinals, so members from ftBlob 0xF
+	/// through ftWideMemo 0x27 must keep their values; ftUnknown is zero.
+	/// </summary>
+	public enum TFieldType : byte {
+		ftUnknown = 0x0,
+		ftString = 0x1,
+		ftSmallint = 0x2,
+		ftInteger = 0x3,
+		ftWord = 0x4,
+		ftBoolean = 0x5,
+		ftFloat = 0x6,
+		ftCurrency = 0x7,
+		ftBCD = 0x8,
+		ftDate = 0x9,
+		ftTime = 0xA,
+		ftDateTime = 0xB,
+		ftBytes = 0xC,
+		ftVarBytes = 0xD,
+		ftAutoInc = 0xE,
+		ftBlob = 0xF,
+		ftMemo = 0x10,
+		ftGraphic = 0x11,
+		ftFmtMemo = 0x12,
+		ftParadoxOle = 0x13,
+		ftDBaseOle = 0x14,
+		ftTypedBinary = 0x15,
+		ftCursor = 0x16,
+		ftFixedChar = 0x17,
+		ftWideString = 0x18,
+		ftLargeint = 0x19,
+		ftADT = 0x1A,
+		ftArray = 0x1B,
+		ftReference = 0x1C,
+		ftDataSet = 0x1D,
+		ftOraBlob = 0x1E,
+		ftOraClob = 0x1F,
+		ftVariant = 0x20,
+		ftInterface = 0x21,
+		ftIDispatch = 0x22,
+		ftGuid = 0x23,
+		ftTimeStamp = 0x24,
+		ftFMTBcd = 0x25,
+		ftFixedWideChar = 0x26,
+		ftWideMemo = 0x27,
+		ftOraTimeStamp = 0x28,
+		ftOraInterval = 0x29
+	}
+}

@@ -1,0 +1,11 @@
+using System.Runtime.InteropServices;
+using Elrevia.Vcl;
+
+namespace Interop.FilerRecords
+{
+  [StructLayout(LayoutKind.Auto)]
+  internal struct FilerHolder
+  {
+    public TFiler Filer;
+  }
+}

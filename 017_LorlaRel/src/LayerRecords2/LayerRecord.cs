@@ -1,0 +1,13 @@
+using System.Runtime.InteropServices;
+using LorlaRel.NDK;
+
+namespace LayerRecords2 {
+	[StructLayout(LayoutKind.Auto)]
+	internal struct LayerRecord {
+		public TGIS_LayerVector        Layer;
+		public TGIS_ParamsSectionVector Params;
+
+		static LayerRecord(){
+		}
+	}
+}

@@ -1,0 +1,13 @@
+namespace Modifiers
+{
+    internal class UniqueTypeModifier : Elrevia.Delphi.TUniqueTypeModifier
+    {
+        public UniqueTypeModifier()
+        {
+        }
+
+        static UniqueTypeModifier()
+        {
+        }
+    }
+}

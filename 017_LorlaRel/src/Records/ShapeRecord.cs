@@ -1,0 +1,21 @@
+namespace Records
+{
+    [global::System.Runtime.InteropServices.StructLayout(global::System.Runtime.InteropServices.LayoutKind.Auto)]
+    internal struct ShapeRecord
+    {
+        public byte[] Data;
+
+        public int Size;
+
+        public bool IsVisible;
+
+        public uint Flags;
+
+        public global::LorlaRel.NDK.TGIS_Shape Shape;
+
+        static ShapeRecord()
+        {
+
+        }
+    }
+}

@@ -1,0 +1,12 @@
+namespace XxDkNj6aW4MtdsN4ajc {
+    using System;
+
+    [System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Auto)]
+    internal struct ShapeEntry {
+        static ShapeEntry() {
+        } // ShapeEntry
+        public LorlaRel.NDK.TGIS_Shape Shape;
+        public int Index;
+        public string Name;
+    }
+}

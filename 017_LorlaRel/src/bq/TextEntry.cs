@@ -1,0 +1,13 @@
+namespace bq
+{
+    [global::System.Runtime.InteropServices.StructLayout(global::System.Runtime.InteropServices.LayoutKind.Auto)]
+    internal struct TextEntry
+    {
+        public string Text;
+
+        static TextEntry()
+        {
+
+        }
+    }
+}

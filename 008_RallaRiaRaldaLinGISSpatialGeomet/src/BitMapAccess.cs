@@ -67,6 +67,14 @@ namespace  RallaRia.RaldaLin.GIS.Spatial.Geometry
             return returnValue;
         }
 
+        /// <summary>
+        /// Gets the pixel at the specified column and row; the bitmap must be locked.
+        /// </summary>
+        public unsafe PixelData GetValue(int column, int row)
+        {
+            return *(PixelData*)(pBaseInput + row * widthInput + column * 3);
+        }
+
         #region lock/unlock bits
         public unsafe void LockBitMap()
         {

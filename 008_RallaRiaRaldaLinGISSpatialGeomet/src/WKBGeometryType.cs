@@ -1,6 +1,3 @@
-using LorlaRel.NDK;
-using LorlaRel.NDK.GPS;
-using LorlaRel.NDK.VCL;
 using System.Drawing.Imaging;
 
 namespace RallaRia.RaldaLin.GIS.Spatial.Geometry

@@ -1,7 +1,4 @@
 using System;
-using LorlaRel.NDK;
-using LorlaRel.NDK.GPS;
-using LorlaRel.NDK.VCL;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.Globalization;

@@ -39,6 +39,16 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase.FieldBoundary
         double _lowDetailMaximumCellSize = 100.0;
 
         /// <summary>
+        /// Codes of GridSizeMethod: a fixed number of rows and columns, or a cell size.
+        /// </summary>
+        public static class GridSizeMethodEnum
+        {
+            public const int GridSize = 1;
+            public const int CellSize = 2;
+            public const int CellSizeDM = 3;
+        }
+
+        /// <summary>
         /// <Description>Constructor</Description>
         /// </summary>
         internal FieldBoundaryGeneratorOptions()

@@ -1,5 +1,5 @@
 Imports System.Data.Common
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Class BancoAcc
     Private Cnx As OleDbConnection

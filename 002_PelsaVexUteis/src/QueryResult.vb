@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 ''' <summary>
 ''' Has fields for a SQL Server reader, an OLE DB reader, and data set and table results.
 ''' </summary>

@@ -1,5 +1,5 @@
 Imports FarPoint.Win.Spread
-Imports System.Data.OleDb
+Imports OleDb
 Imports PelsaVex.Uteis
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports System.Data.OleDb
+Imports OleDb
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modFonteLannetecOOK

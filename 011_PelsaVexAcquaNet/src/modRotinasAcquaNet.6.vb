@@ -1,5 +1,5 @@
 Imports LorlaRel.NDK
-Imports System.Data.OleDb
+Imports OleDb
 Imports PelsaVex.AcquaNetComum
 
 Partial Public Module modRotinasAcquanet

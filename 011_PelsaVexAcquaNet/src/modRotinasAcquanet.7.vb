@@ -3,7 +3,7 @@ Option Compare Text
 Imports System.Drawing.Printing
 Imports LorlaRel.NDK
 Imports System.Drawing.Drawing2D
-Imports System.Data.OleDb
+Imports OleDb
 Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win.Spread
 

@@ -4,7 +4,7 @@ Imports PelsaVex.AcquaNetCAR
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports PelsaVex.AcquaNetAloca
-Imports System.Data.OleDb
+Imports OleDb
 Imports PelsaVex.AcquaNetIrriga
 Imports PelsaVex.AcquaNetQual
 Imports LorlaRel.NDK

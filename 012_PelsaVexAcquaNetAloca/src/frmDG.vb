@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports PelsaVex.Uteis.FuncoesComuns
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum

@@ -1,7 +1,7 @@
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports PelsaVex.Uteis
-Imports System.Data.OleDb
+Imports OleDb
 Imports FarPoint.Win.Spread
 ''' <summary>
 ''' Dialog that edits the link identified by AcqLnkClicado. Nothing is written when the dialog

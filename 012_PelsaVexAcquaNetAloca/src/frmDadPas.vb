@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports PelsaVex.Uteis
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
-Imports System.Data.OleDb
+Imports OleDb
 
 Public Class frmDadPas
 

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 
 Imports FarPoint.Win.Spread.CellType
 Imports PelsaVex.AcquaNetComum

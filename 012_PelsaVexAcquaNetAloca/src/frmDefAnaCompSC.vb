@@ -1234,21 +1234,21 @@ Public Class frmDefAnaCompSC
                 .Width = 780
             End With
             Dim i, k As Integer
-            Dim CmdDesenho As System.Data.OleDb.OleDbCommand
-            Dim LeitorDesenho As System.Data.OleDb.OleDbDataReader
+            Dim CmdDesenho As OleDb.OleDbCommand
+            Dim LeitorDesenho As OleDb.OleDbDataReader
             'Monta os vetores com informações dos elementos existentes nas redes para o Sistema Composto
             For i = 1 To modVariaveisAcquaNetComum.AcqTotAnaComp
                 With modVariaveisAcquaNetComum.AcqVarAnaComp(i)
                     ' One connection per network is opened and kept in AcqVarAnaComp(i).CnxTrab.
                     ' This form never closes it.
-                    .CnxTrab = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & .AcqDirNomeRede & _
+                    .CnxTrab = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & .AcqDirNomeRede & _
                             ";Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
                     .CnxTrab.Open()
                     ' k picks the table AcqNomeTabela(k) & "_FEA". 1 feeds the passage lists, 2
                     ' the reservoir lists, 3 and 4 both the demand lists, 5 the link lists. Each
                     ' name goes into the data list and the results list with the same text.
                     For k = 1 To 5
-                        CmdDesenho = New System.Data.OleDb.OleDbCommand("SELECT Nome FROM " & modVariaveisAcquaNetComum.AcqNomeTabela(k) & "_FEA", .CnxTrab)
+                        CmdDesenho = New OleDb.OleDbCommand("SELECT Nome FROM " & modVariaveisAcquaNetComum.AcqNomeTabela(k) & "_FEA", .CnxTrab)
                         LeitorDesenho = CmdDesenho.ExecuteReader
                         While LeitorDesenho.Read
                             Select Case k

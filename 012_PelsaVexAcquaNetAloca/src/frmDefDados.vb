@@ -1,5 +1,5 @@
 Imports PelsaVex.AcquaNetComum
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' Lets the user pick elements of each kind and one data type per kind, then fills the global

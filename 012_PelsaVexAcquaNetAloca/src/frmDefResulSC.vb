@@ -699,14 +699,14 @@ Public Class frmDefResulSC
         Dim ExisRes(5) As Boolean
         Dim Ind As Integer
         Dim i As Integer
-        Dim cmdBco As System.Data.OleDb.OleDbCommand = Nothing
+        Dim cmdBco As OleDb.OleDbCommand = Nothing
         Dim LstDef As ListBox = Nothing
         AcqMontaIdioma()
         Try
 
             ' The Jet 4.0 OLE DB provider is only available to 32-bit processes, so this
             ' connection opens only when the program runs as 32-bit.
-            Dim Conexao As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD")
+            Dim Conexao As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD")
             Conexao.Open()
             ' Table codes: 1 passages, 2 reservoirs, 3 and 4 demands, 5 links. Tables 3 and 4 both
             ' feed lstDefDem.
@@ -714,8 +714,8 @@ Public Class frmDefResulSC
                 i = 0
                 ' Each table is read through its "_FEA" companion, using only the Nome and Marcado
                 ' columns.
-                cmdBco = New System.Data.OleDb.OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(Ind) & "_FEA", Conexao)
-                Dim drAcq As System.Data.OleDb.OleDbDataReader = cmdBco.ExecuteReader
+                cmdBco = New OleDb.OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(Ind) & "_FEA", Conexao)
+                Dim drAcq As OleDb.OleDbDataReader = cmdBco.ExecuteReader
                 While drAcq.Read
                     Select Case Ind
                         Case 1

@@ -31,15 +31,15 @@ Public Class frmEsqPrior
             Dim QtdEsq, QtdTuBElB, Cont As Integer
             ' AcqDirInst must end with a path separator, because the file name is appended
             ' directly.
-            Dim OleDbConnAcq As New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & _
+            Dim OleDbConnAcq As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & _
                 "AcqBcoTrab.mdb;Jet OLEDB:Database Password=<DATABASE_PASSWORD>")
-            Dim OleDbComAcq As System.Data.OleDb.OleDbCommand
+            Dim OleDbComAcq As OleDb.OleDbCommand
             OleDbConnAcq.Open()
             'Le as tabelas temporarias e monta o plano com as duas 
             'encanadas parectipando
             For Cont = 2 To 3
-                OleDbComAcq = New System.Data.OleDb.OleDbCommand("SELECT COUNT (*) FROM " & AcqNomeTabela(Cont) & "_FEA", OleDbConnAcq)
-                Dim OleDbReadAcq As System.Data.OleDb.OleDbDataReader
+                OleDbComAcq = New OleDb.OleDbCommand("SELECT COUNT (*) FROM " & AcqNomeTabela(Cont) & "_FEA", OleDbConnAcq)
+                Dim OleDbReadAcq As OleDb.OleDbDataReader
                 OleDbReadAcq = OleDbComAcq.ExecuteReader()
                 ' If no row comes back, the count keeps its default of 0.
                 If OleDbReadAcq.Read() Then

@@ -1,7 +1,7 @@
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports System.ComponentModel
-Imports System.Data.OleDb
+Imports OleDb
 Imports PelsaVex.Uteis.FuncoesComuns
 Public Class frmSubsist
     Private Carregou As Boolean

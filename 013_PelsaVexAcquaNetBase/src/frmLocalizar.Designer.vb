@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmLocalizar
     Inherits System.Windows.Forms.Form

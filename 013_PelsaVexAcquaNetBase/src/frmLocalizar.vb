@@ -1,5 +1,5 @@
 Imports LorlaRel.NDK
-Imports System.Data.OleDb
+Imports OleDb
 Imports PelsaVex.AcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum

@@ -164,14 +164,14 @@ Public Class frmDefAnaComp
                     For i = 1 To AcqTotAnaComp
                         With AcqVarAnaComp(i)
                             ' Each connection is left open and kept in its entry after this loop.
-                            .CnxTrab = New Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & .AcqDirNomeRede & ";Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
+                            .CnxTrab = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & .AcqDirNomeRede & ";Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
                             .CnxTrab.Open()
                             Dim j As Integer
                             ' The Select below assumes AcqNomeTabela(1) to (5) are the tables for
                             ' Pas, Res, Dem, Rsl and Lnk, in that order.
                             For j = 1 To 5
-                                Dim Cmd As New Data.OleDb.OleDbCommand("SELECT COUNT (*) FROM " & AcqNomeTabela(j) & "_FEA", .CnxTrab)
-                                Dim dr As Data.OleDb.OleDbDataReader = Cmd.ExecuteReader
+                                Dim Cmd As New OleDb.OleDbCommand("SELECT COUNT (*) FROM " & AcqNomeTabela(j) & "_FEA", .CnxTrab)
+                                Dim dr As OleDb.OleDbDataReader = Cmd.ExecuteReader
                                 If dr.Read Then
                                     Select Case j
                                         Case 1

@@ -1,5 +1,5 @@
 Imports FarPoint.Win.Spread
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Module modRotinasAcquaNetComum
 

@@ -3,7 +3,7 @@ Option Explicit On
 Imports PelsaVex.Uteis
 Imports System.Collections.Concurrent
 Imports System.Threading.Thread
-Imports System.Data.OleDb
+Imports OleDb
 Imports Newtonsoft.Json
 Imports System.Data.SqlClient
 Imports System.Math
@@ -23,11 +23,11 @@ Partial Module modRotinasAcquaNetComum
     ''' </summary>
     Sub AcqMontaPlanPrior(ByVal QualPlanSheet As FarPoint.Win.Spread.SheetView, ByVal QuemChama As Integer)
 
-        Dim BcDtCn As System.Data.OleDb.OleDbConnection
+        Dim BcDtCn As OleDb.OleDbConnection
 
-        Dim BcDtCm As System.Data.OleDb.OleDbCommand
+        Dim BcDtCm As OleDb.OleDbCommand
 
-        Dim BcDtRd As System.Data.OleDb.OleDbDataReader
+        Dim BcDtRd As OleDb.OleDbDataReader
 
         Dim TmpNTab As String = ""
 
@@ -106,7 +106,7 @@ Partial Module modRotinasAcquaNetComum
 
         'Lê resultados das séries
 
-        BcDtCn = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;" & "Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
+        BcDtCn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;" & "Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
 
         BcDtCn.Open()
 
@@ -127,7 +127,7 @@ Partial Module modRotinasAcquaNetComum
 
         End Select
 
-        BcDtCm = New System.Data.OleDb.OleDbCommand("SELECT EstHidr, Valor FROM " & TmpNTab & _
+        BcDtCm = New OleDb.OleDbCommand("SELECT EstHidr, Valor FROM " & TmpNTab & _
                                                         " WHERE NumPto = ?" & _
                                                         " ORDER BY EstHidr", BcDtCn)
 
@@ -163,11 +163,11 @@ Partial Module modRotinasAcquaNetComum
     ''' </summary>
     Sub AcqMontaPlanResEvap(ByVal QualPlanSheet As FarPoint.Win.Spread.SheetView)
 
-        Dim BcDtCn As System.Data.OleDb.OleDbConnection
+        Dim BcDtCn As OleDb.OleDbConnection
 
-        Dim BcDtCm As System.Data.OleDb.OleDbCommand
+        Dim BcDtCm As OleDb.OleDbCommand
 
-        Dim BcDtRd As System.Data.OleDb.OleDbDataReader
+        Dim BcDtRd As OleDb.OleDbDataReader
 
         Dim I As Integer
 
@@ -327,13 +327,13 @@ Partial Module modRotinasAcquaNetComum
 
         'Lê resultados das evaporações
 
-        BcDtCn = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;" & "Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
+        BcDtCn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;" & "Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
 
         BcDtCn.Open()
 
         BcDtCm = Nothing
 
-        BcDtCm = New System.Data.OleDb.OleDbCommand("SELECT NumValor, Valor FROM AcqResEvap" & _
+        BcDtCm = New OleDb.OleDbCommand("SELECT NumValor, Valor FROM AcqResEvap" & _
                                                     " WHERE NumPto = ?" & _
                                                     " ORDER BY NumValor", BcDtCn)
 
@@ -391,11 +391,11 @@ Partial Module modRotinasAcquaNetComum
 
     Sub AcqMontaPlanResTabCAV(ByVal QualPlanSheet As FarPoint.Win.Spread.SheetView)
 
-        Dim BcDtCn As System.Data.OleDb.OleDbConnection
+        Dim BcDtCn As OleDb.OleDbConnection
 
-        Dim BcDtCm As System.Data.OleDb.OleDbCommand
+        Dim BcDtCm As OleDb.OleDbCommand
 
-        Dim BcDtRd As System.Data.OleDb.OleDbDataReader
+        Dim BcDtRd As OleDb.OleDbDataReader
 
         Dim I, J As Integer
 
@@ -460,11 +460,11 @@ Partial Module modRotinasAcquaNetComum
 
         'Lê resultados da tab CAV
 
-        BcDtCn = New System.Data.OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;" & "Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
+        BcDtCn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;" & "Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
 
         BcDtCn.Open()
 
-        BcDtCm = New System.Data.OleDb.OleDbCommand("SELECT Cota, Area, Volume FROM AcqResCAV" & _
+        BcDtCm = New OleDb.OleDbCommand("SELECT Cota, Area, Volume FROM AcqResCAV" & _
                                                         " WHERE NumPto = ?" & _
                                                         " ORDER BY Cota", BcDtCn)
 

@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 
 Imports LorlaRel.NDK
 Imports FarPoint.Win.Spread

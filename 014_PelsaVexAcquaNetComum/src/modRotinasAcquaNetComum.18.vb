@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Math
 Imports Newtonsoft.Json
 Imports FarPoint.Win.Spread

@@ -5,7 +5,7 @@ Imports VB = Microsoft.VisualBasic
 Imports Newtonsoft.Json
 Imports PelsaVex.Uteis
 Imports PelsaVex.AcquaNet.Relax
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Module modRotinasAcquaNetComum
 

@@ -1,6 +1,6 @@
 Imports LorlaRel.NDK
 Imports System.Drawing
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Module modRotinasAcquaNetComum
 

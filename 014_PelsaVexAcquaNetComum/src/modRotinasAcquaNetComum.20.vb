@@ -1,6 +1,6 @@
 Imports System.Drawing
 Imports FarPoint.Win.Spread
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Math
 
 Partial Public Module modRotinasAcquaNetComum

@@ -1,5 +1,5 @@
 Imports System.Text
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Math
 Imports System.Reflection
 Imports Microsoft.VisualBasic.FileIO.FileSystem

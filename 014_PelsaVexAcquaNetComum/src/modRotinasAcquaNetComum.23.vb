@@ -1,5 +1,5 @@
 Imports FarPoint.Win.Spread
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.IO
 Imports ADODB
 Imports Excel = Microsoft.Office.Interop.Excel

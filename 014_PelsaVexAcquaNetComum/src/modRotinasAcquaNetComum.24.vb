@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.IO.Ports
 Imports Newtonsoft.Json
 Imports PelsaVex.Uteis

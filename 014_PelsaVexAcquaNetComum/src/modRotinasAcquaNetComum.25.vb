@@ -1,7 +1,7 @@
 Imports LorlaRel.NDK
 Imports System.IO
 Imports System.Data
-Imports System.Data.OleDb
+Imports OleDb
 
 Imports System.Windows.Forms
 Imports System.Drawing

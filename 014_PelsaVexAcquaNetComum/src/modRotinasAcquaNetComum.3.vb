@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports Newtonsoft.Json
 Imports PelsaVex.Uteis
 Imports LorlaRel.NDK

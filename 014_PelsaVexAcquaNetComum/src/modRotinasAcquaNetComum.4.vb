@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports LorlaRel.NDK
 Imports FarPoint.Win.Spread
-Imports System.Data.OleDb
+Imports OleDb
 
 Partial Public Module modRotinasAcquaNetComum
 

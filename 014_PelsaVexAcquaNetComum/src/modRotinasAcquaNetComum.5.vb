@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports FarPoint.Win.Spread
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.Drawing
 
 Partial Public Module modRotinasAcquaNetComum

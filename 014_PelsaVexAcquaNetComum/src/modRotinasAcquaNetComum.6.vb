@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports PelsaVex.AcquaNetRelax
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.IO
 Imports LorlaRel.NDK
 Imports Newtonsoft.Json

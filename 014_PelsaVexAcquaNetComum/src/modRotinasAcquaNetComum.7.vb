@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.IO
 Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win.Spread

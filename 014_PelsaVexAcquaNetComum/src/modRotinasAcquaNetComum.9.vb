@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Compatibility
-Imports System.Data.OleDb
+Imports OleDb
 Imports System.IO
 Imports FarPoint.Win.Spread
 Imports PelsaVex.Uteis

@@ -4,7 +4,7 @@ Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports PelsaVex.Uteis.FuncoesComuns
 Imports PelsaVex.AcquaNetIrriga.modRotinasAcquaNetIrriga
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' Edit window for one irrigated area, the point AcqPtoClicado. It loads the saved values and, on

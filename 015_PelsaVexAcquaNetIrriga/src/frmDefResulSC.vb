@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 
 Imports PelsaVex.AcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum

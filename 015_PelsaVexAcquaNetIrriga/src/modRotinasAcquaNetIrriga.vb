@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports OleDb
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 
 Public Module modRotinasAcquaNetIrriga

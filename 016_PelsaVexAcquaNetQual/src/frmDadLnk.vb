@@ -9,7 +9,7 @@ Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports PelsaVex.Uteis.FuncoesComuns
 Imports PelsaVex.AcquaNetQual.modRotinasAcquaNetQual
-Imports System.Data.OleDb
+Imports OleDb
 
 ''' <summary>
 ''' This dialog edits the link AcqLnkClicado. It loads channel characteristics from Tk_Lnk_FEA and

@@ -435,8 +435,8 @@ Public Class frmDefResulSC
     End Sub
 
     Private Sub frmDefResulSC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim reader As System.Data.OleDb.OleDbDataReader
-        Dim cmd As System.Data.OleDb.OleDbCommand = Nothing
+        Dim reader As OleDb.OleDbDataReader
+        Dim cmd As OleDb.OleDbCommand = Nothing
         Dim i As Integer, j As Integer
         Dim lstBox As System.Windows.Forms.ListBox = Nothing
 
@@ -451,7 +451,7 @@ Public Class frmDefResulSC
                 ' Table index 1 fills passage nodes, 2 fills reservoirs, 3 and 4 both fill
                 ' demands, and 5 fills links. j restarts at 0 for each table because it indexes
                 ' the list's own items.
-                cmd = New System.Data.OleDb.OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(i) & "_FEA", oconn)
+                cmd = New OleDb.OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(i) & "_FEA", oconn)
                 reader = cmd.ExecuteReader()
                 While reader.Read()
                     Select Case i

@@ -6,6 +6,8 @@ using System.Data.Common;
 using System.IO;
 using Mono.Data.Sqlite;
 
+[assembly: System.Runtime.CompilerServices.InternalsVisibleTo("ADODB")]
+
 namespace OleDb
 {
     public sealed class OleDbConnection : DbConnection

@@ -134,8 +134,6 @@ Module modVariaveisAcquaNetComum
     Public AcqDirInst As String
     Public AcqDirPrj As String
     Public AcqDirPrjSIG As String
-    Public AcqMiniShp As TGIS_Shape
-    Public AcqMiniShpo As TGIS_Shape
     Public AcqNomeBcoDemResum As String
     Public AcqNomeMeses As String
     Public AcqNomePrj As String
@@ -287,6 +285,32 @@ Module modVariaveisAcquaNetComum
         AcqQual_ResCorigQnat 'AcquaNet 1.2
         AcqQual_DemCorigQnat
         AcqQual_PasCorigQnat
+        ' The same data kinds under the names the forms of 012 and 016 give them.
+        AcqVolu = AcqResVolCarac : ResCar = AcqResVolCarac : AcqDadVolCar = AcqResVolCarac
+        AcqCaAV = AcqResTabCAV : ResVolAreaCota = AcqResTabCAV : AcqDadTabCAV = AcqResTabCAV
+        AcqPrVM = AcqResPriorVolMeta : ResPriVolMeta = AcqResPriorVolMeta : AcqDadPriMet = AcqResPriorVolMeta
+        AcqVoMe = AcqResVolMeta : ResVolMeta = AcqResVolMeta : AcqDadVolMet = AcqResVolMeta
+        AcqQNat = AcqResQnat : ResVazNat = AcqResQnat : AcqDadVazNat = AcqResQnat
+        AcqTxEs = AcqResEvap : ResTaxEva = AcqResEvap : AcqDadTaxEva = AcqResEvap
+        AcqDema = AcqDemDem : PasValMes = AcqDemDem : AcqDadDem = AcqDemDem
+        AcqPrDm = AcqDemPriorDem : PasPriVazNatMed = AcqDemPriorDem : AcqDadPri = AcqDemPriorDem
+        AcqLanc = AcqDemLanc : PasVazMed = AcqDemLanc : AcqDadDemVa = AcqDemLanc
+        AcqQNDm = AcqDemQnat : PasVazNatMed = AcqDemQnat : AcqDadVazNatDem = AcqDemQnat
+        AcqQNPs = AcqPasQnat : NodPassVazNatMed = AcqPasQnat : AcqDadVazNatPas = AcqPasQnat
+        AcqLcPs = AcqPasLanc : NodPassVazMed = AcqPasLanc : AcqDadLanc = AcqPasLanc
+        AcqCara = AcqLnkCarac : LnkCar = AcqLnkCarac : AcqDadCarLnk = AcqLnkCarac
+        AcqCapa = AcqLnkCmax : LnkValMax = AcqLnkCmax : AcqDadCapMax = AcqLnkCmax
+        AcqQualReservatorio = AcqQual_ResCini : AcqCondInicialResCondOriginal = AcqQual_ResCorigQnat
+        AcqColiformeDem = AcqQual_DemColi : AcqFosforoDem = AcqQual_DemFosf : AcqDBODem = AcqQual_DemDBO : AcqODDem = AcqQual_DemOD
+        AcqTDSDem = AcqQual_DemTDS : AcqAlgasDem = AcqQual_DemAlgas : AcqNitrogenioDem = AcqQual_DemNitro : AcqAmoniaDem = AcqQual_DemAmonia
+        AcqNitritoDem = AcqQual_DemNitri : AcqNitratoDem = AcqQual_DemNitra : AcqTemperaturaDem = AcqQual_DemTemp : AcqTratamentoDem = AcqQual_DemTrat
+        AcqCondInicialDemCondOriginal = AcqQual_DemCorigQnat
+        AcqColiformePas = AcqQual_PasColi : AcqFosforoPas = AcqQual_PasFosf : AcqDBOPas = AcqQual_PasDBO : AcqODPas = AcqQual_PasOD
+        AcqTDSPas = AcqQual_PasTDS : AcqAlgasPas = AcqQual_PasAlgas : AcqNitrogenioPas = AcqQual_PasNitro : AcqAmoniaPas = AcqQual_PasAmonia
+        AcqNitritoPas = AcqQual_PasNitri : AcqNitratoPas = AcqQual_PasNitra : AcqTemperaturaPas = AcqQual_PasTemp : AcqTratamentoPas = AcqQual_PasTrat
+        AcqCondInicialPasCondOriginal = AcqQual_PasCorigQnat
+        AcqCaractLnk = AcqQual_LnkCarac : AcqColiformeFosforoLnk = AcqQual_LnkColiFosf : AcqDBOODLnk = AcqQual_LnkDBOOD
+        AcqAlgasLnk = AcqQual_LnkAlgas : AcqNitrogenioLnk = AcqQual_LnkNitro
     End Enum
 
     'Enumeradores para os modelos e para o idioma do sistema
@@ -299,6 +323,12 @@ Module modVariaveisAcquaNetComum
         AcqModIrriga = 3
         AcqModCAR = 4
         AcqModEner = 5
+        ' The same models under the names that 011 and 012 give them.
+        Aloca = AcqModAloca : Mod_AcquaNet = AcqModAloca : AcqModEpanet = AcqModAloca : HidSetorial = AcqModAloca : dois = AcqModAloca
+        Qual = AcqModQual : Qualidade = AcqModQual : AcqModQualAgua = AcqModQual
+        Irriga = AcqModIrriga : AcqModVazaoNeg = AcqModIrriga : HidTotal = AcqModIrriga
+        CAR = AcqModCAR : Completo = AcqModCAR
+        Ener = AcqModEner : AQUALIBRIUM = AcqModEner
     End Enum
 
     ''' <summary>
@@ -319,6 +349,13 @@ Module modVariaveisAcquaNetComum
         AcqEntEditDados = 9
         AcqFerramentasGis = 10
         AcqRio = 11
+        ' The same tools under the names that 011 and 013 give them.
+        nada = AcqNaoDesenha : Padrao = AcqNaoDesenha : NoTjn = AcqNaoDesenha : AcqLimpa = AcqNaoDesenha : AcqFlagCompleto = AcqNaoDesenha
+        NO = AcqPas : acqNo = AcqPas : reservatórios = AcqRes : acqReservatorio = AcqRes : Demandas = AcqDem : acqDemanda = AcqDem
+        ResSolo = AcqRsl : acqRelevo = AcqRsl : lnk = AcqLnk : acqLink = AcqLnk : apagar = AcqApaga : acqDeletar = AcqApaga
+        mover = AcqMov : AcqFlagMoveNo = AcqMov : AcqEditarGeometriaPonto = AcqMov : AcqEditarGeometriaPolilinha = AcqMov
+        Marcar = AcqMarca : acqMarcar = AcqMarca : AcqEsqPri = AcqMarca : SelecaoLivre = AcqMarca
+        AcqConsulta = AcqFerramentasGis : rio = AcqRio : acqAjustaRio = AcqRio
     End Enum
 
     'Enumerador para o tipo dos resultados dos pontos
@@ -361,6 +398,16 @@ Module modVariaveisAcquaNetComum
         AcqLnkQmax
         AcqLnkQotm
         AcqLnkPerd
+        ' The same results under the names of 012 frmDefResulPT, and AcqResProbMIN of the chart.
+        AcqResProbMIN = AcqResProbVfim : AcqResulResPT_Defic = AcqResGarVfim : AcqResulResPT_ProbVolFim = AcqResProbVfim
+        AcqResulResPT_VolIni = AcqResVini : AcqResulResPT_VolFim = AcqResVfim : AcqResulResPT_VolMeta = AcqResVmeta : AcqResulResPT_VolVertido = AcqResVvert
+        AcqResulResPT_VazNat = AcqResQnat : AcqResulResPT_VazAflu = AcqResQafl : AcqResulResPT_VazEflu = AcqResQefl : AcqResulResPT_Evap = AcqResEvap : AcqResulResPT_TransfDe = AcqResTrDe
+        AcqResulDem_DefMes = AcqDemProbFmes : AcqResulDem_DefConse = AcqDemProbFconsec : AcqResulDem_DemDefic = AcqDemProbDef
+        AcqResulDem_DemFornMES = AcqDemGarQfmes : AcqResulDem_DemFornMED = AcqDemGarQfano : AcqResulDem_DemNec = AcqDemDem : AcqResulDem_DemFornCons = AcqDemDef
+        AcqResulDem_VazNat = AcqDemQnat : AcqResulDem_VazAflu = AcqDemQafl : AcqResulDem_VazEflu = AcqDemQefl : AcqResulDem_DemForm = AcqDemQfornec
+        AcqResulDem_TransfDe = AcqDemTrDe : AcqResulDem_TransfPara = AcqDemTrPara
+        AcqResulPas_VazNat = AcqPasQnat : AcqResulPas_VazAflu = AcqPasQafl : AcqResulPas_VazEflu = AcqPasQefl : AcqResulPas_Transfpara = AcqPasTrDe : AcqResulPas_Lanc = AcqPasLanc
+        AcqResulLnk_VazOtimaM3 = AcqLnkGarQotm : AcqResulLnk_VazMin = AcqLnkQmin : AcqResulLnk_VazMax = AcqLnkQmax : AcqResulLnk_VazOtima = AcqLnkQotm : AcqResulLnk_VazPerda = AcqLnkPerd
     End Enum
 
     ''' <summary>
@@ -370,6 +417,65 @@ Module modVariaveisAcquaNetComum
         AcqPrt
         AcqEng
         AcqEsp
+        ' The same languages under the names that 006 and 011-016 give them.
+        AcqPort = AcqPrt : AcqPortug = AcqPrt : AcqPortugues = AcqPrt : AcqIdiPort = AcqPrt : AcqIdiomaPortugues = AcqPrt : AcqIdiomaPadrao = AcqPrt
+        Port = AcqPrt : Portugues = AcqPrt : Português = AcqPrt
+        AcqIng = AcqEng : AcqIngl = AcqEng : AcqIngles = AcqEng : AcqIdiIngl = AcqEng : AcqIdiomaIng = AcqEng : AcqIdiomaInglês = AcqEng
+        Eng = AcqEng : Engl = AcqEng : English = AcqEng : Ing = AcqEng : Ingl = AcqEng : Ingles = AcqEng : Inglês = AcqEng
+        AcqSpa = AcqEsp : AcqSpan = AcqEsp : AcqEspanhol = AcqEsp : AcqIdiEspa = AcqEsp : AcqIdiEspn = AcqEsp : AcqIdiomaEsp = AcqEsp : AcqIdiomaEspanhol = AcqEsp
+        Esp = AcqEsp : Span = AcqEsp : Espanhol = AcqEsp : Espanol = AcqEsp : Español = AcqEsp
+    End Enum
+
+    ''' <summary>
+    ''' The calculation interval AcqTkG.AcqIntervalo holds: the index of the interval combo in
+    ''' frmDG, 0 monthly, 1 daily, 2 hourly. Monthly runs count Horizonte * 12 steps.
+    ''' </summary>
+    Public Enum IntervaloCalc
+        Mes = 0
+        Dia = 1
+        Hora = 2
+    End Enum
+
+    ' The same intervals under the names of the summary and the tactical-planning grids.
+    Public Enum enumAcqIntervCalcResumo
+        AcqHora = IntervaloCalc.Mes : AcqMinObject = IntervaloCalc.Dia : Acq05Min = IntervaloCalc.Hora
+    End Enum
+    Public Const AcqIntervHoraTrabalho As Integer = IntervaloCalc.Mes
+    Public Const AcqIntervDiasTrabalho As Integer = IntervaloCalc.Dia
+    Public Const AcqIntervLivre As Integer = IntervaloCalc.Hora
+
+    ''' <summary>
+    ''' Point types as the Tipo field of Tk_*_FEA and AcqDadNPto().AcqTipo hold them; they are
+    ''' the AcqFlag numbers of the element layers.
+    ''' </summary>
+    Public Enum AcqTipoNo
+        No = AcqFlag.AcqPas : Res = AcqFlag.AcqRes : Dem = AcqFlag.AcqDem : Res_Liq = AcqFlag.AcqRsl
+    End Enum
+    Public Enum AcqTipPto
+        AcqPtoConsumoHid = AcqTipoNo.No : AcqPtoReservotio = AcqTipoNo.Res : AcqPtoDemandaAbast = AcqTipoNo.Dem
+    End Enum
+
+    ' The summary kinds frmResumSC is opened with: the AcqFlag number of the element type.
+    Public Const AcqResumVazAfluSC As Integer = AcqFlag.AcqPas
+    Public Const AcqResumVolResSub As Integer = AcqFlag.AcqRes
+    Public Const AcqResumTxDefDem As Integer = AcqFlag.AcqDem
+    Public Const AcqResumVolResLnkSC As Integer = AcqFlag.AcqRsl
+    Public Const AcqResumVazOtimaLnkSC As Integer = AcqFlag.AcqLnk
+
+    ''' <summary>
+    ''' AcqTkG.AcqTipoSimul: 0 is the continuous (sequential) simulation; any other value is
+    ''' tactical planning.
+    ''' </summary>
+    Public Enum AcqTipoSimulacao
+        AcqSimulEstudo = 0 : TS_SeqCont = AcqSimulEstudo
+    End Enum
+
+    ''' <summary>
+    ''' AcqQualTipoResulSC sums 32 (temperature), 64 (coliforms) and 128 (concentrations); 224,
+    ''' all three kinds at once, can only be shown as a grid.
+    ''' </summary>
+    Public Enum AcqQualResulSC
+        AcqQualResulSCcp = 224
     End Enum
 
     'Estrutura com as variaveis ANALISE COMPARATIVA

@@ -2058,4 +2058,60 @@ Public Class ClasseCalculo
         End If
     End Function
 
+    ''' <summary>
+    ''' Runs pcx.exe on temp.mps as ResolveLeResultadosAM does, then reads the solution the solver
+    ''' writes to temp.out in DirBase: a line per variable holding its name and, in the next field,
+    ''' its value; other lines are skipped and a variable left out is 0. The link flows Q, the end
+    ''' storages RF, the spills W and the demand shortfalls X of the single round fill the result
+    ''' arrays, which AcqPreencheResulPCX completes and AcqSalvaResulBcoPCX writes to the database.
+    ''' </summary>
+    Public Function ResolveLeResultados() As Boolean
+
+        If Not ResolveLeResultadosAM() Then Return False
+
+        Dim Nomes As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        For i = 0 To cntCOL - 1
+            Nomes.Add(Mps.Column(i).NameVar)
+        Next
+        Dim Solucao As New Dictionary(Of String, Double)(StringComparer.OrdinalIgnoreCase)
+        Dim Valor As Double
+        For Each Linha As String In File.ReadAllLines(DirBase & "temp.out")
+            Dim Campos() As String = Linha.Split(New Char() {" "c, ControlChars.Tab}, StringSplitOptions.RemoveEmptyEntries)
+            Dim Pos As Integer = Array.FindIndex(Campos, Function(c) Nomes.Contains(c))
+            If Pos >= 0 AndAlso Pos < Campos.Length - 1 AndAlso
+               Double.TryParse(Campos(Pos + 1), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, Valor) Then
+                Solucao(Campos(Pos)) = Valor
+            End If
+        Next
+        Dim Lido = Function(Nome As String) As Single
+                       Return If(Solucao.ContainsKey(Nome), CSng(Solucao(Nome)), 0)
+                   End Function
+
+        Const NumRodadas As Integer = 1
+        ReDim AcqResNEh(NumRodadas, nPeriodos)
+        ReDim AcqResNLnk(MAXNLINKS, NumRodadas, nPeriodos)
+        ReDim AcqResNPto(MAXNPONTOS, NumRodadas, nPeriodos)
+        For i = 0 To nLinks - 1
+            For k = 1 To nPeriodos
+                AcqResNLnk(ListaLinks_I_LNK(i), NumRodadas, k).AcqVazOtima = Lido("Q" & (i + 1).ToString & "_" & k.ToString)
+            Next
+        Next
+        For i = 0 To nPontos - 1
+            For k = 1 To nPeriodos
+                With AcqResNPto(ListaPtos_I_PTO(i), NumRodadas, k)
+                    Select Case Ponto(i).Tipo
+                        Case 2
+                            .AcqVolFim = Lido("RF" & i.ToString & "_" & k.ToString)
+                            .AcqVolVert = Lido("W" & i.ToString & "_" & k.ToString)
+                        Case 3
+                            .AcqDeficit = Lido("X" & i.ToString & "_" & k.ToString)
+                    End Select
+                End With
+            Next
+        Next
+
+        AcqPreencheResulPCX(NumRodadas, nPeriodos)
+        Return AcqSalvaResulBcoPCX(NumRodadas)
+    End Function
+
 End Class

@@ -31,11 +31,11 @@ Public Class frmLote
             For Each cenario In OpenFileDialog1.FileNames
                 _cenarios.Add(cenario)
             Next
-            ' Selection is switched off while the list is rebound and then set to MultiExtended.
-            ' This replaces the MultiSimple mode set in the designer and leaves no scenario
-            ' preselected.
-            lstCenarios.SelectionMode = SelectionMode.None
+            ' The selection that binding makes is cleared, and the list is then set to
+            ' MultiExtended. This replaces the MultiSimple mode set in the designer and leaves no
+            ' scenario preselected.
             lstCenarios.DataSource = New BindingSource(_cenarios, Nothing)
+            lstCenarios.ClearSelected()
             lstCenarios.SelectionMode = SelectionMode.MultiExtended
 
             'read reservoirs from selected file
@@ -54,10 +54,9 @@ Public Class frmLote
                 _nos = New Dictionary(Of String, Integer)
                 _lnk = New Dictionary(Of String, Integer)
 
-                ' With selection off during binding, no element comes back selected, so
-                ' lstRes_SelectedIndexChanged does not query scenarios while the lists are
-                ' loading.
-                lstRes.SelectionMode = SelectionMode.None
+                ' No scenario is selected yet, so lstRes_SelectedIndexChanged does not query
+                ' scenarios while the lists are loading, and the selection binding makes is
+                ' cleared.
                 eacqcmd = New OleDbCommand("SELECT [Nome], [NumPonto] FROM [Tk_Res_FEA]", eacqconn)
                 eacqdr = eacqcmd.ExecuteReader
                 While eacqdr.Read
@@ -68,9 +67,9 @@ Public Class frmLote
                 lstRes.DisplayMember = "Key"
                 lstRes.ValueMember = "Value"
                 lstRes.DataSource = New BindingSource(_res, Nothing)
+                lstRes.ClearSelected()
                 lstRes.SelectionMode = SelectionMode.One
 
-                lstDem.SelectionMode = SelectionMode.None
                 eacqcmd = New OleDbCommand("SELECT [Nome], [NumPonto] FROM [Tk_Dem_FEA]", eacqconn)
                 eacqdr = eacqcmd.ExecuteReader
                 While eacqdr.Read
@@ -79,9 +78,9 @@ Public Class frmLote
                 lstDem.DisplayMember = "Key"
                 lstDem.ValueMember = "Value"
                 lstDem.DataSource = New BindingSource(_dem, Nothing)
+                lstDem.ClearSelected()
                 lstDem.SelectionMode = SelectionMode.One
 
-                lstNos.SelectionMode = SelectionMode.None
                 eacqcmd = New OleDbCommand("SELECT [Nome], [NumPonto] FROM [Tk_Pas_FEA]", eacqconn)
                 eacqdr = eacqcmd.ExecuteReader
                 While eacqdr.Read
@@ -90,9 +89,9 @@ Public Class frmLote
                 lstNos.DisplayMember = "Key"
                 lstNos.ValueMember = "Value"
                 lstNos.DataSource = New BindingSource(_nos, Nothing)
+                lstNos.ClearSelected()
                 lstNos.SelectionMode = SelectionMode.One
 
-                lstLnk.SelectionMode = SelectionMode.None
                 ' Links are keyed by UID, not NumPonto. The Cmax table matches this value against
                 ' NumLnk.
                 eacqcmd = New OleDbCommand("SELECT [Nome], [UID] FROM [Tk_Lnk_FEA]", eacqconn)
@@ -103,6 +102,7 @@ Public Class frmLote
                 lstLnk.DisplayMember = "Key"
                 lstLnk.ValueMember = "Value"
                 lstLnk.DataSource = New BindingSource(_lnk, Nothing)
+                lstLnk.ClearSelected()
                 lstLnk.SelectionMode = SelectionMode.One
 
                 eacqconn.Close()

@@ -1,0 +1,146 @@
+Imports System.IO
+Imports PelsaVex.AcquaNetComum
+Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
+Imports Xunit
+
+''' <summary>The shared forms of 014 on networks made from the empty network AcqBcoVazio.mdb.</summary>
+Public Class ComumTests
+    Implements IDisposable
+
+    Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "AcqComum" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+    Private Const Gerais As String = "UPDATE Tk_Gerais SET Intervalo = 0, Duracao = 1, TipoSimul = 0, OptCalc = 0, NumEH = 1, DataHoraIni = '2000-01-01'"
+
+    Public Sub New()
+        Directory.CreateDirectory(Pasta)
+        AcqDirInst = Pasta
+        AcqEstaComparando = False
+        AcqResulSist = False
+        AcqModelo = AcqMod.AcqModAloca
+        AcqQualIdioma = AcqIdioma.AcqPrt
+        AcqTkG = New AcqTkGerais With {.AcqIntervalo = 0, .AcqDuracao = 1, .AcqNumEH = 1, .AcqTipoSimul = 0,
+                                       .AcqDataHoraIni = New Date(2000, 1, 1), .AcqCte_ResVmeta = True}
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Pasta, True)
+    End Sub
+
+    Private Function Rede(nome As String, ParamArray sql() As String) As String
+        Return NovaRede(Pasta & nome, {Gerais}.Concat(sql).ToArray())
+    End Function
+
+    <Fact>
+    Public Sub Dados_LeOsVolumesDoReservatorioEGravaAEdicaoAoFechar()
+        Dim trab = Rede("AcqBcoTrab.mdb", "INSERT INTO AcqPto01 (NumPto) VALUES (5)",
+                        "INSERT INTO Tk_Res_FEA (UID, Nome, NumPonto, Tipo, VolMax, VolMin, VolIni) VALUES (1, 'R1', 5, 2, 100, 10, 50)")
+        AcqDados = AcqDad.AcqResVolCarac
+        AcqTotDados = 1
+        ReDim AcqVarDados(1)
+        AcqVarDados(1).AcqNumElemento = 5
+        AcqVarDados(1).AcqNomeElemento = "R1"
+
+        Using f As New frmDados()
+            f.Show()
+            Application.DoEvents()
+            With f.sprDados.Sheets(0)
+                Assert.Equal({100.0, 10.0, 50.0}, {CDbl(.Cells(0, 0).Value), CDbl(.Cells(0, 1).Value), CDbl(.Cells(0, 2).Value)})
+            End With
+            ' The user types 120 over VolMax in the grid the sheet is shown in.
+            Controles(f.sprDados).OfType(Of DataGridView)().First()(0, 0).Value = "120"
+            f.botOk.PerformClick()
+            Dim mensagens = Responde(Sub() f.Close())
+            Assert.Empty(mensagens)
+        End Using
+
+        Assert.Equal(120.0, CDbl(Consulta(trab, "SELECT VolMax FROM Tk_Res_FEA WHERE NumPonto = 5")(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Merge_JuntaDuasRedesERenumeraOPontoQueColide()
+        Dim a = Rede("A.mdb", "INSERT INTO AcqPto01 (NumPto) VALUES (1)", "INSERT INTO AcqPto01 (NumPto) VALUES (2)",
+                     "INSERT INTO Tk_Pas_FEA (UID, Nome, NumPonto, Tipo) VALUES (1, 'PA1', 1, 1)",
+                     "INSERT INTO Tk_Pas_FEA (UID, Nome, NumPonto, Tipo) VALUES (2, 'PA2', 2, 1)")
+        Dim b = Rede("B.mdb", "INSERT INTO AcqPto01 (NumPto) VALUES (1)",
+                     "INSERT INTO Tk_Pas_FEA (UID, Nome, NumPonto, Tipo) VALUES (1, 'PB1', 1, 1)")
+
+        Using f As New frmMerge()
+            f.Show()
+            f.txtRedeA.Text = a
+            f.txtRedeB.Text = b
+            f.txtRedeC.Text = Pasta & "C.mdb"
+            Assert.Empty(Responde(Sub() f.btnExecuta.PerformClick()))
+            Assert.Equal("Redes combinadas com sucesso!", f.lblProgress.Text)
+        End Using
+
+        Dim pontos = Consulta(Pasta & "C.mdb", "SELECT NumPonto, Nome FROM Tk_Pas_FEA ORDER BY NumPonto")
+        Assert.Equal({"1 PA1", "2 PA2", "3 PB1"}, pontos.Select(Function(r) CInt(r(0)) & " " & CStr(r(1))).ToArray())
+        Assert.Equal(3, Consulta(Pasta & "C.mdb", "SELECT NumPto FROM AcqPto01").Count)
+    End Sub
+
+    <Fact>
+    Public Sub Merge_DeArquivoQueNaoEhRedeMostraOErroENaoJunta()
+        Dim a = Rede("A.mdb", "INSERT INTO AcqPto01 (NumPto) VALUES (1)")
+        Dim b = Pasta & "B.mdb"
+        File.WriteAllText(b, "isto não é uma rede")
+
+        Using f As New frmMerge()
+            f.Show()
+            f.txtRedeA.Text = a
+            f.txtRedeB.Text = b
+            f.txtRedeC.Text = Pasta & "C.mdb"
+            Dim mensagens = Responde(Sub() f.btnExecuta.PerformClick())
+            Assert.Single(mensagens)
+            Assert.Equal(mensagens(0), f.lblProgress.Text)
+            Assert.Equal(0, f.progressBar.Value)
+        End Using
+
+        Assert.Equal("isto não é uma rede", File.ReadAllText(b))
+        Assert.Single(Consulta(a, "SELECT NumPto FROM AcqPto01"))
+    End Sub
+
+    <Fact>
+    Public Sub Lote_ExportaOsVolumesDosCenariosSeparadosPorPontoEVirgula()
+        Dim cenarios = {"Base", "Seca"}.Select(Function(nome, i) Rede(nome & ".mdb",
+                            "INSERT INTO AcqPto01 (NumPto) VALUES (1)",
+                            "INSERT INTO Tk_Res_FEA (UID, Nome, NumPonto, Tipo, VolMax, VolMin, VolIni) VALUES (1, 'R1', 1, 2, 100, 0, 50)",
+                            "INSERT INTO AcqResulResSC (NumPto, Data, VolFim) VALUES (1, '2000-01-01', " & (10 + i) & ")",
+                            "INSERT INTO AcqResulResSC (NumPto, Data, VolFim) VALUES (1, '2000-02-01', " & (20 + i) & ")")).ToArray()
+        Dim saida = Pasta & "volumes.txt"
+
+        Using f As New frmLote()
+            f.Show()
+            Responde(Sub() f.btnCarrega.PerformClick(), {String.Join(" ", cenarios.Select(Function(c) """" & c & """"))})
+            f.lstRes.SelectedIndex = 0
+            Assert.Equal({"Resultados gravados."}, Responde(Sub() f.btnResulResVolFim.PerformClick(), {saida}))
+        End Using
+
+        Dim linhas = File.ReadAllLines(saida, Text.Encoding.Default)
+        Assert.Equal("[R1, 1]", linhas(1))
+        Assert.Equal("Data;" & Pasta & "Base;" & Pasta & "Seca", linhas(2))
+        Assert.Equal({"10", "11"}, linhas(3).Split(";"c).Skip(1).ToArray())
+        Assert.Equal({"20", "21"}, linhas(4).Split(";"c).Skip(1).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ResulSC_PreencheAPlanilhaEOGraficoComOsResultados()
+        Rede("AcqBcoTrab.mdb", Enumerable.Range(1, 12).Select(Function(m) String.Format(
+             "INSERT INTO AcqResulResSC (NumPto, Data, VolFim) VALUES (1, '2000-{0:00}-01', {1})", m, m * 10)).ToArray())
+        AcqTotResulSC = 1
+        ReDim AcqVarResul(1)
+        With AcqVarResul(1)
+            .AcqNomeTab = "AcqResulResSC" : .AcqNomeResul = "VolFim" : .AcqTipoResul = "NumPto"
+            .AcqNumElemento = 1 : .AcqLegenda = "R1" : .AcqOrdemResul = 1
+        End With
+
+        Using f As New frmResulSC()
+            f.Show()
+            Dim planilha = f.sprResul.Sheets(0)
+            Assert.Equal(12, planilha.RowCount)
+            Assert.Equal(10.0, CDbl(planilha.Cells(0, 0).Value))
+            Assert.Equal(120.0, CDbl(planilha.Cells(11, 0).Value))
+            f.botGraf.PerformClick()
+            Assert.Equal(Enumerable.Range(1, 12).Select(Function(m) m * 10.0), f.tchResul.Series(0).YValues)
+        End Using
+    End Sub
+
+End Class

@@ -62,11 +62,12 @@ Public Class frmLote
                 While eacqdr.Read
                     _res.Add(eacqdr("Nome").ToString, Integer.Parse(eacqdr("NumPonto").ToString))
                 End While
-                ' The binding exposes KeyValuePair items, so SelectedValue is the integer id and
-                ' SelectedItem.ToString gives "[name, id]".
+                ' The binding exposes KeyValuePair items (as a list, which Mono binds even when
+                ' empty), so SelectedValue is the integer id and SelectedItem.ToString gives
+                ' "[name, id]".
                 lstRes.DisplayMember = "Key"
                 lstRes.ValueMember = "Value"
-                lstRes.DataSource = New BindingSource(_res, Nothing)
+                lstRes.DataSource = New BindingSource(_res.ToList(), Nothing)
                 lstRes.ClearSelected()
                 lstRes.SelectionMode = SelectionMode.One
 
@@ -77,7 +78,7 @@ Public Class frmLote
                 End While
                 lstDem.DisplayMember = "Key"
                 lstDem.ValueMember = "Value"
-                lstDem.DataSource = New BindingSource(_dem, Nothing)
+                lstDem.DataSource = New BindingSource(_dem.ToList(), Nothing)
                 lstDem.ClearSelected()
                 lstDem.SelectionMode = SelectionMode.One
 
@@ -88,7 +89,7 @@ Public Class frmLote
                 End While
                 lstNos.DisplayMember = "Key"
                 lstNos.ValueMember = "Value"
-                lstNos.DataSource = New BindingSource(_nos, Nothing)
+                lstNos.DataSource = New BindingSource(_nos.ToList(), Nothing)
                 lstNos.ClearSelected()
                 lstNos.SelectionMode = SelectionMode.One
 
@@ -101,7 +102,7 @@ Public Class frmLote
                 End While
                 lstLnk.DisplayMember = "Key"
                 lstLnk.ValueMember = "Value"
-                lstLnk.DataSource = New BindingSource(_lnk, Nothing)
+                lstLnk.DataSource = New BindingSource(_lnk.ToList(), Nothing)
                 lstLnk.ClearSelected()
                 lstLnk.SelectionMode = SelectionMode.One
 

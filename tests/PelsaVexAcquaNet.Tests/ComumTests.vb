@@ -109,7 +109,7 @@ Public Class ComumTests
 
         Using f As New frmLote()
             f.Show()
-            Responde(Sub() f.btnCarrega.PerformClick(), {String.Join(" ", cenarios.Select(Function(c) """" & c & """"))})
+            Assert.Empty(Responde(Sub() f.btnCarrega.PerformClick(), {String.Join(" ", cenarios.Select(Function(c) """" & c & """"))}))
             f.lstRes.SelectedIndex = 0
             Assert.Equal({"Resultados gravados."}, Responde(Sub() f.btnResulResVolFim.PerformClick(), {saida}))
         End Using

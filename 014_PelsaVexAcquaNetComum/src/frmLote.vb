@@ -31,11 +31,11 @@ Public Class frmLote
             For Each cenario In OpenFileDialog1.FileNames
                 _cenarios.Add(cenario)
             Next
-            ' Selection is switched off while the list is rebound and then set to MultiExtended.
-            ' This replaces the MultiSimple mode set in the designer and leaves no scenario
-            ' preselected.
-            lstCenarios.SelectionMode = SelectionMode.None
+            ' The selection that binding makes is cleared, and the list is then set to
+            ' MultiExtended. This replaces the MultiSimple mode set in the designer and leaves no
+            ' scenario preselected.
             lstCenarios.DataSource = New BindingSource(_cenarios, Nothing)
+            lstCenarios.ClearSelected()
             lstCenarios.SelectionMode = SelectionMode.MultiExtended
 
             'read reservoirs from selected file
@@ -54,23 +54,23 @@ Public Class frmLote
                 _nos = New Dictionary(Of String, Integer)
                 _lnk = New Dictionary(Of String, Integer)
 
-                ' With selection off during binding, no element comes back selected, so
-                ' lstRes_SelectedIndexChanged does not query scenarios while the lists are
-                ' loading.
-                lstRes.SelectionMode = SelectionMode.None
+                ' No scenario is selected yet, so lstRes_SelectedIndexChanged does not query
+                ' scenarios while the lists are loading, and the selection binding makes is
+                ' cleared.
                 eacqcmd = New OleDbCommand("SELECT [Nome], [NumPonto] FROM [Tk_Res_FEA]", eacqconn)
                 eacqdr = eacqcmd.ExecuteReader
                 While eacqdr.Read
                     _res.Add(eacqdr("Nome").ToString, Integer.Parse(eacqdr("NumPonto").ToString))
                 End While
-                ' The binding exposes KeyValuePair items, so SelectedValue is the integer id and
-                ' SelectedItem.ToString gives "[name, id]".
+                ' The binding exposes KeyValuePair items (as a list, which Mono binds even when
+                ' empty), so SelectedValue is the integer id and SelectedItem.ToString gives
+                ' "[name, id]".
                 lstRes.DisplayMember = "Key"
                 lstRes.ValueMember = "Value"
-                lstRes.DataSource = New BindingSource(_res, Nothing)
+                lstRes.DataSource = New BindingSource(_res.ToList(), Nothing)
+                lstRes.ClearSelected()
                 lstRes.SelectionMode = SelectionMode.One
 
-                lstDem.SelectionMode = SelectionMode.None
                 eacqcmd = New OleDbCommand("SELECT [Nome], [NumPonto] FROM [Tk_Dem_FEA]", eacqconn)
                 eacqdr = eacqcmd.ExecuteReader
                 While eacqdr.Read
@@ -78,10 +78,10 @@ Public Class frmLote
                 End While
                 lstDem.DisplayMember = "Key"
                 lstDem.ValueMember = "Value"
-                lstDem.DataSource = New BindingSource(_dem, Nothing)
+                lstDem.DataSource = New BindingSource(_dem.ToList(), Nothing)
+                lstDem.ClearSelected()
                 lstDem.SelectionMode = SelectionMode.One
 
-                lstNos.SelectionMode = SelectionMode.None
                 eacqcmd = New OleDbCommand("SELECT [Nome], [NumPonto] FROM [Tk_Pas_FEA]", eacqconn)
                 eacqdr = eacqcmd.ExecuteReader
                 While eacqdr.Read
@@ -89,10 +89,10 @@ Public Class frmLote
                 End While
                 lstNos.DisplayMember = "Key"
                 lstNos.ValueMember = "Value"
-                lstNos.DataSource = New BindingSource(_nos, Nothing)
+                lstNos.DataSource = New BindingSource(_nos.ToList(), Nothing)
+                lstNos.ClearSelected()
                 lstNos.SelectionMode = SelectionMode.One
 
-                lstLnk.SelectionMode = SelectionMode.None
                 ' Links are keyed by UID, not NumPonto. The Cmax table matches this value against
                 ' NumLnk.
                 eacqcmd = New OleDbCommand("SELECT [Nome], [UID] FROM [Tk_Lnk_FEA]", eacqconn)
@@ -102,7 +102,8 @@ Public Class frmLote
                 End While
                 lstLnk.DisplayMember = "Key"
                 lstLnk.ValueMember = "Value"
-                lstLnk.DataSource = New BindingSource(_lnk, Nothing)
+                lstLnk.DataSource = New BindingSource(_lnk.ToList(), Nothing)
+                lstLnk.ClearSelected()
                 lstLnk.SelectionMode = SelectionMode.One
 
                 eacqconn.Close()

@@ -2042,8 +2042,9 @@ Public Class ClasseCalculo
         p.StartInfo.CreateNoWindow = True
         p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         p.StartInfo.WorkingDirectory = DirBase
-        ' The paths are quoted so that a DirBase containing spaces still passes as one argument.
-        p.StartInfo.FileName = FuncoesComuns.CHR(34) & DirBase & "pcx.exe" & FuncoesComuns.CHR(34)
+        ' The argument is quoted so that a DirBase containing spaces still passes as one argument.
+        ' The file name is not: Mono cannot start a quoted file name.
+        p.StartInfo.FileName = DirBase & "pcx.exe"
         p.StartInfo.Arguments = FuncoesComuns.CHR(34) & DirBase & "temp.mps" & FuncoesComuns.CHR(34)
         p.Start()
         ' WaitForExit blocks the UI thread until the solver ends. The label text set above stays

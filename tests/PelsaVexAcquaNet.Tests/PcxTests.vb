@@ -3,6 +3,10 @@ Imports PelsaVex.AcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
 Imports Xunit
 
+' The 014 tests set the program's module variables (AcqDirInst, AcqTkG, Variaveis.DirBase...),
+' which the whole process shares, so no two test classes may run at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The allocation through the outside LP solver, run as AcqCalculaPCX runs it: ClasseCalculo
 ''' builds the linear model, writes temp.mps and has pcx.exe (next to the program) solve it.

@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Data.OleDb
 Imports PelsaVex.AcquaNetComum.modRotinasAcquaNetComum
 Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
-Imports PelsaVex.AcquaNetComum.modFonteLannetecOOK
+Imports PelsaVex.AcquaNetComum.modFonteZecaOOK
 Imports LorlaRel.NDK
 Imports FarPoint.Win.Spread
 Imports Steema.TeeChart

@@ -152,10 +152,10 @@ Public Module modFonteZecaOOK
                             Dim VMin, VMax, VMeta, Piso As Double
                             VMin = AcqDadNPto(p).AcqVolMin
                             VMax = AcqDadNPto(p).AcqVolMax
-                            ' Evaporation takes at most the starting storage, and may take the
-                            ' storage below the minimum, never below zero.
+                            ' Evaporation takes at most the starting storage. It, and a negative
+                            ' natural flow, may take the storage below the minimum, never below zero.
                             Evap(p) = Math.Min(Evap(p), Vol(p))
-                            Piso = Math.Min(VMin, Vol(p) - Evap(p))
+                            Piso = Math.Min(VMin, Math.Max(0, Vol(p) - Evap(p) + Math.Min(0, VazNat(p)) * CV))
                             VMeta = Math.Max(Piso, Math.Min(VMax, AcqDadNPtoNEhDurHoriz(p, IdxEH, IdxDad).AcqVmeta * VMax))
                             AddArco(NoFonte, p, Vol(p) / CV, Vol(p) / CV, 0)
                             If Evap(p) > 0 Then AddArco(p, NoSumidouro, Evap(p) / CV, Evap(p) / CV, 0)

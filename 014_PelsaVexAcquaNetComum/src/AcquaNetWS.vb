@@ -194,7 +194,7 @@ Public Class AcquaNetWS
         Dim address As String
         ' The whole network goes in the query string, so newlines and spaces from the indented
         ' JSON are stripped.
-        address = $"http://www.water-models.example/AcquaNet/Coroado.asmx/Run?Network={codigoJson.Replace(Environment.NewLine, "").Replace(" ", "")}"
+        address = $"{My.Settings.EnderecoAcquaNetWS}?Network={codigoJson.Replace(Environment.NewLine, "").Replace(" ", "")}"
         Dim result As String = client.DownloadString(address)
         ' The response is XML, and the first child node of its root element is returned.
         result = System.Xml.Linq.XElement.Parse(result).FirstNode.ToString

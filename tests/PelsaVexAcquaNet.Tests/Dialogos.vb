@@ -2,6 +2,10 @@ Imports System.IO
 Imports System.Reflection
 Imports OleDb
 
+' Responde answers every modal window of the process, whichever test opened it: test classes that
+' open dialogs can't run side by side.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Helpers for the 014 form tests: databases made from the empty network that the build makes,
 ''' and an answerer for the modal dialogs (message boxes, file dialogs, forms) a click opens.

@@ -43,28 +43,61 @@ Friend Module Dialogos
 
     ''' <summary>
     ''' Runs acao on this thread. Each modal window it opens is answered in turn: a file dialog
-    ''' gets the next of arquivos typed into its name box and confirmed, a message box is closed
-    ''' after its text is recorded, any other form is handed to outro (or closed).
+    ''' gets the next of arquivos (a path, or several quoted paths of one folder) typed into its
+    ''' name box and confirmed, a message box is closed after its text is recorded, any other form
+    ''' is handed to outro (or closed). A window that can't be answered (a file dialog with no name
+    ''' left, an error while answering, a window still open after 30 s) is closed, and the call
+    ''' then fails with that cause instead of waiting.
     ''' </summary>
     Function Responde(acao As Action, Optional arquivos() As String = Nothing, Optional outro As Action(Of Form) = Nothing) As List(Of String)
         Dim mensagens As New List(Of String)
         Dim fila As New Queue(Of String)(If(arquivos, New String() {}))
         Dim abertos = Application.OpenForms.Cast(Of Form)().ToList()
+        Dim ocupados As New HashSet(Of Form)
+        Dim falha As Exception = Nothing
+        Dim prazo = Date.Now.AddSeconds(30)
         Dim relogio As New Timer With {.Interval = 100}
+        ' Mono fires no tick while one runs, so a window opened inside a tick would never be
+        ' answered: an answer that may open one is posted and runs after the tick.
+        Dim atende = Sub(f As Form, resposta As Action)
+                         ocupados.Add(f)
+                         f.BeginInvoke(Sub()
+                                           Try
+                                               resposta()
+                                           Catch ex As Exception
+                                               If falha Is Nothing Then falha = ex
+                                           Finally
+                                               ocupados.Remove(f)
+                                           End Try
+                                       End Sub)
+                     End Sub
         AddHandler relogio.Tick,
             Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not abertos.Contains(x)).ToList()
-                    Select Case f.GetType().Name
-                        Case "MessageBoxForm"
-                            mensagens.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                Dim novos = Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not abertos.Contains(x) AndAlso Not ocupados.Contains(x)).ToList()
+                If falha Is Nothing AndAlso novos.Count > 0 AndAlso Date.Now > prazo Then
+                    falha = New TimeoutException("Still open after 30 s: " & String.Join(", ", novos.Select(Function(x) x.GetType().Name & " '" & x.Text & "'")))
+                End If
+                For Each f In novos
+                    Try
+                        If falha IsNot Nothing Then
                             f.Close()
-                        Case "DialogForm"
-                            Dim nome = Controles(f).OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ElementAt(1)
-                            nome.Text = fila.Dequeue()
-                            Controles(f).OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
-                        Case Else
-                            If outro IsNot Nothing Then outro(f) Else f.Close()
-                    End Select
+                            Continue For
+                        End If
+                        Select Case f.GetType().Name
+                            Case "MessageBoxForm"
+                                mensagens.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                f.Close()
+                            Case "DialogForm"
+                                If fila.Count = 0 Then Throw New InvalidOperationException("File dialog '" & f.Text & "' opened with no file name left to give it.")
+                                Dim resposta = fila.Dequeue()
+                                atende(f, Sub() Escolhe(f, resposta))
+                            Case Else
+                                If outro IsNot Nothing Then atende(f, Sub() outro(f)) Else f.Close()
+                        End Select
+                    Catch ex As Exception
+                        If falha Is Nothing Then falha = ex
+                        f.Close()
+                    End Try
                 Next
             End Sub
         relogio.Start()
@@ -74,8 +107,25 @@ Friend Module Dialogos
             relogio.Stop()
             relogio.Dispose()
         End Try
+        If falha IsNot Nothing Then
+            Throw New InvalidOperationException(falha.Message & If(mensagens.Count > 0, " Messages: " & String.Join(" | ", mensagens), ""), falha)
+        End If
         Return mensagens
     End Function
+
+    ''' <summary>
+    ''' Types resposta into a file dialog and confirms it. Mono's dialog opens in the folder it last
+    ''' used (or a Desktop folder that may not exist, where it refuses every name), so it is first
+    ''' sent to the folder of the first name, as a user would.
+    ''' </summary>
+    Private Sub Escolhe(dialogo As Form, resposta As String)
+        Dim nome = Controles(dialogo).OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ElementAt(1)
+        Dim botao = Controles(dialogo).OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save")
+        For Each texto In {Path.GetDirectoryName(resposta.Trim(""""c, " "c).Split(""""c)(0)), resposta}
+            nome.Text = texto
+            botao.PerformClick()
+        Next
+    End Sub
 
     Iterator Function Controles(c As Control) As IEnumerable(Of Control)
         For Each k As Control In c.Controls

@@ -115,10 +115,12 @@ Friend Module Dialogos
 
     ''' <summary>
     ''' Types resposta into a file dialog and confirms it. Mono's dialog opens in the folder it last
-    ''' used (or a Desktop folder that may not exist, where it refuses every name), so it is first
-    ''' sent to the folder of the first name, as a user would.
+    ''' used (or a Desktop folder that may not exist, where it refuses every name), so, as a user
+    ''' would, it is first left through My Computer and sent to the folder of the first name.
     ''' </summary>
     Private Sub Escolhe(dialogo As Form, resposta As String)
+        Dim computador = Controles(dialogo).First(Function(c) c.Text = "My Computer")
+        computador.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(computador, {EventArgs.Empty})
         Dim nome = Controles(dialogo).OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).ElementAt(1)
         Dim botao = Controles(dialogo).OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save")
         For Each texto In {Path.GetDirectoryName(resposta.Trim(""""c, " "c).Split(""""c)(0)), resposta}

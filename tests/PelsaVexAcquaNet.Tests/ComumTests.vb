@@ -143,4 +143,54 @@ Public Class ComumTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TkGeraisResul_LeDoBancoDeTrabalhoSeOModeloTemResultados()
+        Rede("AcqBcoTrab.mdb", "UPDATE Tk_Gerais SET TemResulAloca = 1, TemResulQual = 0")
+
+        Assert.True(AcqLeTabTkGeraisResul(AcqDirInst, "AcqBcoTrab.mdb"))
+        AcqModelo = AcqMod.AcqModQual
+        Assert.False(AcqLeTabTkGeraisResul(AcqDirInst, "AcqBcoTrab.mdb"))
+    End Sub
+
+    <Fact>
+    Public Sub BancoDados_GravaNoProjetoELeDeVoltaOsValoresComSeusTipos()
+        AcqDirPrj = Pasta
+        AcqNomePrj = "Projeto.mdb"
+        Rede(AcqNomePrj)
+        Dim banco As New BancoDados()
+
+        banco.Comando("INSERT INTO Tk_Res_FEA (UID, Nome, NumPonto, Tipo, VolMax) VALUES (1, 'R1', 7, 2, 12.5)")
+        Dim linha = banco.Consultar("SELECT Nome, NumPonto, VolMax, DataHoraIni FROM Tk_Res_FEA, Tk_Gerais").Rows(0)
+
+        Assert.Equal("R1", linha("Nome"))
+        Assert.Equal(7, CInt(linha("NumPonto")))
+        Assert.Equal(12.5, CDbl(linha("VolMax")))
+        Assert.Equal(New Date(2000, 1, 1), CDate(linha("DataHoraIni")))
+    End Sub
+
+    <Fact>
+    Public Sub ResumSC_ExportaOResumoDasDemandasParaOBancoEscolhido()
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AcqBcoDemResum.mdb"), Pasta & "AcqBcoDemResum.mdb")
+        Rede("AcqBcoTrab.mdb", Enumerable.Range(1, 12).Select(Function(m) String.Format(
+             "INSERT INTO AcqResulDemSC (NumPto, Data, Demanda, Deficit, VazNat, VazAflu, TransfDe) VALUES (3, '2000-{0:00}-01', 10, {1}, 0, 0, 0)", m, If(m <= 3, 4, 0))).ToArray())
+        AcqTotResumSC = 1
+        ReDim AcqVarResum(1)
+        AcqVarResum(1).AcqNumElemento = 3
+        AcqVarResum(1).AcqNomeElemento = "D1"
+        AcqNomePrj = "Projeto.mdb"
+        Dim destino = Pasta & "Resumo.mdb"
+
+        Using f As New frmResumSC(AcqResumTxDefDem)
+            f.Show()
+            Assert.Equal({"Resumo das demandas exportado com sucesso."}, Responde(Sub() f.botExpResumDem.PerformClick(), {destino}))
+            Dim linhas = Consulta(destino, "SELECT * FROM AcqDemResum")
+            Assert.Single(linhas)
+            Assert.Equal("D1", linhas(0)(0))
+            With f.sprResum.Sheets(0)
+                Assert.Equal(Enumerable.Range(1, 8).Select(Function(j) CSng(.Cells(1, j).Value)), linhas(0).Skip(1).Select(Function(v) CSng(v)))
+            End With
+        End Using
+        Assert.False(File.Exists(Pasta & "AcqBcoDemResumTrab.mdb"))
+    End Sub
+
 End Class

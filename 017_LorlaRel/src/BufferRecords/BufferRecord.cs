@@ -6,7 +6,7 @@ namespace BufferRecords;
 /// Auto layout; copying this struct shares the same Data array.
 /// </summary>
 [StructLayout(LayoutKind.Auto)]
-internal struct BufferRecord {
+internal struct BufferRangeRecord {
     public int Count;
 
     public int Offset;

@@ -11,7 +11,7 @@ using LorlaRel.NDK;
 
 namespace GisLayers
 {
-    using Exception = Elrevia.Delphi.Exception;
+    using Exception = System.Exception;
 
     /// <summary>
     /// <para>Class tracking internal layer header.</para>

@@ -7,7 +7,7 @@ using Elrevia.Delphi;
 
 namespace LayoutData
 {
-    using Exception = Elrevia.Delphi.Exception;
+    using Exception = System.Exception;
 
     /// <summary>
     /// Always 13 bytes with no fields. Any field added needs an explicit FieldOffset.

@@ -4,7 +4,7 @@ using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using Elrevia.Delphi;
 
-namespace ObjectModel
+namespace DGdnanPBARarihsS3VG
 {
     using TGraphic = Elrevia.Vcl.TGraphic;
 

@@ -10,7 +10,7 @@ using Elrevia.Vcl.Units;
 
 namespace PropertyPaths
 {
-    using Exception = Elrevia.Delphi.Exception;
+    using Exception = System.Exception;
 
     /// <summary>
     /// <para>Represents a single property in a design component.</para>

@@ -6,7 +6,7 @@ using Elrevia.Delphi;
 
 namespace Records2
 {
-    using Exception = Elrevia.Delphi.Exception;
+    using Exception = System.Exception;
 
     /// <summary>
     /// Auto layout lets the runtime reorder these fields, so this struct cannot be marshaled or

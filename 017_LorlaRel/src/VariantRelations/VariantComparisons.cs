@@ -9,7 +9,7 @@ using Elrevia.Vcl.Units;
 
 namespace VariantRelations
 {
-    using Exception = Elrevia.Delphi.Exception;
+    using Exception = System.Exception;
 
     /// <summary>
     /// <para>Variant definitions.</para>

@@ -1,14 +1,14 @@
 namespace Elrevia.Delphi {
     [TUnitName("Elrevia.Delphi.System")]
-public class TConstantParamAttribute : System.Attribute {
+public class TConstantParamAttribute : global::System.Attribute {
 /// <summary>
 /// Runs the System unit's class constructor before this attribute is first used.
 /// </summary>
-static TConstantParamAttribute() { System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Delphi.Units.System).TypeHandle); }
+static TConstantParamAttribute() { global::System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Delphi.Units.System).TypeHandle); }
 public TConstantParamAttribute() {
 }
-[System.CLSCompliant(false)]
-[System.Runtime.InteropServices.ComVisible(false)]
+[global::System.CLSCompliant(false)]
+[global::System.Runtime.InteropServices.ComVisible(false)]
 public class ConstantParamAttributeFactory : ClassRef {
     public static TConstantParamAttribute.ConstantParamAttributeFactory Instance;
     public ConstantParamAttributeFactory() { FInstanceTypeHandle = typeof(TConstantParamAttribute).TypeHandle; }
@@ -16,7 +16,7 @@ public class ConstantParamAttributeFactory : ClassRef {
     /// Creating the factory also runs the attribute's class constructor, which initializes the
     /// System unit first.
     /// </summary>
-    static ConstantParamAttributeFactory() { Instance = new TConstantParamAttribute.ConstantParamAttributeFactory(); System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(TConstantParamAttribute).TypeHandle); }
+    static ConstantParamAttributeFactory() { Instance = new TConstantParamAttribute.ConstantParamAttributeFactory(); global::System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(TConstantParamAttribute).TypeHandle); }
     public virtual object CreateInstance() {
         object b = new TConstantParamAttribute();
         return b;
@@ -32,8 +32,8 @@ static TDate() {
 /// <summary>
 /// Returns TDateTime, the same type named in the TAlias attribute.
 /// </summary>
-public static System.Type GetImplType() {
-System.Type b = typeof(TDateTime);
+public static global::System.Type GetImplType() {
+global::System.Type b = typeof(TDateTime);
 return b;
 }
 }

@@ -27,13 +27,13 @@ namespace Elrevia.Delphi
         }
       }
       [TMethod(TMethodKinds.mkProcedure)]
-      public static TClass ClassType(object Self)
+      public static ClassRef ClassType(object Self)
       {
-        TClass _Result = Units.System.TypeHandleToClass(ClassInfo(Units.System.ObjectToClass(Self)).TypeHandle);
+        ClassRef _Result = Units.System.TypeHandleToClass(ClassInfo(Units.System.ObjectToClass(Self)).TypeHandle);
         return _Result;
       }
       [TMethod(TMethodKinds.mkClassProcedure)]
-      public static string ClassName(TClass Self)
+      public static string ClassName(ClassRef Self)
       {
         Type _Type = Self.InstanceType();
         string _Result = _Type.Name;
@@ -43,7 +43,7 @@ namespace Elrevia.Delphi
             _Result = "TObject";
           else if (_Type.Equals(typeof(Guid)))
             _Result = "TGUID";
-          else if (_Type.Equals(typeof(TClass)))
+          else if (_Type.Equals(typeof(ClassRef)))
             _Result = "TClass";
           // The hook runs only in traditional mode and receives the name after the built-in
           // renames.
@@ -53,7 +53,7 @@ namespace Elrevia.Delphi
         return _Result;
       }
       [TMethod(TMethodKinds.mkClassProcedure)]
-      public static bool ClassNameIs(TClass Self, [In] string Name)
+      public static bool ClassNameIs(ClassRef Self, [In] string Name)
       {
         // Case-insensitive and uses the traditional name, so "tobject" matches object in that
         // mode.
@@ -61,19 +61,19 @@ namespace Elrevia.Delphi
         return _Result;
       }
       [TMethod(TMethodKinds.mkClassProcedure)]
-      public static TClass ClassParent(TClass Self)
+      public static ClassRef ClassParent(ClassRef Self)
       {
-        TClass _Result = Self.ClassParent();
+        ClassRef _Result = Self.ClassParent();
         return _Result;
       }
       [TMethod(TMethodKinds.mkClassProcedure)]
-      public static Type ClassInfo(TClass Self)
+      public static Type ClassInfo(ClassRef Self)
       {
         Type _Result = Self.InstanceType();
         return _Result;
       }
       [TMethod(TMethodKinds.mkClassProcedure)]
-      public static bool InheritsFrom(TClass Self, TClass AClass)
+      public static bool InheritsFrom(ClassRef Self, ClassRef AClass)
       {
         bool _Result = false;
         // Either side null gives false; a class counts as inheriting from itself.
@@ -87,7 +87,7 @@ namespace Elrevia.Delphi
         return _Result;
       }
       [TMethod(TMethodKinds.mkClassProcedure)]
-      public static MemberInfo MethodAddress(TClass Self, [In] string AName)
+      public static MemberInfo MethodAddress(ClassRef Self, [In] string AName)
       {
         Type _Type;
         MemberInfo _Result = null;
@@ -109,7 +109,7 @@ namespace Elrevia.Delphi
         return _Result;
       }
       [TMethod(TMethodKinds.mkClassProcedure)]
-      public static string MethodName(TClass Self, MemberInfo ACode)
+      public static string MethodName(ClassRef Self, MemberInfo ACode)
       {
         string _Result;
         // Returns "" unless the method is declared on Self's class or one of its ancestors.
@@ -249,9 +249,9 @@ namespace Elrevia.Delphi
       // naming convention: object="TObject", method="ClassType"
       //<-- Elrevia.Delphi.System.TObject.ClassType
       [TMethod(TMethodKinds.mkFunction)]
-      public TClass TObjectClassType()
+      public ClassRef TObjectClassType()
       {
-        TClass _Result = ClassType(FInstance);
+        ClassRef _Result = ClassType(FInstance);
         return _Result;
       }
       // naming convention: object="TObject", method="Free"

@@ -5,13 +5,13 @@ namespace Elrevia.Delphi
 {
 
 /// <summary>
-/// Class-reference alias whose original type is always dr.
+/// Class-reference alias whose original type is always ClassRef.
 /// </summary>
 public class TClass : TAliasTypeBase
 {
 	public Type GetOriginalType()
 	{
-		return typeof(dr);
+		return typeof(ClassRef);
 	}
 }
 

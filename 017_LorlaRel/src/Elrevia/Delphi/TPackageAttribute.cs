@@ -21,7 +21,7 @@ namespace Elrevia.Delphi
               this.dcpFileName = dcpFileName;
             }
           
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public TPackageFlags Flags
             {
               get
@@ -30,7 +30,7 @@ namespace Elrevia.Delphi
                   return b;
                 }
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public String DcpFileName
             {
               get

@@ -20,7 +20,7 @@ namespace Elrevia.Delphi
             {
               elementType = AElementType;
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public Type ElementType
             {
               get

@@ -22,7 +22,7 @@ namespace Elrevia.Delphi
           /// <summary>
           /// Browsable(false) hides this property from designer property grids.
           /// </summary>
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public byte Size
             {
               get

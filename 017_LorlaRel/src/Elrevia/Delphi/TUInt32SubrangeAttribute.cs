@@ -23,7 +23,7 @@ namespace Elrevia.Delphi
               maxValue = AMaxValue;
               baseType = ABaseType;
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public uint MinValue
             {
               get
@@ -32,7 +32,7 @@ namespace Elrevia.Delphi
                   return b;
                 }
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public uint MaxValue
             {
               get
@@ -41,7 +41,7 @@ namespace Elrevia.Delphi
                   return b;
                 }
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public Type BaseType
             {
               get

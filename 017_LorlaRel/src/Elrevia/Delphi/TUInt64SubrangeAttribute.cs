@@ -25,7 +25,7 @@ namespace Elrevia.Delphi
               maxValue = AMaxValue;
               baseType = ABaseType;
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public ulong MinValue
             {
               get
@@ -34,7 +34,7 @@ namespace Elrevia.Delphi
                   return b;
                 }
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public ulong MaxValue
             {
               get
@@ -43,7 +43,7 @@ namespace Elrevia.Delphi
                   return b;
                 }
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public Type BaseType
             {
               get

@@ -26,7 +26,7 @@ namespace Elrevia.Delphi
               symbolList = ASymbolList;
             }
           
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public String UnitName
             {
               get
@@ -35,7 +35,7 @@ namespace Elrevia.Delphi
                   return b;
                 }
             }
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public String SymbolList
             {
               get

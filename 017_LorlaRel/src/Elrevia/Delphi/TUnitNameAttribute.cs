@@ -22,7 +22,7 @@ namespace Elrevia.Delphi
               unitName = AName;
             }
           
-          [System.ComponentModel.Browsable(false)]
+          [global::System.ComponentModel.Browsable(false)]
           public String UnitName
             {
               get

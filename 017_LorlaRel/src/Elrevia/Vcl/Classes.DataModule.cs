@@ -724,8 +724,8 @@ namespace Elrevia.Vcl
 		}
 		
 		[return: 
-			Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]	
-		public Elrevia.Delphi.dr ClassType()
+			Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]	
+		public Elrevia.Delphi.ClassRef ClassType()
 		{
 			return Elrevia.Delphi.TObjectHelper.ClassType(this);
 		}
@@ -744,9 +744,9 @@ namespace Elrevia.Vcl
 		}
 		
 		[return: 
-			Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]	
+			Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]	
 		[Elrevia.Delphi.TMethodAttribute(4U)]
-		public static Elrevia.Delphi.dr ClassParent(TDataModule.lx Self)
+		public static Elrevia.Delphi.ClassRef ClassParent(TDataModule.lx Self)
 		{
 			return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
 		}
@@ -758,7 +758,7 @@ namespace Elrevia.Vcl
 		}
 		
 		[Elrevia.Delphi.TMethodAttribute(4U)]
-		 public static bool InheritsFrom(TDataModule.lx Self, Elrevia.Delphi.dr AClass)
+		 public static bool InheritsFrom(TDataModule.lx Self, Elrevia.Delphi.ClassRef AClass)
 		{
 			return Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
 		}
@@ -860,7 +860,7 @@ namespace Elrevia.Vcl
 		}
 		[System.Runtime.InteropServices.ComVisible(false)]
 		[System.CLSCompliant(false)]
-		public class lx : Elrevia.Delphi.dr
+		public class lx : Elrevia.Delphi.ClassRef
 		{
 			
 			public static TDataModule.lx bua;

@@ -98,8 +98,8 @@ namespace Elrevia.Vcl {
         public void Free() {
             TObjectHelper.Free(this);
         }
-        [return: TAliasType(typeof(dr))]
-        public dr ClassType() {
+        [return: TAliasType(typeof(ClassRef))]
+        public ClassRef ClassType() {
             return TObjectHelper.ClassType(this);
         }
         [TMethod(TMemberAttributes.
@@ -123,8 +123,8 @@ namespace Elrevia.Vcl {
                 Public |
                 TMemberAttributes.
                 Static)]
-        [return: TAliasType(typeof(dr))]
-        public static dr ClassParent(TFiler.mu Self) {
+        [return: TAliasType(typeof(ClassRef))]
+        public static ClassRef ClassParent(TFiler.mu Self) {
             return TObjectHelper.ClassParent(Self);
         }
         [TMethod(TMemberAttributes.
@@ -138,7 +138,7 @@ namespace Elrevia.Vcl {
                 Public |
                 TMemberAttributes.
                 Static)]
-        public static bool InheritsFrom(TFiler.mu Self, dr AClass) {
+        public static bool InheritsFrom(TFiler.mu Self, ClassRef AClass) {
             return TObjectHelper.InheritsFrom(Self, AClass);
         }
         [TMethod(TMemberAttributes.
@@ -170,7 +170,7 @@ namespace Elrevia.Vcl {
         }
         [System.Runtime.InteropServices.ComVisible(false)]
         [System.CLSCompliant(false)]
-        public class mu : dr {
+        public class mu : ClassRef {
             static mu() {
                 bwp = new TFiler.mu();
                 System.Runtime.CompilerServices.RuntimeHelpers
@@ -245,8 +245,8 @@ namespace Elrevia.Vcl {
         public void Free() {
             TObjectHelper.Free(this);
         }
-        [return: TAliasType(typeof(dr))]
-        public dr ClassType() {
+        [return: TAliasType(typeof(ClassRef))]
+        public ClassRef ClassType() {
             return TObjectHelper.ClassType(this);
         }
         [TMethod(TMemberAttributes.
@@ -270,8 +270,8 @@ namespace Elrevia.Vcl {
                 Public |
                 TMemberAttributes.
                 Static)]
-        [return: TAliasType(typeof(dr))]
-        public static dr ClassParent(TFilerAccess.mv Self) {
+        [return: TAliasType(typeof(ClassRef))]
+        public static ClassRef ClassParent(TFilerAccess.mv Self) {
             return TObjectHelper.ClassParent(Self);
         }
         [TMethod(TMemberAttributes.
@@ -288,7 +288,7 @@ namespace Elrevia.Vcl {
                 Static)]
         public static bool InheritsFrom(
                 TFilerAccess.mv Self,
-                dr AClass) {
+                ClassRef AClass) {
             return TObjectHelper.InheritsFrom(Self, AClass);
         }
         [TMethod(TMemberAttributes.
@@ -320,7 +320,7 @@ namespace Elrevia.Vcl {
         }
         [System.Runtime.InteropServices.ComVisible(false)]
         [System.CLSCompliant(false)]
-        public class mv : dr {
+        public class mv : ClassRef {
             static mv() {
                 bwq = new TFilerAccess.mv();
                 System.Runtime.CompilerServices.RuntimeHelpers

@@ -36,8 +36,8 @@ namespace Elrevia.Vcl {
         public void Free() {
             TObjectHelper.Free(this);
         }
-        [return: TAliasType(typeof(dr))]
-        public dr ClassType() {
+        [return: TAliasType(typeof(ClassRef))]
+        public ClassRef ClassType() {
             return TObjectHelper.ClassType(this);
         }
         [TMethod(TMemberAttributes.
@@ -61,8 +61,8 @@ namespace Elrevia.Vcl {
                 Public |
                 TMemberAttributes.
                 Static)]
-        [return: TAliasType(typeof(dr))]
-        public static dr ClassParent(TFieldsEnumerator.mt Self) {
+        [return: TAliasType(typeof(ClassRef))]
+        public static ClassRef ClassParent(TFieldsEnumerator.mt Self) {
             return TObjectHelper.ClassParent(Self);
         }
         [TMethod(TMemberAttributes.
@@ -79,7 +79,7 @@ namespace Elrevia.Vcl {
                 Static)]
         public static bool InheritsFrom(
                 TFieldsEnumerator.mt Self,
-                dr AClass) {
+                ClassRef AClass) {
             return TObjectHelper.InheritsFrom(Self, AClass);
         }
         [TMethod(TMemberAttributes.
@@ -111,7 +111,7 @@ namespace Elrevia.Vcl {
         }
         [System.Runtime.InteropServices.ComVisible(false)]
         [System.CLSCompliant(false)]
-        public class mt : dr {
+        public class mt : ClassRef {
             static mt() {
                 bwn = new TFieldsEnumerator.mt();
                 System.Runtime.CompilerServices.RuntimeHelpers

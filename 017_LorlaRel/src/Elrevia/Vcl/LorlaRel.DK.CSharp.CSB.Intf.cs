@@ -48,8 +48,8 @@ namespace Elrevia.Vcl
     public void Free() {
       Elrevia.Delphi.TObjectHelper.Free(this);
     }
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType() {
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType() {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -61,8 +61,8 @@ namespace Elrevia.Vcl
       return Elrevia.Delphi.TObjectHelper.ClassNameIs(Self, Name);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    static public Elrevia.Delphi.dr ClassParent(EDatabaseError.MetaClass Self) {
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    static public Elrevia.Delphi.ClassRef ClassParent(EDatabaseError.MetaClass Self) {
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -70,7 +70,7 @@ namespace Elrevia.Vcl
       return Elrevia.Delphi.TObjectHelper.ClassInfo(Self);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    static public bool InheritsFrom(EDatabaseError.MetaClass Self, Elrevia.Delphi.dr AClass) {
+    static public bool InheritsFrom(EDatabaseError.MetaClass Self, Elrevia.Delphi.ClassRef AClass) {
       return Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -92,7 +92,7 @@ namespace Elrevia.Vcl
       Elrevia.Delphi.TObjectHelper.Dispatch(this, ref Message);
     }
     [System.Runtime.InteropServices.ComVisibleAttribute(false), System.CLSCompliantAttribute(false)]
-    public class MetaClass : Elrevia.Delphi.dr {
+    public class MetaClass : Elrevia.Delphi.ClassRef {
       static public Elrevia.Vcl.EDatabaseError.MetaClass Instance;
       public MetaClass() {
         // The type handle ties this class reference to the exact CLR type. The TObjectHelper
@@ -212,8 +212,8 @@ namespace Elrevia.Vcl
     public void Free() {
       Elrevia.Delphi.TObjectHelper.Free(this);
     }
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType() {
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType() {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -225,8 +225,8 @@ namespace Elrevia.Vcl
       return Elrevia.Delphi.TObjectHelper.ClassNameIs(Self, Name);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    static public Elrevia.Delphi.dr ClassParent(EExternal.MetaClass Self) {
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    static public Elrevia.Delphi.ClassRef ClassParent(EExternal.MetaClass Self) {
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -234,7 +234,7 @@ namespace Elrevia.Vcl
       return Elrevia.Delphi.TObjectHelper.ClassInfo(Self);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    static public bool InheritsFrom(EExternal.MetaClass Self, Elrevia.Delphi.dr AClass) {
+    static public bool InheritsFrom(EExternal.MetaClass Self, Elrevia.Delphi.ClassRef AClass) {
       return Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -252,7 +252,7 @@ namespace Elrevia.Vcl
       Elrevia.Delphi.TObjectHelper.Dispatch(this, ref Message);
     }
     [System.Runtime.InteropServices.ComVisibleAttribute(false), System.CLSCompliantAttribute(false)]
-    public class MetaClass : Elrevia.Delphi.dr {
+    public class MetaClass : Elrevia.Delphi.ClassRef {
       static public Elrevia.Vcl.EExternal.MetaClass Instance;
       public MetaClass() {
         FInstanceTypeHandle = typeof(EExternal).TypeHandle;
@@ -549,8 +549,8 @@ namespace Elrevia.Vcl
     public void Free() {
       Elrevia.Delphi.TObjectHelper.Free(this);
     }
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType() {
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType() {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -562,8 +562,8 @@ namespace Elrevia.Vcl
       return Elrevia.Delphi.TObjectHelper.ClassNameIs(Self, Name);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    static public Elrevia.Delphi.dr ClassParent(EIniFileException.MetaClass Self) {
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    static public Elrevia.Delphi.ClassRef ClassParent(EIniFileException.MetaClass Self) {
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -571,7 +571,7 @@ namespace Elrevia.Vcl
       return Elrevia.Delphi.TObjectHelper.ClassInfo(Self);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    static public bool InheritsFrom(EIniFileException.MetaClass Self, Elrevia.Delphi.dr AClass) {
+    static public bool InheritsFrom(EIniFileException.MetaClass Self, Elrevia.Delphi.ClassRef AClass) {
       return Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -589,7 +589,7 @@ namespace Elrevia.Vcl
       Elrevia.Delphi.TObjectHelper.Dispatch(this, ref Message);
     }
     [System.Runtime.InteropServices.ComVisibleAttribute(false), System.CLSCompliantAttribute(false)]
-    public class MetaClass : Elrevia.Delphi.dr {
+    public class MetaClass : Elrevia.Delphi.ClassRef {
       static public Elrevia.Vcl.EIniFileException.MetaClass Instance;
       public MetaClass() {
         FInstanceTypeHandle = typeof(EIniFileException).TypeHandle;
@@ -628,7 +628,7 @@ namespace Elrevia.Vcl
     public EInvalidArgument(string message, System.Exception innerException) : base(message, innerException) {
     }
     [System.Runtime.InteropServices.ComVisibleAttribute(false), System.CLSCompliantAttribute(false)]
-    public class MetaClass : Elrevia.Delphi.dr {
+    public class MetaClass : Elrevia.Delphi.ClassRef {
       static public Elrevia.Vcl.EInvalidArgument.MetaClass Instance;
       public MetaClass() {
         FInstanceTypeHandle = typeof(EInvalidArgument).TypeHandle;
@@ -697,8 +697,8 @@ namespace Elrevia.Vcl
     public void Free() {
       Elrevia.Delphi.TObjectHelper.Free(this);
     }
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType() {
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType() {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -710,8 +710,8 @@ namespace Elrevia.Vcl
       return Elrevia.Delphi.TObjectHelper.ClassNameIs(Self, Name);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    static public Elrevia.Delphi.dr ClassParent(EInvalidGraphic.MetaClass Self) {
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    static public Elrevia.Delphi.ClassRef ClassParent(EInvalidGraphic.MetaClass Self) {
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -719,7 +719,7 @@ namespace Elrevia.Vcl
       return Elrevia.Delphi.TObjectHelper.ClassInfo(Self);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    static public bool InheritsFrom(EInvalidGraphic.MetaClass Self, Elrevia.Delphi.dr AClass) {
+    static public bool InheritsFrom(EInvalidGraphic.MetaClass Self, Elrevia.Delphi.ClassRef AClass) {
       return Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
     }
     [Elrevia.Delphi.TMethodAttribute(4u)]
@@ -737,7 +737,7 @@ namespace Elrevia.Vcl
       Elrevia.Delphi.TObjectHelper.Dispatch(this, ref Message);
     }
     [System.Runtime.InteropServices.ComVisibleAttribute(false), System.CLSCompliantAttribute(false)]
-    public class MetaClass : Elrevia.Delphi.dr {
+    public class MetaClass : Elrevia.Delphi.ClassRef {
       static public Elrevia.Vcl.EInvalidGraphic.MetaClass Instance;
       public MetaClass() {
         FInstanceTypeHandle = typeof(EInvalidGraphic).TypeHandle;

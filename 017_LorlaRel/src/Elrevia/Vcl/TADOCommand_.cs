@@ -43,7 +43,7 @@ namespace Elrevia.Vcl
 
 		[System.CLSCompliant( false )]
 		[System.Runtime.InteropServices.ComVisible( false )]
-		public class TADOCommandClass : Elrevia.Delphi.dr 
+		public class TADOCommandClass : Elrevia.Delphi.ClassRef 
 		{
 			public static TADOCommand.TADOCommandClass Instance;
 			
@@ -334,8 +334,8 @@ namespace Elrevia.Vcl
             Elrevia.Delphi.TObjectHelper.Free( this );
         }
 
-        [return: Elrevia.Delphi.TAliasType( typeof( Elrevia.Delphi.dr ) )]
-        public Elrevia.Delphi.dr ClassType() {
+        [return: Elrevia.Delphi.TAliasType( typeof( Elrevia.Delphi.ClassRef ) )]
+        public Elrevia.Delphi.ClassRef ClassType() {
             return Elrevia.Delphi.TObjectHelper.ClassType( this );
         }
 
@@ -350,8 +350,8 @@ namespace Elrevia.Vcl
         }
 
         [Elrevia.Delphi.TMethodAttribute( 4u )]
-        [return: Elrevia.Delphi.TAliasType( typeof( Elrevia.Delphi.dr ) )]
-        public static Elrevia.Delphi.dr ClassParent(TADOCommand.TADOCommandClass Self) {
+        [return: Elrevia.Delphi.TAliasType( typeof( Elrevia.Delphi.ClassRef ) )]
+        public static Elrevia.Delphi.ClassRef ClassParent(TADOCommand.TADOCommandClass Self) {
             return Elrevia.Delphi.TObjectHelper.ClassParent( Self );
         }
 
@@ -361,7 +361,7 @@ namespace Elrevia.Vcl
         }
 
         [Elrevia.Delphi.TMethodAttribute( 4u )]
-        public static bool InheritsFrom(TADOCommand.TADOCommandClass Self, Elrevia.Delphi.dr AClass) {
+        public static bool InheritsFrom(TADOCommand.TADOCommandClass Self, Elrevia.Delphi.ClassRef AClass) {
             return Elrevia.Delphi.TObjectHelper.InheritsFrom( Self, AClass );
         }
 

@@ -471,8 +471,8 @@ namespace Elrevia.Vcl {
     /// <returns>
     ///   System.Type value with class type
     /// </returns>
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType(){
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType(){
       return TObjectHelper.ClassType((object)this);
     }
     // ---------------------------------------------------------------------
@@ -506,8 +506,8 @@ namespace Elrevia.Vcl {
     ///   System.Type value with parent class type.
     /// </returns>
     [Elrevia.Delphi.TMethodAttribute(4)]
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public static Elrevia.Delphi.dr ClassParent(TCustomBucketList.MetaClass Self){
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public static Elrevia.Delphi.ClassRef ClassParent(TCustomBucketList.MetaClass Self){
       return TObjectHelper.ClassParent(Self);
     }
 
@@ -529,7 +529,7 @@ namespace Elrevia.Vcl {
     ///   bool.
     /// </returns>
     [Elrevia.Delphi.TMethodAttribute(4)]
-    public static bool InheritsFrom( TCustomBucketList.MetaClass Self, Elrevia.Delphi.dr AClass){
+    public static bool InheritsFrom( TCustomBucketList.MetaClass Self, Elrevia.Delphi.ClassRef AClass){
       return TObjectHelper.InheritsFrom(Self, AClass);
     }
 
@@ -579,7 +579,7 @@ namespace Elrevia.Vcl {
     /// </remarks>
     [System.Runtime.InteropServices.ComVisible( false )]
     [System.CLSCompliant( false )]
-    public class MetaClass : dr {
+    public class MetaClass : ClassRef {
 
       /// <summary>
       ///   Class type instance.

@@ -2817,8 +2817,8 @@ namespace Elrevia.Vcl {
     }
 
 
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType()
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType()
     {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
@@ -2840,8 +2840,8 @@ namespace Elrevia.Vcl {
 
 
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public static Elrevia.Delphi.dr ClassParent(TField.mn Self)
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public static Elrevia.Delphi.ClassRef ClassParent(TField.mn Self)
     {
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
@@ -2854,7 +2854,7 @@ namespace Elrevia.Vcl {
     }
 
     [Elrevia.Delphi.TMethodAttribute(4u)]
-    public static bool InheritsFrom(TField.mn Self, Elrevia.Delphi.dr AClass)
+    public static bool InheritsFrom(TField.mn Self, Elrevia.Delphi.ClassRef AClass)
     {
       return Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
     }
@@ -2937,7 +2937,7 @@ namespace Elrevia.Vcl {
   [CLSCompliant(false)]
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.Db")]
   [ComVisible(false)]
-  public class mn : Elrevia.Delphi.dr
+  public class mn : Elrevia.Delphi.ClassRef
   {
 
     public static TField.mn FieldClass;

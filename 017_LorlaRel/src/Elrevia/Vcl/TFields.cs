@@ -322,8 +322,8 @@ namespace Elrevia.Vcl {
         public void Free() {
             TObjectHelper.Free(this);
         }
-        [return: TAliasType(typeof(dr))]
-        public dr ClassType() {
+        [return: TAliasType(typeof(ClassRef))]
+        public ClassRef ClassType() {
             return TObjectHelper.ClassType(this);
         }
         [TMethod(TMemberAttributes.
@@ -347,8 +347,8 @@ namespace Elrevia.Vcl {
                 Public |
                 TMemberAttributes.
                 Static)]
-        [return: TAliasType(typeof(dr))]
-        public static dr ClassParent(TFields.ms Self) {
+        [return: TAliasType(typeof(ClassRef))]
+        public static ClassRef ClassParent(TFields.ms Self) {
             return TObjectHelper.ClassParent(Self);
         }
         [TMethod(TMemberAttributes.
@@ -364,7 +364,7 @@ namespace Elrevia.Vcl {
                 Static)]
         public static bool InheritsFrom(
                 TFields.ms Self,
-                dr AClass) {
+                ClassRef AClass) {
             return TObjectHelper.InheritsFrom(Self, AClass);
         }
         [TMethod(TMemberAttributes.
@@ -396,7 +396,7 @@ namespace Elrevia.Vcl {
         }
         [System.Runtime.InteropServices.ComVisible(false)]
         [System.CLSCompliant(false)]
-        public class ms : dr {
+        public class ms : ClassRef {
             static ms() {
                 bwm = new TFields.ms();
                 System.Runtime.CompilerServices.RuntimeHelpers

@@ -11,7 +11,7 @@ namespace Elrevia.Vcl
 	{
 		[ComVisible(false)]
 		[CLSCompliant(false)]
-		public class mx : dr
+		public class mx : ClassRef
 		{
 			public static mx bwx;
 
@@ -686,8 +686,8 @@ namespace Elrevia.Vcl
 			TObjectHelper.Free(this);
 		}
 
-		[return: TAliasType(typeof(dr))]
-		public dr ClassType()
+		[return: TAliasType(typeof(ClassRef))]
+		public ClassRef ClassType()
 		{
 			return TObjectHelper.ClassType(this);
 		}
@@ -705,8 +705,8 @@ namespace Elrevia.Vcl
 		}
 
 		[TMethod(4)]
-		[return: TAliasType(typeof(dr))]
-		public static dr ClassParent(mx Self)
+		[return: TAliasType(typeof(ClassRef))]
+		public static ClassRef ClassParent(mx Self)
 		{
 			return TObjectHelper.ClassParent(Self);
 		}
@@ -718,7 +718,7 @@ namespace Elrevia.Vcl
 		}
 
 		[TMethod(4)]
-		public static bool InheritsFrom(mx Self, dr AClass)
+		public static bool InheritsFrom(mx Self, ClassRef AClass)
 		{
 			return TObjectHelper.InheritsFrom(Self, AClass);
 		}

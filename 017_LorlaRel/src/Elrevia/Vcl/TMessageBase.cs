@@ -139,8 +139,8 @@ namespace Elrevia.Vcl
 			TObjectHelper.Free(this);
 		}
 		
-		[return: TAliasType(typeof(Elrevia.Delphi.dr))]
-		public Elrevia.Delphi.dr ClassType()
+		[return: TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+		public Elrevia.Delphi.ClassRef ClassType()
 		{
 			return TObjectHelper.ClassType(this);
 		}
@@ -158,8 +158,8 @@ namespace Elrevia.Vcl
 		}
 		
 		[TMethodAttribute(4u)]
-		[return: TAliasType(typeof(Elrevia.Delphi.dr))]
-		public static Elrevia.Delphi.dr ClassParent(of Self)
+		[return: TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+		public static Elrevia.Delphi.ClassRef ClassParent(of Self)
 		{
 			return TObjectHelper.ClassParent(Self);
 		}
@@ -171,7 +171,7 @@ namespace Elrevia.Vcl
 		}
 
 		[TMethodAttribute(4u)]
-		public static bool InheritsFrom(of Self, Elrevia.Delphi.dr AClass)
+		public static bool InheritsFrom(of Self, Elrevia.Delphi.ClassRef AClass)
 		{
 			return TObjectHelper.InheritsFrom(Self, AClass);
 		}
@@ -200,7 +200,7 @@ namespace Elrevia.Vcl
 
 		[ComVisible(false)]
 		[System.CLSCompliant(false)]
-		public class of : Elrevia.Delphi.dr
+		public class of : Elrevia.Delphi.ClassRef
 		{
 			public of()
 			{

@@ -1,4 +1,4 @@
-namespace Elrevia.Vcl {
+namespace Elrevia.Delphi {
 	/// <summary>
 	/// Ordinals run contiguously from 0 to 9; inserting a member renumbers every later kind.
 	/// </summary>
@@ -12,6 +12,8 @@ namespace Elrevia.Vcl {
 		mkClassConstructor = 0x6,
 		mkOperatorOverload = 0x7,
 		mkSafeProcedure = 0x8,
-		mkSafeFunction = 0x9
+		mkSafeFunction = 0x9,
+		ClassProcedure = mkClassProcedure,
+		Class = mkClassProcedure
 	}
 }

@@ -49,8 +49,8 @@ namespace Elrevia.Vcl
       Elrevia.Delphi.TObjectHelper.Free(this);
     }
     
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public  Elrevia.Delphi.dr ClassType()
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public  Elrevia.Delphi.ClassRef ClassType()
     {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
@@ -68,8 +68,8 @@ namespace Elrevia.Vcl
     }
     
     [Elrevia.Delphi.TMethodAttribute((uint)0x4)]
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public static  Elrevia.Delphi.dr ClassParent(qr Self)
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public static  Elrevia.Delphi.ClassRef ClassParent(qr Self)
     {
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
@@ -81,7 +81,7 @@ namespace Elrevia.Vcl
     }
     
     [Elrevia.Delphi.TMethodAttribute((uint)0x4)]
-    public static  bool InheritsFrom(qr Self, Elrevia.Delphi.dr AClass)
+    public static  bool InheritsFrom(qr Self, Elrevia.Delphi.ClassRef AClass)
     {
       return Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
     }
@@ -110,7 +110,7 @@ namespace Elrevia.Vcl
 
     [System.CLSCompliant(false)]
     [System.Runtime.InteropServices.ComVisible(false)]
-    public class qr : Elrevia.Delphi.dr
+    public class qr : Elrevia.Delphi.ClassRef
     {
       public static qr ccs;
       

@@ -461,8 +461,8 @@ catch (System.Exception ex) {
 		{
 			TObjectHelper.Free(this);
 		}
-		[return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-		public Elrevia.Delphi.dr ClassType()
+		[return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+		public Elrevia.Delphi.ClassRef ClassType()
 		{
 			return TObjectHelper.ClassType(this);
 		}
@@ -477,8 +477,8 @@ catch (System.Exception ex) {
 			return TObjectHelper.ClassNameIs(Self, Name);
 		}
 		[Elrevia.Delphi.TMethodAttribute(4u)]
-		[return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-		public static Elrevia.Delphi.dr ClassParent(TGIS_FileTABClass Self)
+		[return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+		public static Elrevia.Delphi.ClassRef ClassParent(TGIS_FileTABClass Self)
 		{
 			return TObjectHelper.ClassParent(Self);
 		}
@@ -488,7 +488,7 @@ catch (System.Exception ex) {
 			return TObjectHelper.ClassInfo(Self);
 		}
 		[Elrevia.Delphi.TMethodAttribute(4u)]
-		public static bool InheritsFrom(TGIS_FileTABClass Self, Elrevia.Delphi.dr AClass)
+		public static bool InheritsFrom(TGIS_FileTABClass Self, Elrevia.Delphi.ClassRef AClass)
 		{
 			return TObjectHelper.InheritsFrom(Self, AClass);
 		}
@@ -694,7 +694,7 @@ catch (System.Exception ex) {
 		}
 		[System.Runtime.InteropServices.ComVisible(false)]
 		[System.CLSCompliant(false)]
-		public class TGIS_FileTABClass : Elrevia.Delphi.dr
+		public class TGIS_FileTABClass : Elrevia.Delphi.ClassRef
 		{
 			public static TGIS_FileTAB.TGIS_FileTABClass Instance;
 			public TGIS_FileTABClass()

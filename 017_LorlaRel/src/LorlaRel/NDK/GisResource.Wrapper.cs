@@ -65,8 +65,8 @@ namespace LorlaRel.NDK
       Elrevia.Delphi.TObjectHelper.Free(this);
     }
 
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType()
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType()
     {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
@@ -84,8 +84,8 @@ namespace LorlaRel.NDK
     }
 
     [Elrevia.Delphi.TMethodAttribute(4U)]
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public static Elrevia.Delphi.dr ClassParent(TGIS_LocalizedNotification.adt Self)
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public static Elrevia.Delphi.ClassRef ClassParent(TGIS_LocalizedNotification.adt Self)
     {
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
@@ -97,7 +97,7 @@ namespace LorlaRel.NDK
     }
 
     [Elrevia.Delphi.TMethodAttribute(4U)]
-    public static bool InheritsFrom(TGIS_LocalizedNotification.adt Self, Elrevia.Delphi.dr AClass)
+    public static bool InheritsFrom(TGIS_LocalizedNotification.adt Self, Elrevia.Delphi.ClassRef AClass)
     {
       return Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
     }
@@ -126,7 +126,7 @@ namespace LorlaRel.NDK
 
     [System.CLSCompliant(false)]
     [System.Runtime.InteropServices.ComVisible(false)]
-    public class adt : Elrevia.Delphi.dr
+    public class adt : Elrevia.Delphi.ClassRef
     {
       public static TGIS_LocalizedNotification.adt ehm;
 

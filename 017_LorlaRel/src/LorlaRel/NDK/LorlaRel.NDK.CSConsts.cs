@@ -2,7 +2,7 @@ namespace LorlaRel.NDK {
 	using Elrevia.Delphi;
 	using Elrevia.Vcl;
 
-	public enum TGIS_LayerGPXDataType : byte
+	public enum TGIS_LayerGPXDataTypeElement : byte
 	{
 		gisLayerGPXDataTypeWPT,
 		gisLayerGPXDataTypeRTE,
@@ -12,7 +12,7 @@ namespace LorlaRel.NDK {
 	/// <summary>
 	/// Order fixes the stored numeric value: Persistent 0, Exportable 1, InMemory 2.
 	/// </summary>
-	public enum TGIS_LayerSubType : byte
+	public enum TGIS_LayerSubTypeElement : byte
 	{
 		gisLayerSubTypePersistent,
 		gisLayerSubTypeExportable,

@@ -90,7 +90,7 @@ namespace LorlaRel.NDK
 
 		#region Unit private delphi class MetaClass defination
 		[System.CLSCompliant(false)]	[System.Runtime.InteropServices.ComVisible(false)]	public class MetaClass 
-			: Elrevia.Delphi.dr
+			: Elrevia.Delphi.ClassRef
 		{
 			public static TGIS_UpDown.MetaClass Instance;
 			public MetaClass()

@@ -406,7 +406,7 @@
 
 		[ComVisible(false)]
 		[CLSCompliant(false)]
-		public  class MetaClass : Elrevia.Delphi.dr {
+		public  class MetaClass : Elrevia.Delphi.ClassRef {
 
 		#region MetaClass
 		/// <summary>

@@ -2,7 +2,7 @@ namespace LorlaRel.NDK
 {
     using System;
     using LorlaRel.NDK.Units;
-    using LorlaRel.NDK.Units.GisDatums;
+    using static LorlaRel.NDK.Units.GisDatums;
     [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisProjections")]
     public class TGIS_ProjectionHotine2: LorlaRel.NDK.TGIS_ProjectionHotine
     {

@@ -80,7 +80,7 @@ namespace LorlaRel.NDK {
     /// </summary>
     [global::System.CLSCompliant(false)]
     [global::System.Runtime.InteropServices.ComVisible(false)]
-    public class zq : global::Elrevia.Delphi.dr
+    public class zq : global::Elrevia.Delphi.ClassRef
     {
 
       /// <summary>
@@ -201,8 +201,8 @@ namespace LorlaRel.NDK {
       global::Elrevia.Delphi.TObjectHelper.Free(this);
     }
 
-    [return: global::Elrevia.Delphi.TAliasType(typeof(global::Elrevia.Delphi.dr))]
-    public dr ClassType()
+    [return: global::Elrevia.Delphi.TAliasType(typeof(global::Elrevia.Delphi.ClassRef))]
+    public ClassRef ClassType()
     {
       return global::Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
@@ -224,8 +224,8 @@ namespace LorlaRel.NDK {
     }
 
     [global::Elrevia.Delphi.TMethodAttribute(4u)]
-    [return: global::Elrevia.Delphi.TAliasType(typeof(global::Elrevia.Delphi.dr))]
-    public static dr ClassParent(TGIS_FieldInfo.zq Self)
+    [return: global::Elrevia.Delphi.TAliasType(typeof(global::Elrevia.Delphi.ClassRef))]
+    public static ClassRef ClassParent(TGIS_FieldInfo.zq Self)
     {
       return global::Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
@@ -237,7 +237,7 @@ namespace LorlaRel.NDK {
     }
 
     [global::Elrevia.Delphi.TMethodAttribute(4u)]
-    public static bool InheritsFrom(TGIS_FieldInfo.zq Self, dr AClass)
+    public static bool InheritsFrom(TGIS_FieldInfo.zq Self, ClassRef AClass)
     {
       return global::Elrevia.Delphi.TObjectHelper.InheritsFrom(Self, AClass);
     }

@@ -693,7 +693,7 @@ namespace LorlaRel.NDK
     #region Nested Classes
       [ComVisible(false)]
       [CLSCompliant(false)]
-      public class yw : Elrevia.Delphi.dr
+      public class yw : Elrevia.Delphi.ClassRef
       {
         public static yw dpm ;
         public yw()

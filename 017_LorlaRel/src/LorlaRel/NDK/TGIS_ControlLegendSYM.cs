@@ -25,7 +25,7 @@ namespace LorlaRel.NDK
 		[System.CLSCompliant( false )]
 		[System.Runtime.InteropServices.ComVisible( false )]
 		public class Meta
-			: Elrevia.Delphi.dr
+			: Elrevia.Delphi.ClassRef
 		{
 			public static TGIS_ControlLegendSYM.Meta Instance;
 			public Meta()

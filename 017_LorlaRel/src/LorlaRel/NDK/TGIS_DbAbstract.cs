@@ -604,8 +604,8 @@ namespace LorlaRel.NDK {
 		/// <summary>
 		/// Class of the instance.
 		/// </summary>
-		[return: global::Elrevia.Delphi.TAliasType( typeof( global::Elrevia.Delphi.dr ) )]
-		public global::Elrevia.Delphi.dr ClassType(
+		[return: global::Elrevia.Delphi.TAliasType( typeof( global::Elrevia.Delphi.ClassRef ) )]
+		public global::Elrevia.Delphi.ClassRef ClassType(
 		) {
 			return global::Elrevia.Delphi.TObjectHelper.ClassType( this );
 		} // ClassType
@@ -652,8 +652,8 @@ namespace LorlaRel.NDK {
 		/// instance
 		/// </param>
 		[global::Elrevia.Delphi.TMethodAttribute( 4u )]
-		[return: global::Elrevia.Delphi.TAliasType( typeof( global::Elrevia.Delphi.dr ) )]
-		public static global::Elrevia.Delphi.dr ClassParent(
+		[return: global::Elrevia.Delphi.TAliasType( typeof( global::Elrevia.Delphi.ClassRef ) )]
+		public static global::Elrevia.Delphi.ClassRef ClassParent(
 			zl Self
 		) {
 			return global::Elrevia.Delphi.TObjectHelper.ClassParent( 
@@ -688,7 +688,7 @@ namespace LorlaRel.NDK {
 		[global::Elrevia.Delphi.TMethodAttribute( 4u )]
 		public static bool InheritsFrom(
 			zl Self, 
-			global::Elrevia.Delphi.dr AClass
+			global::Elrevia.Delphi.ClassRef AClass
 		) {
 			return global::Elrevia.Delphi.TObjectHelper.InheritsFrom( 
 				Self, 
@@ -779,7 +779,7 @@ namespace LorlaRel.NDK {
 
 		[global::System.Runtime.InteropServices.ComVisible(false)]
 		[global::System.CLSCompliant(false)]
-		public class zl : global::Elrevia.Delphi.dr {
+		public class zl : global::Elrevia.Delphi.ClassRef {
 			public zl(
 			)
 			{

@@ -60,7 +60,7 @@ namespace LorlaRel.NDK
             [System.Runtime.InteropServices.ComVisible(false)]
             [System.CLSCompliant(false)]
             public class MetaClass
-            : Elrevia.Delphi.dr
+            : Elrevia.Delphi.ClassRef
             {
                 /// <summary>
                 /// Instance object.

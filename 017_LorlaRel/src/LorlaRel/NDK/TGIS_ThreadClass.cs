@@ -127,8 +127,8 @@ namespace LorlaRel.NDK
             /// <returns> 
             ///  type 
             /// </returns>
-            [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-            public Elrevia.Delphi.dr ClassType(
+            [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+            public Elrevia.Delphi.ClassRef ClassType(
                 )
             {
                 return TObjectHelper.ClassType(this);
@@ -188,8 +188,8 @@ namespace LorlaRel.NDK
             ///  type 
             /// </returns>
             [TMethodAttribute(4)]
-            [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-            public static dr ClassParent(
+            [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+            public static ClassRef ClassParent(
                 TGIS_ThreadClass.MetaClass Self
                 )
             {
@@ -231,7 +231,7 @@ namespace LorlaRel.NDK
             [TMethodAttribute(4)]
             public static bool InheritsFrom(
                 TGIS_ThreadClass.MetaClass Self,
-                dr AClass
+                ClassRef AClass
                 )
             {
                 return TObjectHelper.InheritsFrom(Self, AClass);
@@ -327,7 +327,7 @@ namespace LorlaRel.NDK
             [System.Runtime.InteropServices.ComVisible(false)]
             [System.CLSCompliant(false)]
             public class MetaClass
-            : Elrevia.Delphi.dr
+            : Elrevia.Delphi.ClassRef
             {
                 /// <summary>
                 /// Instance object.
@@ -483,8 +483,8 @@ namespace LorlaRel.NDK
             /// <returns> 
             ///  type 
             /// </returns>
-            [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-            public Elrevia.Delphi.dr ClassType(
+            [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+            public Elrevia.Delphi.ClassRef ClassType(
                 )
             {
                 return TObjectHelper.ClassType(this);
@@ -544,8 +544,8 @@ namespace LorlaRel.NDK
             ///  type 
             /// </returns>
             [TMethodAttribute(4)]
-            [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-            public static dr ClassParent(
+            [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+            public static ClassRef ClassParent(
                 TGIS_ThreadStorage.MetaClass Self
                 )
             {
@@ -587,7 +587,7 @@ namespace LorlaRel.NDK
             [TMethodAttribute(4)]
             public static bool InheritsFrom(
                 TGIS_ThreadStorage.MetaClass Self,
-                dr AClass
+                ClassRef AClass
                 )
             {
                 return TObjectHelper.InheritsFrom(Self, AClass);
@@ -683,7 +683,7 @@ namespace LorlaRel.NDK
             [System.CLSCompliant(false)]
             [System.Runtime.InteropServices.ComVisible(false)]
             public class MetaClass
-            : Elrevia.Delphi.dr
+            : Elrevia.Delphi.ClassRef
             {
                 /// <summary>
                 /// Instance object.

@@ -11,7 +11,7 @@ using LorlaRel.NDK;
 namespace LorlaRel.NDK
 {
     [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisTopology")]
-    public class TGIS_Topology : System.IDisposable
+    public partial class TGIS_Topology : System.IDisposable
     {
         protected internal TGIS_BusyEvent FOnBusy;
         internal double Tolerance3;

@@ -13,7 +13,7 @@ namespace LorlaRel.NDK
     internal int Pos;
     [System.CLSCompliant(false)]
     [System.Runtime.InteropServices.ComVisible(false)]
-    public class MetaClass : Elrevia.Delphi.dr
+    public class MetaClass : Elrevia.Delphi.ClassRef
     {
       /// <summary>
       /// Single shared metaclass object for TWMMouse, created once by the static constructor below.
@@ -60,8 +60,8 @@ namespace LorlaRel.NDK
     {
       Elrevia.Delphi.TObjectHelper.Free(this);
     }
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType()
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType()
     {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
@@ -72,16 +72,16 @@ namespace LorlaRel.NDK
     [Elrevia.Delphi.TMethod(4u)]
     public static string ClassName(LorlaRel.NDK.TWMMouse.MetaClass Self)
     {
-      return Elrevia.Delphi.TObjectHelper.ClassName((Elrevia.Delphi.dr)Self);
+      return Elrevia.Delphi.TObjectHelper.ClassName((Elrevia.Delphi.ClassRef)Self);
     }
     [Elrevia.Delphi.TMethod(4u)]
     public static bool ClassNameIs(LorlaRel.NDK.TWMMouse.MetaClass Self, [System.Runtime.InteropServices.In]string Name)
     {
-      return Elrevia.Delphi.TObjectHelper.ClassNameIs((Elrevia.Delphi.dr)Self, Name);
+      return Elrevia.Delphi.TObjectHelper.ClassNameIs((Elrevia.Delphi.ClassRef)Self, Name);
     }
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
     [Elrevia.Delphi.TMethod(4u)]
-    public static Elrevia.Delphi.dr ClassParent(LorlaRel.NDK.TWMMouse.MetaClass Self)
+    public static Elrevia.Delphi.ClassRef ClassParent(LorlaRel.NDK.TWMMouse.MetaClass Self)
     {
       // Unlike the neighbouring queries, Self is passed here without an explicit cast.
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
@@ -89,22 +89,22 @@ namespace LorlaRel.NDK
     [Elrevia.Delphi.TMethod(4u)]
     public static System.Type ClassInfo(LorlaRel.NDK.TWMMouse.MetaClass Self)
     {
-      return Elrevia.Delphi.TObjectHelper.ClassInfo((Elrevia.Delphi.dr)Self);
+      return Elrevia.Delphi.TObjectHelper.ClassInfo((Elrevia.Delphi.ClassRef)Self);
     }
     [Elrevia.Delphi.TMethod(4u)]
-    public static bool InheritsFrom(LorlaRel.NDK.TWMMouse.MetaClass Self, Elrevia.Delphi.dr AClass)
+    public static bool InheritsFrom(LorlaRel.NDK.TWMMouse.MetaClass Self, Elrevia.Delphi.ClassRef AClass)
     {
-      return Elrevia.Delphi.TObjectHelper.InheritsFrom((Elrevia.Delphi.dr)Self, AClass);
+      return Elrevia.Delphi.TObjectHelper.InheritsFrom((Elrevia.Delphi.ClassRef)Self, AClass);
     }
     [Elrevia.Delphi.TMethod(4u)]
     public static System.Reflection.MemberInfo MethodAddress(LorlaRel.NDK.TWMMouse.MetaClass Self, [System.Runtime.InteropServices.In]string AName)
     {
-      return Elrevia.Delphi.TObjectHelper.MethodAddress((Elrevia.Delphi.dr)Self, AName);
+      return Elrevia.Delphi.TObjectHelper.MethodAddress((Elrevia.Delphi.ClassRef)Self, AName);
     }
     [Elrevia.Delphi.TMethod(4u)]
     public static string MethodName(LorlaRel.NDK.TWMMouse.MetaClass Self, System.Reflection.MemberInfo ACode)
     {
-      return Elrevia.Delphi.TObjectHelper.MethodName((Elrevia.Delphi.dr)Self, ACode);
+      return Elrevia.Delphi.TObjectHelper.MethodName((Elrevia.Delphi.ClassRef)Self, ACode);
     }
     public object FieldAddress([System.Runtime.InteropServices.In]string AName)
     {
@@ -127,7 +127,7 @@ namespace LorlaRel.NDK
     internal int Pos;
     [System.CLSCompliant(false)]
     [System.Runtime.InteropServices.ComVisible(false)]
-    public class MetaClass : Elrevia.Delphi.dr
+    public class MetaClass : Elrevia.Delphi.ClassRef
     {
       /// <summary>
       /// Single shared metaclass object for TWMMouseMove, created once by the static constructor
@@ -172,46 +172,46 @@ namespace LorlaRel.NDK
     {
       Elrevia.Delphi.TObjectHelper.Free(this);
     }
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
-    public Elrevia.Delphi.dr ClassType()
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
+    public Elrevia.Delphi.ClassRef ClassType()
     {
       return Elrevia.Delphi.TObjectHelper.ClassType(this);
     }
     [Elrevia.Delphi.TMethod(4u)]
     public static string ClassName(LorlaRel.NDK.TWMMouseMove.MetaClass Self)
     {
-      return Elrevia.Delphi.TObjectHelper.ClassName((Elrevia.Delphi.dr)Self);
+      return Elrevia.Delphi.TObjectHelper.ClassName((Elrevia.Delphi.ClassRef)Self);
     }
     [Elrevia.Delphi.TMethod(4u)]
     public static bool ClassNameIs(LorlaRel.NDK.TWMMouseMove.MetaClass Self, [System.Runtime.InteropServices.In]string Name)
     {
-      return Elrevia.Delphi.TObjectHelper.ClassNameIs((Elrevia.Delphi.dr)Self, Name);
+      return Elrevia.Delphi.TObjectHelper.ClassNameIs((Elrevia.Delphi.ClassRef)Self, Name);
     }
-    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.dr))]
+    [return: Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))]
     [Elrevia.Delphi.TMethod(4u)]
-    public static Elrevia.Delphi.dr ClassParent(LorlaRel.NDK.TWMMouseMove.MetaClass Self)
+    public static Elrevia.Delphi.ClassRef ClassParent(LorlaRel.NDK.TWMMouseMove.MetaClass Self)
     {
       return Elrevia.Delphi.TObjectHelper.ClassParent(Self);
     }
     [Elrevia.Delphi.TMethod(4u)]
     public static System.Type ClassInfo(LorlaRel.NDK.TWMMouseMove.MetaClass Self)
     {
-      return Elrevia.Delphi.TObjectHelper.ClassInfo((Elrevia.Delphi.dr)Self);
+      return Elrevia.Delphi.TObjectHelper.ClassInfo((Elrevia.Delphi.ClassRef)Self);
     }
     [Elrevia.Delphi.TMethod(4u)]
-    public static bool InheritsFrom(LorlaRel.NDK.TWMMouseMove.MetaClass Self, Elrevia.Delphi.dr AClass)
+    public static bool InheritsFrom(LorlaRel.NDK.TWMMouseMove.MetaClass Self, Elrevia.Delphi.ClassRef AClass)
     {
-      return Elrevia.Delphi.TObjectHelper.InheritsFrom((Elrevia.Delphi.dr)Self, AClass);
+      return Elrevia.Delphi.TObjectHelper.InheritsFrom((Elrevia.Delphi.ClassRef)Self, AClass);
     }
     [Elrevia.Delphi.TMethod(4u)]
     public static System.Reflection.MemberInfo MethodAddress(LorlaRel.NDK.TWMMouseMove.MetaClass Self, [System.Runtime.InteropServices.In]string AName)
     {
-      return Elrevia.Delphi.TObjectHelper.MethodAddress((Elrevia.Delphi.dr)Self, AName);
+      return Elrevia.Delphi.TObjectHelper.MethodAddress((Elrevia.Delphi.ClassRef)Self, AName);
     }
     [Elrevia.Delphi.TMethod(4u)]
     public static string MethodName(LorlaRel.NDK.TWMMouseMove.MetaClass Self, System.Reflection.MemberInfo ACode)
     {
-      return Elrevia.Delphi.TObjectHelper.MethodName((Elrevia.Delphi.dr)Self, ACode);
+      return Elrevia.Delphi.TObjectHelper.MethodName((Elrevia.Delphi.ClassRef)Self, ACode);
     }
     public object FieldAddress([System.Runtime.InteropServices.In]string AName)
     {

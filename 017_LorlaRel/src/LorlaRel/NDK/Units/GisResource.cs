@@ -3,7 +3,7 @@ namespace LorlaRel.NDK.Units
 		/// <summary>
 		  /// Class containing many usefull paramaters names and constants.
 		  /// </summary>
-		public sealed class GisResource
+		public sealed partial class GisResource
 		{
 
 

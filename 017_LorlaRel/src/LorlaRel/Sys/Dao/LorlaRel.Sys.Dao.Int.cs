@@ -5,7 +5,7 @@ using Elrevia.Vcl;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using System.Reflection;
-using TClass = Elrevia.Delphi.dr;
+using TClass = Elrevia.Delphi.ClassRef;
 
 namespace LorlaRel.Sys.Dao
 {

@@ -1,0 +1,56 @@
+// Stand-in for the kernel's missing hidden-string decoders, written from their callers in 017_LorlaRel.
+// The kernel hides some of its strings and decodes them at run time through these members. Their code is not
+// in the sources and no decoder is written here: each member throws NotSupportedException, so whatever
+// needs such a string stops there (named in the README). TextHelpers.DecodeBase64Unicode is the kernel's own.
+using System;
+
+namespace Elrevia.Delphi
+{
+    public static class cs
+    {
+        public static string akt(string encoded) { throw Missing("cs.akt"); }
+
+        internal static NotSupportedException Missing(string member)
+        {
+            return new NotSupportedException(member + ": the hidden-string decoder is not part of these sources.");
+        }
+    }
+}
+
+namespace LorlaRel.NDK.Units
+{
+    /// <summary>The hidden strings of the SDE layer, read through the alias 'cs'.</summary>
+    public sealed class GisLayerSqlSdeString
+    {
+        public static string a2 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a2"); } }
+        public static string a3 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a3"); } }
+        public static string a18 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a18"); } }
+        public static string a20 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a20"); } }
+        public static string a23 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a23"); } }
+        public static string a78 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a78"); } }
+    }
+}
+
+namespace LorlaRel.NDK
+{
+    public static class EncodedTextReader
+    {
+        public static string DecodeBase64Unicode(string encoded) { throw Elrevia.Delphi.cs.Missing("EncodedTextReader.DecodeBase64Unicode"); }
+    }
+}
+
+namespace Licensing
+{
+    public static class TextCodec
+    {
+        public static string Decode(string encoded) { throw Elrevia.Delphi.cs.Missing("TextCodec.Decode"); }
+    }
+}
+
+namespace Elrevia.Vcl.Units
+{
+    public static class StringDecoder
+    {
+        public static string Decode(string encoded) { throw Elrevia.Delphi.cs.Missing("StringDecoder.Decode"); }
+    }
+}

@@ -41,6 +41,7 @@ namespace Elrevia.Vcl
   /// <summary>The virtual methods of TPersistent that the helper calls on an object.</summary>
   public interface IPersistentComponent
   {
+    void Assign(MarshalByRefObject Source);
     void AssignTo(MarshalByRefObject Dest);
     void DefineProperties(TFiler Filer);
     MarshalByRefObject GetOwner();

@@ -16,7 +16,7 @@ namespace Elrevia.Vcl
   internal static class TValueTag
   {
     public const byte vaNull = 0, vaInt8 = 2, vaInt16 = 3, vaInt32 = 4, vaString = 6, vaFalse = 8,
-      vaTrue = 9, vaBinary = 10, vaLString = 12, vaWString = 18, vaUTF8String = 20;
+      vaTrue = 9, vaIdent = 7, vaNil = 13, vaBinary = 10, vaLString = 12, vaWString = 18, vaUTF8String = 20;
   }
 
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.Classes")]
@@ -130,6 +130,20 @@ namespace Elrevia.Vcl
     public string ReadString() { return ReadStringValue(ReadByte()); }
 
     public string ReadWideString() { return ReadStringValue(ReadByte()); }
+
+    /// <summary>An identifier value: a name, or False, True, nil or Null.</summary>
+    public string ReadIdent()
+    {
+      switch (ReadByte())
+      {
+        case TValueTag.vaIdent: return ReadStr();
+        case TValueTag.vaFalse: return "False";
+        case TValueTag.vaTrue: return "True";
+        case TValueTag.vaNil: return "nil";
+        case TValueTag.vaNull: return "Null";
+        default: throw new EReadError("Invalid property value");
+      }
+    }
 
     public string ReadStr()
     {

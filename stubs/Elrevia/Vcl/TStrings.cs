@@ -20,11 +20,28 @@ namespace Elrevia.Vcl
     internal char FQuoteChar = '"';
     internal char FNameValueSeparator = '=';
 
-    public abstract string get_Strings(int Index);
-    public abstract void set_Strings(int Index, string Value);
-    public abstract int Count { get; }
-    public virtual object get_Objects(int Index) { return null; }
-    public virtual void set_Objects(int Index, object Value) { }
+    protected internal abstract string Get(int Index);
+    protected internal abstract int GetCount();
+    protected internal virtual object GetObject(int Index) { return null; }
+    protected internal virtual void PutObject(int Index, object AObject) { }
+
+    protected internal virtual void Put(int Index, string S)
+    {
+      object O = GetObject(Index);
+      BeginUpdate();
+      try
+      {
+        Delete(Index);
+        InsertObject(Index, S, O);
+      }
+      finally { EndUpdate(); }
+    }
+
+    public string get_Strings(int Index) { return Get(Index); }
+    public void set_Strings(int Index, string Value) { Put(Index, Value); }
+    public object get_Objects(int Index) { return GetObject(Index); }
+    public void set_Objects(int Index, object Value) { PutObject(Index, Value); }
+    public int Count { get { return GetCount(); } }
     public abstract void Insert(int Index, string S);
     public abstract void Delete(int Index);
     public abstract void Clear();
@@ -411,7 +428,7 @@ namespace Elrevia.Vcl
         throw new EStringListError(string.Format("List index out of bounds ({0})", Index));
     }
 
-    public override int Count { get { return FList.Count; } }
+    protected internal override int GetCount() { return FList.Count; }
 
     public int Capacity
     {
@@ -419,13 +436,13 @@ namespace Elrevia.Vcl
       set { FList.Capacity = value; }
     }
 
-    public override string get_Strings(int Index)
+    protected internal override string Get(int Index)
     {
       CheckIndex(Index, FList.Count - 1);
       return FList[Index].FString;
     }
 
-    public override void set_Strings(int Index, string Value)
+    protected internal override void Put(int Index, string Value)
     {
       if (FSorted) throw new EStringListError("Operation not allowed on sorted list");
       CheckIndex(Index, FList.Count - 1);
@@ -436,13 +453,13 @@ namespace Elrevia.Vcl
       Changed();
     }
 
-    public override object get_Objects(int Index)
+    protected internal override object GetObject(int Index)
     {
       CheckIndex(Index, FList.Count - 1);
       return FList[Index].FObject;
     }
 
-    public override void set_Objects(int Index, object Value)
+    protected internal override void PutObject(int Index, object Value)
     {
       CheckIndex(Index, FList.Count - 1);
       Changing();

@@ -151,6 +151,11 @@ namespace Elrevia.Vcl.Units
       return S.IndexOf(SubStr, Offset - 1, StringComparison.Ordinal) + 1;
     }
 
+    public static char[] CharArrayOf(string S)
+    {
+      return S == null ? new char[0] : S.ToCharArray();
+    }
+
     public static string LeftStr(string AText, int ACount)
     {
       if (AText == null || ACount <= 0) return string.Empty;

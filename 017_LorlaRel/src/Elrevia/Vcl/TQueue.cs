@@ -11,7 +11,7 @@ using LorlaRel.NDK;
 namespace Elrevia.Vcl
 {
 	[Elrevia.Delphi.TUnitName("Elrevia.Vcl.Contnrs")]
-	public class TQueue : TOrderedList
+	public partial class TQueue : TOrderedList
 	{
 		static TQueue() {RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.Units.Contnrs).TypeHandle);}
 		public TQueue()

@@ -10,7 +10,7 @@ namespace Elrevia.Vcl
 	/// A last in, first out list.
     /// </summary>
 	[TUnitName("Elrevia.Vcl.Contnrs")]
-	public class TStack : TOrderedList
+	public partial class TStack : TOrderedList
 	{
 		static TStack()
 		{

@@ -10,7 +10,7 @@ using Elrevia.Delphi.System;
 using Elrevia.Vcl;
 using Elrevia.Delphi.Exceptions;
 using Elrevia.Vcl.Db;
-using Elrevia.Vcl.Classes;
+using static Elrevia.Vcl.Units.Classes;
 using Elrevia.Vcl.SysUtils;
 using LorlaRel.RTL;
 using Elrevia.Vcl.Types;

@@ -490,7 +490,7 @@ namespace Elrevia.Vcl
 	}
 
 	[TUnitName(@"Elrevia.Vcl.Classes")]
-	public class TCLRStreamWrapper : TStream, IDisposable
+	public partial class TCLRStreamWrapper : TStream, IDisposable
 	{
 		protected internal System.IO.Stream FHandle;
 		protected internal bool Disposed_;

@@ -6,7 +6,7 @@ using Elrevia.Delphi;
 using Elrevia.Delphi.Classes;
 using Elrevia.Delphi.System;
 using Elrevia.Vcl;
-using Elrevia.Vcl.Classes;
+using static Elrevia.Vcl.Units.Classes;
 
 using LorlaRel.NDK.Units;
 	

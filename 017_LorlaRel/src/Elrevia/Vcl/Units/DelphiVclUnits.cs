@@ -257,9 +257,9 @@ namespace Elrevia.Vcl.Units
                     RegistryKey key;
                     object val;
                     try {
-                        key = Registry.CurrentUser.OpenSubKey(cs.akt(""), false);
+                        key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(cs.akt(""), false);
                         if (key == null)
-                            key = Registry.LocalMachine.OpenSubKey(cs.akt(""), false);
+                            key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cs.akt(""), false);
                         if (key != null) {
                             bool isExe = System.Reflection.Assembly.GetEntryAssembly() == null;
                             string rkPath;

@@ -2,10 +2,10 @@ using System;
 
 using Elrevia.Delphi.System;
 using Elrevia.Vcl.SysUtils;
-using Elrevia.Vcl.Classes;
+using static Elrevia.Vcl.Units.Classes;
 using Elrevia.Vcl.Types;
 using Elrevia.Vcl.Graphics;
-using Elrevia.Vcl.Variants;
+using static Elrevia.Vcl.Units.Variants;
 using System.Runtime.InteropServices;
 using System.Security;
 using LorlaRel.NDK;

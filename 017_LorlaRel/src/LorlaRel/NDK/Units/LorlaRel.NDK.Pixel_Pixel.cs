@@ -4,8 +4,8 @@ using System.Runtime.InteropServices;
 
 using Elrevia.Delphi.System;
 using Elrevia.Vcl.SysUtils;
-using Elrevia.Vcl.Classes;
-using Elrevia.Vcl.Math;
+using static Elrevia.Vcl.Units.Classes;
+using static Elrevia.Vcl.Units.Math;
 using Elrevia.Vcl.Types;
 using Elrevia.Vcl.WinUtils;
 

@@ -1,8 +1,8 @@
 using Elrevia.Delphi;
 using Elrevia.Delphi.System;
 using Elrevia.Vcl.SysUtils;
-using Elrevia.Vcl.Classes;
-using Elrevia.Vcl.IniFiles;
+using static Elrevia.Vcl.Units.Classes;
+using static Elrevia.Vcl.Units.IniFiles;
 using Elrevia.Vcl.Forms;
 using Elrevia.Vcl.Types;
 using Elrevia.Vcl.Graphics;

@@ -1,7 +1,7 @@
 using Elrevia.Delphi;
 using Elrevia.Delphi.System;
 using Elrevia.Vcl.SysUtils;
-using Elrevia.Vcl.Classes;
+using static Elrevia.Vcl.Units.Classes;
 using Elrevia.Vcl.Types;
 using Elrevia.Vcl.FileCtrl;
 using Elrevia.Vcl.Forms;

@@ -1,7 +1,7 @@
 using Elrevia.Delphi.System;
 using Elrevia.Vcl.SysUtils;
-using Elrevia.Vcl.Classes;
-using Elrevia.Vcl.Variants;
+using static Elrevia.Vcl.Units.Classes;
+using static Elrevia.Vcl.Units.Variants;
 using LorlaRel.NDK;
 using LorlaRel.RTL;
 

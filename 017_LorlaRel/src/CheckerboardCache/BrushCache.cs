@@ -11,15 +11,15 @@ namespace CheckerboardCache {
     using Elrevia.Vcl.Units;
     internal class BrushCache {
         internal RLsi8DPg74YLmP7gXkE.OMxiblPEjh2cPUjdBOt Entries;
-        [System.Runtime.InteropServices.ComVisible(false)]
-        [System.CLSCompliant(false)]
+        [global::System.Runtime.InteropServices.ComVisible(false)]
+        [global::System.CLSCompliant(false)]
         public class BrushCacheClass: ClassRef {
             public static BrushCacheClass Instance;
             static BrushCacheClass() {
                 Instance = new BrushCacheClass();
                 // Ensures BrushCache's class constructor, and through it Graphics, has run once
                 // the class reference exists.
-                System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(CheckerboardCache.BrushCache).TypeHandle);
+                global::System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(CheckerboardCache.BrushCache).TypeHandle);
             }
 
             public BrushCacheClass() {
@@ -33,7 +33,7 @@ namespace CheckerboardCache {
         }
         static BrushCache() {
             // Forces the Graphics unit to initialise before any bitmap is drawn.
-            System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.Units.Graphics).TypeHandle);
+            global::System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.Units.Graphics).TypeHandle);
         }
 
         internal TBitmap CreateCheckerboard(TColor backColor, TColor foreColor) {
@@ -64,10 +64,10 @@ namespace CheckerboardCache {
                 // Dormant lets VCL drop the bitmap's GDI handle while keeping the image, because
                 // cached bitmaps are held for as long as the cache lives.
                 bitmap.Dormant();
-            } catch (System.Exception ex) {
+            } catch (global::System.Exception ex) {
                 // The CLR wraps thrown objects that are not exceptions, so the wrapped object is
                 // unwrapped before being stored.
-                object wrapped = ex is System.Runtime.CompilerServices.RuntimeWrappedException ? (object) (((System.Runtime.CompilerServices.RuntimeWrappedException) ex).WrappedException ) : ex;
+                object wrapped = ex is global::System.Runtime.CompilerServices.RuntimeWrappedException ? (object) (((global::System.Runtime.CompilerServices.RuntimeWrappedException) ex).WrappedException ) : ex;
                 Elrevia.Delphi.Units.System.baf = wrapped;
                 // The partly drawn bitmap is freed before rethrowing, so callers never get a
                 // half-built bitmap.
@@ -123,7 +123,7 @@ namespace CheckerboardCache {
         /// releases the lock.
         /// </remarks>
         public void EnterLock() {
-            System.Threading.Monitor.Enter(this);
+            global::System.Threading.Monitor.Enter(this);
         }
 
         /// <summary>
@@ -135,7 +135,7 @@ namespace CheckerboardCache {
         /// so that another thread may obtain Monitor control.
         /// </remarks>
         public void ExitLock() {
-            System.Threading.Monitor.Exit(this);
+            global::System.Threading.Monitor.Exit(this);
         }
 
         public void DestroyObject() {
@@ -183,7 +183,7 @@ namespace CheckerboardCache {
         /// Returns the class info for a given class reference. 
         /// </summary>
         [TMethod(4u)]
-        public static System.Type GetClassInfo(BrushCacheClass classRef) {
+        public static global::System.Type GetClassInfo(BrushCacheClass classRef) {
             return TObjectHelper.ClassInfo(classRef);
         }
 
@@ -199,7 +199,7 @@ namespace CheckerboardCache {
         /// Returns the address of a method given its name. 
         /// </summary>
         [TMethod(4u)]
-        public static System.Reflection.MemberInfo GetMethodAddress(BrushCacheClass classRef, [ In ] string name) {
+        public static global::System.Reflection.MemberInfo GetMethodAddress(BrushCacheClass classRef, [ In ] string name) {
             return TObjectHelper.MethodAddress(classRef, name);
         }
 
@@ -207,7 +207,7 @@ namespace CheckerboardCache {
         /// Returns the full name of a given method implemented by the class reference type. 
         /// </summary>
         [TMethod(4u)]
-        public static string GetMethodName(BrushCacheClass classRef, System.Reflection.MemberInfo method) {
+        public static string GetMethodName(BrushCacheClass classRef, global::System.Reflection.MemberInfo method) {
             return TObjectHelper.MethodName(classRef, method);
         }
 

@@ -24,6 +24,7 @@ namespace Elrevia.Delphi
     {
         public readonly uint Kind;
         public TMethodAttribute(uint kind) { Kind = kind; }
+        public TMethodAttribute(ushort kind) { Kind = kind; }
         public TMethodAttribute(TMethodKinds kind) { Kind = (uint)kind; }
         public TMethodAttribute(TMethodKind kind) { Kind = (uint)kind; }
         public TMethodAttribute(TMemberKind kind) { Kind = (uint)kind; }

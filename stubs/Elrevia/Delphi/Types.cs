@@ -42,6 +42,8 @@ namespace Elrevia.Delphi
         public static WordBool operator !(WordBool b) { return b.Value == 0; }
         public static bool operator ==(WordBool a, WordBool b) { return (a.Value != 0) == (b.Value != 0); }
         public static bool operator !=(WordBool a, WordBool b) { return !(a == b); }
+        public static bool operator ==(WordBool a, int b) { return (a.Value != 0) == (b != 0); }
+        public static bool operator !=(WordBool a, int b) { return !(a == b); }
         public bool Equals(WordBool other) { return this == other; }
         public override bool Equals(object obj) { return obj is WordBool b && this == b; }
         public override int GetHashCode() { return Value != 0 ? 1 : 0; }
@@ -121,11 +123,13 @@ namespace Elrevia.Delphi
         public double Value;
         public TDateTime(double value) { Value = value; }
         public static readonly DateTime Epoch = new DateTime(1899, 12, 30);
-        public static readonly TDateTime MinValue = new TDateTime(-657434.0);   // 1 Jan 0100
-        public static readonly TDateTime MaxValue = new TDateTime(2958465.99999); // 31 Dec 9999
-        public static TDateTime Now { get { return DateTime.Now; } }
+        public static TDateTime MinValue() { return new TDateTime(-657434.0); }    // 1 Jan 0100
+        public static TDateTime MaxValue() { return new TDateTime(2958465.99999); } // 31 Dec 9999
+        public static TDateTime Now() { return DateTime.Now; }
         /// <summary>The current time of day (no date part).</summary>
         public static TDateTime TheTime() { return new TDateTime(DateTime.Now.TimeOfDay.TotalDays); }
+        /// <summary>The time of day: the fraction of the day.</summary>
+        public TDateTime Time() { return new TDateTime(Math.Abs(Value - Math.Truncate(Value))); }
         public static long op_Trunc(TDateTime d) { return (long)Math.Truncate(d.Value); }
         public static implicit operator TDateTime(double d) { return new TDateTime(d); }
         public static implicit operator double(TDateTime d) { return d.Value; }
@@ -150,6 +154,8 @@ namespace Elrevia.Delphi
         public MemberInfo Code;
         public object Data;
         public TMethod(object data, MemberInfo code) { Data = data; Code = code; }
+        public bool IsEmpty() { return Code == null; }
+        public static explicit operator TMethod(Delegate d) { return d == null ? new TMethod() : new TMethod(d.Target, d.Method); }
     }
 
     public class EConvertError : global::System.Exception

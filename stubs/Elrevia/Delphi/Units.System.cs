@@ -16,14 +16,26 @@ namespace Elrevia.Delphi
         bool GetMethodAddress(ClassRef AClass, string AName, out MemberInfo AResult);
     }
 
-    /// <summary>A text file variable (Delphi's Text): AssignFile names it, Reset opens it for reading.</summary>
+    /// <summary>Opens and closes a text file variable (TextFileFactory is the kernel's own).</summary>
+    public interface ITextDeviceFactory
+    {
+        int Open(Text Text, ushort Mode);
+        int Close(Text Text);
+    }
+
+    /// <summary>A text file variable (Delphi's Text): AssignFile names it, Reset opens it through its factory.</summary>
     public class Text
     {
-        public string FileName;
+        public const ushort fmClosed = 55216, fmInput = 55217, fmOutput = 55218, fmInOut = 55219;
+        public string Filename;
+        public int Mode = fmClosed;
+        public ITextDeviceFactory Factory;
         public global::System.IO.TextReader Reader;
         public global::System.IO.TextWriter Writer;
         public bool Eof { get { return Reader == null || Reader.Peek() < 0; } }
         public string ReadLn() { return Reader?.ReadLine(); }
+        /// <summary>Reads the rest of the current line.</summary>
+        public string ReadWideString() { return Reader?.ReadLine() ?? ""; }
         public Text WriteWideString(string s, int width) { Writer?.Write(width > 0 ? (s ?? "").PadLeft(width) : s); return this; }
         public Text WriteLn() { Writer?.WriteLine(); return this; }
     }
@@ -382,14 +394,77 @@ namespace Elrevia.Delphi.Units
         }
 
         // ---- text files ----
-        public static void AssignFile(ref Text f, string fileName) { f = f ?? new Text(); f.FileName = fileName; }
+        public static void AssignFile(ref Text f, string fileName)
+        {
+            f = f ?? new Text();
+            f.Filename = fileName;
+            f.Mode = Text.fmClosed;
+            f.Factory = new global::TextFileFactories.TextFileFactory();
+        }
         public static void bbe(ref Text f, string fileName) { AssignFile(ref f, fileName); }
-        public static void Reset(Text f) { f.Reader?.Dispose(); f.Reader = new global::System.IO.StreamReader(f.FileName, AnsiEncoding); }
+        public static void Reset(Text f) { if (f.Mode != Text.fmClosed) CloseFile(f); f.Factory.Open(f, Text.fmInput); }
         public static void bbh(Text f) { Reset(f); }
-        public static void CloseFile(Text f) { f.Reader?.Dispose(); f.Reader = null; f.Writer?.Flush(); }
+        public static void CloseFile(Text f) { f.Factory?.Close(f); }
         public static void bbf(Text f) { CloseFile(f); }
         /// <summary>The check after a console write: flush the output.</summary>
         public static void bbg() { Console.Out.Flush(); }
+
+
+        public static string CharToStr(char c) { return c.ToString(); }
+        public static string StringOfChar(char c, int count) { return count <= 0 ? "" : new string(c, count); }
+        /// <summary>Sets the character at a 0-based index.</summary>
+        public static void SetChar(ref string s, int index, char c) { bds(ref s, index, c); }
+        /// <summary>Inserts source into target before the 1-based index.</summary>
+        public static void Insert(string source, ref string target, int index) { bdv(source, ref target, index); }
+        public static int StrCmp(string a, string b) { return bdb(a, b); }
+        public static byte[] StringToAnsi(string s) { return StringToAnsiBytes(s); }
+        public static string AnsiToString(byte[] b) { return AnsiBytesToString(b); }
+
+        /// <summary>Val for Int64: the number, and in code 0 or the 1-based position of the first bad character.</summary>
+        public static long bar(string s, ref int code)
+        {
+            ulong magnitude; bool negative;
+            if (!ParseInteger(s, out magnitude, out negative, ref code) || magnitude > (negative ? 9223372036854775808UL : long.MaxValue))
+            { if (code == 0) code = (s ?? "").Length; return 0; }
+            return negative ? (long)(0UL - magnitude) : (long)magnitude;
+        }
+        /// <summary>Val for UInt64.</summary>
+        public static ulong bas(string s, ref int code)
+        {
+            ulong magnitude; bool negative;
+            if (!ParseInteger(s, out magnitude, out negative, ref code)) return 0;
+            return negative ? 0UL - magnitude : magnitude;
+        }
+        private static bool ParseInteger(string s, out ulong value, out bool negative, ref int code)
+        {
+            value = 0; negative = false; code = 0;
+            s = s ?? "";
+            int i = 0;
+            while (i < s.Length && s[i] == ' ') i++;
+            if (i < s.Length && (s[i] == '+' || s[i] == '-')) { negative = s[i] == '-'; i++; }
+            int radix = 10;
+            if (i < s.Length && s[i] == '$') { radix = 16; i++; }
+            else if (i + 1 < s.Length && s[i] == '0' && (s[i + 1] == 'x' || s[i + 1] == 'X')) { radix = 16; i += 2; }
+            int start = i;
+            for (; i < s.Length; i++)
+            {
+                int d = s[i] >= '0' && s[i] <= '9' ? s[i] - '0' : radix == 16 && char.IsLetter(s[i]) && char.ToUpperInvariant(s[i]) <= 'F' ? char.ToUpperInvariant(s[i]) - 'A' + 10 : -1;
+                if (d < 0) break;
+                ulong next = unchecked(value * (ulong)radix + (ulong)d);
+                if (value > (ulong.MaxValue - (ulong)d) / (ulong)radix) { code = i + 1; return false; }
+                value = next;
+            }
+            if (i < s.Length || i == start) { code = i + 1; return false; }
+            return true;
+        }
+
+        /// <summary>GetDir: the current directory (drive 0 is the current drive).</summary>
+        public static void bbp(int drive, ref string dir) { dir = global::System.IO.Directory.GetCurrentDirectory(); }
+        public static string beh(char[] chars) { return chars == null ? "" : CharArrayToString(chars, 0, chars.Length); }
+        public static Array CopyArray(Array source, RuntimeTypeHandle elementType, int dimensions, int length) { return bbk(source, elementType, dimensions, length); }
+        public static void ChDir(string path) { global::System.IO.Directory.SetCurrentDirectory(path); }
+
+        public static global::System.Exception CreateRangeError() { return new ERangeError("Range check error"); }
 
         public static int GetLastError() { return global::System.Runtime.InteropServices.Marshal.GetLastWin32Error(); }
     }

@@ -11,7 +11,7 @@ namespace Elrevia.Vcl
 	using BSTR = System.String;
 
 	[Elrevia.Delphi.TUnitName("Elrevia.Vcl.ADODB")]
-	public class TADOBlobStream : Elrevia.Vcl.TMemoryStream, System.IDisposable
+	public class TADOBlobStream : Elrevia.Vcl.TMemoryStream, global::System.IDisposable
 	{
 		internal Elrevia.Vcl.TBlobField BlobField;
 		internal Elrevia.Vcl.TCustomADODataSet DataSet;
@@ -31,7 +31,7 @@ namespace Elrevia.Vcl
 						FieldIndex = BlobField.FieldNo - 1;
 						DataSet = (Elrevia.Vcl.TCustomADODataSet) BlobField.DataSet;
 						Value = Elrevia.Vcl.Units.Variants.Null();
-						System.IntPtr recordBuffer = System.IntPtr.Zero;
+						global::System.IntPtr recordBuffer = global::System.IntPtr.Zero;
 						// Without an active record buffer, no checks run and the stream stays
 						// empty.
 						if (DataSet.GetActiveRecBuf(ref recordBuffer))
@@ -85,14 +85,14 @@ namespace Elrevia.Vcl
 		static TADOBlobStream()
 		{
 			// Runs the ADODB unit's class constructor before this class is used.
-			System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.Units.ADODB).TypeHandle);
+			global::System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.Units.ADODB).TypeHandle);
 		}
 
 		protected internal void ReadBlobData()
 		{
 			{
 				// The buffer holds one native VARIANT and is freed in the finally block.
-				var value = System.Runtime.InteropServices.Marshal.AllocHGlobal(Marshal.SizeOf(typeof(TOleVarData)));
+				var value = global::System.Runtime.InteropServices.Marshal.AllocHGlobal(Marshal.SizeOf(typeof(TOleVarData)));
 				try
 				{
 					if (DataSet.GetFieldData((Elrevia.Vcl.TField) BlobField, value, true))
@@ -111,21 +111,21 @@ namespace Elrevia.Vcl
 								byte[] wideBytes;
 								wideBytes = Elrevia.Delphi.Units.System.WideBytesOf((BSTR)Value);
 								Size = (wideBytes == null ? 0 : wideBytes.Length);
-								System.Array.Copy(wideBytes, Memory, (wideBytes == null ? 0 : wideBytes.Length));
+								global::System.Array.Copy(wideBytes, Memory, (wideBytes == null ? 0 : wideBytes.Length));
 							}
 							else
 							{
 								byte[] bytes;
 								bytes = Elrevia.Delphi.Units.System.BytesOf((BSTR)Value);
 								Size = (bytes == null ? 0 : bytes.Length);
-								System.Array.Copy(bytes, Memory, (bytes == null ? 0 : bytes.Length));
+								global::System.Array.Copy(bytes, Memory, (bytes == null ? 0 : bytes.Length));
 							}
 						}
 						else
 						{
 							// A non-string value is copied as an array.
-							Size = (Value as System.Array).Length;
-							System.Array.Copy(Value as System.Array, Memory, (Value as System.Array).Length);
+							Size = (Value as global::System.Array).Length;
+							global::System.Array.Copy(Value as global::System.Array, Memory, (Value as global::System.Array).Length);
 						}
 						// Value is cleared once its content has been copied into the stream.
 						Value = Elrevia.Vcl.Units.Variants.Null();
@@ -133,7 +133,7 @@ namespace Elrevia.Vcl
 				}
 				finally
 				{
-					System.Runtime.InteropServices.Marshal.FreeHGlobal(value);
+					global::System.Runtime.InteropServices.Marshal.FreeHGlobal(value);
 				}
 			}
 		}
@@ -163,7 +163,7 @@ namespace Elrevia.Vcl
 					}
 					if (Count > 0)
 					{
-						System.Array.Copy(oldBuffer, LocalResult, Count);
+						global::System.Array.Copy(oldBuffer, LocalResult, Count);
 					}
 				}
 			}
@@ -186,7 +186,7 @@ namespace Elrevia.Vcl
 								{
 									{
 										object Dest;
-										var value = System.Runtime.InteropServices.Marshal.AllocHGlobal(Marshal.SizeOf(typeof(TOleVarData)));
+										var value = global::System.Runtime.InteropServices.Marshal.AllocHGlobal(Marshal.SizeOf(typeof(TOleVarData)));
 										try
 										{
 											// Memo fields are stored as a string, wide memos as a
@@ -206,12 +206,12 @@ namespace Elrevia.Vcl
 													Dest = Memory;
 												}
 											}
-											System.Runtime.InteropServices.Marshal.GetNativeVariantForObject(Dest, value);
+											global::System.Runtime.InteropServices.Marshal.GetNativeVariantForObject(Dest, value);
 											DataSet.SetFieldData(BlobField, value);
 										}
 										finally
 										{
-											System.Runtime.InteropServices.Marshal.FreeHGlobal(value);
+											global::System.Runtime.InteropServices.Marshal.FreeHGlobal(value);
 										}
 										// The field is flagged and the change reported only if
 										// SetFieldData did not throw.
@@ -219,11 +219,11 @@ namespace Elrevia.Vcl
 										DataSet.DataEvent(Elrevia.Vcl.TDataEvent.deFieldChange, BlobField);
 									}
 								}
-								catch (System.Exception caught)
+								catch (global::System.Exception caught)
 								{
 									// A wrapped non-Exception throw is unwrapped so the handler
 									// gets the thrown object.
-									object exception = caught is System.Runtime.CompilerServices.RuntimeWrappedException ? ((System.Runtime.CompilerServices.RuntimeWrappedException) caught).WrappedException : caught;
+									object exception = caught is global::System.Runtime.CompilerServices.RuntimeWrappedException ? ((global::System.Runtime.CompilerServices.RuntimeWrappedException) caught).WrappedException : caught;
 									Elrevia.Delphi.Units.System.baf = exception;
 									Elrevia.Vcl.Units.ADODB.KRKv8RS8v(this);
 									Elrevia.Delphi.Units.System.baf = null;
@@ -236,7 +236,7 @@ namespace Elrevia.Vcl
 			}
 		}
 
-		public override int Write([System.Runtime.InteropServices.In] byte[] Buffer, int Offset, int Count)
+		public override int Write([global::System.Runtime.InteropServices.In] byte[] Buffer, int Offset, int Count)
 		{
 			int Result = default(int);
 			{
@@ -255,8 +255,8 @@ namespace Elrevia.Vcl
 			}
 		}
 
-		[System.Runtime.InteropServices.ComVisible(false)]
-		[System.CLSCompliant(false)]
+		[global::System.Runtime.InteropServices.ComVisible(false)]
+		[global::System.CLSCompliant(false)]
 		public class BlobStreamMeta : Elrevia.Vcl.TMemoryStream.od
 		{
 			public static Elrevia.Vcl.TADOBlobStream.BlobStreamMeta Instance;
@@ -279,7 +279,7 @@ namespace Elrevia.Vcl
 			static BlobStreamMeta()
 			{
 				Instance = new Elrevia.Vcl.TADOBlobStream.BlobStreamMeta();
-				System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.TADOBlobStream).TypeHandle);
+				global::System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.TADOBlobStream).TypeHandle);
 			}
 		}
 	}

@@ -76,20 +76,20 @@ namespace Elrevia.Vcl
       Marshal.WriteInt64(Dest,Marshal.ReadInt64(Source));
     }
 
-    //Elrevia.Delphi.TBcd Elrevia.Vcl.TBCDField.GetAsBCD()
-    protected internal override Elrevia.Delphi.TBcd GetAsBCD()
+    //Elrevia.Vcl.TBcd Elrevia.Vcl.TBCDField.GetAsBCD()
+    protected internal override Elrevia.Vcl.TBcd GetAsBCD()
     {
       TBcd result=default(TBcd);result.__Initialize__();Elrevia.Delphi.Currency V=new Currency();
 
 
       if (!(GetValue(ref V)))
       {
-        result = Elrevia.Delphi.TBcd.Empty();
+        result = Elrevia.Vcl.TBcd.Empty();
         result.CloneDigits();
       }
       else
       {
-        result=(Elrevia.Delphi.TBcd)V;
+        result=(Elrevia.Vcl.TBcd)V;
        result.CloneDigits();
 
       }
@@ -271,8 +271,8 @@ namespace Elrevia.Vcl
       return result;
     }
 
-    //System.Void Elrevia.Vcl.TBCDField.SetAsBCD(Elrevia.Delphi.TBcd Value)
-    protected internal override void SetAsBCD([In] Elrevia.Delphi.TBcd Value)
+    //System.Void Elrevia.Vcl.TBCDField.SetAsBCD(Elrevia.Vcl.TBcd Value)
+    protected internal override void SetAsBCD([In] Elrevia.Vcl.TBcd Value)
     {
            SetAsCurrency((Elrevia.Delphi.Currency)(Value));
     }

@@ -907,14 +907,14 @@ bool SetChildren
 		}
 
 		public bool IsImplementorOf( [System.Runtime.InteropServices.InAttribute]
-[Elrevia.Delphi.IInterfaceAttribute] object I
+[Elrevia.Delphi.IInterface] object I
 		)
 		{
 			return TComponentHelper.IsImplementorOf( this , I ) ;
 		}
 
 		public bool ReferenceInterface( [System.Runtime.InteropServices.InAttribute]
-[Elrevia.Delphi.IInterfaceAttribute] object I ,
+[Elrevia.Delphi.IInterface] object I ,
 			Elrevia.Vcl.TOperation Operation
 		)
 		{

@@ -15,7 +15,7 @@ namespace Elrevia.Vcl
     [TUnitNameAttribute("Elrevia.Vcl.Db")]
     public class TGuidField : TStringField
     {
-        public TGuidField (System.ComponentModel.Component AOwner) : 
+        public TGuidField (global::System.ComponentModel.Component AOwner) : 
                 base(AOwner)
         {
             this.Size = 38;
@@ -53,7 +53,7 @@ namespace Elrevia.Vcl
                 if (Value != 38) Elrevia.Vcl.Units.Db.DatabaseError(Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.DBConsts),cs.akt("")), (object) null);
             }     // CheckTypeSize 
             
-            public override object akz (System.ComponentModel.Component AOwner)
+            public override object akz (global::System.ComponentModel.Component AOwner)
             {
                 return (object) new Elrevia.Vcl.TGuidField(AOwner);
             }     // akz 

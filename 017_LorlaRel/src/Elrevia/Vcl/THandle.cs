@@ -6,7 +6,7 @@ namespace Elrevia.Vcl
     using Elrevia.Delphi.Units;
     
 
-    [TAliasAttribute(typeof(System.IntPtr))]
+    [TAliasAttribute(typeof(global::System.IntPtr))]
     public class THandle : Elrevia.Delphi.TUniqueTypeModifier
     {
         public THandle ()
@@ -19,7 +19,7 @@ namespace Elrevia.Vcl
         
         public static Type GetImplType ()
         {
-            return typeof(System.IntPtr);
+            return typeof(global::System.IntPtr);
         }     // THandle.GetImplType 
     }
 }

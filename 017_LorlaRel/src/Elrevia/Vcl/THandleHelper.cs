@@ -23,9 +23,9 @@ namespace Elrevia.Vcl
         [SpecialName]
         [TMethodAttribute((ushort) TMethodImplementationFlags.Standalone)]
         [return: THandle]
-        public static System.IntPtr op_Implicit (long AValue)
+        public static global::System.IntPtr op_Implicit (long AValue)
         {
-            System.IntPtr b = new System.IntPtr(AValue);
+            global::System.IntPtr b = new global::System.IntPtr(AValue);
             return b;
         }     // op_Implicit 
         
@@ -40,52 +40,52 @@ namespace Elrevia.Vcl
         [SpecialName]
         [TMethodAttribute((ushort) TMethodImplementationFlags.Standalone)]
         [return: THandle]
-        public static System.IntPtr op_Implicit (int AValue)
+        public static global::System.IntPtr op_Implicit (int AValue)
         {
-            System.IntPtr b = new System.IntPtr(AValue);
+            global::System.IntPtr b = new global::System.IntPtr(AValue);
             return b;
         }     // op_Implicit 
         
         [TMethodAttribute((ushort) TMethodImplementationFlags.Standalone)]
-        public static System.IntPtr ToHandle ([THandle] IntPtr AValue)
+        public static global::System.IntPtr ToHandle ([THandle] IntPtr AValue)
         {
-            System.IntPtr b = new System.IntPtr(AValue.ToInt64());
+            global::System.IntPtr b = new global::System.IntPtr(AValue.ToInt64());
             return b;
         }     // ToHandle 
         
         [SpecialName]
         [TMethodAttribute((ushort) TMethodImplementationFlags.Standalone)]
         [return: THandle]
-        public static System.IntPtr op_Implicit (uint AValue)
+        public static global::System.IntPtr op_Implicit (uint AValue)
         {
-            System.IntPtr b = new System.IntPtr((int) AValue);
+            global::System.IntPtr b = new global::System.IntPtr((int) AValue);
             return b;
         }     // op_Implicit 
         
         [SpecialName]
         [TMethodAttribute((ushort) TMethodImplementationFlags.Standalone)]
         [return: THandle]
-        public static System.IntPtr op_Implicit (ushort AValue)
+        public static global::System.IntPtr op_Implicit (ushort AValue)
         {
-            System.IntPtr b = new System.IntPtr(AValue);
+            global::System.IntPtr b = new global::System.IntPtr(AValue);
             return b;
         }     // op_Implicit 
         
         [SpecialName]
         [TMethodAttribute((ushort) TMethodImplementationFlags.Standalone)]
         [return: THandle]
-        public static System.IntPtr op_Implicit (byte AValue)
+        public static global::System.IntPtr op_Implicit (byte AValue)
         {
-            System.IntPtr b = new System.IntPtr(AValue);
+            global::System.IntPtr b = new global::System.IntPtr(AValue);
             return b;
         }     // op_Implicit 
         
         [SpecialName]
         [TMethodAttribute((ushort) TMethodImplementationFlags.Standalone)]
         [return: THandle]
-        public static System.IntPtr op_Explicit (Elrevia.Delphi.LongBool AValue)
+        public static global::System.IntPtr op_Explicit (Elrevia.Delphi.LongBool AValue)
         {
-            System.IntPtr b = THandleHelper.op_Implicit((int) AValue);
+            global::System.IntPtr b = THandleHelper.op_Implicit((int) AValue);
             return b;
         }     // op_Explicit 
         

@@ -79,7 +79,7 @@ namespace LorlaRel.NDK {
     /// <param name="_value"> units value. </param>
     public TGIS_Units(
       [DefaultParameterValueAttribute( TGIS_UnitsType.gisUnitsTypeUndefined )] TGIS_UnitsType _units,
-      [ExtendedAttribute()] double _value
+      [Extended()] double _value
     ) {
       // Only the generic linear and angular kinds keep the caller's _value; every other kind
       // ignores it and takes its built-in factor from setUnits.
@@ -119,7 +119,7 @@ namespace LorlaRel.NDK {
     /// <param name="_val">
     ///   universal value of unity of last unit type 
     /// </param>
-    public void SetUp( TGIS_UnitsType _type, [ExtendedAttribute()] double _val ) {
+    public void SetUp( TGIS_UnitsType _type, [Extended()] double _val ) {
       // No table lookup happens here, so any kind is stored with whatever factor is passed.
       unitsType = _type;
       conversionFactor = _val;
@@ -146,7 +146,7 @@ namespace LorlaRel.NDK {
         ///   Value of units.
         /// </summary>
         [ System.ComponentModel.Browsable(false) ]
-        [ExtendedAttribute()]
+        [Extended()]
         public double Value 
         {
           get

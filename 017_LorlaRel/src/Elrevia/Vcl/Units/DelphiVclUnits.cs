@@ -180,7 +180,7 @@ namespace Elrevia.Vcl.Units
             return _result;
         }
 
-        public static bool Supports([In] [TAliasType(typeof(TClassRef))] TClassRef AClass, [In] [TAliasType(typeof(RuntimeTypeHandle))] RuntimeTypeHandle IID) {
+        public static bool Supports([In] [TAliasType(typeof(ClassRef))] ClassRef AClass, [In] [TAliasType(typeof(RuntimeTypeHandle))] RuntimeTypeHandle IID) {
             bool _result = System.Type.GetTypeFromHandle(IID).IsAssignableFrom(AClass.InstanceType());
             return _result;
         }

@@ -3,6 +3,7 @@ using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using Elrevia.Vcl;
 using Elrevia.Vcl.Units;
+using Math = System.Math;
 using LorlaRel.NDK;
 using LorlaRel.NDK.Units;
 using FlagTables;

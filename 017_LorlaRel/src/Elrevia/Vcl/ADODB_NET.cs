@@ -3,6 +3,7 @@ namespace Elrevia.Vcl
   using Elrevia.Delphi;
   using Elrevia.Vcl;
   using Elrevia.Vcl.Units;
+  using Math = System.Math;
   using System;
   using System.Collections.Generic;
   using System.ComponentModel;

@@ -9,6 +9,7 @@
   using Elrevia.Delphi;
   using Elrevia.Vcl;
   using Elrevia.Vcl.Units  ;
+  using Math = System.Math;
   namespace LorlaRel.NDK
   {
     using LorlaRel.NDK;

@@ -2,6 +2,7 @@ using System;
 using Elrevia.Delphi;
 using Elrevia.Vcl;
 using Elrevia.Vcl.Units;
+using Math = System.Math;
 using LorlaRel.NDK.Units;
 #pragma warning disable 1591
 

@@ -5,6 +5,7 @@ using System.Drawing;
 using System.Runtime.InteropServices;
 using Elrevia.Vcl;
 using Elrevia.Vcl.Units;
+using Math = System.Math;
 using LorlaRel.NDK.Units;
 using StringListLayouts;
 

@@ -7,6 +7,7 @@ namespace LorlaRel.NDK
     using Elrevia.Delphi;
     using Elrevia.Vcl;
     using Elrevia.Vcl.Units;
+    using Math = System.Math;
     using LorlaRel.NDK.Units;
     using Interop.FrameRecords;
 

@@ -8,6 +8,7 @@ namespace LorlaRel.NDK
   using System.Runtime.CompilerServices;
 
   using Elrevia.Vcl.Units;
+  using Math = System.Math;
   using LorlaRel.NDK.Units;
   using static LorlaRel.NDK.Units.GisDefs;
   using L = LorlaRel.NDK.Units.GisLayerSHP;

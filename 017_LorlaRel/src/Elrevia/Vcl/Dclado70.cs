@@ -1,3 +1,4 @@
+using Properties = LorlaRel.Sys.Adox.Properties;
 namespace Elrevia.Vcl {
 
 	/// <summary>

@@ -1,3 +1,5 @@
+using FieldState = FieldData.FieldState;
+using Properties = LorlaRel.Sys.Adox.Properties;
 using System;
 using System.ComponentModel;
 using System.Runtime.CompilerServices;

@@ -1,3 +1,4 @@
+using Properties = LorlaRel.Sys.Adox.Properties;
 using System;
 using System.Text;
 using Elrevia.Delphi;

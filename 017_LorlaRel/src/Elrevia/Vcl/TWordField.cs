@@ -9,11 +9,11 @@ using Elrevia.Delphi.System;
 
 using Elrevia.Vcl;
 using Elrevia.Delphi.Exceptions;
-using Elrevia.Vcl.Db;
+using static Elrevia.Vcl.Units.Db;
 using static Elrevia.Vcl.Units.Classes;
-using Elrevia.Vcl.SysUtils;
+using static Elrevia.Vcl.Units.SysUtils;
 using LorlaRel.RTL;
-using Elrevia.Vcl.Types;
+using static Elrevia.Vcl.Units.Types;
 
 
 using Elrevia.Vcl.Units;

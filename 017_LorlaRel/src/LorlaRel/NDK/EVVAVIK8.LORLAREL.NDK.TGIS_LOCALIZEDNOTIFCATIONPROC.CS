@@ -9,5 +9,5 @@ using LorlaRel.NDK;
 namespace LorlaRel.NDK
 {
 	/// <summary>Type helper</summary>
-	public delegate void TGIS_LocalizedNotifcationProc();
+	public delegate void TGIS_LocalizedNotificationProc();
 }

@@ -7,7 +7,7 @@ namespace LorlaRel.NDK
   using Elrevia.Delphi.System;
   using Elrevia.Delphi.Classes;
   using Elrevia.Vcl;
-  using Elrevia.Vcl.SysUtils;
+  using static Elrevia.Vcl.Units.SysUtils;
   using LorlaRel.NDK.Units;
 
   /// <summary>

@@ -125,7 +125,7 @@ namespace Elrevia.Vcl.Units {
         }
 
         internal static void ThrowInvalidEnumValue([System.Runtime.InteropServices.In()] int b) {
-            Elrevia.Vcl.Units.EEnumerationError.EnumerationErrorFactory e = Elrevia.Vcl.Units.EEnumerationError.EnumerationErrorFactory.Instance;
+            Elrevia.Vcl.EEnumerationError.MetaClass e = Elrevia.Vcl.EEnumerationError.MetaClass.Instance;
             string f = Elrevia.Delphi.Units.System.LoadResString(typeof(Elrevia.Vcl.Units.RTLConsts), TextHelpers.DecodeBase64Unicode("QgBvAHIAbABhAG4AZAAuAFYAYwBsAC4AUgBUAEwAQwBvAG4AcwB0AHMAOgBTAFUAbgBrAG4AbwB3AG4ARQBuAHUAbQBWAGEAbAB1AGUA"));
             object[] c = new object[1];
             c[0] = b;
@@ -133,7 +133,7 @@ namespace Elrevia.Vcl.Units {
         }
 
         public static System.Reflection.MemberInfo FindPropInfo(object AInstance, [System.Runtime.InteropServices.In()] string APropName) {
-            System.Reflection.MemberInfo b = Elrevia.Vcl.Units.TypInfo.GetPropInfo(AInstance, APropName, default(Elrevia.Vcl.Units.TTypeKinds));
+            System.Reflection.MemberInfo b = Elrevia.Vcl.Units.TypInfo.GetPropInfo(AInstance, APropName, default(Elrevia.Vcl.TTypeKinds));
             if (null == b) {
                 ThrowUnknownProperty(APropName);
             }
@@ -141,29 +141,29 @@ namespace Elrevia.Vcl.Units {
         }
 
         public static System.Reflection.MemberInfo FindPropInfo([Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))] Elrevia.Delphi.ClassRef AClass, [System.Runtime.InteropServices.In()] string APropName) {
-            System.Reflection.MemberInfo b = Elrevia.Vcl.Units.TypInfo.GetPropInfo(AClass, APropName, default(Elrevia.Vcl.Units.TTypeKinds));
+            System.Reflection.MemberInfo b = Elrevia.Vcl.Units.TypInfo.GetPropInfo(AClass, APropName, default(Elrevia.Vcl.TTypeKinds));
             if (null == b) {
                 ThrowUnknownProperty(APropName);
             }
             return b;
         }
 
-        public static Elrevia.Vcl.Units.TTypeKind PropType(object AInstance, [System.Runtime.InteropServices.In()] string APropName) {
-            Elrevia.Vcl.Units.TTypeKind b = Elrevia.Vcl.Units.TypInfo.KindOf(Elrevia.Vcl.Units.TypInfo.FindPropInfo(AInstance, APropName));
+        public static Elrevia.Vcl.TTypeKind PropType(object AInstance, [System.Runtime.InteropServices.In()] string APropName) {
+            Elrevia.Vcl.TTypeKind b = Elrevia.Vcl.Units.TypInfo.KindOf(Elrevia.Vcl.Units.TypInfo.FindPropInfo(AInstance, APropName));
             return b;
         }
 
-        public static Elrevia.Vcl.Units.TTypeKind PropType([Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))] Elrevia.Delphi.ClassRef AClass, [System.Runtime.InteropServices.In()] string APropName) {
-            Elrevia.Vcl.Units.TTypeKind b = Elrevia.Vcl.Units.TypInfo.KindOf(Elrevia.Vcl.Units.TypInfo.FindPropInfo(AClass, APropName));
+        public static Elrevia.Vcl.TTypeKind PropType([Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))] Elrevia.Delphi.ClassRef AClass, [System.Runtime.InteropServices.In()] string APropName) {
+            Elrevia.Vcl.TTypeKind b = Elrevia.Vcl.Units.TypInfo.KindOf(Elrevia.Vcl.Units.TypInfo.FindPropInfo(AClass, APropName));
             return b;
         }
 
-        public static bool PropIsType(object AInstance, [System.Runtime.InteropServices.In()] string APropName, Elrevia.Vcl.Units.TTypeKind TypeKind) {
+        public static bool PropIsType(object AInstance, [System.Runtime.InteropServices.In()] string APropName, Elrevia.Vcl.TTypeKind TypeKind) {
             bool b = ( Elrevia.Vcl.Units.TypInfo.PropType(AInstance, APropName) == TypeKind );
             return b;
         }
 
-        public static bool PropIsType([Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))] Elrevia.Delphi.ClassRef AClass, [System.Runtime.InteropServices.In()] string APropName, Elrevia.Vcl.Units.TTypeKind TypeKind) {
+        public static bool PropIsType([Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))] Elrevia.Delphi.ClassRef AClass, [System.Runtime.InteropServices.In()] string APropName, Elrevia.Vcl.TTypeKind TypeKind) {
             bool b = ( Elrevia.Vcl.Units.TypInfo.PropType(AClass, APropName) == TypeKind );
             return b;
         }
@@ -174,12 +174,12 @@ namespace Elrevia.Vcl.Units {
         }
 
         public static bool IsPublishedProp(object AInstance, [System.Runtime.InteropServices.In()] string APropName) {
-            bool b = ( null != Elrevia.Vcl.Units.TypInfo.GetPropInfo(AInstance, APropName, default(Elrevia.Vcl.Units.TTypeKinds)) );
+            bool b = ( null != Elrevia.Vcl.Units.TypInfo.GetPropInfo(AInstance, APropName, default(Elrevia.Vcl.TTypeKinds)) );
             return b;
         }
 
         public static bool IsPublishedProp([Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))] Elrevia.Delphi.ClassRef AClass, [System.Runtime.InteropServices.In()] string APropName) {
-            bool b = ( null != Elrevia.Vcl.Units.TypInfo.GetPropInfo(AClass, APropName, default(Elrevia.Vcl.Units.TTypeKinds)) );
+            bool b = ( null != Elrevia.Vcl.Units.TypInfo.GetPropInfo(AClass, APropName, default(Elrevia.Vcl.TTypeKinds)) );
             return b;
         }
 
@@ -480,8 +480,8 @@ namespace Elrevia.Vcl.Units {
             return b;
         }
 
-        public static Elrevia.Vcl.Units.TTypeKind KindOf(System.Reflection.MemberInfo APropInfo) {
-            Elrevia.Vcl.Units.TTypeKind b = TTypeInfoHelper.TypeKind(TPropInfoHelper.TypeInfo(APropInfo));
+        public static Elrevia.Vcl.TTypeKind KindOf(System.Reflection.MemberInfo APropInfo) {
+            Elrevia.Vcl.TTypeKind b = TTypeInfoHelper.TypeKind(TPropInfoHelper.TypeInfo(APropInfo));
             return b;
         }
 
@@ -558,12 +558,12 @@ namespace Elrevia.Vcl.Units {
             return e;
         }
 
-        public static Elrevia.Vcl.Units.TTypeKind KindOf(System.Type ATypeInfo) {
+        public static Elrevia.Vcl.TTypeKind KindOf(System.Type ATypeInfo) {
             System.Type b;
-            Elrevia.Vcl.Units.TTypeKind c;
+            Elrevia.Vcl.TTypeKind c;
             object e = Elrevia.Vcl.Units.TypInfo.KindCache[ATypeInfo];
             if (null != e) {
-                c = ( (Elrevia.Vcl.Units.TTypeKind) e );
+                c = ( (Elrevia.Vcl.TTypeKind) e );
             }
             else {
                 b = Elrevia.Vcl.Units.TypInfo.ResolveAliasType(ATypeInfo);
@@ -729,12 +729,12 @@ namespace Elrevia.Vcl.Units {
             return c;
         }
 
-        public static System.Reflection.MemberInfo GetPropInfo(object AInstance, [System.Runtime.InteropServices.In()] string APropName, [System.Runtime.InteropServices.DefaultParameterValue(default(Elrevia.Vcl.Units.TTypeKinds))] [System.Runtime.InteropServices.Optional()] Elrevia.Vcl.Units.TTypeKinds AKinds) {
+        public static System.Reflection.MemberInfo GetPropInfo(object AInstance, [System.Runtime.InteropServices.In()] string APropName, [System.Runtime.InteropServices.DefaultParameterValue(default(Elrevia.Vcl.TTypeKinds))] [System.Runtime.InteropServices.Optional()] Elrevia.Vcl.TTypeKinds AKinds) {
             System.Reflection.MemberInfo b = Elrevia.Vcl.Units.TypInfo.GetPropInfo(AInstance.GetType(), APropName, AKinds);
             return b;
         }
 
-        public static System.Reflection.MemberInfo GetPropInfo([Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))] Elrevia.Delphi.ClassRef AClass, [System.Runtime.InteropServices.In()] string APropName, [System.Runtime.InteropServices.DefaultParameterValue(default(Elrevia.Vcl.Units.TTypeKinds))] [System.Runtime.InteropServices.Optional()] Elrevia.Vcl.Units.TTypeKinds AKinds) {
+        public static System.Reflection.MemberInfo GetPropInfo([Elrevia.Delphi.TAliasType(typeof(Elrevia.Delphi.ClassRef))] Elrevia.Delphi.ClassRef AClass, [System.Runtime.InteropServices.In()] string APropName, [System.Runtime.InteropServices.DefaultParameterValue(default(Elrevia.Vcl.TTypeKinds))] [System.Runtime.InteropServices.Optional()] Elrevia.Vcl.TTypeKinds AKinds) {
             System.Reflection.MemberInfo b = Elrevia.Vcl.Units.TypInfo.GetPropInfo(Elrevia.Delphi.TObjectHelper.ClassInfo(AClass), APropName, AKinds);
             return b;
         }
@@ -890,7 +890,7 @@ namespace Elrevia.Vcl.Units {
                         while (c != f);
                     }
                     if (null == i || System.ComponentModel.DesignerSerializationVisibility.Hidden != ( i as System.ComponentModel.DesignerSerializationVisibilityAttribute ).Visibility) {
-                        if (Elrevia.Vcl.Units.TTypeKind.tkSet != TTypeInfoHelper.TypeKind(TPropInfoHelper.TypeInfo(b)) || null != TTypeInfoHelper.TypeData(TPropInfoHelper.TypeInfo(b)).CompType()) {
+                        if (Elrevia.Vcl.TTypeKind.tkSet != TTypeInfoHelper.TypeKind(TPropInfoHelper.TypeInfo(b)) || null != TTypeInfoHelper.TypeData(TPropInfoHelper.TypeInfo(b)).CompType()) {
                             n = true;
                         }
                     }
@@ -910,11 +910,11 @@ namespace Elrevia.Vcl.Units {
             return b;
         }
 
-        private static bool IsKindInSet(Elrevia.Vcl.Units.TTypeKind AKind, Elrevia.Vcl.Units.TTypeKinds AKinds) {
+        private static bool IsKindInSet(Elrevia.Vcl.TTypeKind AKind, Elrevia.Vcl.TTypeKinds AKinds) {
             return (byte) AKind < 32 && 0 != ( (uint) AKinds & ( 1U << (byte) AKind ) );
         }
 
-        public static System.Reflection.MemberInfo GetPropInfo(System.Type ATypeInfo, [System.Runtime.InteropServices.In()] string APropName, Elrevia.Vcl.Units.TTypeKinds AKinds) {
+        public static System.Reflection.MemberInfo GetPropInfo(System.Type ATypeInfo, [System.Runtime.InteropServices.In()] string APropName, Elrevia.Vcl.TTypeKinds AKinds) {
             System.Reflection.MemberInfo b = null;
             bool rejected = false;
             try {
@@ -945,15 +945,15 @@ namespace Elrevia.Vcl.Units {
                 Elrevia.Delphi.Units.System.CurrentException = n;
                 throw;
             }
-            if (null != b && default(Elrevia.Vcl.Units.TTypeKinds) != AKinds) {
-                Elrevia.Vcl.Units.TTypeKind c = Elrevia.Vcl.Units.TypInfo.KindOf(b);
+            if (null != b && default(Elrevia.Vcl.TTypeKinds) != AKinds) {
+                Elrevia.Vcl.TTypeKind c = Elrevia.Vcl.Units.TypInfo.KindOf(b);
                 if (!Elrevia.Vcl.Units.TypInfo.IsKindInSet(c, AKinds)) {
                     b = null;
                     rejected = true;
                 }
             }
             if (null == b && !rejected) {
-                if (default(Elrevia.Vcl.Units.TTypeKinds) == AKinds || 0 != ( AKinds & Elrevia.Vcl.Units.TTypeKinds.tkMethod )) {
+                if (default(Elrevia.Vcl.TTypeKinds) == AKinds || 0 != ( AKinds & Elrevia.Vcl.TTypeKinds.tkMethod )) {
                     if (null != ATypeInfo) {
                         b = ATypeInfo.GetEvent(APropName);
                     }
@@ -1033,13 +1033,13 @@ namespace Elrevia.Vcl.Units {
             return b;
         }
 
-        public static System.Reflection.MemberInfo[] GetPropList(System.Type ATypeInfo, Elrevia.Vcl.Units.TTypeKinds TypeKinds, [System.Runtime.InteropServices.DefaultParameterValue(true)] [System.Runtime.InteropServices.Optional()] bool SortList) {
+        public static System.Reflection.MemberInfo[] GetPropList(System.Type ATypeInfo, Elrevia.Vcl.TTypeKinds TypeKinds, [System.Runtime.InteropServices.DefaultParameterValue(true)] [System.Runtime.InteropServices.Optional()] bool SortList) {
             int b;
             System.Collections.ArrayList c = Elrevia.Vcl.Units.TypInfo.CollectPublishedMembers(ATypeInfo);
             for (b = c.Count - 1; b >= 0; b--) {
                 bool keep = false;
                 if (c[b] is System.Reflection.MemberInfo) {
-                    Elrevia.Vcl.Units.TTypeKind f = Elrevia.Vcl.Units.TypInfo.KindOf(c[b] as System.Reflection.MemberInfo);
+                    Elrevia.Vcl.TTypeKind f = Elrevia.Vcl.Units.TypInfo.KindOf(c[b] as System.Reflection.MemberInfo);
                     keep = Elrevia.Vcl.Units.TypInfo.IsKindInSet(f, TypeKinds);
                 }
                 if (!keep) {
@@ -1444,7 +1444,7 @@ namespace Elrevia.Vcl.Units {
         }
 
         public static void SetStrProp(object AInstance, System.Reflection.MemberInfo APropInfo, [System.Runtime.InteropServices.In()] string Value) {
-            Elrevia.Vcl.Units.TTypeKind b = TTypeInfoHelper.TypeKind(TPropInfoHelper.TypeInfo(APropInfo));
+            Elrevia.Vcl.TTypeKind b = TTypeInfoHelper.TypeKind(TPropInfoHelper.TypeInfo(APropInfo));
             switch (b) {
                 case TTypeKind.tkString : {
                     object i = AInstance;
@@ -1895,7 +1895,7 @@ namespace Elrevia.Vcl.Units {
 
         public static void SetPropValue(object AInstance, System.Reflection.MemberInfo APropInfo, [System.Runtime.InteropServices.In()] [Variant()] object Value) {
             Elrevia.Vcl.Units.TTypeData b = TPropInfoHelper.TypeData(APropInfo);
-            Elrevia.Vcl.Units.TTypeKind c = TPropInfoHelper.TypeKind(APropInfo);
+            Elrevia.Vcl.TTypeKind c = TPropInfoHelper.TypeKind(APropInfo);
             switch (c) {
                 case TTypeKind.tkUnknown : {
                     break;

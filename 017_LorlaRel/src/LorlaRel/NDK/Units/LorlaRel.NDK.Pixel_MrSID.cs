@@ -1,9 +1,9 @@
 using System;
 
 using Elrevia.Delphi.System;
-using Elrevia.Vcl.SysUtils;
+using static Elrevia.Vcl.Units.SysUtils;
 using static Elrevia.Vcl.Units.Classes;
-using Elrevia.Vcl.Types;
+using static Elrevia.Vcl.Units.Types;
 using Elrevia.Vcl.Graphics;
 using static Elrevia.Vcl.Units.Variants;
 using System.Runtime.InteropServices;

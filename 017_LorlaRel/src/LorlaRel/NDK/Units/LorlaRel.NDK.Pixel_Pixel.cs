@@ -3,10 +3,10 @@ using System.Text;
 using System.Runtime.InteropServices;
 
 using Elrevia.Delphi.System;
-using Elrevia.Vcl.SysUtils;
+using static Elrevia.Vcl.Units.SysUtils;
 using static Elrevia.Vcl.Units.Classes;
 using static Elrevia.Vcl.Units.Math;
-using Elrevia.Vcl.Types;
+using static Elrevia.Vcl.Units.Types;
 using Elrevia.Vcl.WinUtils;
 
 using LorlaRel.NDK;

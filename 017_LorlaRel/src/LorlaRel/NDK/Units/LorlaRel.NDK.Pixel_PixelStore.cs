@@ -1,10 +1,10 @@
 using Elrevia.Delphi;
 using Elrevia.Delphi.System;
-using Elrevia.Vcl.SysUtils;
+using static Elrevia.Vcl.Units.SysUtils;
 using static Elrevia.Vcl.Units.Classes;
 using static Elrevia.Vcl.Units.IniFiles;
 using Elrevia.Vcl.Forms;
-using Elrevia.Vcl.Types;
+using static Elrevia.Vcl.Units.Types;
 using Elrevia.Vcl.Graphics;
 using System.Data.OleDb;
 using LorlaRel.NDK.ADO;

@@ -1,8 +1,8 @@
 using Elrevia.Delphi;
 using Elrevia.Delphi.System;
-using Elrevia.Vcl.SysUtils;
+using static Elrevia.Vcl.Units.SysUtils;
 using static Elrevia.Vcl.Units.Classes;
-using Elrevia.Vcl.Types;
+using static Elrevia.Vcl.Units.Types;
 using Elrevia.Vcl.FileCtrl;
 using Elrevia.Vcl.Forms;
 using Elrevia.Vcl.StdCtrls;

@@ -1,7 +1,7 @@
 using System;
 
 using Elrevia.Delphi.System;
-using Elrevia.Vcl.SysUtils;
+using static Elrevia.Vcl.Units.SysUtils;
 using static Elrevia.Vcl.Units.Classes;
 using static Elrevia.Vcl.Units.Variants;
 using LorlaRel.NDK;

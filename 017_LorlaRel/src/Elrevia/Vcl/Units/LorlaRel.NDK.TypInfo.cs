@@ -109,7 +109,7 @@ namespace Elrevia.Vcl.Units {
 
         internal static void ThrowUnknownEnumName([System.Runtime.InteropServices.In()] string b) {
             if (0 != Elrevia.Delphi.Units.System.CompareStrings(b, "")) {
-                EEnumerationError.EnumerationErrorFactory f = EEnumerationError.EnumerationErrorFactory.Instance;
+                EEnumerationError.MetaClass f = EEnumerationError.MetaClass.Instance;
                 string i = Elrevia.Delphi.Units.System.LoadResString(typeof(Elrevia.Vcl.Units.RTLConsts), TextHelpers.DecodeBase64Unicode("QgBvAHIAbABhAG4AZAAuAFYAYwBsAC4AUgBUAEwAQwBvAG4AcwB0AHMAOgBTAFUAbgBrAG4AbwB3AG4ARQBuAHUAbQBOAGEAbQBlAA=="));
                 object[] c = new object[1];
                 c[0] = b;

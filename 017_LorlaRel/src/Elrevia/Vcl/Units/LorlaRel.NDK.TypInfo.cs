@@ -116,7 +116,7 @@ namespace Elrevia.Vcl.Units {
                 throw EPropertyError.CreateFmt(f, i, c);
             }
             else {
-                EEnumerationError.EnumerationErrorFactory n = EEnumerationError.EnumerationErrorFactory.Instance;
+                EEnumerationError.MetaClass n = EEnumerationError.MetaClass.Instance;
                 string p = Elrevia.Delphi.Units.System.LoadResString(typeof(Elrevia.Vcl.Units.RTLConsts), TextHelpers.DecodeBase64Unicode("QgBvAHIAbABhAG4AZAAuAFYAYwBsAC4AUgBUAEwAQwBvAG4AcwB0AHMAOgBTAFUAbgBrAG4AbwB3AG4ARQBuAHUAbQBOAGEAbQBlAA=="));
                 object[] e = new object[1];
                 e[0] = TextHelpers.DecodeBase64Unicode("");

@@ -20,6 +20,8 @@ namespace Elrevia.Delphi
         public static LongBool operator !(LongBool b) { return b.Value == 0; }
         public static bool operator ==(LongBool a, LongBool b) { return (a.Value != 0) == (b.Value != 0); }
         public static bool operator !=(LongBool a, LongBool b) { return !(a == b); }
+        public static bool operator ==(uint a, LongBool b) { return (a != 0) == (b.Value != 0); }
+        public static bool operator !=(uint a, LongBool b) { return !(a == b); }
         public bool Equals(LongBool other) { return this == other; }
         public override bool Equals(object obj) { return obj is LongBool b && this == b; }
         public override int GetHashCode() { return Value != 0 ? 1 : 0; }

@@ -243,7 +243,7 @@ namespace LorlaRel.NDK
                     index = 0;
                     do
                     {
-                        this.bitmapInfo.bmiColors[index] = ColorPacking.GdiNative.MakeRgb(System.Convert.ToByte(index), System.Convert.ToByte(index), System.Convert.ToByte(index));
+                        this.bitmapInfo.bmiColors[index] = GdiInterop.GdiNative.MakeRgb(System.Convert.ToByte(index), System.Convert.ToByte(index), System.Convert.ToByte(index));
                         index = index + ((int)1);
                     }
                      while (!(index == 256));

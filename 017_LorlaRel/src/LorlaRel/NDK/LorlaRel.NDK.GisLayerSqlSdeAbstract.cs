@@ -442,7 +442,7 @@ namespace LorlaRel.NDK {
 
         if ( FDLLHandle != IntPtr.Zero ) {
           // Unload DLL
-          ColorPacking.GdiNative.YuDkYocuH( FDLLHandle );  
+          GdiInterop.GdiNative.YuDkYocuH( FDLLHandle );  
           FDLLHandle = IntPtr.Zero;
         }
 
@@ -3210,7 +3210,7 @@ namespace LorlaRel.NDK {
                              [In] T1 _name
                              )
      {
-       _proc = ColorPacking.GdiNative.gdvbChV7g8( _layer.FDLLHandle,
+       _proc = GdiInterop.GdiNative.gdvbChV7g8( _layer.FDLLHandle,
               _name) ;
        if ( _proc == IntPtr.Zero )
           SysUtils.Abort() ;

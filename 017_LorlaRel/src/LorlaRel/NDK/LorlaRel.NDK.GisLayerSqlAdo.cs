@@ -23,10 +23,10 @@ namespace LorlaRel.NDK {
          this.FParams = new TStringList[3];
 
          this.FConnection = null;
-         this.FQuery = CoRecordset._Create(CoRecordset.hd.bgx);
+         this.FQuery = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
 
          for (int i = 0; i < 3; i++) {
-            this.FTables[i] = CoRecordset._Create(CoRecordset.hd.bgx);
+            this.FTables[i] = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
          }
 
          for (int i = 0; i < 3; i++) {
@@ -200,7 +200,7 @@ namespace LorlaRel.NDK {
             this.FQuery.Close();
          }
 
-         this.FQuery = CoRecordset._Create(CoRecordset.hd.bgx);
+         this.FQuery = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
       }
 
       protected internal override void sqlQueryMoveFirst(
@@ -595,7 +595,7 @@ namespace LorlaRel.NDK {
             this.FTables[_id].Close();
          }
 
-         this.FTables[_id] = CoRecordset._Create(CoRecordset.hd.bgx);
+         this.FTables[_id] = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
       }
 
       [return: Variant]

@@ -94,16 +94,16 @@ namespace LorlaRel.NDK
 			adoTables = new _Recordset[3] ;
 			tableParams = new TStringList[3] ;
 			adoConnection = null;
-			adoQuery = CoRecordset._Create(CoRecordset.hd.bgx);
+			adoQuery = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
 			for (int i = 0; i < 3; i++ )
 			{
-				adoTables[i] = CoRecordset._Create(CoRecordset.hd.bgx);
+				adoTables[i] = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
 			}
 			for (int i = 0; i < 3; i++ )
 			{
 				tableParams[i] = new TStringList();
 			}
-			adoCommand = CoCommand._Create(CoCommand.ha.bgu);
+			adoCommand = CoCommand._Create(CoCommand.CommandMetaclass.Instance);
 			blobChunkSize = 1024;
 			blobGeometry = OleVariantHelper.op_Implicit(Elrevia.Vcl.Units.Variants.VarArrayCreate(new int[2] { 0, blobChunkSize }, 17));
 		}
@@ -211,7 +211,7 @@ namespace LorlaRel.NDK
 		{
 			if ((adoQuery != null) && (adoQuery.State != 0))
 				adoQuery.Close();
-			adoQuery = CoRecordset._Create(CoRecordset.hd.bgx);
+			adoQuery = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
 		}
 
 		/// <summary>
@@ -228,7 +228,7 @@ namespace LorlaRel.NDK
 					adoTables[_id].CancelUpdate();
 				adoTables[_id].Close();
 			}
-			adoTables[_id] = CoRecordset._Create(CoRecordset.hd.bgx);
+			adoTables[_id] = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
 		}
 
 		/// <summary>

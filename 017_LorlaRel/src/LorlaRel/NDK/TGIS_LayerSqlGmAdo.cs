@@ -43,10 +43,10 @@ namespace    LorlaRel.NDK
             int i ;
 
             oConnection = null ;
-            oQuery = Elrevia.Vcl.CoRecordset._Create( Elrevia.Vcl.CoRecordset.hd.bgx ) ;
+            oQuery = Elrevia.Vcl.CoRecordset._Create( Elrevia.Vcl.CoRecordset.RecordsetMetaclass.Instance ) ;
 
             for ( i = 0; i < 2; i++ )
-                oTable[i] = Elrevia.Vcl.CoRecordset._Create( Elrevia.Vcl.CoRecordset.hd.bgx ) ;
+                oTable[i] = Elrevia.Vcl.CoRecordset._Create( Elrevia.Vcl.CoRecordset.RecordsetMetaclass.Instance ) ;
         }
 
         #region MetaClass
@@ -187,7 +187,7 @@ namespace    LorlaRel.NDK
                 if ( ( oQuery != null ) && ( oQuery.State != 0 ) )
                     oQuery.Close();
 
-                oQuery = Elrevia.Vcl.CoRecordset._Create( Elrevia.Vcl.CoRecordset.hd.bgx ) ;
+                oQuery = Elrevia.Vcl.CoRecordset._Create( Elrevia.Vcl.CoRecordset.RecordsetMetaclass.Instance ) ;
             }
 
             /// <inheritdoc/>
@@ -746,7 +746,7 @@ namespace    LorlaRel.NDK
                         oTable[_id].Close() ;
                     }
 
-                    oTable[_id] = Elrevia.Vcl.CoRecordset._Create( Elrevia.Vcl.CoRecordset.hd.bgx ) ;
+                    oTable[_id] = Elrevia.Vcl.CoRecordset._Create( Elrevia.Vcl.CoRecordset.RecordsetMetaclass.Instance ) ;
                 }
 
                 /// <inheritdoc/>

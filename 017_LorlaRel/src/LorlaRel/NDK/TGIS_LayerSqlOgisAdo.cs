@@ -78,10 +78,10 @@ namespace LorlaRel.NDK {
         public TGIS_LayerSqlOgisAdo()
             : base() {
             adoConnection = null;
-            adoQuery = CoRecordset._Create(CoRecordset.hd.bgx);
+            adoQuery = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
             int i = 0;
             do {
-                adoTables[i] = CoRecordset._Create(CoRecordset.hd.bgx);
+                adoTables[i] = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
                 i++;
             } while (i != 3);
         }
@@ -203,7 +203,7 @@ namespace LorlaRel.NDK {
             if (adoQuery != null && adoQuery.State != 0) {
                 adoQuery.Close();
             }
-            adoQuery = CoRecordset._Create(CoRecordset.hd.bgx);
+            adoQuery = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
         }
         protected internal override void sqlQueryMoveFirst() {
             adoQuery.MoveFirst();
@@ -564,7 +564,7 @@ namespace LorlaRel.NDK {
                 }
                 adoTables[_id].Close();
             }
-            adoTables[_id] = CoRecordset._Create(CoRecordset.hd.bgx);
+            adoTables[_id] = CoRecordset._Create(CoRecordset.RecordsetMetaclass.Instance);
         }
         [return: Variant]
         protected internal override object sqlTableGetField([In] int _id, [In] string _name) {

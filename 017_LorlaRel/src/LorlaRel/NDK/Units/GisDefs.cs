@@ -169,7 +169,8 @@ namespace LorlaRel.NDK.Units
     /// <summary>A colour without the system-colour and alpha bits.</summary>
     public static TColor GisSafeColor(TColor _color)
     {
-      return (TColor)((int)Elrevia.Vcl.Units.Graphics.ColorToRGB(_color) & 0xFFFFFF);
+      // A system colour (0x80000000 | index) is resolved to its RGB value.
+      return (TColor)(ColorTranslator.ToWin32(ColorTranslator.FromOle((int)_color)) & 0xFFFFFF);
     }
 
     public static TColor GisSafeColor(Color _color) { return ConvertColor(_color); }

@@ -88,6 +88,12 @@ namespace LorlaRel.NDK
 
     public TGIS_Extent ProjectedExtent { get { return projectExtent(Extent); } }
 
+    /// <summary>The projected extent is worked out from Extent on each read: nothing to keep.</summary>
+    public virtual void RecalcProjectedExtent() { }
+
+    /// <summary>Whether the legend shows the layer's details folded.</summary>
+    public bool Collapsed { get; set; }
+
     public event TGIS_BusyEvent Busy
     {
       add { FOnBusy = (TGIS_BusyEvent)Delegate.Combine(FOnBusy, value); }

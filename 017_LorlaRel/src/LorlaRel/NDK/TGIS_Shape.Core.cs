@@ -29,6 +29,15 @@ namespace LorlaRel.NDK
 
     protected TGIS_Shape(TGIS_Shape _source, TGIS_Bytes _ptr, bool _mapped, int _uid, TGIS_LayerVector _layer)
     {
+      Recreate(_source, _ptr, _mapped, _uid, _layer);
+    }
+
+    /// <summary>Sets the shape up again, as its constructor does (the type is kept).</summary>
+    public void Recreate(TGIS_Shape _source, TGIS_Bytes _ptr, bool _mapped, int _uid, TGIS_LayerVector _layer)
+    {
+      FParts = null; FPoints = null; FFieldValues = null; boundsCached = false;
+      FLockLevel = TGIS_Lock.gisLockNone; FIsFixed = false;
+      IsDeleted = false; IsHidden = false; IsEditable = false; IsNewShape = false; IsTouched = false; IsSelected = false;
       FUid = _uid;
       FLayer = _layer;
       FIsMapped = _mapped && _ptr != null;

@@ -477,13 +477,13 @@ namespace Elrevia.Vcl
     }
     [System.CLSCompliant(false)]
     [System.Runtime.InteropServices.ComVisible(false)]
-    public new class AggregateFieldFactory : TField.FieldClassFactory
+    public new class AggregateFieldFactory : TField.mn
     {
       public new static AggregateFieldFactory Instance;
       public AggregateFieldFactory(): base()
       {
         FInstanceTypeHandle = typeof(TAggregateField).TypeHandle;
-        FClassParent = TField.FieldClassFactory.bwf;
+        FClassParent = TField.mn.FieldClass;
       }
       static AggregateFieldFactory()
       {

@@ -137,11 +137,11 @@ namespace Elrevia.Vcl
     }
 
 
-    [ComVisible(false),CLSCompliant(false)]public class BinaryFieldFactory:Elrevia.Vcl.TField.FieldClassFactory
+    [ComVisible(false),CLSCompliant(false)]public class BinaryFieldFactory:Elrevia.Vcl.TField.mn
     {static public Elrevia.Vcl.TBinaryField.BinaryFieldFactory Instance=new Elrevia.Vcl.TBinaryField.BinaryFieldFactory();public BinaryFieldFactory()
     {
       this.FInstanceTypeHandle = typeof(Elrevia.Vcl.TBinaryField).TypeHandle;
-      this.FClassParent = Elrevia.Vcl.TField.FieldClassFactory.bwf;
+      this.FClassParent = Elrevia.Vcl.TField.mn.FieldClass;
     }
 
     static BinaryFieldFactory() {System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Vcl.TBinaryField).TypeHandle);}

@@ -513,7 +513,7 @@ namespace Elrevia.Vcl
             public kr()
             {
                 this.FInstanceTypeHandle = typeof(TBlobField).TypeHandle;
-                this.FClassParent = TField.mn.bwf;
+                this.FClassParent = TField.mn.FieldClass;
             }
 
             static kr()

@@ -295,7 +295,7 @@ namespace Elrevia.Vcl
             public ks()
             {
                 this.FInstanceTypeHandle = typeof(TBooleanField).TypeHandle;
-                this.FClassParent = TField.mn.bwf;
+                this.FClassParent = TField.mn.FieldClass;
             }
 
             static ks()

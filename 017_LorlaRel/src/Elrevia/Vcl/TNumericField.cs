@@ -112,7 +112,7 @@ namespace Elrevia.Vcl
 			public os() : base()
 			{
 				FInstanceTypeHandle = typeof(TNumericField).TypeHandle;
-				FClassParent = TField.mn.bwf;
+				FClassParent = TField.mn.FieldClass;
 			}
 
 			static os()

@@ -499,7 +499,7 @@ namespace Elrevia.Vcl
 			public ou() : base()
 			{
 				FInstanceTypeHandle = typeof(TObjectField).TypeHandle;
-				FClassParent = TField.mn.bwf;
+				FClassParent = TField.mn.FieldClass;
 			}
 
 			static ou()

@@ -257,7 +257,7 @@ namespace Elrevia.Vcl
 		#region Public Functions
 		[ComVisible(false)]
 		[CLSCompliant(false)]
-		public class SqlTimeStampFieldFactory : TField.FieldClassFactory
+		public class SqlTimeStampFieldFactory : TField.mn
 		{
 			public static TSQLTimeStampField.SqlTimeStampFieldFactory Instance;
 
@@ -271,7 +271,7 @@ namespace Elrevia.Vcl
 			public SqlTimeStampFieldFactory()
 			{
 				FInstanceTypeHandle = typeof(TSQLTimeStampField).TypeHandle;
-				FClassParent = TField.FieldClassFactory.bwf;
+				FClassParent = TField.mn.FieldClass;
 			}
 
 			public override object CreateField(System.ComponentModel.Component AOwner)

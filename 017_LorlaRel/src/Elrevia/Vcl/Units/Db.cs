@@ -18,7 +18,7 @@ namespace Elrevia.Vcl.Units
 
 		public const WriteModeHolder.WriteModeMask dsWriteModes = (((WriteModeHolder.WriteModeMask.dsEdit | WriteModeHolder.WriteModeMask.dsInsert) | WriteModeHolder.WriteModeMask.dsSetKey) | WriteModeHolder.WriteModeMask.dsCalcFields) | WriteModeHolder.WriteModeMask.dsFilter | WriteModeHolder.WriteModeMask.dsNewValue | WriteModeHolder.WriteModeMask.dsInternalCalc;
 
-		public static TField.FieldClassFactory[] DefaultFieldClasses;
+		public static TField.mn[] DefaultFieldClasses;
 
 		public static readonly string[] FieldTypeNames;
 
@@ -176,7 +176,7 @@ namespace Elrevia.Vcl.Units
 			return result;
 		}
 
-		public static void RegisterFields([In] params TField.FieldClassFactory[] FieldClasses)
+		public static void RegisterFields([In] params TField.mn[] FieldClasses)
 		{
 			if (Db.RegisterFieldsProc != null)
 			{

@@ -896,13 +896,14 @@ namespace LorlaRel.NDK
 
     [ComVisible(false)]
     [CLSCompliant(false)]
-    public class act : Elrevia.Delphi.ClassRef
+    public class act : TGIS_LayerVector.adm
     {
       public static act eev;
 
       public act()
       {
         FInstanceTypeHandle = typeof(TGIS_LayerSqlAbstract).TypeHandle;
+        FClassParent = TGIS_LayerVector.adm.egs;
       }
 
       static act()
@@ -911,7 +912,7 @@ namespace LorlaRel.NDK
         System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(TGIS_LayerSqlAbstract).TypeHandle);
       }
 
-      public virtual object akz()
+      public override object akz()
       {
         return null;
       }

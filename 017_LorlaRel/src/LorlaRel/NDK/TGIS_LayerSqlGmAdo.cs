@@ -54,7 +54,7 @@ namespace    LorlaRel.NDK
         /// <exclude/>
         [System.CLSCompliant(false)]
         [System.Runtime.InteropServices.ComVisible(false)]
-        public class MetaClass : TGIS_LayerSqlGmAbstract.acw
+        public class MetaClass : TGIS_LayerSqlGmAbstract.MetaClass
         {
             /// <exclude/>
             public static MetaClass Instance   ;
@@ -63,7 +63,7 @@ namespace    LorlaRel.NDK
             public MetaClass() : base()
             {
                 FInstanceTypeHandle = typeof( TGIS_LayerSqlGmAdo ).TypeHandle;
-                FClassParent        = TGIS_LayerSqlGmAbstract.acw.efd;
+                FClassParent        = TGIS_LayerSqlGmAbstract.MetaClass.Instance;
             }
 
             static MetaClass()

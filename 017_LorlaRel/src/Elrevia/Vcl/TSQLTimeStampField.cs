@@ -51,7 +51,7 @@ namespace Elrevia.Vcl
 
 			result = GetData(out valueManaged, true);
 			if (result)
-			  AValue = valueManaged;
+			  AValue = (TSQLTimeStamp)valueManaged;
 		  }
 		  else
 		  {
@@ -250,7 +250,7 @@ namespace Elrevia.Vcl
 			// An unassigned variant is refused with a database error instead of being stored.
 			if (Elrevia.Vcl.Units.Variants.VarIsClear(Value))
 			  Elrevia.Vcl.Units.Db.DatabaseError(Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.DBConsts), TextHelpers.DecodeBase64Unicode("QgBvAHIAbABhAG4AZAAuAFYAYwBsAC4ARABCAEMAbwBuAHMAdABzADoAUwBVAG4AYQBzAHMAaQBnAG4AZQBkAFYAYQByAA==")), null);
-			SetAsSQLTimeStamp(Value);
+			SetAsSQLTimeStamp((TSQLTimeStamp)Value);
         }
 		#endregion Protected Functions
 

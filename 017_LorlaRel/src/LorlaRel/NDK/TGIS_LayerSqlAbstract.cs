@@ -833,7 +833,7 @@ namespace LorlaRel.NDK
           TGIS_Shape shp = _layer.Shape();
           if (_type == TGIS_ShapeType.gisShapeTypeUnknown || shp.ShapeType == _type)
           {
-            TGIS_Shape copy = AddShape(shp, true);
+            TGIS_Shape copy = AddShape(shp);
             ext = GisDefs.GisMaxExtent(ext, copy.Extent);
             macroShapeUpdate(copy, true);
           }

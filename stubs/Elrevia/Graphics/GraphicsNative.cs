@@ -65,6 +65,16 @@ namespace Elrevia.Vcl
             internal static int GetObject_(IntPtr h, int size, out tagEXTLOGPEN v) { v = default(tagEXTLOGPEN); return W ? Native.GetObject(h, size, out v) : 0; }
             internal static int GetObject_(IntPtr h, int size, out int v) { v = 0; return W ? Native.GetObject(h, size, out v) : 0; }
             internal static uint GetPaletteEntries(IntPtr p, uint start, uint count, tagPALETTEENTRY[] entries) => W ? Native.GetPaletteEntries(p, start, count, entries) : 0u;
+            /// <summary>The stand-in takes the system colours from System.Drawing.</summary>
+            internal static uint GetSysColor(int index)
+            {
+                if (W) return Native.GetSysColor(index);
+                System.Drawing.Color c = index == 5 ? System.Drawing.SystemColors.Window : index == 8 ? System.Drawing.SystemColors.WindowText
+                    : index == 13 ? System.Drawing.SystemColors.Highlight : index == 14 ? System.Drawing.SystemColors.HighlightText
+                    : index == 18 ? System.Drawing.SystemColors.ControlText : index == 17 ? System.Drawing.SystemColors.GrayText
+                    : index == 16 ? System.Drawing.SystemColors.ControlDark : index == 24 ? System.Drawing.SystemColors.Info : System.Drawing.SystemColors.Control;
+                return (uint)System.Drawing.ColorTranslator.ToWin32(c);
+            }
             internal static LongBool GdiFlush() => W ? Native.GdiFlush() : true;
 
             /// <summary>The stand-in answers as a 96-dpi, 24-bit screen of the primary screen's size.</summary>

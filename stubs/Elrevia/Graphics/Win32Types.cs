@@ -23,6 +23,8 @@ namespace Elrevia.Vcl
         public int Width { get { return Right - Left; } }
         public int Height { get { return Bottom - Top; } }
         public TPoint TopLeft { get { return TPoint.Create(Left, Top); } set { Left = value.X; Top = value.Y; } }
+        /// <summary>Whether the point lies inside: the left and top edges count, the right and bottom do not.</summary>
+        public bool Contains(TPoint P) { return P.X >= Left && P.X < Right && P.Y >= Top && P.Y < Bottom; }
         public TPoint BottomRight { get { return TPoint.Create(Right, Bottom); } set { Right = value.X; Bottom = value.Y; } }
     }
 
@@ -36,7 +38,8 @@ namespace Elrevia.Vcl
     [StructLayout(LayoutKind.Sequential)]
     public struct TSmallPoint
     {
-        public short x, y;
+        public short X, Y;
+        public static TSmallPoint Create(short AX, short AY) { TSmallPoint p; p.X = AX; p.Y = AY; return p; }
     }
 
     [StructLayout(LayoutKind.Sequential)]
@@ -102,6 +105,8 @@ namespace Elrevia.Vcl
         public IntPtr dshSection;
         public uint dsOffset;
         public void __Initialize__() { dsBitfields = new uint[3]; }
+        /// <summary>Gives this copy its own bit-field array.</summary>
+        public void CloneArrays() { dsBitfields = dsBitfields == null ? new uint[3] : (uint[])dsBitfields.Clone(); }
     }
 
     [StructLayout(LayoutKind.Sequential)]
@@ -366,6 +371,7 @@ namespace Elrevia.Vcl
     public struct _COMSTAT
     {
         public uint Flags, cbInQue, cbOutQue;
+        public void __Initialize__() { }
     }
 
     [StructLayout(LayoutKind.Sequential)]

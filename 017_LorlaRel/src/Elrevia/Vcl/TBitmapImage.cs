@@ -7,7 +7,7 @@ namespace Elrevia.Vcl
     using Elrevia.Vcl.Units;
 
     [TUnitName("Elrevia.Vcl.Graphics")]
-    public class TBitmapImage : TSharedImage
+    public partial class TBitmapImage : TSharedImage
     {
         internal IntPtr FHandle;
         internal IntPtr FMaskHandle;

@@ -864,7 +864,7 @@ namespace /* Messages */ Elrevia.Vcl
 	// Messages -> Elrevia.Vcl.Messages
 	#region Translated Types
 	[Elrevia.Delphi.TUnitName("Elrevia.Vcl.Messages")]
-	public class TWMNoParams : TMessageCracker
+	public partial class TWMNoParams : TMessageCracker
 	{
 		
 		static 

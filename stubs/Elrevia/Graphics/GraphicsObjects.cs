@@ -15,11 +15,14 @@ namespace Elrevia.Vcl
         protected internal TResData FData;
         private readonly object lockObject = new object();
         public TNotifyEvent OnChange;
+        /// <summary>The owner (a canvas) whose lock also guards this object; itself when none.</summary>
+        public object OwnerLock;
 
         protected TGraphicsObject() { }
 
-        public void Lock() { System.Threading.Monitor.Enter(lockObject); }
-        public void Unlock() { System.Threading.Monitor.Exit(lockObject); }
+        public void set_OnChange(TNotifyEvent Value) { OnChange = Value; }
+        public void Lock() { System.Threading.Monitor.Enter(OwnerLock ?? lockObject); }
+        public void Unlock() { System.Threading.Monitor.Exit(OwnerLock ?? lockObject); }
 
         protected internal virtual void Changed() { if (OnChange != null) OnChange(this); }
 
@@ -173,6 +176,14 @@ namespace Elrevia.Vcl
             public static Meta Instance = new Meta();
             public Meta() { FInstanceTypeHandle = typeof(TRecall).TypeHandle; }
         }
+    }
+
+    public partial class TCanvas
+    {
+        // A changed font, pen or brush is selected again before the next drawing.
+        protected internal void FontChanged(object Sender) { state &= ~TCanvasState.csFontValid; }
+        protected internal void PenChanged(object Sender) { state &= ~TCanvasState.csPenValid; }
+        protected internal void BrushChanged(object Sender) { state &= ~TCanvasState.csBrushValid; }
     }
 
     public partial class TBrush

@@ -85,3 +85,28 @@ namespace Elrevia.Vcl
         }
     }
 }
+
+namespace Elrevia.Vcl
+{
+    public partial class TWMNoParams
+    {
+        /// <summary>The metaclass MetaTWMNoParams under the name its subclasses' metaclasses use.</summary>
+        [ComVisible(false)]
+        [CLSCompliant(false)]
+        public class tr : MetaTWMNoParams
+        {
+            public static MetaTWMNoParams cfs { get { return MetaTWMNoParams.Instance; } }
+        }
+    }
+
+    public partial class TWMPosition
+    {
+        /// <summary>The metaclass TWMPosition.MetaClass under the name its subclasses' metaclasses use.</summary>
+        [ComVisible(false)]
+        [CLSCompliant(false)]
+        public class tz : MetaClass
+        {
+            public static MetaClass cga { get { return MetaClass.Instance; } }
+        }
+    }
+}

@@ -24,7 +24,28 @@ namespace Elrevia.Vcl
         public int Height { get { return Bottom - Top; } }
         public TPoint TopLeft { get { return TPoint.Create(Left, Top); } set { Left = value.X; Top = value.Y; } }
         /// <summary>Whether the point lies inside: the left and top edges count, the right and bottom do not.</summary>
-        public bool Contains(TPoint P) { return P.X >= Left && P.X < Right && P.Y >= Top && P.Y < Bottom; }
+        public bool Contains(TPoint P) { return Contains(P.X, P.Y); }
+        public bool Contains(int X, int Y) { return X >= Left && X < Right && Y >= Top && Y < Bottom; }
+        public bool Contains(TRect R) { return R.Left >= Left && R.Top >= Top && R.Right <= Right && R.Bottom <= Bottom; }
+        public bool IsEmpty() { return Right <= Left || Bottom <= Top; }
+        public TRect GetOffset(int DX, int DY) { return new TRect(Left + DX, Top + DY, Right + DX, Bottom + DY); }
+        public TPoint GetCenterPoint() { return TPoint.Create((Left + Right) / 2, (Top + Bottom) / 2); }
+        /// <summary>The common part of both; false (and an empty rectangle) when they do not overlap.</summary>
+        public bool GetIntersect(TRect R, out TRect Result)
+        {
+            Result = new TRect(Math.Max(Left, R.Left), Math.Max(Top, R.Top), Math.Min(Right, R.Right), Math.Min(Bottom, R.Bottom));
+            if (Result.IsEmpty()) { Result = default(TRect); return false; }
+            return true;
+        }
+        /// <summary>The smallest rectangle holding both (an empty one counts for nothing); false when that is empty.</summary>
+        public bool GetUnion(TRect R, out TRect Result)
+        {
+            if (R.IsEmpty()) Result = this;
+            else if (IsEmpty()) Result = R;
+            else Result = new TRect(Math.Min(Left, R.Left), Math.Min(Top, R.Top), Math.Max(Right, R.Right), Math.Max(Bottom, R.Bottom));
+            if (Result.IsEmpty()) { Result = default(TRect); return false; }
+            return true;
+        }
         public TPoint BottomRight { get { return TPoint.Create(Right, Bottom); } set { Right = value.X; Bottom = value.Y; } }
     }
 
@@ -39,6 +60,8 @@ namespace Elrevia.Vcl
     public struct TSmallPoint
     {
         public short X, Y;
+        /// <summary>(-1, -1) marks a position that was not given.</summary>
+        public bool IsInvalid() { return X == -1 && Y == -1; }
         public static TSmallPoint Create(short AX, short AY) { TSmallPoint p; p.X = AX; p.Y = AY; return p; }
     }
 

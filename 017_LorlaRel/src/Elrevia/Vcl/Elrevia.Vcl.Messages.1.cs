@@ -7,7 +7,7 @@ using Elrevia.Delphi;
 namespace Elrevia.Vcl
 {
     [TUnitName("Elrevia.Vcl.Messages")]
-    public class TWMPosition : TWMNoParams
+    public partial class TWMPosition : TWMNoParams
     {
 
         /// <summary>

@@ -211,6 +211,7 @@ namespace Elrevia.Vcl
     /// <summary>Called after a change; Item is null when the whole collection changed.</summary>
     protected internal virtual void Update(TCollectionItem Item) { }
 
+    public int UpdateCount { get { return FUpdateCount; } }
     public virtual void BeginUpdate() { FUpdateCount++; }
 
     public virtual void EndUpdate()

@@ -231,14 +231,29 @@ namespace Elrevia.Vcl.Units
 
   public sealed class ComObj
   {
+    /// <summary>REGDB_E_CLASSNOTREG: what a COM class lookup returns when the class is not there.</summary>
+    internal const int ClassNotRegistered = unchecked((int)0x80040154);
+
+    /// <summary>
+    /// COM exists only on Windows. Elsewhere (Mono) creating a COM object aborts the whole process,
+    /// so the creation fails first with the managed error that a missing class gives.
+    /// </summary>
+    internal static void CheckComAvailable()
+    {
+      if (Environment.OSVersion.Platform != PlatformID.Win32NT)
+        throw new Elrevia.Vcl.EOleSysError("Class not registered", ClassNotRegistered, 0);
+    }
+
     public static object CreateComObject(Guid ClassID)
     {
+      CheckComAvailable();
       Type T = Type.GetTypeFromCLSID(ClassID, true);
       return Activator.CreateInstance(T);
     }
 
     public static object CreateRemoteComObject(string MachineName, Guid ClassID)
     {
+      CheckComAvailable();
       Type T = Type.GetTypeFromCLSID(ClassID, MachineName, true);
       return Activator.CreateInstance(T);
     }

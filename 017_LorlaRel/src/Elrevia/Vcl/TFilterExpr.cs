@@ -152,7 +152,7 @@ namespace Elrevia.Vcl
 		internal int PutDate([In][Variant] object value)
 		{
 			TDateTime dateTime = Elrevia.Vcl.Units.Variants.VarToDateTime(value);
-			TTimeStamp tTimeStamp = Elrevia.Vcl.Units.SysUtils.DateTimeToTimeStamp(dateTime);
+			Elrevia.Vcl.Units.TTimeStamp tTimeStamp = Elrevia.Vcl.Units.SysUtils.DateTimeToTimeStamp(dateTime);
 			int result = PutConstNode(TFieldType.ftDate, BitConverter.GetBytes(tTimeStamp.Date), 4);
 			return result;
 		}
@@ -249,7 +249,7 @@ namespace Elrevia.Vcl
 			{
 				time = Elrevia.Vcl.Units.Variants.VarToDateTime(value);
 			}
-			TTimeStamp tTimeStamp = Elrevia.Vcl.Units.SysUtils.DateTimeToTimeStamp(time);
+			Elrevia.Vcl.Units.TTimeStamp tTimeStamp = Elrevia.Vcl.Units.SysUtils.DateTimeToTimeStamp(time);
 			int result = PutConstNode(TFieldType.ftTime, BitConverter.GetBytes(tTimeStamp.Time), 4);
 			return result;
 		}

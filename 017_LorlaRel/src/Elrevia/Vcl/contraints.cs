@@ -309,27 +309,27 @@ namespace Elrevia.Vcl
 		public TClassFinder([System.Runtime.InteropServices.DefaultParameterValueAttribute(null)][TAliasType(typeof(ClassRef))] ClassRef AClass,[System.Runtime.InteropServices.DefaultParameterValueAttribute(false)] bool AIncludeActiveGroups)
 		{
 			matchingGroups = new TList();
-			Elrevia.Vcl.Units.Classes.ClassRegistry.Lock();
+			Elrevia.Vcl.Units.Classes.ClassRegistry.EnterLock();
 			try
 			{
 				if (AClass == null)
 				{
-					AClass = Elrevia.Vcl.Units.Classes.ClassRegistry.ActiveClass;
+					AClass = Elrevia.Vcl.Units.Classes.ClassRegistry.CurrentType;
 				}
 				// Groups that know the class are added first, so GetClass tries them before any
 				// hidden group.
-				for (int C = 0; C < Elrevia.Vcl.Units.Classes.ClassRegistry.Groups.Count; C++)
+				for (int C = 0; C < Elrevia.Vcl.Units.Classes.ClassRegistry.entries.Count; C++)
 				{
-					ClassRegistry2 G = Elrevia.Vcl.Units.Classes.ClassRegistry.Groups[C] as ClassRegistry2;
+					ClassRegistry2 G = Elrevia.Vcl.Units.Classes.ClassRegistry.entries[C] as ClassRegistry2;
 					if (G.IsKnownClass(AClass))
 						matchingGroups.Add(G);
 				}
 				// A hidden group that also knows the class is added a second time here.
 				if (AIncludeActiveGroups)
 				{
-					for (int C = 0; C < Elrevia.Vcl.Units.Classes.ClassRegistry.Groups.Count; C++)
+					for (int C = 0; C < Elrevia.Vcl.Units.Classes.ClassRegistry.entries.Count; C++)
 					{
-						ClassRegistry2 G = Elrevia.Vcl.Units.Classes.ClassRegistry.Groups[C] as ClassRegistry2;
+						ClassRegistry2 G = Elrevia.Vcl.Units.Classes.ClassRegistry.entries[C] as ClassRegistry2;
 						if (G.Hidden)
 							matchingGroups.Add(G);
 					}
@@ -337,7 +337,7 @@ namespace Elrevia.Vcl
 			}
 			finally
 			{
-				Elrevia.Vcl.Units.Classes.ClassRegistry.Unlock();
+				Elrevia.Vcl.Units.Classes.ClassRegistry.ExitLock();
 			}
 		}
 
@@ -351,7 +351,7 @@ namespace Elrevia.Vcl
 		public ClassRef GetClass([System.Runtime.InteropServices.InAttribute()] string AClassName)
 		{
 			ClassRef Result = null;
-			Elrevia.Vcl.Units.Classes.ClassRegistry.Lock();
+			Elrevia.Vcl.Units.Classes.ClassRegistry.EnterLock();
 			try
 			{
 				for (int C = 0; C < matchingGroups.Count; C++)
@@ -367,7 +367,7 @@ namespace Elrevia.Vcl
 			}
 			finally
 			{
-				Elrevia.Vcl.Units.Classes.ClassRegistry.Unlock();
+				Elrevia.Vcl.Units.Classes.ClassRegistry.ExitLock();
 			}
 			return Result;
 		}
@@ -378,7 +378,7 @@ namespace Elrevia.Vcl
 		/// </summary>
 		public void GetClasses(TGetClass Proc)
 		{
-			Elrevia.Vcl.Units.Classes.ClassRegistry.Lock();
+			Elrevia.Vcl.Units.Classes.ClassRegistry.EnterLock();
 			try
 			{
 				for (int C = 0; C < matchingGroups.Count; C++)
@@ -389,7 +389,7 @@ namespace Elrevia.Vcl
 			}
 			finally
 			{
-				Elrevia.Vcl.Units.Classes.ClassRegistry.Unlock();
+				Elrevia.Vcl.Units.Classes.ClassRegistry.ExitLock();
 			}
 		}
 

@@ -714,7 +714,7 @@ namespace Elrevia.Vcl.Units {
                     else if (b.IsSubclassOf(typeof(System.Delegate))) {
                         c = TTypeKind.tkMethod;
                     }
-                    else if (ATypeInfo.Equals(typeof(Elrevia.Vcl.Units.Variant)) || ATypeInfo.Equals(typeof(Elrevia.Vcl.Units.OleVariant))) {
+                    else if (ATypeInfo.Equals(typeof(Elrevia.Vcl.VariantAttribute)) || ATypeInfo.Equals(typeof(Elrevia.Vcl.OleVariantAttribute))) {
                         c = TTypeKind.tkVariant;
                     }
                     else {

@@ -753,16 +753,16 @@ namespace LorlaRel.NDK
             {
                 // Without a managed Graphics, one is made from the canvas handle and released in
                 // finally. FreeObject takes an Object by reference, hence the local.
-                record.Surface = System.Drawing.Graphics.FromHdc(viewer.Canvas.Handle);
+                record.Graphics = System.Drawing.Graphics.FromHdc(viewer.Canvas.Handle);
                 try
                 {
-                    viewer.PaintFull(new System.Windows.Forms.PaintEventArgs(record.Surface, record.Bounds));
+                    viewer.PaintFull(new System.Windows.Forms.PaintEventArgs(record.Graphics, record.Bounds));
                 }
                 finally
                 {
-                    Object surface = record.Surface;
+                    Object surface = record.Graphics;
                     GisDefs.FreeObject(ref surface);
-                    record.Surface = surface as System.Drawing.Graphics;
+                    record.Graphics = surface as System.Drawing.Graphics;
                 }
             }
             else
@@ -817,28 +817,28 @@ namespace LorlaRel.NDK
             }
             if ((extentHeight) == 0)
             {
-                state.Scale = scaleX;
+                state.Value = scaleX;
             }
             else if ((extentWidth) == 0)
             {
-                state.Scale = scaleY;
+                state.Value = scaleY;
             }
             else if ((scaleX) < (scaleY))
             {
-                state.Scale = scaleX;
+                state.Value = scaleX;
             }
             else
             {
-                state.Scale = scaleY;
+                state.Value = scaleY;
             }
-            if (!((state.Scale) <= 0))
+            if (!((state.Value) <= 0))
             {
                 result.XMin = 0;
                 result.YMin = 0;
-                result.XMax = (width / state.Scale);
-                result.YMax = (height / state.Scale);
-                halfSize.X = width / 2.0 / state.Scale;
-                halfSize.Y = height / 2.0 / state.Scale;
+                result.XMax = (width / state.Value);
+                result.YMax = (height / state.Value);
+                halfSize.X = width / 2.0 / state.Value;
+                halfSize.Y = height / 2.0 / state.Value;
                 shift.X = GisDefs.GisCenterPoint(state.Extent).X - halfSize.X;
                 shift.Y = GisDefs.GisCenterPoint(state.Extent).Y - halfSize.Y;
                 result.XMin = result.XMin + shift.X;
@@ -855,8 +855,8 @@ namespace LorlaRel.NDK
         private static TGIS_Point PixelToWorldPoint(ref global::ExtentState.ExtentState2 state, TGIS_Point point)
         {
             TGIS_Point result;
-            result.X = state.Extent.XMin + (point.X / state.Scale);
-            result.Y = state.Extent.YMin + (point.Y / state.Scale);
+            result.X = state.Extent.XMin + (point.X / state.Value);
+            result.Y = state.Extent.YMin + (point.Y / state.Value);
             return result;
         }
         /// <summary>
@@ -867,8 +867,8 @@ namespace LorlaRel.NDK
             TGIS_Extent result;
             result.XMin = 0;
             result.YMin = 0;
-            result.XMax = (width / state.Scale);
-            result.YMax = (height / state.Scale);
+            result.XMax = (width / state.Value);
+            result.YMax = (height / state.Value);
             return result;
         }
         private static Boolean MatchesTag(ref GridRecords.GridExtHolder holder, string tag)
@@ -903,28 +903,28 @@ namespace LorlaRel.NDK
             }
             if ((extentHeight) == 0)
             {
-                record.Scale = scaleX;
+                record.Value = scaleX;
             }
             else if ((extentWidth) == 0)
             {
-                record.Scale = scaleY;
+                record.Value = scaleY;
             }
             else if ((scaleX) < (scaleY))
             {
-                record.Scale = scaleX;
+                record.Value = scaleX;
             }
             else
             {
-                record.Scale = scaleY;
+                record.Value = scaleY;
             }
-            if (!((record.Scale) <= 0))
+            if (!((record.Value) <= 0))
             {
                 result.XMin = 0;
                 result.YMin = 0;
-                result.XMax = (width / record.Scale);
-                result.YMax = (height / record.Scale);
-                halfSize.X = width / 2.0 / record.Scale;
-                halfSize.Y = height / 2.0 / record.Scale;
+                result.XMax = (width / record.Value);
+                result.YMax = (height / record.Value);
+                halfSize.X = width / 2.0 / record.Value;
+                halfSize.Y = height / 2.0 / record.Value;
                 shift.X = GisDefs.GisCenterPoint(record.Extent).X - halfSize.X;
                 shift.Y = GisDefs.GisCenterPoint(record.Extent).Y - halfSize.Y;
                 result.XMin = result.XMin + shift.X;
@@ -941,8 +941,8 @@ namespace LorlaRel.NDK
         private static TGIS_Point PixelToWorldPointAlt(ref ExtentRecords2.ExtentRecord record, TGIS_Point point)
         {
             TGIS_Point result;
-            result.X = record.Extent.XMin + (point.X / record.Scale);
-            result.Y = record.Extent.YMin + (point.Y / record.Scale);
+            result.X = record.Extent.XMin + (point.X / record.Value);
+            result.Y = record.Extent.YMin + (point.Y / record.Value);
             return result;
         }
         private static TGIS_Extent GetWorldExtentAlt(ref ExtentRecords2.ExtentRecord record, Int32 width, Int32 height)
@@ -950,8 +950,8 @@ namespace LorlaRel.NDK
             TGIS_Extent result;
             result.XMin = 0;
             result.YMin = 0;
-            result.XMax = (width / record.Scale);
-            result.YMax = (height / record.Scale);
+            result.XMax = (width / record.Value);
+            result.YMax = (height / record.Value);
             return result;
         }
 

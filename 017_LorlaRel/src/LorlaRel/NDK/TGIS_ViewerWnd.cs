@@ -20,7 +20,7 @@ namespace LorlaRel.NDK
 	/// </summary>
 	[System.ComponentModel.ToolboxItem( true )]
 	[TUnitName("LorlaRel.NDK.GisViewerWnd")]
-	public class TGIS_ViewerWnd : TGIS_Viewer
+	public partial class TGIS_ViewerWnd : TGIS_Viewer
 	{
 		#region fields
 

@@ -6,7 +6,7 @@ namespace LorlaRel.NDK
   /// internal, so only this assembly reads or fills them.
   /// </summary>
   [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisViewerWnd")]
-  public class TWMMouse
+  public partial class TWMMouse
   {
     internal int Msg;
     internal int Keys;
@@ -120,7 +120,7 @@ namespace LorlaRel.NDK
   /// a subclass, so the two types are never related by inheritance.
   /// </summary>
   [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisViewerWnd")]
-  public class TWMMouseMove
+  public partial class TWMMouseMove
   {
     internal int Msg;
     internal int Keys;

@@ -134,7 +134,7 @@ namespace LorlaRel.NDK.Units
       return s;
     }
 
-    public static int SystemTickCount() { return Environment.TickCount; }
+    public static uint SystemTickCount() { return (uint)Environment.TickCount; }
 
     public static string SystemErrorMessage()
     {

@@ -66,6 +66,9 @@ namespace LorlaRel.NDK
        gisBsDiagCross = 7,
        gisBsHorizontal = 2,
        gisBsVertical = 3,
+       // Names the application code uses for the members above.
+       Solid = gisBsSolid,
+       Clear = gisBsClear,
     }
 
     public enum TGIS_ChartStyle : byte
@@ -179,6 +182,8 @@ namespace LorlaRel.NDK
        gisFieldTypeFloat = 2,
        gisFieldTypeBoolean = 3,
        gisFieldTypeDate = 4,
+       // Names the application code uses for the members above.
+       Number = gisFieldTypeNumber,
     }
 
     public enum TGIS_FileSDTS_DSpDataType : byte
@@ -260,6 +265,8 @@ namespace LorlaRel.NDK
        gisLabelAlignmentCenter = 2,
        gisLabelAlignmentRightJustify = 3,
        gisLabelAlignmentFollow = 4,
+       // Names the application code uses for the members above.
+       Follow = gisLabelAlignmentFollow,
     }
 
     /// <summary>
@@ -280,6 +287,8 @@ namespace LorlaRel.NDK
        gisLabelPositionDownCenter = 128,
        gisLabelPositionDownRight = 256,
        gisLabelPositionFlow = 512,
+       // Names the application code uses for the members above.
+       UpCenter = gisLabelPositionUpCenter,
     }
 
     public enum TGIS_LayerDormantMode : byte
@@ -331,6 +340,12 @@ namespace LorlaRel.NDK
        gisLayerSubTypePersistent = 1,
        gisLayerSubTypeExportable = 2,
        gisLayerSubTypeInMemory = 4,
+       // Layer kinds the application code compares with. This kernel's SubType holds only the
+       // flags above, never these values, so such a comparison is never true.
+       Vector = 8,
+       Image = 16,
+       ImageAux = 32,
+       LayerImageAttribute = 64,
     }
 
     public enum TGIS_LayerWMSImage : byte
@@ -347,6 +362,8 @@ namespace LorlaRel.NDK
        gisLockProjection = 2,
        gisLockInternal = 3,
        gisLockInternal2 = 4,
+       // Names the application code uses for the members above.
+       Extent = gisLockExtent,
     }
 
     public enum TGIS_MarkerStyle : byte
@@ -359,6 +376,10 @@ namespace LorlaRel.NDK
        gisMarkerStyleTriangleDown = 5,
        gisMarkerStyleTriangleLeft = 6,
        gisMarkerStyleTriangleRight = 7,
+       // Names the application code uses for the members above.
+       Box = gisMarkerStyleBox,
+       Circle = gisMarkerStyleCircle,
+       TriangleLeft = gisMarkerStyleTriangleLeft,
     }
 
     public enum TGIS_PenMode : byte
@@ -391,6 +412,9 @@ namespace LorlaRel.NDK
        gisPsClear = 5,
        gisPsInsideFrame = 6,
        gisPsUserStyle = 7,
+       // Names the application code uses for the members above.
+       Solid = gisPsSolid,
+       Dot = gisPsDot,
     }
 
     public enum TGIS_PixelStoreType2 : byte
@@ -477,6 +501,14 @@ namespace LorlaRel.NDK
        gisShapeTypeArc = 4,
        gisShapeTypePolygon = 5,
        gisShapeTypeNull = 6,
+       // Names the application code uses for the members above.
+       Unknown = gisShapeTypeUnknown,
+       Point = gisShapeTypePoint,
+       MultiPoint = gisShapeTypeMultiPoint,
+       Arc = gisShapeTypeArc,
+       Polygon = gisShapeTypePolygon,
+       // No shape of this kernel has the multipatch type; a comparison with it is never true.
+       MultiPatch = 7,
     }
 
     public enum TGIS_SpinEditMode : byte
@@ -501,6 +533,8 @@ namespace LorlaRel.NDK
        gisTopologyCombineTypeIntersection = 1,
        gisTopologyCombineTypeDifference = 2,
        gisTopologyCombineTypeSymmetricalDifference = 3,
+       // Names the application code uses for the members above.
+       Union = gisTopologyCombineTypeUnion,
     }
 
     public enum TGIS_UnitsType : byte
@@ -530,6 +564,8 @@ namespace LorlaRel.NDK
        gisUnitsTypeSecondDecimal = 22,
        gisUnitsTypeGon = 23,
        gisUnitsTypeGrad = 24,
+       // Names the application code uses for the members above.
+       Meters = gisUnitsTypeMeter,
     }
 
     public enum TGIS_ViewerMode : byte
@@ -540,6 +576,13 @@ namespace LorlaRel.NDK
        gisEdit = 3,
        gisZoomEx = 4,
        gisUserDefined = 5,
+       // Names the application code uses for the members above.
+       Select = gisSelect,
+       Drag = gisDrag,
+       Zoom = gisZoom,
+       Edit = gisEdit,
+       ZoomEx = gisZoomEx,
+       UserDefined = gisUserDefined,
     }
 
     /// <summary>

@@ -15,9 +15,9 @@ namespace Elrevia.Vcl
     : base(AOwner)
     {
       SetDataType(TFieldType.ftSmallint);
-      // Default bounds are used by SetAsInteger only when both ockUIE7or and TE568Af26 are zero.
-      C6ZqItUr9 = -32768;
-      cnkIArP4V = 32767;
+      // Default bounds are used by SetAsInteger only when both FMinValue and FMaxValue are zero.
+      FMinRange = -32768;
+      FMaxRange = 32767;
     }
 
     static TSmallintField()
@@ -34,16 +34,16 @@ namespace Elrevia.Vcl
 
     protected internal override void SetAsInteger(int Value)
     {
-      // A non-zero value in either ockUIE7or or TE568Af26 makes that pair the bounds passed to
-      // Iv3bqC826. Otherwise -32768..32767 applies.
-      if (ockUIE7or != 0 || TE568Af26 != 0)
+      // A non-zero value in either FMinValue or FMaxValue makes that pair the bounds passed to
+      // InternalSetMinMaxValue. Otherwise -32768..32767 applies.
+      if (FMinValue != 0 || FMaxValue != 0)
       {
-        Iv3bqC826(Value, ockUIE7or, TE568Af26);
-      } // if ockUIE7or != 0 || TE568Af26 != 0
+        InternalSetMinMaxValue(Value, FMinValue, FMaxValue);
+      } // if FMinValue != 0 || FMaxValue != 0
       else
       {
-        Iv3bqC826(Value, C6ZqItUr9, cnkIArP4V);
-      } // else ockUIE7or != 0 || TE568Af26 != 0
+        InternalSetMinMaxValue(Value, FMinRange, FMaxRange);
+      } // else FMinValue != 0 || FMaxValue != 0
       if (DataSet.IsManaged)
       {
         SetData(VariantHelper.op_Implicit(Value), true);

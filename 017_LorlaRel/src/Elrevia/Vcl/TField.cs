@@ -1214,7 +1214,7 @@ namespace Elrevia.Vcl {
     }
 
 
-    public bool GetData(IntPtr Buffer, [DefaultParameterValue(true)] bool NativeFormat)
+    public bool GetData(IntPtr Buffer, [Optional, DefaultParameterValue(true)] bool NativeFormat)
     {
       bool result_ = default(bool);
 
@@ -1239,7 +1239,7 @@ namespace Elrevia.Vcl {
     }
 
 
-    public bool GetData([Variant] out object Buffer, [DefaultParameterValue(true)] bool NativeFormat)
+    public bool GetData([Variant] out object Buffer, [Optional, DefaultParameterValue(true)] bool NativeFormat)
     {
       bool result_ = false;
       Buffer = null;
@@ -1317,7 +1317,7 @@ namespace Elrevia.Vcl {
     }
 
 
-    public void SetData(IntPtr Buffer, [DefaultParameterValue(true)] bool NativeFormat)
+    public void SetData(IntPtr Buffer, [Optional, DefaultParameterValue(true)] bool NativeFormat)
     {
       if (FDataSet == null)
       {
@@ -1339,7 +1339,7 @@ namespace Elrevia.Vcl {
     }
 
 
-    public void SetData([Variant] object Buffer, [DefaultParameterValue(true)] bool NativeFormat)
+    public void SetData([Variant] object Buffer, [Optional, DefaultParameterValue(true)] bool NativeFormat)
     {
       if (FDataSet == null)
       {
@@ -2937,7 +2937,7 @@ namespace Elrevia.Vcl {
   [CLSCompliant(false)]
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.Db")]
   [ComVisible(false)]
-  public class mn : Elrevia.Delphi.ClassRef
+  public partial class mn : Elrevia.Delphi.ClassRef
   {
 
     public static TField.mn FieldClass;

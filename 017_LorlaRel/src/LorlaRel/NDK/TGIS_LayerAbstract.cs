@@ -38,6 +38,8 @@ namespace LorlaRel.NDK
     protected internal TGIS_ReadWriteEvent FOnRead;
     protected internal TGIS_ReadWriteEvent FOnWrite;
     protected internal TGIS_BusyEvent FOnBusy;
+    /// <summary>Set once Dispose has run, so a second call does nothing.</summary>
+    protected internal bool Disposed_;
     private string FName = "";
     private string FCaption;
 

@@ -79,7 +79,6 @@ namespace LorlaRel.NDK
         protected internal TStream fileStream;
         protected internal T_GetLineFunc getLineFunc;
         protected internal TGIS_ParamsList paramsList;
-        protected internal bool Disposed_;
         private TGIS_Units verticalUnits = new TGIS_Units(TGIS_UnitsType.gisUnitsTypeMeter, 0);
 
         public TGIS_LayerPixel()

@@ -81,6 +81,22 @@ namespace LorlaRel.NDK
       IsModified = true;
     }
 
+    /// <summary>Adds a field read from the layer's own file: the layer stays unmodified.</summary>
+    protected internal void AddFieldInternal(string _name, TGIS_FieldType _type, int _width, int _decimal, bool _saved, int _binary)
+    {
+      TGIS_FieldInfo fld = new TGIS_FieldInfo();
+      fld.Name = _name; fld.NewName = _name; fld.ExportName = _name;
+      fld.FieldType = _type;
+      fld.Width = _width; fld.NewWidth = _width;
+      fld.Decimal = _decimal; fld.NewDecimal = _decimal;
+      fld.Saved = _saved;
+      fld.Binary = _binary;
+      Fields.Add(fld);
+    }
+
+    /// <summary>The shape type given to shapes when the layer's source does not tell it.</summary>
+    public TGIS_ShapeType DefaultShapeType { get; set; }
+
     public void DeleteField(string _name)
     {
       int i = FindField(_name);

@@ -113,7 +113,7 @@ namespace LorlaRel.NDK
         /// <summary>Number of bands.</summary>
         public int BandsCount { get { return FBandsCount; } }
         /// <summary>True for a grid (elevation) image.</summary>
-        public bool IsGridImage { get { return FIsGridImage; } }
+        public bool IsGridImage { get { return FIsGridImage; } set { setGridImage(value); } }
         /// <summary>Lowest grid value.</summary>
         public float MinHeight { get { return FMinZ; } }
         /// <summary>Highest grid value.</summary>

@@ -11,7 +11,7 @@ namespace Elrevia.Vcl
 	{
 		[ComVisible(false)]
 		[CLSCompliant(false)]
-		public class mx : dr
+		public class mx : ClassRef
 		{
 			public static mx bwx;
 
@@ -152,7 +152,7 @@ namespace Elrevia.Vcl
 		internal int PutDate([In][Variant] object value)
 		{
 			TDateTime dateTime = Elrevia.Vcl.Units.Variants.VarToDateTime(value);
-			TTimeStamp tTimeStamp = Elrevia.Vcl.Units.SysUtils.DateTimeToTimeStamp(dateTime);
+			Elrevia.Vcl.Units.TTimeStamp tTimeStamp = Elrevia.Vcl.Units.SysUtils.DateTimeToTimeStamp(dateTime);
 			int result = PutConstNode(TFieldType.ftDate, BitConverter.GetBytes(tTimeStamp.Date), 4);
 			return result;
 		}
@@ -249,7 +249,7 @@ namespace Elrevia.Vcl
 			{
 				time = Elrevia.Vcl.Units.Variants.VarToDateTime(value);
 			}
-			TTimeStamp tTimeStamp = Elrevia.Vcl.Units.SysUtils.DateTimeToTimeStamp(time);
+			Elrevia.Vcl.Units.TTimeStamp tTimeStamp = Elrevia.Vcl.Units.SysUtils.DateTimeToTimeStamp(time);
 			int result = PutConstNode(TFieldType.ftTime, BitConverter.GetBytes(tTimeStamp.Time), 4);
 			return result;
 		}
@@ -686,8 +686,8 @@ namespace Elrevia.Vcl
 			TObjectHelper.Free(this);
 		}
 
-		[return: TAliasType(typeof(dr))]
-		public dr ClassType()
+		[return: TAliasType(typeof(ClassRef))]
+		public ClassRef ClassType()
 		{
 			return TObjectHelper.ClassType(this);
 		}
@@ -705,8 +705,8 @@ namespace Elrevia.Vcl
 		}
 
 		[TMethod(4)]
-		[return: TAliasType(typeof(dr))]
-		public static dr ClassParent(mx Self)
+		[return: TAliasType(typeof(ClassRef))]
+		public static ClassRef ClassParent(mx Self)
 		{
 			return TObjectHelper.ClassParent(Self);
 		}
@@ -718,7 +718,7 @@ namespace Elrevia.Vcl
 		}
 
 		[TMethod(4)]
-		public static bool InheritsFrom(mx Self, dr AClass)
+		public static bool InheritsFrom(mx Self, ClassRef AClass)
 		{
 			return TObjectHelper.InheritsFrom(Self, AClass);
 		}

@@ -51,7 +51,7 @@ namespace Elrevia.Vcl
 
 			result = GetData(out valueManaged, true);
 			if (result)
-			  AValue = valueManaged;
+			  AValue = (TSQLTimeStamp)valueManaged;
 		  }
 		  else
 		  {
@@ -250,14 +250,14 @@ namespace Elrevia.Vcl
 			// An unassigned variant is refused with a database error instead of being stored.
 			if (Elrevia.Vcl.Units.Variants.VarIsClear(Value))
 			  Elrevia.Vcl.Units.Db.DatabaseError(Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.DBConsts), TextHelpers.DecodeBase64Unicode("QgBvAHIAbABhAG4AZAAuAFYAYwBsAC4ARABCAEMAbwBuAHMAdABzADoAUwBVAG4AYQBzAHMAaQBnAG4AZQBkAFYAYQByAA==")), null);
-			SetAsSQLTimeStamp(Value);
+			SetAsSQLTimeStamp((TSQLTimeStamp)Value);
         }
 		#endregion Protected Functions
 
 		#region Public Functions
 		[ComVisible(false)]
 		[CLSCompliant(false)]
-		public class SqlTimeStampFieldFactory : TField.FieldClassFactory
+		public class SqlTimeStampFieldFactory : TField.mn
 		{
 			public static TSQLTimeStampField.SqlTimeStampFieldFactory Instance;
 
@@ -271,7 +271,7 @@ namespace Elrevia.Vcl
 			public SqlTimeStampFieldFactory()
 			{
 				FInstanceTypeHandle = typeof(TSQLTimeStampField).TypeHandle;
-				FClassParent = TField.FieldClassFactory.bwf;
+				FClassParent = TField.mn.FieldClass;
 			}
 
 			public override object CreateField(System.ComponentModel.Component AOwner)

@@ -9,6 +9,7 @@
   using Elrevia.Delphi;
   using Elrevia.Vcl;
   using Elrevia.Vcl.Units  ;
+  using Math = System.Math;
   namespace LorlaRel.NDK
   {
     using LorlaRel.NDK;
@@ -406,7 +407,7 @@
 
 		[ComVisible(false)]
 		[CLSCompliant(false)]
-		public  class MetaClass : Elrevia.Delphi.dr {
+		public  class MetaClass : Elrevia.Delphi.ClassRef {
 
 		#region MetaClass
 		/// <summary>

@@ -7,6 +7,7 @@ namespace LorlaRel.NDK
   using System.ComponentModel ;
   using Elrevia.Vcl;
   using Elrevia.Vcl.Units;
+  using Math = System.Math;
   using LorlaRel.NDK.Units;
   using System.Runtime.InteropServices;
 
@@ -693,7 +694,7 @@ namespace LorlaRel.NDK
     #region Nested Classes
       [ComVisible(false)]
       [CLSCompliant(false)]
-      public class yw : Elrevia.Delphi.dr
+      public class yw : Elrevia.Delphi.ClassRef
       {
         public static yw dpm ;
         public yw()

@@ -180,7 +180,7 @@ namespace Elrevia.Vcl.Units
             return _result;
         }
 
-        public static bool Supports([In] [TAliasType(typeof(TClassRef))] TClassRef AClass, [In] [TAliasType(typeof(RuntimeTypeHandle))] RuntimeTypeHandle IID) {
+        public static bool Supports([In] [TAliasType(typeof(ClassRef))] ClassRef AClass, [In] [TAliasType(typeof(RuntimeTypeHandle))] RuntimeTypeHandle IID) {
             bool _result = System.Type.GetTypeFromHandle(IID).IsAssignableFrom(AClass.InstanceType());
             return _result;
         }
@@ -257,9 +257,9 @@ namespace Elrevia.Vcl.Units
                     RegistryKey key;
                     object val;
                     try {
-                        key = Registry.CurrentUser.OpenSubKey(cs.akt(""), false);
+                        key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(cs.akt(""), false);
                         if (key == null)
-                            key = Registry.LocalMachine.OpenSubKey(cs.akt(""), false);
+                            key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cs.akt(""), false);
                         if (key != null) {
                             bool isExe = System.Reflection.Assembly.GetEntryAssembly() == null;
                             string rkPath;

@@ -1,11 +1,11 @@
 using System;
 
 using Elrevia.Delphi.System;
-using Elrevia.Vcl.SysUtils;
-using Elrevia.Vcl.Classes;
-using Elrevia.Vcl.Types;
+using static Elrevia.Vcl.Units.SysUtils;
+using static Elrevia.Vcl.Units.Classes;
+using static Elrevia.Vcl.Units.Types;
 using Elrevia.Vcl.Graphics;
-using Elrevia.Vcl.Variants;
+using static Elrevia.Vcl.Units.Variants;
 using System.Runtime.InteropServices;
 using System.Security;
 using LorlaRel.NDK;

@@ -19,7 +19,8 @@ Partial Public Module modRotinasAcquaNetComum
         Try
             With myProcess
                 With .StartInfo
-                    .FileName = FuncoesComuns.CHR(34) & AcqDirInst & "NetFlowV5.exe" & FuncoesComuns.CHR(34)
+                    ' The file name is not quoted: Mono cannot start a quoted file name.
+                    .FileName = AcqDirInst & "NetFlowV5.exe"
                     ' The output file is the project name minus its last 4 characters, so
                     ' "Rede.mdb" gives "Rede.out".
                     .Arguments = FuncoesComuns.CHR(34) & AcqDirInst & "TesteMls.mls" & FuncoesComuns.CHR(34) & " " & FuncoesComuns.CHR(34) & AcqDirInst & AcqNomePrj.Substring(0, AcqNomePrj.Length - 4) & ".out" & FuncoesComuns.CHR(34) & " " & FuncoesComuns.CHR(34) & AcqDirInst & "ExecErro.xxx" & FuncoesComuns.CHR(34) & " " & FuncoesComuns.CHR(34) & AcqDirInst & "FimCalc.out" & FuncoesComuns.CHR(34)

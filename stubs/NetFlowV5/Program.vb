@@ -194,7 +194,6 @@ Module Program
         ' The links that have a start point, up to the end of the file.
         Do While Pos < Linhas.Length AndAlso Linhas(Pos).Trim() <> ""
             n = Inteiro()
-            AcqDadNLnk(n).AcqNome = n.ToString()
             AcqDadNLnk(n).AcqPtoIni = Inteiro()
             AcqDadNLnk(n).AcqPtoFim = Inteiro()
             AcqDadNLnk(n).AcqCoef = Num() / 100

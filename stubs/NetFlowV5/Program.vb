@@ -231,7 +231,7 @@ Module Program
                 Saida.WriteLine(Estados)
                 If TotLnk > 0 Then
                     Saida.WriteLine("LINKS: VAZMIN VAZMAX VAZOTIMA VAZPERDA CUSTO")
-                    For l = 1 To TotLnk
+                    For Each l In Enumerable.Range(1, TotLnk)
                         Grupo(Saida, l, Ano(Function(m) AcqResNLnk(l, 1, Ini + m)),
                               Function(r) r.AcqVazMin, Function(r) r.AcqVazMax, Function(r) r.AcqVazOtima, Function(r) r.AcqVazPerda, Function(r) r.AcqCusto)
                     Next

@@ -20,6 +20,42 @@ Public Class InputBoxResult
     Public Text As String
 End Class
 
+''' <summary>
+''' Asks for one line of text: a dialog with the prompt, a text box holding the default and OK/Cancel.
+''' The result carries the button pressed and the text as it was left.
+''' </summary>
+Public Class InputBox
+    Public Shared Function Show(ByVal Prompt As String, ByVal Title As String, ByVal DefaultResponse As String) As InputBoxResult
+        Using frm As New System.Windows.Forms.Form, lbl As New System.Windows.Forms.Label, txt As New System.Windows.Forms.TextBox,
+              btnOK As New System.Windows.Forms.Button, btnCancel As New System.Windows.Forms.Button
+            frm.Text = Title
+            frm.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+            frm.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+            frm.MinimizeBox = False
+            frm.MaximizeBox = False
+            frm.ClientSize = New System.Drawing.Size(360, 110)
+            lbl.SetBounds(10, 10, 340, 36)
+            lbl.Text = Prompt
+            txt.SetBounds(10, 48, 340, 20)
+            txt.Text = DefaultResponse
+            btnOK.SetBounds(194, 78, 75, 23)
+            btnOK.Text = "OK"
+            btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
+            btnCancel.SetBounds(275, 78, 75, 23)
+            btnCancel.Text = "Cancel"
+            btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+            frm.Controls.AddRange(New System.Windows.Forms.Control() {lbl, txt, btnOK, btnCancel})
+            frm.AcceptButton = btnOK
+            frm.CancelButton = btnCancel
+
+            Dim Result As New InputBoxResult
+            Result.ReturnCode = frm.ShowDialog()
+            Result.Text = txt.Text
+            Return Result
+        End Using
+    End Function
+End Class
+
 Public Class FuncoesComuns
 
     ''' <summary>
@@ -428,7 +464,7 @@ Public Class FuncoesComuns
     End Function
 
     ''' <summary>
-    ''' Immutable value/text pair. ToString returns the text so list controls display Texto.
+    ''' Value/text pair (both fixed once made). ToString returns the text so list controls display Texto.
     ''' </summary>
     Public Class ParValorTexto
         Private Vlr As Object
@@ -450,6 +486,11 @@ Public Class FuncoesComuns
             Vlr = NovoValor
             Txt = NovoTexto
         End Sub
+
+        ''' <summary>
+        ''' Any value the caller keeps with the pair (013's layer lists keep the layer name).
+        ''' </summary>
+        Public Property Tag As Object
 
         Public Overrides Function ToString() As String
             Return Txt

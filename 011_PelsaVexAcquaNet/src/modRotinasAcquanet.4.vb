@@ -220,7 +220,14 @@ Partial Public Module modRotinasAcquanet
             With tsmnuAcqFerramentas.DropDownItems
                 .Add(tsmnuAcqSimbolos)
                 .Add(tsmnuAcqDesmarca)
+                .Add(tsmnuAcqIdioma)
             End With
+            ' Each language keeps its own name in every language: the Click handler tells them
+            ' apart by these texts.
+            tsmnuAcqIdiomaPrt.Text = "Português"
+            tsmnuAcqIdiomaEng.Text = "English"
+            tsmnuAcqIdiomaEsp.Text = "Español"
+            tsmnuAcqIdioma.DropDownItems.AddRange(New ToolStripItem() {tsmnuAcqIdiomaPrt, tsmnuAcqIdiomaEng, tsmnuAcqIdiomaEsp})
 
             Call AcqAcertaMnuIdioma()
 
@@ -288,6 +295,7 @@ Partial Public Module modRotinasAcquanet
                 tsbtnAcqResul.Enabled = False
                 .Items.Add(tssepAcqSep07)
                 .Items.Add(tsbtnAcqCalc)
+                .Items.Add(tsbtnAcqJson)
                 .Items.Add(tssepAcqSep08)
                 .Items.Add(tsspbtnAcqTrac)
                 With tsspbtnAcqTrac.DropDownItems

@@ -742,4 +742,92 @@ Partial Public Class frmPrincipal
 
     End Sub
 
+    '
+    'ttkclLeg_OrderChange - a ordem dos layers mudou na legenda: o mini mapa acompanha
+    '
+    Private Sub ttkclLeg_OrderChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ttkclLeg.OrderChange
+
+        AcqGisMiniRefresh(ttkvwGis, ttkvwGisMini)
+        ttkvwGisMini.Update()
+
+    End Sub
+
+    '
+    'RetiraLayerDoBanco - retira um layer do banco de dados geográfico (AcqBcoGis.mdb)
+    '
+    Private Sub RetiraLayerDoBanco(ByVal NomeLayer As String, ByVal Pergunta As Boolean)
+
+        ' The AcquaNet layers (AcqNomeLayer 1 to 5) are never removed.
+        For Ind As Integer = 1 To 5
+            If NomeLayer = AcqNomeLayer(Ind) Then
+                MessageBox.Show(TxtIdioma(3), "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Exit Sub
+            End If
+        Next
+
+        If Pergunta AndAlso MessageBox.Show(TxtIdioma(5), "PelsaVex-AcquaNet", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Exit Sub
+
+        Try
+            Dim NomeTabela As String = AcqGetNomesTabLayer(NomeLayer).AcqNomeTable
+
+            Try
+                ttkvwGis.Delete(NomeLayer)
+            Catch
+            End Try
+            Try
+                ttkvwGisMini.Delete(NomeLayer)
+            Catch
+            End Try
+
+            Using cnBco As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" + AcqDirInst + "AcqBcoGis.mdb;Jet OLEDB:Database Password=<DB_PASSWORD>")
+                cnBco.Open()
+                Using cmBco As New OleDbCommand("DELETE FROM Nome_Layer WHERE Nome_Table = ?", cnBco)
+                    cmBco.Parameters.AddWithValue("@Nome_Table", NomeTabela)
+                    cmBco.ExecuteNonQuery()
+                End Using
+            End Using
+
+            ' The layer's file written by AcqGravaTTKLS; its tables are rebuilt when a layer of the
+            ' same name is imported again.
+            If File.Exists(AcqDirInst & NomeTabela & ".ttkls") Then File.Delete(AcqDirInst & NomeTabela & ".ttkls")
+
+            AcqMudouGis = True
+
+        Catch ex As Exception
+
+            MessageBox.Show(TxtIdioma(0) + " RetiraLayerDoBanco." + Environment.NewLine + ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+        End Try
+
+    End Sub
+
+    '
+    'fncCheckForUpdate - avisa se o manifesto publicado (My.Settings.RemoteManifest) traz uma versão mais nova
+    '
+    Private Sub fncCheckForUpdate()
+
+        If Not My.Settings.AutoCheckForUpdate Then Exit Sub
+
+        Try
+            Dim Req As System.Net.WebRequest = System.Net.WebRequest.Create(My.Settings.RemoteManifest)
+            Req.Timeout = 5000
+
+            Dim Manifesto As String
+            Using Resp As System.Net.WebResponse = Req.GetResponse(), Leitor As New StreamReader(Resp.GetResponseStream())
+                Manifesto = Leitor.ReadToEnd()
+            End Using
+
+            ' The version published is the one of the manifest's assemblyIdentity.
+            Dim Versao As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(Manifesto, "<assemblyIdentity[^>]*\sversion=""([0-9.]+)""")
+
+            If Versao.Success AndAlso New Version(Versao.Groups(1).Value) > My.Application.Info.Version Then
+                MessageBox.Show("Há uma nova versão do PelsaVex-AcquaNet (" & Versao.Groups(1).Value & ").", "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
+
+        Catch
+            ' Without the network or the manifest the program starts as it is.
+        End Try
+
+    End Sub
+
 End Class

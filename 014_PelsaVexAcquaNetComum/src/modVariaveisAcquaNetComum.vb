@@ -357,6 +357,11 @@ Module modVariaveisAcquaNetComum
         Marcar = AcqMarca : acqMarcar = AcqMarca : AcqEsqPri = AcqMarca : SelecaoLivre = AcqMarca
         AcqConsulta = AcqFerramentasGis : rio = AcqRio : acqAjustaRio = AcqRio
     End Enum
+    ' The node kinds under the names of 011's right-click dialogs: a node's shape field Tipo holds
+    ' the AcqFlag of the tool that drew it.
+    Public Enum AcqElemento
+        Poco = AcqFlag.AcqPas : Secao = AcqFlag.AcqRes : Demanda = AcqFlag.AcqDem : Irrigacao = AcqFlag.AcqRsl
+    End Enum
 
     'Enumerador para o tipo dos resultados dos pontos
     Public Enum AcqResulPT

@@ -440,6 +440,16 @@ Module modVariaveisAcquaNetComum
     Public Enum enumAcqIntervCalcResumo
         AcqHora = IntervaloCalc.Mes : AcqMinObject = IntervaloCalc.Dia : Acq05Min = IntervaloCalc.Hora
     End Enum
+    ' The same intervals under the names of 012's and 016's data forms.
+    Public Enum AcqTipoIntervalo
+        TI_Mensal = IntervaloCalc.Mes : TI_Diario = IntervaloCalc.Dia : TI_Horario = IntervaloCalc.Hora
+    End Enum
+    Public Enum AcqIntervalo
+        AcqInterv_Mensal = IntervaloCalc.Mes : AcqInterv_Diario = IntervaloCalc.Dia : AcqInterv_Horario = IntervaloCalc.Hora
+    End Enum
+    Public Enum AcqIntervBal
+        Mes = IntervaloCalc.Mes : Dia = IntervaloCalc.Dia : hora = IntervaloCalc.Hora
+    End Enum
     Public Const AcqIntervHoraTrabalho As Integer = IntervaloCalc.Mes
     Public Const AcqIntervDiasTrabalho As Integer = IntervaloCalc.Dia
     Public Const AcqIntervLivre As Integer = IntervaloCalc.Hora
@@ -453,6 +463,14 @@ Module modVariaveisAcquaNetComum
     End Enum
     Public Enum AcqTipPto
         AcqPtoConsumoHid = AcqTipoNo.No : AcqPtoReservotio = AcqTipoNo.Res : AcqPtoDemandaAbast = AcqTipoNo.Dem
+    End Enum
+    ' The element kinds of 012 frmDefDados, as AcqNomeToNumPonto takes them (Link has its own lookup).
+    Public Enum rot
+        Pass = AcqFlag.AcqPas : Resr = AcqFlag.AcqRes : Dema = AcqFlag.AcqDem : Link = AcqFlag.AcqLnk
+    End Enum
+    ' The character sets of AcqObjKeyPress: 1 real numbers, 2 names.
+    Public Enum AcqCaract
+        Num = 1 : Alfa = 2
     End Enum
 
     ' The summary kinds frmResumSC is opened with: the AcqFlag number of the element type.
@@ -468,6 +486,10 @@ Module modVariaveisAcquaNetComum
     ''' </summary>
     Public Enum AcqTipoSimulacao
         AcqSimulEstudo = 0 : TS_SeqCont = AcqSimulEstudo
+    End Enum
+    ' The same under the name of 016 frmDadDem.
+    Public Enum AcqTipoSim
+        [Me] = AcqTipoSimulacao.AcqSimulEstudo
     End Enum
 
     ''' <summary>

@@ -5,4 +5,10 @@ Partial Public Module modRotinasAcquaNetQual
     Private TxtIdioma() As String
 
     '-------------------------------------------------------------------------------
+    'matrizes da hierarquia dos links (AcqHierarquia): M1 ligações lidas (link, nó inicial,
+    'nó final, já ordenado), M2 os links na ordem de cálculo
+    Private M1(,) As Integer
+    Private M2(,) As Integer
+
+    '-------------------------------------------------------------------------------
 End Module

@@ -623,8 +623,16 @@ Public Class frmDadIrr
                 ' gives 0.25.
                 TmpCmd1.ExecuteNonQuery()
 
-                ' Monta e guarda o vetor Pe
+                ' Monta e guarda o vetor Pe: AcqInterpolaPe turns the rainfall of sprPP into
+                ' effective rainfall in place.
                 ReDim Pe(QualDur)
+                With sprPP.Sheets(0)
+                    For iIceD = 0 To .RowCount - 1
+                        For jIceD = 0 To .ColumnCount - 1
+                            If Not .Cells(iIceD, jIceD).Locked Then Pe(jIceD + 1) = CSng(.Cells(iIceD, jIceD).Text)
+                        Next
+                    Next
+                End With
                 AcqInterpolaPe(ETp, Pe, QualDur, 0.0#)
 
                 ' Apaga as informações do ponto
@@ -652,7 +660,7 @@ Public Class frmDadIrr
                             TmpCmd1.Parameters.AddWithValue("@D", sprVmeta.Sheets(0).Cells(iIceD, jIceD).Text)
                             TmpCmd1.Parameters.AddWithValue("@E", sprETo.Sheets(0).Cells(iIceD, jIceD).Text)
                             TmpCmd1.Parameters.AddWithValue("@F", sprPP.Sheets(0).Cells(iIceD, jIceD).Text)
-                            TmpCmd1.Parameters.AddWithValue("@G", Pe(jIceD))
+                            TmpCmd1.Parameters.AddWithValue("@G", Pe(jIceD + 1))
                             ' Asub is always written as 0 here.
                             TmpCmd1.Parameters.AddWithValue("@H", 0)
                             TmpCmd1.ExecuteNonQuery()

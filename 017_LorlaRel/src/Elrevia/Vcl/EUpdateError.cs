@@ -71,7 +71,7 @@ namespace Elrevia.Vcl
     //==============================================================================
     [System.CLSCompliant(false)]
     [System.Runtime.InteropServices.ComVisible(false)]
-    public class EUpdateErrorFactory : Elrevia.Vcl.EDatabaseError.EDatabaseErrorFactory
+    public class EUpdateErrorFactory : Elrevia.Vcl.EDatabaseError.MetaClass
     {
       public static EUpdateErrorFactory Instance;
       //------------------------------------------------------------------------------
@@ -87,7 +87,7 @@ namespace Elrevia.Vcl
         : base()
       {
         FInstanceTypeHandle = typeof(EUpdateError).TypeHandle;
-        FClassParent = Elrevia.Vcl.EDatabaseError.EDatabaseErrorFactory.bhj;
+        FClassParent = Elrevia.Vcl.EDatabaseError.MetaClass.Instance;
       }
 
       //------------------------------------------------------------------------------

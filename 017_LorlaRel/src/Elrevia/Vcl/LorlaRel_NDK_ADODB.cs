@@ -664,8 +664,8 @@ namespace Elrevia.Vcl
         public TADTField(System.ComponentModel.Component AOwner)
             : base(AOwner)
         {
-            // Any change to bzd clears the cached size, so the next GetSize counts again.
-            bzd.OnChange = ResetCachedSize;
+            // Any change to FFields clears the cached size, so the next GetSize counts again.
+            FFields.OnChange = ResetCachedSize;
             // The data type is fixed to ftADT here; CountFields relies on that type to find nested
             // ADT fields.
             SetDataType(TFieldType.ftADT);
@@ -688,7 +688,7 @@ namespace Elrevia.Vcl
             // call. CountFields adds to cachedSize, which only works because it is zero here.
             if (cachedSize == 0)
             {
-                CountFields(bzd, ref cachedSize);
+                CountFields(FFields, ref cachedSize);
             }
             int Result = cachedSize;
             return Result;

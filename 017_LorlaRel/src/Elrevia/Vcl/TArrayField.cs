@@ -27,10 +27,10 @@ namespace Elrevia.Vcl
 		{
 			base.Bind(Binding);
 			// Runs on both binding and unbinding, after the base class, and only for sparse-array
-			// datasets, copying gnITQkokR into bzd.CIlkV3lVi.
+			// datasets, copying FSize into FFields.SparseFields.
 			if (DataSet.SparseArrays)
 			{
-				bzd.CIlkV3lVi = gnITQkokR;
+				FFields.SparseFields = FSize;
 			}
 		}
 
@@ -38,7 +38,7 @@ namespace Elrevia.Vcl
 		{
 			// Throws unless the dataset is closed, which leaves the element count unchanged.
 			CheckInactive();
-			gnITQkokR = Value;
+			FSize = Value;
 		}
 
 		[System.ComponentModel.Browsable(false)]
@@ -57,14 +57,14 @@ namespace Elrevia.Vcl
 
 		[global::System.Runtime.InteropServices.ComVisible(false)]
 		[global::System.CLSCompliant(false)]
-		public class ArrayFieldClass : TObjectField.ObjectFieldClass
+		public class ArrayFieldClass : TObjectField.ou
 		{
 			public static TArrayField.ArrayFieldClass Instance;
 
 			public ArrayFieldClass() : base()
 			{
 				FInstanceTypeHandle = typeof(TArrayField).TypeHandle;
-				FClassParent = TObjectField.ObjectFieldClass.bze;
+				FClassParent = TObjectField.ou.bze;
 			}
 
 			static ArrayFieldClass()

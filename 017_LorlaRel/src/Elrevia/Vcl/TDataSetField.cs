@@ -75,13 +75,13 @@ namespace Elrevia.Vcl
 			if (newDataSet != null)
 			{
 				DataSet.NestedDataSets.Add( newDataSet ) ;
-				bzd = newDataSet.Fields;
+				FFields = newDataSet.Fields;
 			}
 			else
 			{
-				// Passing null sets bzd back to VS260BDKT rather than to a nested Fields
+				// Passing null sets FFields back to FOwnedFields rather than to a nested Fields
 				// collection.
-				bzd = VS260BDKT;
+				FFields = FOwnedFields;
 			}
 			nestedDataSetCache = newDataSet;
 		}
@@ -260,7 +260,7 @@ namespace Elrevia.Vcl
 		#endregion Properties
 
 		[CLSCompliant(false), ComVisible(false)]
-		public class DataSetFieldMetaclass : Elrevia.Vcl.TObjectField.ObjectFieldClass
+		public class DataSetFieldMetaclass : Elrevia.Vcl.TObjectField.ou
 		{
 			public static DataSetFieldMetaclass Instance;
 			
@@ -269,7 +269,7 @@ namespace Elrevia.Vcl
 			)
 			{
 				FInstanceTypeHandle = typeof( Elrevia.Vcl.TDataSetField ).TypeHandle;
-				FClassParent = Elrevia.Vcl.TObjectField.ObjectFieldClass.bze;
+				FClassParent = Elrevia.Vcl.TObjectField.ou.bze;
 			}
 			
 			static DataSetFieldMetaclass() 

@@ -984,7 +984,7 @@ namespace Elrevia.Vcl {
 
         if (FParentField != null && !object.Equals(FParentField.DataSet, ADataSet))
         {
-          FParentField.bzd.Remove(this);
+          FParentField.FFields.Remove(this);
           FParentField = null;
         }
         else if (FDataSet != null)

@@ -90,7 +90,7 @@ namespace Elrevia.Vcl {
             List.AddObject(field.FullName,field);
             TFieldType dataType =field.DataType;
             if (dataType==TFieldType.ftADT || dataType==TFieldType.ftArray) {
-              AddFields(List,((object)field as TObjectField).VS260BDKT);
+              AddFields(List,((object)field as TObjectField).FOwnedFields);
             }
           }
           index++;

@@ -5,15 +5,18 @@ using System.Collections.Generic;
 
 namespace Elrevia.Vcl
 {
-  /// <summary>The cached key/result pairs of a lookup field; a key may be a variant array (several key fields).</summary>
+  /// <summary>
+  /// The cached key/result pairs of a lookup field, held as TLookupListEntry items; a key may be a
+  /// variant array (several key fields).
+  /// </summary>
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.Db")]
   public class TLookupList : Elrevia.Delphi.TObject
   {
-    internal readonly List<KeyValuePair<object, object>> FList = new List<KeyValuePair<object, object>>();
+    internal readonly List<TLookupListEntry> FList = new List<TLookupListEntry>();
 
     public void Add([Variant] object AKey, [Variant] object AValue)
     {
-      FList.Add(new KeyValuePair<object, object>(AKey, AValue));
+      FList.Add(new TLookupListEntry(AKey, AValue));
     }
 
     public void Clear() { FList.Clear(); }
@@ -23,7 +26,7 @@ namespace Elrevia.Vcl
     public object ValueOfKey([Variant] object AKey)
     {
       if (AKey == null || AKey is DBNull) return Elrevia.Vcl.Units.Variants.Null();
-      foreach (KeyValuePair<object, object> P in FList)
+      foreach (TLookupListEntry P in FList)
         if (SameKey(P.Key, AKey)) return P.Value;
       return Elrevia.Vcl.Units.Variants.Null();
     }

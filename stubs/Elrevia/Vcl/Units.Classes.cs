@@ -268,11 +268,11 @@ namespace Elrevia.Vcl.Units
       throw new Elrevia.Vcl.EOleSysError(string.Empty, ErrorCode, 0);
     }
 
-    public static void DispatchInvokeError(int Status, System.Runtime.InteropServices.ComTypes.EXCEPINFO ExcepInfo)
+    public static void DispatchInvokeError(int Status, Elrevia.Vcl.tagEXCEPINFO ExcepInfo)
     {
       if (Status == unchecked((int)0x80020009))
         throw new Elrevia.Vcl.EOleException(ExcepInfo.bstrDescription, ExcepInfo.scode, ExcepInfo.bstrSource,
-          ExcepInfo.bstrHelpFile, ExcepInfo.dwHelpContext);
+          ExcepInfo.bstrHelpFile, (int)ExcepInfo.dwHelpContext);
       OleError(Status);
     }
   }

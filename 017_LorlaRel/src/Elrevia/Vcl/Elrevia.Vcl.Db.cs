@@ -275,6 +275,10 @@ namespace Elrevia.Vcl {
 			add {
 				set_OnMasterChange(value);
 			}
+			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
+			remove {
+				if (masterChangeHandler == value) set_OnMasterChange(null);
+			}
 		}
 		
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
@@ -294,6 +298,10 @@ namespace Elrevia.Vcl {
 			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
 			add {
 				set_OnMasterDisable(value);
+			}
+			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
+			remove {
+				if (masterDisableHandler == value) set_OnMasterDisable(null);
 			}
 		}
 		

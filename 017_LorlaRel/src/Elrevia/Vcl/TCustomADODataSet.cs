@@ -110,8 +110,8 @@ namespace Elrevia.Vcl
 			CommandType = TCommandType.cmdText;
 			NestedDataSetClass = TADODataSet.ka.bkj;
 			masterLink = new TMasterDataLink(this);
-			MasterDataLink.OnMasterChange = MasterChanged;
-			MasterDataLink.OnMasterDisable = MasterDisabled;
+			MasterDataLink.OnMasterChange += MasterChanged;
+			MasterDataLink.OnMasterDisable += MasterDisabled;
 			EnableBCD = true;
 		}
 

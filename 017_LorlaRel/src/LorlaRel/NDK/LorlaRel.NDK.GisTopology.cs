@@ -120,7 +120,7 @@ private static void FreePendingLists(
 {
   for (int c = (b.Chains).Count - 1; c >= 0 ;c--){
       b.CurrentChain = (b.Chains[c]) as Elrevia.Vcl.TList ;
-      b.FreeChain(b.CurrentChain);
+      b.FreeEdgeList(b.CurrentChain);
     } b.Chains.Free();
 }
 

@@ -236,7 +236,8 @@ namespace LorlaRel.NDK
       if (currScope.Shape != null && !string.IsNullOrEmpty(currScope.DE9IM) && currScope.Shape != _shape)
       {
         TGIS_Topology topo = new TGIS_Topology();
-        try { return topo.Relate(_shape, currScope.Shape, currScope.DE9IM); }
+        // The scope's shape is the first of the relation: "T*****FF*" finds the shapes it contains.
+        try { return topo.Relate(currScope.Shape, _shape, currScope.DE9IM); }
         finally { topo.Dispose(); }
       }
       return true;

@@ -139,7 +139,7 @@ namespace LorlaRel.NDK
             for (int i = Chains.Count - 1; i >= 0; i--)
             {
                 CurrentChain = Chains[i] as Elrevia.Vcl.TList;
-                FreeChain(CurrentChain);
+                FreeEdgeList(CurrentChain);
             }
             Chains.Free();
             (Overlap as Gis.Topology.PolygonTopology).Clear();

@@ -400,7 +400,7 @@ namespace LorlaRel.NDK
         for (  i = Chains.Count - 1; i >= 0; i-- )
         {
             CurrentChain = Chains[ i ] as Elrevia.Vcl.TList;
-            FreeChain(CurrentChain);
+            FreeEdgeList(CurrentChain);
         }
         Chains.Free();
         (Overlap as PolygonTopology).Clear();

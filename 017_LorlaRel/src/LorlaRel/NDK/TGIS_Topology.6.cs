@@ -418,12 +418,12 @@ namespace LorlaRel.NDK
         /// </summary>
         static private void ReleasePendingLists([In] TGIS_Topology topology)
         {
-            // Every chain is passed to thho96WAW, last first, before the Chains list itself is
+            // Every chain is passed to FreeEdgeList, last first, before the Chains list itself is
             // freed.
             for (int i = topology.Chains.Count - 1; i >= 0; i--)
             {
                 topology.CurrentChain = topology.Chains[i] as TList ;
-                topology.thho96WAW(topology.CurrentChain) ;
+                topology.FreeEdgeList(topology.CurrentChain) ;
             }
             topology.Chains.Free() ;
         }

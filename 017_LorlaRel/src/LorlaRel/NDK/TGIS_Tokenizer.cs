@@ -9,7 +9,7 @@ namespace LorlaRel.NDK
     /// <summary>
     ///   Embedded Tokenizer.
     /// </summary>
-    public class TGIS_Tokenizer : IDisposable
+    public partial class TGIS_Tokenizer : IDisposable
     {
         internal TStrings results ;
         internal String   doubledQuote;

@@ -29,6 +29,12 @@ namespace LorlaRel.NDK.Units
         public static string a23 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a23"); } }
         public static string a78 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a78"); } }
     }
+
+    /// <summary>The hidden strings of the Gm layer, read through the alias 'cs' in LorlaRel.NDK.GisLayerSqlGm.2.cs.</summary>
+    public sealed partial class GisLayerSqlGm
+    {
+        public static string akt(string encoded) { throw Elrevia.Delphi.cs.Missing("GisLayerSqlGm.akt"); }
+    }
 }
 
 namespace LorlaRel.NDK

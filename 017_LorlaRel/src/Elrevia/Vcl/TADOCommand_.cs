@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 using Properties = LorlaRel.Sys.Adox.Properties;
 using System;
 using System.ComponentModel;

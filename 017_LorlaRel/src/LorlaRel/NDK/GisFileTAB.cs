@@ -764,20 +764,20 @@ catch (System.Exception ex) {
 		}
 		[System.Runtime.InteropServices.ComVisible(false)]
 		[System.CLSCompliant(false)]
-		public class TGIS_FileTAB_IDClass : TGIS_BufferedFileStream.yn
+		public class TGIS_FileTAB_IDClass : TGIS_BufferedFileStream.BufferedFileStreamFactory
 		{
 			public static TGIS_FileTAB_ID.TGIS_FileTAB_IDClass Instance;
 			public TGIS_FileTAB_IDClass()
 			{
 				FInstanceTypeHandle = typeof(TGIS_FileTAB_ID).TypeHandle;
-				FClassParent = TGIS_BufferedFileStream.yn.dks;
+				FClassParent = TGIS_BufferedFileStream.BufferedFileStreamFactory.Instance13;
 			}
 			static TGIS_FileTAB_IDClass()
 			{
 				Instance = new TGIS_FileTAB_ID.TGIS_FileTAB_IDClass();
 				System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(TGIS_FileTAB_ID).TypeHandle);
 			}
-			public override object akz([In] string _path,[In] bool _write)
+			public virtual object akz([In] string _path,[In] bool _write)
 			{
 				object result;
 				result = new TGIS_FileTAB_ID(_path,_write);

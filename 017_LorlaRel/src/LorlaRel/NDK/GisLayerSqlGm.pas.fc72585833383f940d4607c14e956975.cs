@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 using Elrevia.Vcl;
 using System.Runtime.InteropServices;
 using LorlaRel.NDK;

@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 using System;
 
 namespace LorlaRel.NDK

@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 namespace LorlaRel.NDK
 {
   using System ;
@@ -1574,11 +1575,11 @@ Elrevia.Delphi.Units.System.bdn(
   #pragma warning disable 1591
   [global::System.Runtime.InteropServices.ComVisible(false)]
   [global::System.CLSCompliant(false)]
-  public class zx:TGIS_BufferedFileStream.yn {
+  public class zx:TGIS_BufferedFileStream.BufferedFileStreamFactory {
     #region constructor
     public zx():base() {
       FInstanceTypeHandle = typeof(TGIS_FileDBF).TypeHandle;
-      FClassParent = TGIS_BufferedFileStream.yn.dks;
+      FClassParent = TGIS_BufferedFileStream.BufferedFileStreamFactory.Instance13;
     }
     #endregion
 

@@ -124,7 +124,7 @@ namespace LorlaRel.NDK
         
         [CLSCompliant(false), 
         ComVisible(false)]
-        public new class yi : TGIS_ThreadClass.ahh
+        public new class yi : TGIS_ThreadClass.MetaClass
         {
             #region Static
 
@@ -145,7 +145,7 @@ namespace LorlaRel.NDK
             public   yi()
             {
                 FInstanceTypeHandle = typeof(TGIS_AliasList).TypeHandle;
-                FClassParent = TGIS_ThreadClass.ahh.eog;
+                FClassParent = TGIS_ThreadClass.MetaClass.Instance;
             }
 
             #endregion

@@ -96,8 +96,8 @@ namespace LorlaRel.NDK {
       )0)] [In] int
       _subformat , [DefaultParameterValue ((int
       )300)] [In] int
-      _dpi , [DefaultParameterValue ((LorlaRel.NDK.TGIS_FilePixel.zz
-      )0)] [In] LorlaRel.NDK.TGIS_FilePixel.zz
+      _dpi , [DefaultParameterValue ((LorlaRel.NDK.TGIS_FilePixel.TOverloadTag
+      )0)] [In] LorlaRel.NDK.TGIS_FilePixel.TOverloadTag
       
        _format
     ) : base (_path  , _ext  , _width  , _height  , _compression  , _subformat  , _dpi  , 0)
@@ -186,15 +186,15 @@ namespace LorlaRel.NDK {
 
     [System.Runtime.InteropServices.ComVisible(false)]
     [System.CLSCompliant (false) ]
-    public class PngDescriptor : TGIS_FilePixel.aaa {
+    public class PngDescriptor : TGIS_FilePixel.MetaClass {
 
       public static PngDescriptor Instance = new PngDescriptor ();
 
       public PngDescriptor () {
-        FInstanceTypeHandle = typeof (LorlaRel.NDK.TGIS_FilePNG).TypeHandle; FClassParent = LorlaRel.NDK.TGIS_FilePixel.aaa.dsa;
+        FInstanceTypeHandle = typeof (LorlaRel.NDK.TGIS_FilePNG).TypeHandle; FClassParent = LorlaRel.NDK.TGIS_FilePixel.MetaClass.Instance;
       }
       
-      public override object dri (string
+      public override object CreateForWrite (string
       _path, LorlaRel.NDK.TGIS_Extent
       _ext, int
       _width, int
@@ -204,15 +204,15 @@ namespace LorlaRel.NDK {
       )0)] [In] int
       _subformat, [DefaultParameterValue ((int
       )300)] [In] int
-      _dpi, [DefaultParameterValue ((LorlaRel.NDK.TGIS_FilePixel.zz
-      )0)] [In] LorlaRel.NDK.TGIS_FilePixel.zz
+      _dpi, [DefaultParameterValue ((LorlaRel.NDK.TGIS_FilePixel.TOverloadTag
+      )0)] [In] LorlaRel.NDK.TGIS_FilePixel.TOverloadTag
       
        _format) {
         object result = new TGIS_FilePNG (_path , _ext , _width , _height , _compression , _subformat , _dpi , _format);
         return result ;
       }
       
-      public override object akz (
+      public override object Create (
       )
       {
         object result = new TGIS_FilePNG() ;

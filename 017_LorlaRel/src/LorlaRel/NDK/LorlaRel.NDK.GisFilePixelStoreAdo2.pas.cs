@@ -290,8 +290,8 @@ namespace LorlaRel.NDK {
       )0)] [In] int
       _subformat, [DefaultParameterValue ((int
       )300)] [In] int
-      _dpi, [DefaultParameterValue ((LorlaRel.NDK.TGIS_FilePixel.zz
-      )0)] [In] LorlaRel.NDK.TGIS_FilePixel.zz
+      _dpi, [DefaultParameterValue ((LorlaRel.NDK.TGIS_FilePixel.TOverloadTag
+      )0)] [In] LorlaRel.NDK.TGIS_FilePixel.TOverloadTag
       
        _format) {
         object result = new TGIS_FilePixelStoreAdo2 (_path , _ext , _width , _height , _compression , _subformat , _dpi , _format);

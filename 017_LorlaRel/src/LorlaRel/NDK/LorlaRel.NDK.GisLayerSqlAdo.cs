@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 using System;
 using System.Runtime.InteropServices;
 using LorlaRel.NDK.Units;

@@ -19,7 +19,7 @@ public class TGIS_ProjectionList :
     internal Elrevia.Vcl.TStringList projectionIndex ;
     [System.CLSCompliant(false)]
     [System.Runtime.InteropServices.ComVisible(false)]
-    public class ProjectionListFactory : TGIS_ThreadClass.ThreadClassInfo 
+    public class ProjectionListFactory : TGIS_ThreadClass.MetaClass 
     {
         public static TGIS_ProjectionList.ProjectionListFactory Instance;
         public virtual object CreateList(  ) 
@@ -30,7 +30,7 @@ public class TGIS_ProjectionList :
         public ProjectionListFactory(  ) 
         {
             FInstanceTypeHandle = typeof( TGIS_ProjectionList ).TypeHandle;
-            FClassParent = TGIS_ThreadClass.ThreadClassInfo.eog;
+            FClassParent = TGIS_ThreadClass.MetaClass.Instance;
         }
         static ProjectionListFactory(  ) 
         {

@@ -25,7 +25,7 @@ namespace LorlaRel.NDK
 		/* BEGIN - custom code TGIS_FileSDTS_TVP */
 		[ System.CLSCompliant( false ), 
 		  System.Runtime.InteropServices.ComVisible( false ) ] 
-		public class aai : LorlaRel.NDK.TGIS_FileSDTS.aaf
+		public class aai : LorlaRel.NDK.TGIS_FileSDTS.FileSDTSClassRef
 		{
 		    public static LorlaRel.NDK.TGIS_FileSDTS_TVP.aai dti = 
 		        new LorlaRel.NDK.TGIS_FileSDTS_TVP.aai();
@@ -33,7 +33,7 @@ namespace LorlaRel.NDK
 		    public aai() : base()
 		    {
 		        FInstanceTypeHandle = typeof( LorlaRel.NDK.TGIS_FileSDTS_TVP ).TypeHandle;
-		        FClassParent        = LorlaRel.NDK.TGIS_FileSDTS.aaf.dso;
+		        FClassParent        = LorlaRel.NDK.TGIS_FileSDTS.FileSDTSClassRef.Instance;
 		    }
 		    
 		    // Static constructor.

@@ -278,7 +278,7 @@ namespace LorlaRel.NDK
 		/* BEGIN - custom code TGIS_FileSHP */
 		[ System.CLSCompliant( false ), 
 		  System.Runtime.InteropServices.ComVisible( false ) ] 
-		public class aaj : LorlaRel.NDK.TGIS_FileSHPInternal.aak
+		public class aaj : LorlaRel.NDK.TGIS_FileSHPInternal.ShpFileFactory
 		{
 		    public static LorlaRel.NDK.TGIS_FileSHP.aaj dtk = 
 		        new LorlaRel.NDK.TGIS_FileSHP.aaj();
@@ -286,7 +286,7 @@ namespace LorlaRel.NDK
 		    public aaj() : base()
 		    {
 		        FInstanceTypeHandle = typeof( LorlaRel.NDK.TGIS_FileSHP ).TypeHandle;
-		        FClassParent        = LorlaRel.NDK.TGIS_FileSHPInternal.aak.dtm;
+		        FClassParent        = LorlaRel.NDK.TGIS_FileSHPInternal.ShpFileFactory.ShpFactoryInstance;
 		    }
 		    
 		    // Static constructor.
@@ -298,7 +298,7 @@ namespace LorlaRel.NDK
 		    /// <summary>
 		    /// Creates the file object with the same arguments as the public constructor.
 		    /// </summary>
-		    public override Object akz
+		    public override Object OpenStream
 		    (
 		         [ System.Runtime.InteropServices.In ] String _path,
 		         [ System.Runtime.InteropServices.In ] bool _write,

@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 namespace LorlaRel.NDK {
 
 	#region TGIS_DbAbstract

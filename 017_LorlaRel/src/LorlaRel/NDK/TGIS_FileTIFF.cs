@@ -101,9 +101,9 @@ namespace LorlaRel.NDK
 		/// <param name="_mode"> (unused)
 		/// </param>
 		[Elrevia.Delphi.TIdentifier("CreateForWrite")]
-		public unsafe TGIS_FileTIFF([System.Runtime.InteropServices.In]string _path, [System.Runtime.InteropServices.In]TGIS_Extent _ext, [System.Runtime.InteropServices.In]int _width, [System.Runtime.InteropServices.In]int _height, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(90)]int _compression, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(0)]int _subformat, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(300)]int _dpi, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(TGIS_FilePixel.WriteMode.Default)]TGIS_FilePixel.WriteMode _mode)
+		public unsafe TGIS_FileTIFF([System.Runtime.InteropServices.In]string _path, [System.Runtime.InteropServices.In]TGIS_Extent _ext, [System.Runtime.InteropServices.In]int _width, [System.Runtime.InteropServices.In]int _height, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(90)]int _compression, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(0)]int _subformat, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(300)]int _dpi, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(TGIS_FilePixel.TOverloadTag.Default)]TGIS_FilePixel.TOverloadTag _mode)
 			: 
-			base(_path, _ext, _width, _height, _compression, _subformat, _dpi, TGIS_FilePixel.WriteMode.Default)
+			base(_path, _ext, _width, _height, _compression, _subformat, _dpi, TGIS_FilePixel.TOverloadTag.Default)
 		{
 			this.Compression = this.subFormat.Compression;
 			this.HasTags = true;
@@ -1290,14 +1290,14 @@ namespace LorlaRel.NDK
 		[System.Runtime.InteropServices.ComVisible(false)]
 		[System.CLSCompliant(false)]
 		public class TiffFactory 
-			: TGIS_FilePixel.PixelFactory
+			: TGIS_FilePixel.MetaClass
 		{
 			public static TGIS_FileTIFF.TiffFactory Instance;
 
 			public TiffFactory()
 			{
 				this.FInstanceTypeHandle = typeof(TGIS_FileTIFF).TypeHandle;
-				this.FClassParent = TGIS_FilePixel.PixelFactory.Instance;
+				this.FClassParent = TGIS_FilePixel.MetaClass.Instance;
 			}
 
 			static TiffFactory()
@@ -1306,13 +1306,13 @@ namespace LorlaRel.NDK
 				System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(TGIS_FileTIFF).TypeHandle);
 			}
 
-			public override object Create([System.Runtime.InteropServices.In]string _path, [System.Runtime.InteropServices.In]TGIS_Extent _ext, [System.Runtime.InteropServices.In]int _width, [System.Runtime.InteropServices.In]int _height, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(90)]int _compression, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(0)]int _subformat, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(300)]int _dpi, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(TGIS_FilePixel.WriteMode.Default)]TGIS_FilePixel.WriteMode _mode)
+			public override object CreateForWrite([System.Runtime.InteropServices.In]string _path, [System.Runtime.InteropServices.In]TGIS_Extent _ext, [System.Runtime.InteropServices.In]int _width, [System.Runtime.InteropServices.In]int _height, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(90)]int _compression, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(0)]int _subformat, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(300)]int _dpi, [System.Runtime.InteropServices.In][System.Runtime.InteropServices.DefaultParameterValueAttribute(TGIS_FilePixel.TOverloadTag.Default)]TGIS_FilePixel.TOverloadTag _mode)
 			{
 				object result = new TGIS_FileTIFF(_path, _ext, _width, _height, _compression, _subformat, _dpi, _mode);
 				return result;
 			}
 
-			public override object CreateEmpty()
+			public override object Create()
 			{
 				object result = new TGIS_FileTIFF();
 				return result;

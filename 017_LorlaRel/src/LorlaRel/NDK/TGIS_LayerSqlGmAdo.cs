@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 #pragma warning disable 1591
 
 using System;

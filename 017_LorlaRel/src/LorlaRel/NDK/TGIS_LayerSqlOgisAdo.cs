@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 namespace LorlaRel.NDK {
     using System.Runtime.InteropServices;
     using Elrevia.Vcl;

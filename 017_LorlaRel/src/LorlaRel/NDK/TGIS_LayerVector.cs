@@ -21,7 +21,7 @@ namespace LorlaRel.NDK
   ///   FindFirst/FindNext) walks the shapes of a scope: an extent, a shape and a DE-9IM relation.
   /// </summary>
   [TUnitName("LorlaRel.NDK.GisLayerVector")]
-  public class TGIS_LayerVector : TGIS_LayerAbstract
+  public partial class TGIS_LayerVector : TGIS_LayerAbstract
   {
     public readonly List<TGIS_Shape> Items = new List<TGIS_Shape>();
     public readonly List<TGIS_FieldInfo> Fields = new List<TGIS_FieldInfo>();

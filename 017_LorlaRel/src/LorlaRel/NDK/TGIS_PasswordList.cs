@@ -19,7 +19,7 @@ namespace LorlaRel.NDK
         [System.Runtime.InteropServices.ComVisible(false)]
         [CLSCompliant(false)]
         public new class PasswordListClassInfo
-        : TGIS_ThreadClass.ThreadClassInfo
+        : TGIS_ThreadClass.MetaClass
         {
             /// <summary>Self instance.</summary>
             public static new TGIS_PasswordList.PasswordListClassInfo PasswordListInstance ;
@@ -33,7 +33,7 @@ namespace LorlaRel.NDK
             )
             {
                 FInstanceTypeHandle = typeof( TGIS_PasswordList ).TypeHandle ;
-                FClassParent = TGIS_ThreadClass.ThreadClassInfo.ThreadClassInstance ;
+                FClassParent = TGIS_ThreadClass.MetaClass.Instance ;
             }
             #endregion
 

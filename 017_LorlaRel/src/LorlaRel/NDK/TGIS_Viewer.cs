@@ -126,13 +126,13 @@ namespace LorlaRel.NDK
                     }
                     fExtent = FitExtentToClient(fExtent, wdth, hgt);
                     if (MatchesCaption(ref ext, TextHelpers.DecodeBase64Unicode("LgBiAG0AcAA=")))
-                        ExportFile = new TGIS_FileBMP(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.PixelOptions));
+                        ExportFile = new TGIS_FileBMP(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.TOverloadTag));
                     else if (MatchesCaption(ref ext, TextHelpers.DecodeBase64Unicode("")))
-                        ExportFile = new TGIS_FileTIFF(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.PixelOptions));
+                        ExportFile = new TGIS_FileTIFF(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.TOverloadTag));
                     else if (MatchesCaption(ref ext, TextHelpers.DecodeBase64Unicode("")))
-                        ExportFile = new TGIS_FilePNG(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.PixelOptions));
+                        ExportFile = new TGIS_FilePNG(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.TOverloadTag));
                     else if (MatchesCaption(ref ext, TextHelpers.DecodeBase64Unicode("")))
-                        ExportFile = new TGIS_FileJPEG(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.PixelOptions));
+                        ExportFile = new TGIS_FileJPEG(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.TOverloadTag));
                     else
                     {
                         TGIS_FilePixelStoreAbstract2 store = new TGIS_FilePixelStoreAdo2();
@@ -140,7 +140,7 @@ namespace LorlaRel.NDK
                         {
                             if (store.Prerecognize(_path))
                             {
-                                ExportFile = new TGIS_FilePixelStoreAdo2(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.PixelOptions));
+                                ExportFile = new TGIS_FilePixelStoreAdo2(_path, fExtent, wdth, hgt, _compression, _subformat, _dpi, default(TGIS_FilePixel.TOverloadTag));
                             }
                         }
                         finally
@@ -258,7 +258,7 @@ namespace LorlaRel.NDK
                 {
                     if (store.Prerecognize(_path))
                     {
-                        file = new TGIS_FilePixelStoreAdo2(_path, ext, wdth, hgt, _compression, _subformat, 300, default(TGIS_FilePixel.PixelOptions));
+                        file = new TGIS_FilePixelStoreAdo2(_path, ext, wdth, hgt, _compression, _subformat, 300, default(TGIS_FilePixel.TOverloadTag));
                     }
                 }
                 finally

@@ -5,7 +5,7 @@ using Elrevia.Vcl.Units;
 using LorlaRel.NDK;
 namespace LorlaRel.NDK.Units
 {
-    public sealed class GisLayerSqlGm
+    public sealed partial class GisLayerSqlGm
     {
         static GisLayerSqlGm()
         {

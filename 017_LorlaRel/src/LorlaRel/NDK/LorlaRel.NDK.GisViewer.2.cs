@@ -184,7 +184,8 @@ namespace LorlaRel.NDK
         [Browsable(false)]
         public TGIS_IniProject ProjectFile {
           get {
-            return projectFile ;
+            // SaveProjectAs writes through the project file it sets as the override.
+            return ProjectFileOverride ?? projectFile ;
           }
         }
         /// <summary>

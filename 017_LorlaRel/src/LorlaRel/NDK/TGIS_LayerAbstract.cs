@@ -29,7 +29,7 @@ namespace LorlaRel.NDK
   ///   projection between the layer's own coordinates and the viewer's.
   /// </summary>
   [TUnitName("LorlaRel.NDK.GisLayer")]
-  public class TGIS_LayerAbstract : TGIS_BaseObject
+  public partial class TGIS_LayerAbstract : TGIS_BaseObject
   {
     protected internal TGIS_LayerSubType FSubType;
     protected internal string FFileInfo = "";

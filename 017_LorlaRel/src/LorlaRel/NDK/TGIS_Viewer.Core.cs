@@ -243,10 +243,22 @@ namespace LorlaRel.NDK
     {
       Close();
       TGIS_LayerAbstract la = TGIS_Utils.GisCreateLayer(GisDefs.GetFileName(_path), _path);
-      if (la == null)
-        throw new EGIS_Exception(GisResource.GIS_RS_ERR_FILEEXTENSION, _path, 0);
       projectName = _path;
-      Add(la);
+      if (la != null)
+        Add(la);
+      else
+      {
+        // Not a layer's file: a project listing the layers.
+        TGIS_IniProject project = System.IO.File.Exists(_path) ? new TGIS_IniProject(null, _path) : null;
+        if (project == null || project.ReadProject(this) == 0)
+        {
+          projectName = "";
+          throw new EGIS_Exception(GisResource.GIS_RS_ERR_FILEEXTENSION, _path, 0);
+        }
+        projectFile = project;
+        ProjectPath = _path;
+        IsModified = false;
+      }
       FullExtent();
     }
 
@@ -264,6 +276,8 @@ namespace LorlaRel.NDK
       centerPtg = new TGIS_Point();
       projectName = "";
       projectFile = null;
+      ProjectFileOverride = null;
+      ProjectPath = "";
       IsModified = false;
       Invalidate();
     }

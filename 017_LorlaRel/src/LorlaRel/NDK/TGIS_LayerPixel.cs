@@ -24,7 +24,7 @@ namespace LorlaRel.NDK
     ///   A descendant opens its file in one of the opening hooks, which Open calls in turn.
     /// </summary>
     [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisLayerPixel")]
-    public class TGIS_LayerPixel : TGIS_LayerAbstract, IDisposable
+    public partial class TGIS_LayerPixel : TGIS_LayerAbstract, IDisposable
     {
         [CLSCompliant(false), ComVisible(false)]
         public class PixelLayerFactoryBase : TGIS_LayerAbstract.MetaClass

@@ -5,7 +5,7 @@ using Elrevia.Vcl.Units;
 using LorlaRel.NDK;
 namespace LorlaRel.NDK.Units
 {
-    public sealed class GisLayerSqlPgdb
+    public sealed partial class GisLayerSqlPgdb
     {
         static GisLayerSqlPgdb()
         {

@@ -8,7 +8,7 @@ namespace LorlaRel.NDK
 	/// Class holds information about one CADRG frame
 	/// </summary>
 	[global::Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisFileCADRG")]
-	public class TGIS_FileCADRG_SimpleFrame 
+	public class TGIS_FileCADRG_SimpleFrame : Elrevia.Delphi.TObject
 	{
 		/// <summary>
 		/// Static constructor runs before the first static-member access or instance creation, so

@@ -1,3 +1,4 @@
+using AnsiChar = Elrevia.Delphi.AnsiChar;
 namespace LorlaRel.NDK
 {
     [System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Auto)]
@@ -51,19 +52,19 @@ namespace LorlaRel.NDK
                     }
                     else
                     {
-                        if (((_fields[i].DataType == 'I') ||
-                             (((_fields[i].DataType >= 'R') &&
-                               (_fields[i].DataType <= 'S')))
+                        if (((_fields[i].DataType == (AnsiChar)'I') ||
+                             (((_fields[i].DataType >= (AnsiChar)'R') &&
+                               (_fields[i].DataType <= (AnsiChar)'S')))
                             ) &&
                             (Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value) == "")
                            )
                             continue;
-                        if (_fields[i].DataType == 'A')
+                        if (_fields[i].DataType == (AnsiChar)'A')
                             _fields[i].Value = Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value);
                     }
                     switch (_fields[i].DataType)
                     {
-                        case 'A':
+                        case (AnsiChar)'A':
                             if (TextHelpers.DecodeBase64Unicode("TQBPAEQATgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sMODN = _fields[i].Value;
                             else
@@ -85,7 +86,7 @@ namespace LorlaRel.NDK
                             if (TextHelpers.DecodeBase64Unicode("SQBOAFQAUgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sINTR = _fields[i].Value;
                             break;
-                        case 'I':
+                        case (AnsiChar)'I':
                             try
                             {
                                 if (TextHelpers.DecodeBase64Unicode("UgBDAEkARAA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
@@ -167,23 +168,23 @@ namespace LorlaRel.NDK
                     }
                     else
                     {
-                        if (((_fields[i].DataType == 'I') ||
-                             (((_fields[i].DataType >= 'R') &&
-                               (_fields[i].DataType <= 'S')))
+                        if (((_fields[i].DataType == (AnsiChar)'I') ||
+                             (((_fields[i].DataType >= (AnsiChar)'R') &&
+                               (_fields[i].DataType <= (AnsiChar)'S')))
                             ) &&
                             (Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value) == "")
                            )
                             continue;
-                        if (_fields[i].DataType == 'A')
+                        if (_fields[i].DataType == (AnsiChar)'A')
                             _fields[i].Value = Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value);
                     }
                     switch (_fields[i].DataType)
                     {
-                        case 'A':
+                        case (AnsiChar)'A':
                             if (TextHelpers.DecodeBase64Unicode("RABJAE4AUgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sDINR = _fields[i].Value;
                             break;
-                        case 'I':
+                        case (AnsiChar)'I':
                             try
                             {
                                 if (TextHelpers.DecodeBase64Unicode("RABFAFgAVAA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
@@ -252,26 +253,26 @@ namespace LorlaRel.NDK
                     }
                     else
                     {
-                        if (((_fields[i].DataType == 'I') ||
-                             (((_fields[i].DataType >= 'R') &&
-                               (_fields[i].DataType <= 'S')))
+                        if (((_fields[i].DataType == (AnsiChar)'I') ||
+                             (((_fields[i].DataType >= (AnsiChar)'R') &&
+                               (_fields[i].DataType <= (AnsiChar)'S')))
                             ) &&
                             (Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value) == "")
                            )
                             continue;
-                        if (_fields[i].DataType == 'A')
+                        if (_fields[i].DataType == (AnsiChar)'A')
                             _fields[i].Value = Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value);
                     }
                     switch (_fields[i].DataType)
                     {
-                        case 'A':
+                        case (AnsiChar)'A':
                             if (TextHelpers.DecodeBase64Unicode("TQBPAEQATgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sMODN = _fields[i].Value;
                             else
                             if (TextHelpers.DecodeBase64Unicode("TwBCAFIAUAA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sOBRP = _fields[i].Value;
                             break;
-                        case 'I':
+                        case (AnsiChar)'I':
                             try
                             {
                                 if (TextHelpers.DecodeBase64Unicode("UgBDAEkARAA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
@@ -335,19 +336,19 @@ namespace LorlaRel.NDK
                     }
                     else
                     {
-                        if (((_fields[i].DataType == 'I') ||
-                             (((_fields[i].DataType >= 'R') &&
-                               (_fields[i].DataType <= 'S')))
+                        if (((_fields[i].DataType == (AnsiChar)'I') ||
+                             (((_fields[i].DataType >= (AnsiChar)'R') &&
+                               (_fields[i].DataType <= (AnsiChar)'S')))
                             ) &&
                             (Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value) == "")
                            )
                             continue;
-                        if (_fields[i].DataType == 'A')
+                        if (_fields[i].DataType == (AnsiChar)'A')
                             _fields[i].Value = Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value);
                     }
                     switch (_fields[i].DataType)
                     {
-                        case 'A':
+                        case (AnsiChar)'A':
                             if (TextHelpers.DecodeBase64Unicode("TQBPAEQATgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sMODN = _fields[i].Value;
                             else
@@ -357,7 +358,7 @@ namespace LorlaRel.NDK
                             if (TextHelpers.DecodeBase64Unicode("QQBUAEwAQgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sATLB = _fields[i].Value;
                             break;
-                        case 'I':
+                        case (AnsiChar)'I':
                             try
                             {
                                 if (TextHelpers.DecodeBase64Unicode("UgBDAEkARAA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
@@ -423,26 +424,26 @@ namespace LorlaRel.NDK
                     }
                     else
                     {
-                        if (((_fields[i].DataType == 'I') ||
-                             (((_fields[i].DataType >= 'R') &&
-                               (_fields[i].DataType <= 'S')))
+                        if (((_fields[i].DataType == (AnsiChar)'I') ||
+                             (((_fields[i].DataType >= (AnsiChar)'R') &&
+                               (_fields[i].DataType <= (AnsiChar)'S')))
                             ) &&
                             (Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value) == "")
                            )
                             continue;
-                        if (_fields[i].DataType == 'A')
+                        if (_fields[i].DataType == (AnsiChar)'A')
                             _fields[i].Value = Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value);
                     }
                     switch (_fields[i].DataType)
                     {
-                        case 'A':
+                        case (AnsiChar)'A':
                             if (TextHelpers.DecodeBase64Unicode("TQBPAEQATgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sMODN = _fields[i].Value;
                             else
                             if (TextHelpers.DecodeBase64Unicode("TwBCAFIAUAA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sOBRP = _fields[i].Value;
                             break;
-                        case 'I':
+                        case (AnsiChar)'I':
                             try
                             {
                                 if (TextHelpers.DecodeBase64Unicode("UgBDAEkARAA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
@@ -526,19 +527,19 @@ namespace LorlaRel.NDK
                     }
                     else
                     {
-                        if (((_fields[i].DataType == 'I') ||
-                             (((_fields[i].DataType >= 'R') &&
-                               (_fields[i].DataType <= 'S')))
+                        if (((_fields[i].DataType == (AnsiChar)'I') ||
+                             (((_fields[i].DataType >= (AnsiChar)'R') &&
+                               (_fields[i].DataType <= (AnsiChar)'S')))
                             ) &&
                             (Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value) == "")
                            )
                             continue;
-                        if (_fields[i].DataType == 'A')
+                        if (_fields[i].DataType == (AnsiChar)'A')
                             _fields[i].Value = Elrevia.Vcl.Units.SysUtils.Trim(_fields[i].Value);
                     }
                     switch (_fields[i].DataType)
                     {
-                        case 'A':
+                        case (AnsiChar)'A':
                             if (TextHelpers.DecodeBase64Unicode("TQBPAEQATgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sMODN = _fields[i].Value;
                             else
@@ -587,7 +588,7 @@ namespace LorlaRel.NDK
                             if (TextHelpers.DecodeBase64Unicode("RgBTAEMATgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
                                 this.sFSCN = _fields[i].Value;
                             break;
-                        case 'I':
+                        case (AnsiChar)'I':
                             try
                             {
                                 if (TextHelpers.DecodeBase64Unicode("UgBDAEkARAA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))
@@ -615,7 +616,7 @@ namespace LorlaRel.NDK
                                 Elrevia.Delphi.Units.System.baf = null;
                             }
                             break;
-                        case 'R':
+                        case (AnsiChar)'R':
                             try
                             {
                                 if (TextHelpers.DecodeBase64Unicode("QQBTAFAAUgA=") == Elrevia.Delphi.Units.System.bef(_fields[i].Name))

@@ -9,12 +9,12 @@ namespace BufferModels
     /// <summary>
     /// Identification header of a terrain elevation file. It is 648 bytes in total, stored as
     /// fixed-length fields in file order. Single-byte fields are values. Every other field is an
-    /// array sized by Allocate.
+    /// array sized by AllocateBuffers.
     /// </summary>
     [StructLayout(LayoutKind.Auto)]
     internal struct SegmentRecord
     {
-        public Byte[] Sentinel;
+        public Byte[] Header;
         public Byte SecurityClassification;
         public Byte[] SecurityControl;
         public Byte[] SecurityHandling;
@@ -68,7 +68,7 @@ namespace BufferModels
 
         /// <summary>
         /// Reads the header in sequence from the stream's current position and returns the total
-        /// number of bytes read. Call Allocate first so every array holds the count requested for
+        /// number of bytes read. Call AllocateBuffers first so every array holds the count requested for
         /// it. A complete header returns 648. A smaller total means the stream ended before the
         /// header did. Reading does not stop at a short read, so the caller must check the total.
         /// </summary>
@@ -77,7 +77,7 @@ namespace BufferModels
             int result = 0x0;
             // Each read starts where the previous one ended. Moving, adding or resizing a field
             // shifts every field after it.
-            result = result + stream.Read(ref Sentinel, 0x0, 0x3);
+            result = result + stream.Read(ref Header, 0x0, 0x3);
             // Single-byte fields use the one-byte overload and need no array.
             result = result + stream.Read(ref SecurityClassification, 0x1);
             result = result + stream.Read(ref SecurityControl, 0x0, 0x2);
@@ -130,11 +130,11 @@ namespace BufferModels
         /// <summary>
         /// A copy of this struct shares its arrays with the original. This method gives the copy
         /// its own buffers. It throws NullReferenceException if any array is still null, for
-        /// example before Allocate has run. Single-byte fields are already copied with the struct.
+        /// example before AllocateBuffers has run. Single-byte fields are already copied with the struct.
         /// </summary>
         public void CloneArrays()
         {
-            Sentinel = (Byte[])Sentinel.Clone();
+            Header = (Byte[])Header.Clone();
             SecurityControl = (Byte[])SecurityControl.Clone();
             SecurityHandling = (Byte[])SecurityHandling.Clone();
             Reserved1 = (Byte[])Reserved1.Clone();
@@ -180,9 +180,9 @@ namespace BufferModels
         /// the same change there, and the 648-byte total follows from these sizes. Existing buffers
         /// are replaced, not cleared.
         /// </summary>
-        public void Allocate()
+        public void AllocateBuffers()
         {
-            Sentinel = new Byte[3]; // 3
+            Header = new Byte[3]; // 3
             SecurityControl = new Byte[2]; // 2
             SecurityHandling = new Byte[27]; // 27
             Reserved1 = new Byte[26]; // 26

@@ -14,7 +14,7 @@ namespace ByteModels
         {
         }
 
-        public Byte[] Bytes;
+        public Byte[] RuubiQy8j;
     }
 
 }

@@ -2,11 +2,11 @@ namespace ByteRecords {
   using System.Runtime.InteropServices;
 
     /// <summary>
-    /// Size is kept apart from Data.Length; nothing here keeps them equal.
+    /// Count is kept apart from Data.Length; nothing here keeps them equal.
     /// </summary>
     [StructLayoutAttribute(LayoutKind.Auto)]
 internal struct ByteRecord {
       public byte[] Data;
-      public int Size;
+      public int Count;
     } // ByteRecord
 } // ByteRecords

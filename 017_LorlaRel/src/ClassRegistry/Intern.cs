@@ -540,7 +540,7 @@ namespace StringListGroup
                Names;
 
         public TStringList
-           Values;
+           Places;
 
         public TStringList
                 Codes;

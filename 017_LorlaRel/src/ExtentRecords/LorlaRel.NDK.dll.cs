@@ -481,7 +481,7 @@ namespace TileHeaders
 	internal struct TileHeader
 	{
 		public int Version;
-		public byte[] Data;
+		public byte[] Buffer;
 		public int Offset;
 		public int Length;
 		public int Flags;

@@ -12,7 +12,7 @@ namespace FileStructs
     internal struct ImageFileInfo {
         public TGIS_FileIMG_Ehfa_Entry Entry;
 
-        public string Name;
+        public string NodeType;
 
         public TGIS_FileIMG_Ehfa_Entry TargetEntry;
 

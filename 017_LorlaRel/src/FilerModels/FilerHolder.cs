@@ -12,7 +12,7 @@ namespace FilerModels
         static FilerHolder()
         {
         }
-        public TFiler Filer2;
+        public TFiler Filer;
     }
 
 }

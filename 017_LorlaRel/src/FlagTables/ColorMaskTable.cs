@@ -13,7 +13,7 @@ namespace FlagTables
     internal struct ColorMaskTable
     {
         public bool[] Flags;
-        public bool[] ColumnFlags;
+        public bool[] UinnsNh0Z;
         public bool[] RowFlags;
     }
 }

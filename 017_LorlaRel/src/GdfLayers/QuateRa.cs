@@ -281,7 +281,7 @@ namespace ByteBuffers
 	internal struct ByteBufferRecord
 	{
 		public int Offset;
-		public int Length;
+		public int Left;
 		public IntPtr Handle;
 		public byte Flag;
 		public byte[] Data;
@@ -521,7 +521,7 @@ namespace Internals
 		public JpegHuffmanCode HuffmanCode;
 		public int Successive;
 		public byte Marker;
-		public byte MarkerFlag;
+		public byte SpectralSelectionEnd;
 		public byte TableIndex;
 		public byte Shift;
 		public int BitBuffer;
@@ -532,7 +532,7 @@ namespace Internals
 		public uint Checksum;
 		public int Error;
 		public int Alignment;
-		public bool IsProgressive;
+		public bool FrameRead;
 		/// <summary>
 		/// Forces GisFileJPEG's class constructor before decoding state is used.
 		/// </summary>
@@ -549,7 +549,7 @@ namespace Internals
 		public byte[] ComponentOrder = new byte[4];
 		public JpegHuffmanCode[] HuffmanTables = new JpegHuffmanCode[4];
 		public int[] DcPredictors = new int[4];
-		public byte[] QuantTableIds = new byte[4];
+		public byte[] DcSelectors = new byte[4];
 		public byte[] Markers = new byte[4];
 		public int[][] Blocks = new int[4][];
 		/// <summary>
@@ -780,7 +780,7 @@ namespace ShapeReaders
 	internal struct ShapeReadState
 	{
 		public byte[] Buffer;
-		public int Length;
+		public int Offset;
 		public bool IsValid;
 		public ushort ShapeType;
 		public TGIS_Shape CurrentShape;

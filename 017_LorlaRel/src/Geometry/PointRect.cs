@@ -5,7 +5,7 @@ namespace Geometry
     {
         public global::Elrevia.Vcl.TPoint Origin;
 
-        public global::Elrevia.Vcl.TRect Rect;
+        public global::Elrevia.Vcl.TRect UinnsNh0Z;
 
         static PointRect()
         {

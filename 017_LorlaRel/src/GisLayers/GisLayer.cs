@@ -25,7 +25,7 @@ namespace GisLayers
 
         public uint Flags;
 
-        public int Code;
+        public int Offset;
 
         public string Title;
 

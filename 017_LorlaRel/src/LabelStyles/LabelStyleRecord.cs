@@ -18,7 +18,7 @@ namespace LabelStyles {
 		public double                Scale;
 		public double                Opacity;
 		public int                   Weight;
-		public double                Offset;
+		public double                OffsetY;
 		public string                Text;
 		public TGIS_LabelAlignment   Alignment;
 

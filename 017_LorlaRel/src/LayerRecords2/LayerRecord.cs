@@ -5,7 +5,7 @@ namespace LayerRecords2 {
 	[StructLayout(LayoutKind.Auto)]
 	internal struct LayerRecord {
 		public TGIS_LayerVector        Layer;
-		public TGIS_ParamsSectionVector Params;
+		public TGIS_ParamsSectionVector UinnsNh0Z;
 
 		static LayerRecord(){
 		}

@@ -10,13 +10,13 @@ namespace MapShapes
   using __delphi_compat_unit = LorlaRel.NDK.Units.GisAddressMatching;
   
   /// <summary>
-  /// A default instance has Shape null, Handle IntPtr.Zero and every number zero.
+  /// A default instance has Shape null, UinnsNh0Z IntPtr.Zero and every number zero.
   /// </summary>
   [StructLayout(LayoutKind.Auto)]
   internal struct ShapeState
   {
     public LorlaRel.NDK.TGIS_Shape Shape;
-    public IntPtr Handle;
+    public IntPtr UinnsNh0Z;
     public uint Flags;
     public uint Mask;
     public int Index;

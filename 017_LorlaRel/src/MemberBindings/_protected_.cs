@@ -129,7 +129,7 @@ CadrgMaps
 		public Elrevia.Vcl.TList
 			Sublayers;
 		public TGIS_FileCADRG_Sublayer
-			Sublayer;
+			CurrentSublayer;
 		public TGIS_FileCADRG_Map
 			Map;
 	}

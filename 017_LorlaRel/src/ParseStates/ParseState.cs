@@ -15,7 +15,7 @@ namespace ParseStates
   internal struct ParseState
   {
     public string[] Tokens;
-    public Elrevia.Delphi.Text TextFile;
+    public Elrevia.Delphi.Text Reader;
     public string Source;
   }
 }

@@ -14,6 +14,6 @@ namespace PointData
 
 		public int Id;
 
-		public Elrevia.Vcl.TPoint Position;
+		public Elrevia.Vcl.TPoint Point;
 	}
 }

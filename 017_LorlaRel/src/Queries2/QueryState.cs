@@ -11,7 +11,7 @@ namespace Queries2
   internal struct QueryState
   {
     public int Index;
-    public int Id;
+    public int Length;
     public System.String Name;
     public System.String Path;
     public TGIS_Shape Shape;

@@ -18,14 +18,14 @@ namespace RecordKinds
            RuntimeHelpers.RunClassConstructor(typeof(LorlaRel.NDK.Units.GisLayerIMG).TypeHandle);
         }
 
-        public uint FirstWord;
-        public uint SecondWord;
+        public uint ItemCount;
+        public uint DataOffset;
         /// <summary>
         /// Returns the bytes read: 8 on a full read, fewer when the stream ends early.
         /// </summary>
-        public int ReadFields(TStream Stream)
+        public int ReadPointer(TStream Stream)
         {
-            int Result = Stream.Read(ref FirstWord, 4) + Stream.Read(ref SecondWord, 4);
+            int Result = Stream.Read(ref ItemCount, 4) + Stream.Read(ref DataOffset, 4);
             return Result;
         }
     }

@@ -5,7 +5,7 @@ namespace Records
     {
         public byte[] Data;
 
-        public int Size;
+        public int Offset;
 
         public bool IsVisible;
 

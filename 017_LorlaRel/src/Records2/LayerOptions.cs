@@ -17,7 +17,7 @@ namespace Records2
     {
         public int Kind;
 
-        public byte[] Data;
+        public byte[] UinnsNh0Z;
 
         public bool IsVisible;
 

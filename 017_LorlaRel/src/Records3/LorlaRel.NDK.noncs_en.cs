@@ -399,7 +399,7 @@ namespace Bits {
     /// on a default record.
     /// </summary>
     public byte[] Data/* : array[0..255] of AnsiChar */;
-    public int Length;
+    public int Index;
     public ushort Count;
 
     /* TRttiRecordType.GenerateConstructor */
@@ -413,7 +413,7 @@ namespace ColumnRecords {
   [System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Auto)]
   internal struct ColumnRecord {
     public LorlaRel.NDK.TGIS_FileIMG_Edsc_Column Column;
-    public int Index;
+    public int RowIndex;
 
     /* TRttiRecordType.GenerateConstructor */
     static ColumnRecord() {
@@ -687,7 +687,7 @@ namespace ShapeRecords5 {
   [System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Auto)]
   internal struct ShapeRecord {
     public LorlaRel.NDK.TGIS_Point[] Points;
-    public double Distance;
+    public double SquaredTolerance;
     public int[] Parts;
     public LorlaRel.NDK.TGIS_Point3D[] Points3D;
     public LorlaRel.NDK.TGIS_Shape Geometry;

@@ -10,7 +10,7 @@ namespace ShapeModels
   internal struct ShapeRecord
   {
     public string Id;
-    public string Name;
+    public string LayerName;
     public double Scale;
     public int Type;
     public string Layer;

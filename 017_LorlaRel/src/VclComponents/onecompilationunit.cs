@@ -1052,7 +1052,7 @@ namespace BufferRecords
   internal struct BufferRecord
   {
     public string Title;
-    public byte[] Data;
+    public byte[] UinnsNh0Z;
   }
 }
 namespace ResourceHandles

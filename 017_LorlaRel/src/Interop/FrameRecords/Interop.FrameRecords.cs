@@ -6,7 +6,7 @@ namespace Interop.FrameRecords
   internal struct FrameHeaderRecord
   {
     public int Left;
-    public int Top;
+    public int UinnsNh0Z;
     public int Right;
     public int Bottom;
     public int Reserved1;

@@ -10,8 +10,23 @@ namespace Elrevia.Vcl
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.ADODB")]
   public class TADODataSet : TCustomADODataSet
   {
+    internal TRDSConnection FRDSConnection;
+
     public TADODataSet(Component AOwner) : base(AOwner)
     {
+    }
+
+    /// <summary>The RDS connection the data set is registered with (its DataSets list).</summary>
+    public TRDSConnection RDSConnection
+    {
+      get { return FRDSConnection; }
+      set
+      {
+        if (FRDSConnection == value) return;
+        if (FRDSConnection != null) FRDSConnection.UnRegisterClient(this);
+        FRDSConnection = value;
+        if (FRDSConnection != null) FRDSConnection.RegisterClient(this, null);
+      }
     }
 
     [ComVisible(false)]

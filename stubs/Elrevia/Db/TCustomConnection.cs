@@ -54,6 +54,8 @@ namespace Elrevia.Vcl
     public bool Connected { get { return GetConnected(); } set { SetConnected(value); } }
 
     public void Open() { SetConnected(true); }
+
+    public void Destroying() { TComponentHelper.Destroying(this); }
     public void Close() { SetConnected(false); }
 
     protected internal void SendConnectEvent(bool Connecting)

@@ -5,7 +5,7 @@ using Elrevia.Delphi;
 
 namespace Gis.Topology
 {
-	internal class PolygonTopology : System.IDisposable
+	internal partial class PolygonTopology : System.IDisposable
 	{
 
 		internal bool TrackingFlag;

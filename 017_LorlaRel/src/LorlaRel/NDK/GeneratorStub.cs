@@ -11,7 +11,7 @@ namespace LorlaRel.NDK {
 #region TGIS_Line
 
 [StructLayout(LayoutKind.Auto)]
-public struct TGIS_Line
+public partial struct TGIS_Line
  {
     public TGIS_Point Start;
     public TGIS_Point End;

@@ -11,19 +11,26 @@ namespace LorlaRel.NDK
 {
   public delegate void TGIS_FileCADRG_ReadFrameEvent(object _sender, ref TGIS_FileCADRG_SimpleFrame _frame, ref bool _finished);
 
-  /// <summary>Raw reads of the RPF fields: bytes as they stand in the file.</summary>
-  internal static class CadrgFields
+  /// <summary>Raw reads of a binary record's fields (CADRG, IMG): bytes as they stand in the file.</summary>
+  internal static class BinaryRecordFields
   {
     internal static byte[] Bytes(TStream _stream, int _count)
     {
       byte[] buf = new byte[_count];
-      if (_count > 0 && _stream.Read(ref buf, _count) != _count) throw new EReadError("CADRG: unexpected end of file");
+      if (_count > 0 && _stream.Read(ref buf, _count) != _count) throw new EReadError("Unexpected end of file");
       return buf;
     }
     internal static byte U8(TStream _stream) { return Bytes(_stream, 1)[0]; }
     internal static ushort U16(TStream _stream) { return BitConverter.ToUInt16(Bytes(_stream, 2), 0); }
     internal static uint U32(TStream _stream) { return BitConverter.ToUInt32(Bytes(_stream, 4), 0); }
     internal static double F64(TStream _stream) { return BitConverter.ToDouble(Bytes(_stream, 8), 0); }
+    internal static int I32(TStream _stream) { return BitConverter.ToInt32(Bytes(_stream, 4), 0); }
+    internal static string Text(TStream _stream, int _count)
+    {
+      byte[] b = Bytes(_stream, _count);
+      int n = Array.IndexOf(b, (byte)0);
+      return System.Text.Encoding.ASCII.GetString(b, 0, n < 0 ? _count : n);
+    }
   }
 
   /// <summary>One map (product, scale, series) of the CADRG series list.</summary>
@@ -92,16 +99,16 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      Endian = CadrgFields.U8(_stream);
-      HeaderSectionLength = CadrgFields.U16(_stream);
-      FileName = CadrgFields.Bytes(_stream, 12);
-      NewRepUpIndicator = CadrgFields.U8(_stream);
-      GovSpecNumber = CadrgFields.Bytes(_stream, 15);
-      GovSpecDate = CadrgFields.Bytes(_stream, 8);
-      SecurityClassification = CadrgFields.U8(_stream);
-      SecurityCountryCode = CadrgFields.Bytes(_stream, 2);
-      SecurityReleaseMarking = CadrgFields.Bytes(_stream, 2);
-      LocationPhysical = CadrgFields.U32(_stream);
+      Endian = BinaryRecordFields.U8(_stream);
+      HeaderSectionLength = BinaryRecordFields.U16(_stream);
+      FileName = BinaryRecordFields.Bytes(_stream, 12);
+      NewRepUpIndicator = BinaryRecordFields.U8(_stream);
+      GovSpecNumber = BinaryRecordFields.Bytes(_stream, 15);
+      GovSpecDate = BinaryRecordFields.Bytes(_stream, 8);
+      SecurityClassification = BinaryRecordFields.U8(_stream);
+      SecurityCountryCode = BinaryRecordFields.Bytes(_stream, 2);
+      SecurityReleaseMarking = BinaryRecordFields.Bytes(_stream, 2);
+      LocationPhysical = BinaryRecordFields.U32(_stream);
     }
   }
 
@@ -122,9 +129,9 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      TableOffset = CadrgFields.U32(_stream);
-      NumberOfRecords = CadrgFields.U16(_stream);
-      RecordLength = CadrgFields.U16(_stream);
+      TableOffset = BinaryRecordFields.U32(_stream);
+      NumberOfRecords = BinaryRecordFields.U16(_stream);
+      RecordLength = BinaryRecordFields.U16(_stream);
     }
   }
 
@@ -147,18 +154,18 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      NWUpperLeftLatitude = CadrgFields.F64(_stream);
-      NWUpperLeftLongitude = CadrgFields.F64(_stream);
-      SWLowerLeftLatitude = CadrgFields.F64(_stream);
-      SWLowerLeftLongitude = CadrgFields.F64(_stream);
-      NEUpperRightLatitude = CadrgFields.F64(_stream);
-      NEUpperRightLongitude = CadrgFields.F64(_stream);
-      SELowerRightLatitude = CadrgFields.F64(_stream);
-      SELowerRightLongitude = CadrgFields.F64(_stream);
-      NSVerticalResolution = CadrgFields.F64(_stream);
-      EWHorizontalResolution = CadrgFields.F64(_stream);
-      LatitudeVerticalInterval = CadrgFields.F64(_stream);
-      LongitudeHorizontalInterval = CadrgFields.F64(_stream);
+      NWUpperLeftLatitude = BinaryRecordFields.F64(_stream);
+      NWUpperLeftLongitude = BinaryRecordFields.F64(_stream);
+      SWLowerLeftLatitude = BinaryRecordFields.F64(_stream);
+      SWLowerLeftLongitude = BinaryRecordFields.F64(_stream);
+      NEUpperRightLatitude = BinaryRecordFields.F64(_stream);
+      NEUpperRightLongitude = BinaryRecordFields.F64(_stream);
+      SELowerRightLatitude = BinaryRecordFields.F64(_stream);
+      SELowerRightLongitude = BinaryRecordFields.F64(_stream);
+      NSVerticalResolution = BinaryRecordFields.F64(_stream);
+      EWHorizontalResolution = BinaryRecordFields.F64(_stream);
+      LatitudeVerticalInterval = BinaryRecordFields.F64(_stream);
+      LongitudeHorizontalInterval = BinaryRecordFields.F64(_stream);
     }
   }
 
@@ -192,25 +199,25 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      ProductDataType = CadrgFields.Bytes(_stream, 5);
-      CompressionRatio = CadrgFields.Bytes(_stream, 5);
-      ScaleOrResolution = CadrgFields.Bytes(_stream, 12);
-      Zone = CadrgFields.U8(_stream);
-      Producer = CadrgFields.Bytes(_stream, 5);
-      NWUpperLeftLatitude = CadrgFields.F64(_stream);
-      NWUpperLeftLongitude = CadrgFields.F64(_stream);
-      SWLowerLeftLatitude = CadrgFields.F64(_stream);
-      SWLowerLeftLongitude = CadrgFields.F64(_stream);
-      NEUpperRightLatitude = CadrgFields.F64(_stream);
-      NEUpperRightLongitude = CadrgFields.F64(_stream);
-      SELowerRightLatitude = CadrgFields.F64(_stream);
-      SELowerRightLongitude = CadrgFields.F64(_stream);
-      NSVerticalResolution = CadrgFields.F64(_stream);
-      EWHorizontalResolution = CadrgFields.F64(_stream);
-      LatitudeVerticalInterval = CadrgFields.F64(_stream);
-      LongitudeHorizontalInterval = CadrgFields.F64(_stream);
-      NumberOfFramesNS = CadrgFields.U32(_stream);
-      NumberOfFramesEW = CadrgFields.U32(_stream);
+      ProductDataType = BinaryRecordFields.Bytes(_stream, 5);
+      CompressionRatio = BinaryRecordFields.Bytes(_stream, 5);
+      ScaleOrResolution = BinaryRecordFields.Bytes(_stream, 12);
+      Zone = BinaryRecordFields.U8(_stream);
+      Producer = BinaryRecordFields.Bytes(_stream, 5);
+      NWUpperLeftLatitude = BinaryRecordFields.F64(_stream);
+      NWUpperLeftLongitude = BinaryRecordFields.F64(_stream);
+      SWLowerLeftLatitude = BinaryRecordFields.F64(_stream);
+      SWLowerLeftLongitude = BinaryRecordFields.F64(_stream);
+      NEUpperRightLatitude = BinaryRecordFields.F64(_stream);
+      NEUpperRightLongitude = BinaryRecordFields.F64(_stream);
+      SELowerRightLatitude = BinaryRecordFields.F64(_stream);
+      SELowerRightLongitude = BinaryRecordFields.F64(_stream);
+      NSVerticalResolution = BinaryRecordFields.F64(_stream);
+      EWHorizontalResolution = BinaryRecordFields.F64(_stream);
+      LatitudeVerticalInterval = BinaryRecordFields.F64(_stream);
+      LongitudeHorizontalInterval = BinaryRecordFields.F64(_stream);
+      NumberOfFramesNS = BinaryRecordFields.U32(_stream);
+      NumberOfFramesEW = BinaryRecordFields.U32(_stream);
     }
   }
 
@@ -225,11 +232,11 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      SecurityClassification = CadrgFields.U8(_stream);
-      TableOffset = CadrgFields.U32(_stream);
-      NumberOfFrameFileRecords = CadrgFields.U32(_stream);
-      NumberOfpathNameRecords = CadrgFields.U16(_stream);
-      FrameFileRecordLength = CadrgFields.U16(_stream);
+      SecurityClassification = BinaryRecordFields.U8(_stream);
+      TableOffset = BinaryRecordFields.U32(_stream);
+      NumberOfFrameFileRecords = BinaryRecordFields.U32(_stream);
+      NumberOfpathNameRecords = BinaryRecordFields.U16(_stream);
+      FrameFileRecordLength = BinaryRecordFields.U16(_stream);
     }
   }
 
@@ -253,15 +260,15 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      BoundaryRectangleNumber = CadrgFields.U16(_stream);
-      FrameLocationRowNumber = CadrgFields.U16(_stream);
-      FrameLocationColumnNumber = CadrgFields.U16(_stream);
-      PathnameRecordOffset = CadrgFields.U32(_stream);
-      FrameFileName = CadrgFields.Bytes(_stream, 12);
-      GeographicLocation = CadrgFields.Bytes(_stream, 6);
-      SecurityClassification = CadrgFields.U8(_stream);
-      SecurityCountryCode = CadrgFields.Bytes(_stream, 2);
-      SecurityReleaseMarking = CadrgFields.Bytes(_stream, 2);
+      BoundaryRectangleNumber = BinaryRecordFields.U16(_stream);
+      FrameLocationRowNumber = BinaryRecordFields.U16(_stream);
+      FrameLocationColumnNumber = BinaryRecordFields.U16(_stream);
+      PathnameRecordOffset = BinaryRecordFields.U32(_stream);
+      FrameFileName = BinaryRecordFields.Bytes(_stream, 12);
+      GeographicLocation = BinaryRecordFields.Bytes(_stream, 6);
+      SecurityClassification = BinaryRecordFields.U8(_stream);
+      SecurityCountryCode = BinaryRecordFields.Bytes(_stream, 2);
+      SecurityReleaseMarking = BinaryRecordFields.Bytes(_stream, 2);
     }
   }
 
@@ -282,9 +289,9 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      CompressionAlgorithmId = CadrgFields.U16(_stream);
-      NumberOfCompressionLookupOffsetRecords = CadrgFields.U16(_stream);
-      NumberOfCompressionParameterOffsetRecords = CadrgFields.U16(_stream);
+      CompressionAlgorithmId = BinaryRecordFields.U16(_stream);
+      NumberOfCompressionLookupOffsetRecords = BinaryRecordFields.U16(_stream);
+      NumberOfCompressionParameterOffsetRecords = BinaryRecordFields.U16(_stream);
     }
   }
 
@@ -299,11 +306,11 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      LookupTableId = CadrgFields.U16(_stream);
-      NumberOfLookupRecords = CadrgFields.U32(_stream);
-      NumberOfValues = CadrgFields.U16(_stream);
-      LookupValueBitLength = CadrgFields.U16(_stream);
-      LookupTableOffset = CadrgFields.U32(_stream);
+      LookupTableId = BinaryRecordFields.U16(_stream);
+      NumberOfLookupRecords = BinaryRecordFields.U32(_stream);
+      NumberOfValues = BinaryRecordFields.U16(_stream);
+      LookupValueBitLength = BinaryRecordFields.U16(_stream);
+      LookupTableOffset = BinaryRecordFields.U32(_stream);
     }
   }
 
@@ -323,16 +330,16 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      NumberOfSpectralGroups = CadrgFields.U16(_stream);
-      NumberOfSubframeTables = CadrgFields.U16(_stream);
-      NumberOfSpectralBandTables = CadrgFields.U16(_stream);
-      NumberOfSpectralBandLinesPerImageRow = CadrgFields.U16(_stream);
-      NumberOfSubframesEastWestDirection = CadrgFields.U16(_stream);
-      NumberOfSubframesNorthSouthDirection = CadrgFields.U16(_stream);
-      NumberOfOutputColumnsPerSubframe = CadrgFields.U32(_stream);
-      NumberOfOutputRowsPerSubframe = CadrgFields.U32(_stream);
-      SubframeMaskTableOffset = CadrgFields.U32(_stream);
-      TransparencyMaskTableOffset = CadrgFields.U32(_stream);
+      NumberOfSpectralGroups = BinaryRecordFields.U16(_stream);
+      NumberOfSubframeTables = BinaryRecordFields.U16(_stream);
+      NumberOfSpectralBandTables = BinaryRecordFields.U16(_stream);
+      NumberOfSpectralBandLinesPerImageRow = BinaryRecordFields.U16(_stream);
+      NumberOfSubframesEastWestDirection = BinaryRecordFields.U16(_stream);
+      NumberOfSubframesNorthSouthDirection = BinaryRecordFields.U16(_stream);
+      NumberOfOutputColumnsPerSubframe = BinaryRecordFields.U32(_stream);
+      NumberOfOutputRowsPerSubframe = BinaryRecordFields.U32(_stream);
+      SubframeMaskTableOffset = BinaryRecordFields.U32(_stream);
+      TransparencyMaskTableOffset = BinaryRecordFields.U32(_stream);
     }
   }
 
@@ -345,9 +352,9 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      NumberOfImageRows = CadrgFields.U32(_stream);
-      NumberOfImageCodesPerRow = CadrgFields.U32(_stream);
-      ImageCodeBitLength = CadrgFields.U8(_stream);
+      NumberOfImageRows = BinaryRecordFields.U32(_stream);
+      NumberOfImageCodesPerRow = BinaryRecordFields.U32(_stream);
+      ImageCodeBitLength = BinaryRecordFields.U8(_stream);
     }
   }
 
@@ -362,9 +369,9 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      NumberOfColorOffsetRecords = CadrgFields.U8(_stream);
-      NumberOfColorConverterOffsetRecords = CadrgFields.U8(_stream);
-      ExternalColorFileName = CadrgFields.Bytes(_stream, 12);
+      NumberOfColorOffsetRecords = BinaryRecordFields.U8(_stream);
+      NumberOfColorConverterOffsetRecords = BinaryRecordFields.U8(_stream);
+      ExternalColorFileName = BinaryRecordFields.Bytes(_stream, 12);
     }
   }
 
@@ -376,8 +383,8 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      ColorMapOffsetTableOffset = CadrgFields.U32(_stream);
-      ColorOffsetRecordLength = CadrgFields.U16(_stream);
+      ColorMapOffsetTableOffset = BinaryRecordFields.U32(_stream);
+      ColorOffsetRecordLength = BinaryRecordFields.U16(_stream);
     }
   }
 
@@ -399,12 +406,12 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      ColorTableId = CadrgFields.U16(_stream);
-      NumberOfColorRecords = CadrgFields.U32(_stream);
-      ColorElementLength = CadrgFields.U8(_stream);
-      HistogramRecordLength = CadrgFields.U16(_stream);
-      ColorTableOffset = CadrgFields.U32(_stream);
-      HistogramTableOffset = CadrgFields.U32(_stream);
+      ColorTableId = BinaryRecordFields.U16(_stream);
+      NumberOfColorRecords = BinaryRecordFields.U32(_stream);
+      ColorElementLength = BinaryRecordFields.U8(_stream);
+      HistogramRecordLength = BinaryRecordFields.U16(_stream);
+      ColorTableOffset = BinaryRecordFields.U32(_stream);
+      HistogramTableOffset = BinaryRecordFields.U32(_stream);
     }
   }
 
@@ -418,7 +425,7 @@ namespace LorlaRel.NDK
 
     public void Read(TStream _stream)
     {
-      byte[] b = CadrgFields.Bytes(_stream, 4);
+      byte[] b = BinaryRecordFields.Bytes(_stream, 4);
       Red = b[0]; Green = b[1]; Blue = b[2]; Monochrome = b[3];
     }
   }

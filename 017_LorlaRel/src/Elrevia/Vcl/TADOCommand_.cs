@@ -107,7 +107,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Create( this, AOwner );
 
             FCommandObject = (_Command)Elrevia.Vcl.Units.ADODB.fEcIpbNi3( new System.Guid( cs.akt("ewAwADAAMAAwADAANQAwADcALQAwADAAMAAwAC0AMAAwADEAMAAtADgAMAAwADAALQAwADAAQQBBADAAMAA2AEQAMgBFAEEANAB9AA==") ) );
-            FParameters = new TParameters(this, TParameter.pe.bzv);
+            FParameters = new TParameters(this, TParameter.ParameterFactory.Instance);
             FParamCheck = true;
             CommandType = TCommandType.cmdText;
             CommandTextAlias = cs.akt("QwBvAG0AbQBhAG4AZABUAGUAeAB0AA==");
@@ -266,7 +266,7 @@ namespace Elrevia.Vcl
         }
 
         private static void ParseCommandParameters([System.Runtime.InteropServices.In] ref fMpxW3by5NoOXYJAQL5.vu frame, [System.Runtime.InteropServices.In] TADOCommand ACommand) {
-            TParameters parsedParams = new TParameters(ACommand, TParameter.pe.bzv);
+            TParameters parsedParams = new TParameters(ACommand, TParameter.ParameterFactory.Instance);
             try {
 				System.Int32 st;
                 System.String parsedText = parsedParams.ParseSQL(frame.i2ObgHMb2, true);

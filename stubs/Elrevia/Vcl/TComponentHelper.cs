@@ -22,6 +22,7 @@ namespace Elrevia.Vcl
   public interface IDesignableComponent
   {
     void SetName([In] string NewName);
+    bool HasParent();
     void GetChildren(TGetChildProc Proc, Component Root);
     Component GetChildOwner();
     Component GetChildParent();

@@ -8,8 +8,8 @@ namespace Elrevia.Vcl
 	public class TDataModule : 
 		System.ComponentModel.Component, 
 		System.IDisposable, 
-		go, 
-		gx
+		IDesignableComponent, 
+		IPersistentComponent
 	{
 		
 		internal TPoint FDesignSize;
@@ -211,7 +211,7 @@ namespace Elrevia.Vcl
 				DoWriteWidth(this, ref rec));
 		}
 		
-		void gx.DefineProperties(TFiler Filer)
+		void IPersistentComponent.DefineProperties(TFiler Filer)
 		{ this.DefineProperties(Filer); }
 		
 		protected internal virtual bool HandleCreateException()
@@ -276,7 +276,7 @@ namespace Elrevia.Vcl
 						child = TComponentHelper.
 							get_Components(this, index);
 						if (!(Elrevia.Delphi.Units.System.bbq(child, typeof(TComponentHelper))
-							as go).HasParent())
+							as IDesignableComponent).HasParent())
 						{
 							Proc(child);
 						}
@@ -393,7 +393,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.SetName(this, NewName);
 		}
 		
-		void go.SetName(string NewName)
+		void IDesignableComponent.SetName(string NewName)
 		{ this.SetName(NewName); }
 		[System.Runtime.CompilerServices.SpecialName]
 		public void set_Name(
@@ -451,7 +451,7 @@ namespace Elrevia.Vcl
 			return TComponentHelper.GetChildOwner(this);
 		}
 		
-		System.ComponentModel.Component go.GetChildOwner()
+		System.ComponentModel.Component IDesignableComponent.GetChildOwner()
 		{ return this.GetChildOwner(); }
 		
 		protected internal virtual System.ComponentModel.Component GetChildParent()
@@ -459,7 +459,7 @@ namespace Elrevia.Vcl
 			return TComponentHelper.GetChildParent(this);
 		}
 		
-		System.ComponentModel.Component go.GetChildParent()
+		System.ComponentModel.Component IDesignableComponent.GetChildParent()
 		{ return this.GetChildParent(); }
 
 		protected internal virtual System.MarshalByRefObject GetOwner()
@@ -467,7 +467,7 @@ namespace Elrevia.Vcl
 			return TComponentHelper.GetOwner(this);
 		}
 		
-		System.MarshalByRefObject gx.GetOwner()
+		System.MarshalByRefObject IPersistentComponent.GetOwner()
 		{ return this.GetOwner(); }
 		protected internal TComponentSite GetSiteObject()
 		{
@@ -483,7 +483,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.Loaded(this);
 		}
 		
-		void go.Loaded()
+		void IDesignableComponent.Loaded()
 		{ this.Loaded(); }
 		
 		protected internal virtual void Notification(
@@ -492,7 +492,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.Notification(this, AComponent, Operation);
 		}
 		
-		void go.Notification(System.ComponentModel.Component AComponent,
+		void IDesignableComponent.Notification(System.ComponentModel.Component AComponent,
 			TOperation Operation)
 		{ this.Notification(AComponent, Operation); }
 		
@@ -501,7 +501,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.PaletteCreated(this);
 		}
 		
-		void go.PaletteCreated()
+		void IDesignableComponent.PaletteCreated()
 		{ this.PaletteCreated(); }
 		
 		protected internal virtual void ReadState(TReader Reader)
@@ -509,7 +509,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.ReadState(this, Reader);
 		}
 		
-		void go.ReadState(TReader Reader)
+		void IDesignableComponent.ReadState(TReader Reader)
 		{ this.ReadState(Reader); }
 		
 		protected internal void SetAncestor(bool Value)
@@ -539,7 +539,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.SetChildOrder(this, Child, Order);
 		}
 		
-		void go.SetChildOrder(System.ComponentModel.Component Child, int Order)
+		void IDesignableComponent.SetChildOrder(System.ComponentModel.Component Child, int Order)
 		{
 			this.SetChildOrder(Child, Order);
 		}
@@ -549,7 +549,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.Updating(this);
 		}
 		
-		void go.Updating()
+		void IDesignableComponent.Updating()
 		{ this.Updating(); }
 		
 		protected internal virtual void Updated()
@@ -557,7 +557,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.Updated(this);
 		}
 		
-		void go.Updated()
+		void IDesignableComponent.Updated()
 		{ this.Updated(); }
 		
 		protected internal virtual void ValidateRename(
@@ -568,7 +568,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.ValidateRename(this, AComponent, CurName, NewName);
 		}
 		
-		void go.ValidateRename(System.ComponentModel.Component AComponent,
+		void IDesignableComponent.ValidateRename(System.ComponentModel.Component AComponent,
 			string CurName, string NewName)
 		{ this.ValidateRename(AComponent, CurName, NewName); }
 		
@@ -578,7 +578,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.ValidateContainer(this, AComponent);
 		}
 		
-		void go.ValidateContainer(System.ComponentModel.Component AComponent)
+		void IDesignableComponent.ValidateContainer(System.ComponentModel.Component AComponent)
 		{
 			this.ValidateContainer(AComponent);
 		}
@@ -589,7 +589,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.ValidateInsert(this, AComponent);
 		}
 		
-		void go.ValidateInsert(System.ComponentModel.Component AComponent)
+		void IDesignableComponent.ValidateInsert(System.ComponentModel.Component AComponent)
 		{ this.ValidateInsert(AComponent); }
 		
 		protected internal virtual void WriteState(TWriter Writer)
@@ -597,7 +597,7 @@ namespace Elrevia.Vcl
 			TComponentHelper.WriteState(this, Writer);
 		}
 		
-		void go.WriteState(TWriter Writer)
+		void IDesignableComponent.WriteState(TWriter Writer)
 		{ this.WriteState(Writer); }
 
 		public void DestroyComponents()
@@ -706,7 +706,7 @@ namespace Elrevia.Vcl
 			TPersistentHelper.AssignTo(this, Dest);
 		}
 		
-		void gx.AssignTo(System.MarshalByRefObject Dest)
+		void IPersistentComponent.AssignTo(System.MarshalByRefObject Dest)
 		{ this.AssignTo(Dest); }
 		
 		public virtual void Assign(System.MarshalByRefObject Source)

@@ -199,13 +199,13 @@ namespace Elrevia.Vcl {
                                     .TypeHandle);
         }
         public void DefineProperties(TFiler AFiler) {
-            (Elrevia.Delphi.Units.System.bbq(FPersistent, typeof(TPersistentHelper)) as gx).DefineProperties(AFiler);
+            (Elrevia.Delphi.Units.System.bbq(FPersistent, typeof(TPersistentHelper)) as IPersistentComponent).DefineProperties(AFiler);
         }
         public void GetChildren(
                 TGetChildProc Proc,
                 System.ComponentModel.Component Root) {
             (Elrevia.Delphi.Units.System.bbq(FPersistent as System.ComponentModel.Component,
-                     typeof(TComponentHelper)) as go)
+                     typeof(TComponentHelper)) as IDesignableComponent)
                     .GetChildren(Proc, Root);
         }
         public System.ComponentModel.Component
@@ -213,7 +213,7 @@ namespace Elrevia.Vcl {
             System.ComponentModel.Component result = (Elrevia.Delphi.Units.System.bbq(FPersistent as
                                                                                           System.ComponentModel.Component,
                                   typeof(TComponentHelper)) as
-                                 go).GetChildOwner();
+                                 IDesignableComponent).GetChildOwner();
             return result;
         }
         public System.ComponentModel.Component
@@ -221,7 +221,7 @@ namespace Elrevia.Vcl {
             System.ComponentModel.Component result = (Elrevia.Delphi.Units.System.bbq(FPersistent as
                                                                                           System.ComponentModel.Component,
                                   typeof(TComponentHelper)) as
-                                 go).GetChildParent();
+                                 IDesignableComponent).GetChildParent();
             return result;
         }
         public void SetAncestor(bool Value) {
@@ -231,16 +231,16 @@ namespace Elrevia.Vcl {
                 System.ComponentModel.Component Child,
                 int Order) {
             (Elrevia.Delphi.Units.System.bbq(FPersistent as System.ComponentModel.Component,
-                     typeof(TComponentHelper)) as go)
+                     typeof(TComponentHelper)) as IDesignableComponent)
                     .SetChildOrder(Child, Order);
         }
         public void Updated() {
             (Elrevia.Delphi.Units.System.bbq(FPersistent as System.ComponentModel.Component,
-                     typeof(TComponentHelper)) as go).Updated();
+                     typeof(TComponentHelper)) as IDesignableComponent).Updated();
         }
         public void Updating() {
             (Elrevia.Delphi.Units.System.bbq(FPersistent as System.ComponentModel.Component,
-                     typeof(TComponentHelper)) as go).Updating();
+                     typeof(TComponentHelper)) as IDesignableComponent).Updating();
         }
         public void Free() {
             TObjectHelper.Free(this);

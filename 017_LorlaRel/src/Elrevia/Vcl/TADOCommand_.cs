@@ -24,7 +24,7 @@ namespace Elrevia.Vcl
     System.ComponentModel.Design.Serialization.RootDesignerSerializer( "", "", false )
     ]
     public partial class TADOCommand :
-            System.ComponentModel.Component,  System.IDisposable, go, gx
+            System.ComponentModel.Component,  System.IDisposable, IDesignableComponent, IPersistentComponent
     {
 
         #region Fields
@@ -410,7 +410,7 @@ namespace Elrevia.Vcl
             TPersistentHelper.AssignTo( this, Dest );
         }
 
-        void gx.AssignTo(System.MarshalByRefObject Dest) {
+        void IPersistentComponent.AssignTo(System.MarshalByRefObject Dest) {
             AssignTo( Dest );
         }
         #endregion AssignTo
@@ -557,7 +557,7 @@ namespace Elrevia.Vcl
             TComponentHelper.SetName( this, NewName );
 		}
 
-        void go.SetName(System.String NewName) {
+        void IDesignableComponent.SetName(System.String NewName) {
             SetName( NewName );
 		}
 
@@ -608,7 +608,7 @@ namespace Elrevia.Vcl
             TComponentHelper.DefineProperties( this, Filer );
 		}
 
-        void gx.DefineProperties(TFiler Filer) {
+        void IPersistentComponent.DefineProperties(TFiler Filer) {
             DefineProperties( Filer );
         }
         #endregion DefineProperties 
@@ -619,7 +619,7 @@ namespace Elrevia.Vcl
             TComponentHelper.GetChildren( this, Proc, Root );
 		}
 
-        void go.GetChildren(TGetChildProc Proc, System.ComponentModel.Component Root) {
+        void IDesignableComponent.GetChildren(TGetChildProc Proc, System.ComponentModel.Component Root) {
             GetChildren( Proc, Root );
         }
         #endregion GetChildren 
@@ -630,7 +630,7 @@ namespace Elrevia.Vcl
             return TComponentHelper.GetChildOwner( this );
         }
 
-        System.ComponentModel.Component go.GetChildOwner() {
+        System.ComponentModel.Component IDesignableComponent.GetChildOwner() {
             return GetChildOwner();
         }
         #endregion GetChildOwner 
@@ -641,7 +641,7 @@ namespace Elrevia.Vcl
             return TComponentHelper.GetChildParent( this );
         }
 
-        System.ComponentModel.Component go.GetChildParent() {
+        System.ComponentModel.Component IDesignableComponent.GetChildParent() {
             return GetChildParent();
         }
         #endregion GetChildParent 
@@ -652,7 +652,7 @@ namespace Elrevia.Vcl
             return TComponentHelper.GetOwner( this );
         }
 
-        System.MarshalByRefObject gx.GetOwner() {
+        System.MarshalByRefObject IPersistentComponent.GetOwner() {
             return GetOwner();
         }
         #endregion GetOwner 
@@ -671,7 +671,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Loaded( this );
 		}
 
-        void go.Loaded() {
+        void IDesignableComponent.Loaded() {
             Loaded();
         }
         #endregion Loaded 
@@ -682,7 +682,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Notification( this, AComponent, Operation );
 		}
 
-        void go.Notification(System.ComponentModel.Component AComponent, TOperation Operation) {
+        void IDesignableComponent.Notification(System.ComponentModel.Component AComponent, TOperation Operation) {
             Notification( AComponent, Operation );
         }
         #endregion Notification 
@@ -693,7 +693,7 @@ namespace Elrevia.Vcl
             TComponentHelper.PaletteCreated( this );
 		}
 
-        void go.PaletteCreated() {
+        void IDesignableComponent.PaletteCreated() {
             PaletteCreated();
         }
         #endregion PaletteCreated 
@@ -704,7 +704,7 @@ namespace Elrevia.Vcl
             TComponentHelper.ReadState( this, Reader );
 		}
 
-        void go.ReadState(TReader Reader) {
+        void IDesignableComponent.ReadState(TReader Reader) {
             ReadState( Reader );
         }
         #endregion ReadState 
@@ -731,7 +731,7 @@ namespace Elrevia.Vcl
             TComponentHelper.SetChildOrder( this, Child, Order );
 		}
 
-        void go.SetChildOrder(System.ComponentModel.Component Child, System.Int32 Order) {
+        void IDesignableComponent.SetChildOrder(System.ComponentModel.Component Child, System.Int32 Order) {
             SetChildOrder( Child, Order );
         }
         #endregion SetChildOrder 
@@ -742,7 +742,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Updating( this );
 		}
 
-        void go.Updating() {
+        void IDesignableComponent.Updating() {
             Updating();
         }
         #endregion Updating 
@@ -753,7 +753,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Updated( this );
 		}
 
-        void go.Updated() {
+        void IDesignableComponent.Updated() {
             Updated();
         }
         #endregion Updated 
@@ -764,7 +764,7 @@ namespace Elrevia.Vcl
             TComponentHelper.ValidateRename( this, AComponent, CurName, NewName );
 		}
 
-        void go.ValidateRename(System.ComponentModel.Component AComponent, System.String CurName, System.String NewName) {
+        void IDesignableComponent.ValidateRename(System.ComponentModel.Component AComponent, System.String CurName, System.String NewName) {
             ValidateRename( AComponent, CurName, NewName );
         }
         #endregion ValidateRename 
@@ -775,7 +775,7 @@ namespace Elrevia.Vcl
             TComponentHelper.ValidateContainer( this, AComponent );
 		}
 
-        void go.ValidateContainer(System.ComponentModel.Component AComponent) {
+        void IDesignableComponent.ValidateContainer(System.ComponentModel.Component AComponent) {
             ValidateContainer( AComponent );
         }
         #endregion ValidateContainer 
@@ -786,7 +786,7 @@ namespace Elrevia.Vcl
             TComponentHelper.ValidateInsert( this, AComponent );
 		}
 
-        void go.ValidateInsert(System.ComponentModel.Component AComponent) {
+        void IDesignableComponent.ValidateInsert(System.ComponentModel.Component AComponent) {
             ValidateInsert( AComponent );
         }
         #endregion ValidateInsert 
@@ -797,7 +797,7 @@ namespace Elrevia.Vcl
             TComponentHelper.WriteState( this, Writer );
 		}
 
-        void go.WriteState(TWriter Writer) {
+        void IDesignableComponent.WriteState(TWriter Writer) {
             WriteState( Writer );
         }
         #endregion WriteState 

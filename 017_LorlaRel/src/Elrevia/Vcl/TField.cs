@@ -9,7 +9,7 @@ namespace Elrevia.Vcl {
 
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.Db")]
   [RootDesignerSerializerAttribute("", "", false)]
-  public partial class TField : System.ComponentModel.Component, System.IDisposable, go, gx
+  public partial class TField : System.ComponentModel.Component, System.IDisposable, IDesignableComponent, IPersistentComponent
   {
 
     internal TAutoRefreshFlag FAutoGenerateValue = default(TAutoRefreshFlag);
@@ -581,7 +581,7 @@ namespace Elrevia.Vcl {
       Filer.DefineProperty(cs.akt("TABvAG8AawB1AHAA"), new TReaderProc(ReadLookup), new TWriterProc(WriteLookup), StoreLookup(this, Filer));
     }
 
-    void gx.DefineProperties(TFiler Filer)
+    void IPersistentComponent.DefineProperties(TFiler Filer)
     {
       this.DefineProperties(Filer);
     }
@@ -832,7 +832,7 @@ namespace Elrevia.Vcl {
         FLookupDataSet = null;
     }
 
-    void go.Notification(System.ComponentModel.Component AComponent, TOperation Operation)
+    void IDesignableComponent.Notification(System.ComponentModel.Component AComponent, TOperation Operation)
     {
       this.Notification(AComponent, Operation);
     }
@@ -854,7 +854,7 @@ namespace Elrevia.Vcl {
         DataSet = Reader.Parent as TDataSet;
     }
 
-    void go.ReadState(TReader Reader)
+    void IDesignableComponent.ReadState(TReader Reader)
     {
       this.ReadState(Reader);
     }
@@ -2462,7 +2462,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.SetName(this, NewName);
     }
 
-    void go.SetName([In]
+    void IDesignableComponent.SetName([In]
     string NewName)
     {
       this.SetName(NewName);
@@ -2526,7 +2526,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.GetChildren(this, Proc, Root);
     }
 
-    void go.GetChildren(TGetChildProc Proc, System.ComponentModel.Component Root)
+    void IDesignableComponent.GetChildren(TGetChildProc Proc, System.ComponentModel.Component Root)
     {
       this.GetChildren(Proc, Root);
     }
@@ -2537,7 +2537,7 @@ namespace Elrevia.Vcl {
       return TComponentHelper.GetChildOwner(this);
     }
 
-    System.ComponentModel.Component go.GetChildOwner()
+    System.ComponentModel.Component IDesignableComponent.GetChildOwner()
     {
       return this.GetChildOwner();
     }
@@ -2548,7 +2548,7 @@ namespace Elrevia.Vcl {
       return TComponentHelper.GetChildParent(this);
     }
 
-    System.ComponentModel.Component go.GetChildParent()
+    System.ComponentModel.Component IDesignableComponent.GetChildParent()
     {
       return this.GetChildParent();
     }
@@ -2559,7 +2559,7 @@ namespace Elrevia.Vcl {
       return TComponentHelper.GetOwner(this);
     }
 
-    MarshalByRefObject gx.GetOwner()
+    MarshalByRefObject IPersistentComponent.GetOwner()
     {
       return this.GetOwner();
     }
@@ -2581,7 +2581,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.Loaded(this);
     }
 
-    void go.Loaded()
+    void IDesignableComponent.Loaded()
     {
       this.Loaded();
     }
@@ -2592,7 +2592,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.PaletteCreated(this);
     }
 
-    void go.PaletteCreated()
+    void IDesignableComponent.PaletteCreated()
     {
       this.PaletteCreated();
     }
@@ -2624,7 +2624,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.SetChildOrder(this, Child, Order);
     }
 
-    void go.SetChildOrder(System.ComponentModel.Component Child, int Order)
+    void IDesignableComponent.SetChildOrder(System.ComponentModel.Component Child, int Order)
     {
       this.SetChildOrder(Child, Order);
     }
@@ -2635,7 +2635,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.Updating(this);
     }
 
-    void go.Updating()
+    void IDesignableComponent.Updating()
     {
       this.Updating();
     }
@@ -2646,7 +2646,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.Updated(this);
     }
 
-    void go.Updated()
+    void IDesignableComponent.Updated()
     {
       this.Updated();
     }
@@ -2659,7 +2659,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.ValidateRename(this, AComponent, CurName, NewName);
     }
 
-    void go.ValidateRename(System.ComponentModel.Component AComponent, string CurName, string NewName)
+    void IDesignableComponent.ValidateRename(System.ComponentModel.Component AComponent, string CurName, string NewName)
     {
       this.ValidateRename(AComponent, CurName, NewName);
     }
@@ -2670,7 +2670,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.ValidateContainer(this, AComponent);
     }
 
-    void go.ValidateContainer(System.ComponentModel.Component AComponent)
+    void IDesignableComponent.ValidateContainer(System.ComponentModel.Component AComponent)
     {
       this.ValidateContainer(AComponent);
     }
@@ -2681,7 +2681,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.ValidateInsert(this, AComponent);
     }
 
-    void go.ValidateInsert(System.ComponentModel.Component AComponent)
+    void IDesignableComponent.ValidateInsert(System.ComponentModel.Component AComponent)
     {
       this.ValidateInsert(AComponent);
     }
@@ -2692,7 +2692,7 @@ namespace Elrevia.Vcl {
       TComponentHelper.WriteState(this, Writer);
     }
 
-    void go.WriteState(TWriter Writer)
+    void IDesignableComponent.WriteState(TWriter Writer)
     {
       this.WriteState(Writer);
     }
@@ -2799,7 +2799,7 @@ namespace Elrevia.Vcl {
       TPersistentHelper.AssignTo(this, Dest);
     }
 
-    void gx.AssignTo(MarshalByRefObject Dest)
+    void IPersistentComponent.AssignTo(MarshalByRefObject Dest)
     {
       this.AssignTo(Dest);
     }

@@ -28,7 +28,7 @@ public partial struct TGIS_Line
 ///   Argument event for ShortestPath.OnLinkCost.
 /// </summary>
 [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisShortestPath")]
-public class TGIS_LinkCostEventArgs : System.EventArgs
+public partial class TGIS_LinkCostEventArgs : System.EventArgs
 {
     internal TGIS_ShapeArc linkShape;
     internal double linkCost;
@@ -300,7 +300,7 @@ public class TGIS_LinkEventArgs : System.EventArgs
 ///   Argument event for TGIS_LinkTypeEventArgs.
 /// </summary>
 [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisShortestPath")]
-public class TGIS_LinkTypeEventArgs : System.EventArgs
+public partial class TGIS_LinkTypeEventArgs : System.EventArgs
 {
     internal TGIS_ShapeArc linkShape;
     internal int linkTypeCode;

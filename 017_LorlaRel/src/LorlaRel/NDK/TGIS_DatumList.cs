@@ -177,7 +177,7 @@ namespace LorlaRel.NDK
                 datum1.datumType = _type;
                 datum1.code = _code;
                 datum1.description = _description;
-                datum1.C7rmmiX90 = _ellipsoid;
+                datum1.ellipsoidCode = _ellipsoid;
                 TGIS_DatumType datumType = datum1.DatumType;
                 switch (datumType)
                 {

@@ -75,7 +75,7 @@ namespace LorlaRel.NDK
 						param.Line.Width = -3 ;
 					if ( OutlineColorDefaultCheckBox.Checked )
 						param.Line.OutlineColor = System.Drawing.Color.Black ;
-					if ( QY8PENQ7Ne.Checked )
+					if ( OutlineWidthDefaultCheckBox.Checked )
 						param.Line.OutlineWidth = 1 ;
 
 					param.Render.Chart = "" ;
@@ -87,13 +87,13 @@ namespace LorlaRel.NDK
 					param.Labels.Value = "" ;
 					param.Labels.Field = "" ;
 
-					if ( markerColorCheck.Checked )
+					if ( LNiSphFcqo.Checked )
 						param.Marker.Color =        System.Drawing.Color.Gray ;
-					if ( markerSizeCheck.Checked )
+					if ( ZkRSW2eShb.Checked )
 						param.Marker.Size       = -5 ;
 					if ( elHI4ileb1.Checked )
 						param.Marker.OutlineColor = System.Drawing.Color.Black ;
-					if ( markerOutlineWidthCheck.Checked )
+					if ( j4pSzdvqkc.Checked )
 						param.Marker.OutlineWidth = 1 ;
 
 					param.Render.Chart = "" ;
@@ -105,11 +105,11 @@ namespace LorlaRel.NDK
 					param.Labels.Value = "" ;
 					param.Labels.Field = "" ;
 
-					if ( AreaUserRendererCheckBox.Checked )
+					if ( hS3ST1oRRG.Checked )
 						param.Area.Color = System.Drawing.Color.Gray ;
-					if ( OutlineTabColorDefaultCheckBox.Checked )
+					if ( dmv.Checked )
 						param.Area.OutlineColor = System.Drawing.Color.Black ;
-					if ( OutlineTabWidthDefaultCheckBox.Checked )
+					if ( OE1SOxXJq6.Checked )
 						param.Area.OutlineWidth = 1 ;
 
 					param.Render.Chart = "" ;
@@ -132,11 +132,11 @@ namespace LorlaRel.NDK
 						param.Labels.Rotate = Math.PI / 4 ;
 					}
 
-					if ( labelColorCheck.Checked )
+					if ( QH4IOl89g9.Checked )
 						param.Labels.Color           = System.Drawing.Color.Gray ;
-					if ( labelOutlineColorCheck.Checked )
+					if ( bOjI7NScg4.Checked )
 						param.Labels.OutlineColor      = System.Drawing.Color.Black ;
-					if ( labelOutlineWidthCheck.Checked )
+					if ( dnf.Checked )
 						param.Labels.OutlineWidth        = 1 ;
 
 					param.Render.Chart = "" ;

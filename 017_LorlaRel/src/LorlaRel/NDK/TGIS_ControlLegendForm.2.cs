@@ -622,9 +622,9 @@ namespace LorlaRel.NDK
 					{
 						SetButtonColor(ColorButton, line.Color);
 					}
-					SetBitmapButton(BitmapButton, line.RestoreBitmap());
+					SetButtonBitmap(BitmapButton, line.RestoreBitmap());
 					PatternComboBox.SelectedIndex = (int)line.Pattern;
-					SetSymbolButton(SymbolButton, line.Symbol);
+					SetButtonSymbol(SymbolButton, line.Symbol);
 					SymbolGapSpinEdit.Value = line.SymbolGap;
 					double rotation = line.SymbolRotate;
 					// The rotation is stored in radians and shown in degrees, multiplied by 180/π.
@@ -642,7 +642,7 @@ namespace LorlaRel.NDK
 					{
 						SetButtonColor(OutlineColorButton, line.OutlineColor);
 					}
-					SetBitmapButton(OutlineBitmapButton, line.RestoreOutlineBitmap());
+					SetButtonBitmap(OutlineBitmapButton, line.RestoreOutlineBitmap());
 					OutlinePatternComboBox.SelectedIndex = (int)line.OutlinePattern;
 					SmartSizeSpinEdit.Value = line.SmartSize;
 					SmartSizeFieldComboBox.Text = line.SmartSizeField;

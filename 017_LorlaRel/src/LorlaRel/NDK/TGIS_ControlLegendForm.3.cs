@@ -18,7 +18,7 @@ namespace LorlaRel.NDK
       TGIS_ParamsLine line;
       bool hasOutlineBitmap, isFontSymbol, isCgmSymbol, isPictureSymbol, isBitmapOnly;
 
-      if (!IsUpdateLocked())
+      if (!IsUpdating())
       {
         line = ((LorlaRel.NDK.TGIS_ParamsLine)(Params.Line));
         // With no selection, SelectedIndex -1 becomes byte 255. Loading maps 255 back to -1.
@@ -336,11 +336,11 @@ namespace LorlaRel.NDK
       AreaTab.Text = LorlaRel.NDK.Units.GisControlLegendWinForm.PrepareLabel(LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_TAB_AREA);
       OutlineTab.Text = LorlaRel.NDK.Units.GisControlLegendWinForm.PrepareLabel(LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_TAB_OUTLINE);
       SmartTab.Text = LorlaRel.NDK.Units.GisControlLegendWinForm.PrepareLabel(LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_TAB_SMART);
-      AreaPatternLabel.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_PATTERN;
+      hXhSP0DwGS.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_PATTERN;
       {
         // Item order must follow the numeric order of TGIS_BrushStyle, since the selected index is
         // cast straight to that enum. Clearing first keeps repeat calls from adding duplicates.
-        System.Windows.Forms.ComboBox.ObjectCollection areaPatternItems = AreaPatternComboBox.Items;
+        System.Windows.Forms.ComboBox.ObjectCollection areaPatternItems = ooqSFcQoZO.Items;
         areaPatternItems.Clear();
         areaPatternItems.Add((object)TextHelpers.DecodeBase64Unicode("UwBPAEwASQBEAA=="));
         areaPatternItems.Add((object)TextHelpers.DecodeBase64Unicode("VABSAEEATgBTAFAAQQBSAEUATgBUAA=="));
@@ -351,18 +351,18 @@ namespace LorlaRel.NDK
         areaPatternItems.Add((object)TextHelpers.DecodeBase64Unicode("QwBSAE8AUwBTAA=="));
         areaPatternItems.Add((object)TextHelpers.DecodeBase64Unicode("RABJAEEARwBDAFIATwBTAFMA"));
       }
-      AreaBitmapLabel.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_BITMAP;
-      AreaColorLabel.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_COLOR;
-      AreaUserRendererCheckBox.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_USERENDERER;
-      AreaSymbolLabel.Text        = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOL;
-      AreaSymbolGapLabel.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLGAP;
-      AreaSymbolRotateLabel.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLROTATE;
-      AreaSymbolSizeLabel.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLSIZE;
-      OutlineTabStyleLabel.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_STYLE;
+      fmTSnbG7ow.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_BITMAP;
+      keMSbKrAvX.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_COLOR;
+      hS3ST1oRRG.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_USERENDERER;
+      dms.Text        = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOL;
+      YDkSIk2siY.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLGAP;
+      cJMSks7hyt.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLROTATE;
+      ZrgS6ChX1q.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLSIZE;
+      tfZSmr2CSu.Text = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_STYLE;
       {
         // Item order must follow TGIS_PenStyle, for the same index-to-enum cast.
         System.Windows.Forms.ComboBox.ObjectCollection outlineStyleItems
-          = OutlineTabStyleComboBox.Items;
+          = k4vSakUNDS.Items;
         outlineStyleItems.Clear();
         outlineStyleItems.Add((object)TextHelpers.DecodeBase64Unicode("UwBPAEwASQBEAA=="));
         outlineStyleItems.Add((object)TextHelpers.DecodeBase64Unicode("RABBAFMASAA="));
@@ -371,14 +371,14 @@ namespace LorlaRel.NDK
         outlineStyleItems.Add((object)TextHelpers.DecodeBase64Unicode("RABBAFMASABEAE8AVABEAE8AVAA="));
         outlineStyleItems.Add((object)TextHelpers.DecodeBase64Unicode("QwBMAEUAQQBSAA=="));
       }
-      OutlineTabWidthLabel.Text                = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_WIDTH;
-      OutlineTabWidthDefaultCheckBox.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_USERENDERER;
-      OutlineTabColorLabel.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_COLOR;
-      OutlineTabColorDefaultCheckBox.Text                = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_USERENDERER;
-      OutlineTabBitmapLabel.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_BITMAP;
-      OutlineTabPatternLabel.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_PATTERN;
+      dmt.Text                = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_WIDTH;
+      OE1SOxXJq6.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_USERENDERER;
+      BiIShel8i5.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_COLOR;
+      dmv.Text                = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_USERENDERER;
+      j7RS9lvGab.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_BITMAP;
+      aSJSAvjvoC.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_PATTERN;
       {
-        System.Windows.Forms.ComboBox.ObjectCollection outlinePatternItems      = OutlineTabPatternComboBox.Items;
+        System.Windows.Forms.ComboBox.ObjectCollection outlinePatternItems      = Nj4SBqKTwj.Items;
         outlinePatternItems.Clear();
         outlinePatternItems.Add((object)TextHelpers.DecodeBase64Unicode("UwBPAEwASQBEAA=="));
         outlinePatternItems.Add((object)TextHelpers.DecodeBase64Unicode("VABSAEEATgBTAFAAQQBSAEUATgBUAA=="));
@@ -389,12 +389,12 @@ namespace LorlaRel.NDK
         outlinePatternItems.Add((object)TextHelpers.DecodeBase64Unicode("QwBSAE8AUwBTAA=="));
         outlinePatternItems.Add((object)TextHelpers.DecodeBase64Unicode("RABJAEEARwBDAFIATwBTAFMA"));
       }
-      OutlineTabSymbolLabel.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOL;
-      OutlineTabSymbolGapLabel.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLGAP;
-      OutlineTabSymbolRotateLabel.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLROTATE;
+      h5GS8WUIhS.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOL;
+      dmu.Text         = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLGAP;
+      Ah1SRYApl6.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SYMBOLROTATE;
       SmartSizeLabel.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_SIZE;
       SmartSizeFieldLabel.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_FIELD;
-      IncludeInLegendCheckBox.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_INCLUDEINLEGEND;
+      Q46SXbcKUa.Text  = LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_PRM_INCLUDEINLEGEND;
       // Removing and re-adding the tabs fixes their order as area, outline, smart.
       MainTabControl.Controls.Clear();
       MainTabControl.Controls.Add(AreaTab);
@@ -421,46 +421,46 @@ namespace LorlaRel.NDK
           area = ((LorlaRel.NDK.TGIS_ParamsArea)(Params.Area));
           // Reverses the byte cast used on save: a stored 255 becomes -1 and clears the selection,
           // and any value from 128 up turns negative.
-          AreaPatternComboBox.SelectedIndex = (int)((sbyte)((byte)area.Pattern));
-          SetButtonBitmap(AreaBitmapButton, area.RestoreBitmap());
-          AreaUserRendererCheckBox.Checked = area.Color == System.Drawing.ColorTranslator.FromWin32(16382457);
+          ooqSFcQoZO.SelectedIndex = (int)((sbyte)((byte)area.Pattern));
+          SetButtonBitmap(V63SqWBRna, area.RestoreBitmap());
+          hS3ST1oRRG.Checked = area.Color == System.Drawing.ColorTranslator.FromWin32(16382457);
           // With the default color the button keeps whatever image it already had; only a real
           // color is drawn on it.
-          if (!AreaUserRendererCheckBox.Checked)
-            SetButtonColor(AreaColorButton, area.Color);
+          if (!hS3ST1oRRG.Checked)
+            SetButtonColor(xPbS0iZYxA, area.Color);
 
-          SetButtonSymbol(AreaSymbolButton, area.Symbol);
-          AreaSymbolGapSpinEdit.Value = ((long)((area.SymbolGap)));
+          SetButtonSymbol(AHDS2tx2F5, area.Symbol);
+          dnw.Value = ((long)((area.SymbolGap)));
           rotate = area.SymbolRotate;
           // 57.29577951308232 is 180/π, converting radians to degrees for the spin box: π/2 gives
           // 90.
-          degrees = (((rotate * 57.29577951308232))); AreaSymbolRotateSpinEdit.Value = degrees;
-          AreaSymbolSizeSpinEdit.Value = (long)(System.Math.Round(((double)(area.SymbolSize))));
-          OutlineTabStyleComboBox.SelectedIndex = (int)((sbyte)((byte)area.OutlineStyle));
-          OutlineTabWidthDefaultCheckBox.Checked = area.OutlineWidth == -268435455;
+          degrees = (((rotate * 57.29577951308232))); wLa6MX01Eq.Value = degrees;
+          TtP6c2kwpB.Value = (long)(System.Math.Round(((double)(area.SymbolSize))));
+          k4vSakUNDS.SelectedIndex = (int)((sbyte)((byte)area.OutlineStyle));
+          OE1SOxXJq6.Checked = area.OutlineWidth == -268435455;
           // When the default is in use, the width spin box keeps its previous value.
-          if (!OutlineTabWidthDefaultCheckBox.Checked)
-            OutlineTabWidthSpinEdit.Value = ((long)((area.OutlineWidth)));
-          OutlineTabColorDefaultCheckBox.Checked = (area.OutlineColor == System.Drawing.ColorTranslator.FromWin32(16382457));
-          if (!OutlineTabColorDefaultCheckBox.Checked)
-            SetButtonColor(OutlineTabColorButton, area.OutlineColor);
+          if (!OE1SOxXJq6.Checked)
+            dnx.Value = ((long)((area.OutlineWidth)));
+          dmv.Checked = (area.OutlineColor == System.Drawing.ColorTranslator.FromWin32(16382457));
+          if (!dmv.Checked)
+            SetButtonColor(DVJSKeYeSf, area.OutlineColor);
 
-          SetButtonBitmap(OutlineTabBitmapButton, area.RestoreOutlineBitmap());
-          OutlineTabPatternComboBox.SelectedIndex = (int)((sbyte)((byte)area.OutlinePattern));
-          SetButtonSymbol(OutlineTabSymbolButton, area.OutlineSymbol);
-          OutlineTabSymbolGapSpinEdit.Value = ((long)((area.OutlineSymbolGap)));
+          SetButtonBitmap(rxfSLQuyGI, area.RestoreOutlineBitmap());
+          Nj4SBqKTwj.SelectedIndex = (int)((sbyte)((byte)area.OutlinePattern));
+          SetButtonSymbol(rcASU0eMmi, area.OutlineSymbol);
+          dny.Value = ((long)((area.OutlineSymbolGap)));
           rotate = area.OutlineSymbolRotate;
-          degrees = (((rotate * 57.29577951308232))); OutlineTabSymbolRotateSpinEdit.Value = degrees;
-          SmartTabSizeSpinEdit.Value = ((long)((area.SmartSize)));
-          SmartTabSizeFieldComboBox.Text = area.SmartSizeField;
-          IncludeInLegendCheckBox.Checked = area.ShowLegend;
+          degrees = (((rotate * 57.29577951308232))); dnz.Value = degrees;
+          oDO6W5BNLJ.Value = ((long)((area.SmartSize)));
+          vPgSHm4KXE.Text = area.SmartSizeField;
+          Q46SXbcKUa.Checked = area.ShowLegend;
         }
         finally
         {
           // Unlocks before applying so the enable refresh runs on the loaded state. Being in
           // finally, it also runs when loading throws, and the exception still propagates.
           UnlockUpdates();
-          ApplyAreaSettings(sender, new System.EventArgs());
+          ZLHb1edrY0(sender, new System.EventArgs());
         }
       }
     }

@@ -35,9 +35,9 @@ namespace LorlaRel.NDK
             double symbolRotate;
             double outlineSymbolRotate;
 
-            if (!dpd())
+            if (!IsUpdating())
             {
-                area = rlK0IlKBCX.Area;
+                area = Params.Area;
 
                 if (hS3ST1oRRG.Checked)
                     area.Color = ColorTranslator.FromWin32(16382457);
@@ -111,10 +111,10 @@ namespace LorlaRel.NDK
                 area.ShowLegend = Q46SXbcKUa.Checked;
             }
 
-            fontSymbol = rlK0IlKBCX.Area.Symbol != null && (rlK0IlKBCX.Area.Symbol) is TGIS_SymbolFont ? 1 : 0;
-            cgmSymbol = rlK0IlKBCX.Area.Symbol != null && (rlK0IlKBCX.Area.Symbol) is TGIS_SymbolCGM ? 1 : 0;
-            pictureSymbol = rlK0IlKBCX.Area.Symbol != null && (rlK0IlKBCX.Area.Symbol) is TGIS_SymbolPicture ? 1 : 0;
-            bitmapOnly = rlK0IlKBCX.Area.Bitmap != null && rlK0IlKBCX.Area.Symbol == null ? 1 : 0;
+            fontSymbol = Params.Area.Symbol != null && (Params.Area.Symbol) is TGIS_SymbolFont ? 1 : 0;
+            cgmSymbol = Params.Area.Symbol != null && (Params.Area.Symbol) is TGIS_SymbolCGM ? 1 : 0;
+            pictureSymbol = Params.Area.Symbol != null && (Params.Area.Symbol) is TGIS_SymbolPicture ? 1 : 0;
+            bitmapOnly = Params.Area.Bitmap != null && Params.Area.Symbol == null ? 1 : 0;
             isFont = fontSymbol != 0;
             isCgm = cgmSymbol != 0;
             isPicture = pictureSymbol != 0;
@@ -195,20 +195,20 @@ namespace LorlaRel.NDK
             }
 
             if (V63SqWBRna.Enabled)
-                GCNblIjnx5(V63SqWBRna, rlK0IlKBCX.Area.RestoreBitmap());
+                SetButtonBitmap(V63SqWBRna, Params.Area.RestoreBitmap());
             else
                 V63SqWBRna.Image = null;
 
-            if (xPbS0iZYxA.Enabled) dpc(xPbS0iZYxA, rlK0IlKBCX.Area.Color);
+            if (xPbS0iZYxA.Enabled) SetButtonColor(xPbS0iZYxA, Params.Area.Color);
             else xPbS0iZYxA.Image = null;
 
-            if (AHDS2tx2F5.Enabled) HoYbNy9hfd(AHDS2tx2F5, rlK0IlKBCX.Area.Symbol);
+            if (AHDS2tx2F5.Enabled) SetButtonSymbol(AHDS2tx2F5, Params.Area.Symbol);
             else AHDS2tx2F5.Image = null;
 
-            outlineFontSymbol = rlK0IlKBCX.Area.OutlineSymbol != null && (rlK0IlKBCX.Area.OutlineSymbol) is TGIS_SymbolFont ? 1 : 0;
-            outlineCgmSymbol = rlK0IlKBCX.Area.OutlineSymbol != null && (rlK0IlKBCX.Area.OutlineSymbol) is TGIS_SymbolCGM ? 1 : 0;
-            outlinePictureSymbol = rlK0IlKBCX.Area.OutlineSymbol != null && (rlK0IlKBCX.Area.OutlineSymbol) is TGIS_SymbolPicture ? 1 : 0;
-            outlineBitmapOnly = rlK0IlKBCX.Area.OutlineBitmap != null && rlK0IlKBCX.Area.OutlineSymbol == null ? 1 : 0;
+            outlineFontSymbol = Params.Area.OutlineSymbol != null && (Params.Area.OutlineSymbol) is TGIS_SymbolFont ? 1 : 0;
+            outlineCgmSymbol = Params.Area.OutlineSymbol != null && (Params.Area.OutlineSymbol) is TGIS_SymbolCGM ? 1 : 0;
+            outlinePictureSymbol = Params.Area.OutlineSymbol != null && (Params.Area.OutlineSymbol) is TGIS_SymbolPicture ? 1 : 0;
+            outlineBitmapOnly = Params.Area.OutlineBitmap != null && Params.Area.OutlineSymbol == null ? 1 : 0;
             isFont = outlineFontSymbol != 0;
             isCgm = outlineCgmSymbol != 0;
             isPicture = outlinePictureSymbol != 0;
@@ -301,21 +301,21 @@ namespace LorlaRel.NDK
             }
 
             if (rxfSLQuyGI.Enabled)
-                GCNblIjnx5(rxfSLQuyGI, rlK0IlKBCX.Area.RestoreOutlineBitmap());
+                SetButtonBitmap(rxfSLQuyGI, Params.Area.RestoreOutlineBitmap());
             else
                 rxfSLQuyGI.Image = null;
 
-            if (DVJSKeYeSf.Enabled) dpc(DVJSKeYeSf, rlK0IlKBCX.Area.OutlineColor);
+            if (DVJSKeYeSf.Enabled) SetButtonColor(DVJSKeYeSf, Params.Area.OutlineColor);
             else
                 DVJSKeYeSf.Image = null;
 
-            if (rcASU0eMmi.Enabled) HoYbNy9hfd(rcASU0eMmi, rlK0IlKBCX.Area.OutlineSymbol);
+            if (rcASU0eMmi.Enabled) SetButtonSymbol(rcASU0eMmi, Params.Area.OutlineSymbol);
             else
                 rcASU0eMmi.Image = null;
 
             oDO6W5BNLJ.Enabled = Elrevia.Delphi.Units.System.bdb(vPgSHm4KXE.Text, "") == 0;
-            dpb(sender);
-            dov(sender);
+            ApplyLegendSettings(sender);
+            UpdateSerialState(sender);
         }
 
         internal void doy(Object sender)
@@ -399,12 +399,12 @@ namespace LorlaRel.NDK
         internal void ifEbVmQGiS(
            Object sender)
         {
-            if (rlK0IlKBCX != null)
+            if (Params != null)
             {
-                ENhbfDvMqL();
+                LockUpdates();
                 try
                 {
-                    TGIS_ParamsMarker marker = rlK0IlKBCX.Marker;
+                    TGIS_ParamsMarker marker = Params.Marker;
 
                     OmZSdGPRbM.SelectedIndex = (sbyte)(byte)marker.Style;
                     ZkRSW2eShb.Checked = marker.Size == -268435455;
@@ -415,12 +415,12 @@ namespace LorlaRel.NDK
                     LNiSphFcqo.Checked = marker.Color == ColorTranslator.FromWin32(16382457);
 
                     if (!LNiSphFcqo.Checked) 
-                        dpc(nLCSudcf64, marker.Color);
+                        SetButtonColor(nLCSudcf64, marker.Color);
 
-                    GCNblIjnx5(t7NSEEeycc, marker.RestoreBitmap());
+                    SetButtonBitmap(t7NSEEeycc, marker.RestoreBitmap());
                     rsOSZ4bPpv.SelectedIndex = (sbyte)(byte)marker.Pattern;
 
-                    HoYbNy9hfd(dna, marker.Symbol);
+                    SetButtonSymbol(dna, marker.Symbol);
 
                     double rotation = marker.SymbolRotate;
                     double rotationDegrees = rotation * (180.0 / Math.PI);
@@ -435,9 +435,9 @@ namespace LorlaRel.NDK
                     elHI4ileb1.Checked = marker.OutlineColor == ColorTranslator.FromWin32(16382457);
 
                     if (!elHI4ileb1.Checked) 
-                        dpc(D4iSynpZQd, marker.OutlineColor);
+                        SetButtonColor(D4iSynpZQd, marker.OutlineColor);
 
-                    GCNblIjnx5(bIiIbhxx4S, marker.RestoreOutlineBitmap());
+                    SetButtonBitmap(bIiIbhxx4S, marker.RestoreOutlineBitmap());
                     WnvSf5ayWR.SelectedIndex = (sbyte)(byte)marker.OutlinePattern;
                     olw6lc0gHk.Value = marker.SmartSize;
                     dnc.Text = marker.SmartSizeField;
@@ -445,7 +445,7 @@ namespace LorlaRel.NDK
                 }
                 finally
                 {
-                    T0abztZnL1();
+                    UnlockUpdates();
                     doz(this, new System.EventArgs());
                 }
             }

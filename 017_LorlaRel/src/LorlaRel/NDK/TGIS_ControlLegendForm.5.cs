@@ -21,9 +21,9 @@ namespace LorlaRel.NDK
 			bool isPictureSymbol;
 			bool hasBitmap;
 
-			if (!dpd())
+			if (!IsUpdating())
 			{
-				marker = rlK0IlKBCX.Marker;
+				marker = Params.Marker;
 				marker.Style = (TGIS_MarkerStyle)(byte)OmZSdGPRbM.SelectedIndex;
 				if (ZkRSW2eShb.Checked)
 				{
@@ -132,11 +132,11 @@ namespace LorlaRel.NDK
 				marker.SmartSizeField = dnc.Text;
 				marker.ShowLegend = LEWIkI4iXm.Checked;
 			}
-			// The enable rules below read the marker back from rlK0IlKBCX after the writes above,
+			// The enable rules below read the marker back from Params after the writes above,
 			// so they reflect the dialog's current state rather than the previous one. The checks
 			// run in priority order: a font or CGM symbol wins over a picture symbol, which wins
 			// over a fill bitmap.
-			if (rlK0IlKBCX.Marker.Symbol == null || !((object)rlK0IlKBCX.Marker.Symbol is TGIS_SymbolFont))
+			if (Params.Marker.Symbol == null || !((object)Params.Marker.Symbol is TGIS_SymbolFont))
 			{
 				isFontSymbol = false;
 			}
@@ -144,7 +144,7 @@ namespace LorlaRel.NDK
 			{
 				isFontSymbol = true;
 			}
-			if (rlK0IlKBCX.Marker.Symbol == null || !((object)rlK0IlKBCX.Marker.Symbol is TGIS_SymbolCGM))
+			if (Params.Marker.Symbol == null || !((object)Params.Marker.Symbol is TGIS_SymbolCGM))
 			{
 				isCgmSymbol = false;
 			}
@@ -152,7 +152,7 @@ namespace LorlaRel.NDK
 			{
 				isCgmSymbol = true;
 			}
-			if (rlK0IlKBCX.Marker.Symbol == null || !((object)rlK0IlKBCX.Marker.Symbol is TGIS_SymbolPicture))
+			if (Params.Marker.Symbol == null || !((object)Params.Marker.Symbol is TGIS_SymbolPicture))
 			{
 				isPictureSymbol = false;
 			}
@@ -160,8 +160,8 @@ namespace LorlaRel.NDK
 			{
 				isPictureSymbol = true;
 			}
-			hasBitmap = rlK0IlKBCX.Marker.Bitmap != null;
-			hasOutlineBitmap = rlK0IlKBCX.Marker.OutlineBitmap != null;
+			hasBitmap = Params.Marker.Bitmap != null;
+			hasOutlineBitmap = Params.Marker.OutlineBitmap != null;
 			// Font and CGM symbols keep their size, colour, symbol and rotation controls. Style,
 			// bitmap, pattern and most outline controls are disabled.
 			if (isFontSymbol || isCgmSymbol)
@@ -348,7 +348,7 @@ namespace LorlaRel.NDK
 			// cleared so stale previews are not shown.
 			if (nLCSudcf64.Enabled)
 			{
-				dpc(nLCSudcf64, rlK0IlKBCX.Marker.Color);
+				SetButtonColor(nLCSudcf64, Params.Marker.Color);
 			}
 			else
 			{
@@ -356,7 +356,7 @@ namespace LorlaRel.NDK
 			}
 			if (t7NSEEeycc.Enabled)
 			{
-				GCNblIjnx5(t7NSEEeycc, rlK0IlKBCX.Marker.RestoreBitmap());
+				SetButtonBitmap(t7NSEEeycc, Params.Marker.RestoreBitmap());
 			}
 			else
 			{
@@ -364,7 +364,7 @@ namespace LorlaRel.NDK
 			}
 			if (dna.Enabled)
 			{
-				HoYbNy9hfd(dna, rlK0IlKBCX.Marker.Symbol);
+				SetButtonSymbol(dna, Params.Marker.Symbol);
 			}
 			else
 			{
@@ -372,7 +372,7 @@ namespace LorlaRel.NDK
 			}
 			if (D4iSynpZQd.Enabled)
 			{
-				dpc(D4iSynpZQd, rlK0IlKBCX.Marker.OutlineColor);
+				SetButtonColor(D4iSynpZQd, Params.Marker.OutlineColor);
 			}
 			else
 			{
@@ -380,16 +380,16 @@ namespace LorlaRel.NDK
 			}
 			if (bIiIbhxx4S.Enabled)
 			{
-				GCNblIjnx5(bIiIbhxx4S, rlK0IlKBCX.Marker.RestoreOutlineBitmap());
+				SetButtonBitmap(bIiIbhxx4S, Params.Marker.RestoreOutlineBitmap());
 			}
 			else
 			{
 				bIiIbhxx4S.Image = (System.Drawing.Image)null;
 			}
-			// dpb and then dov run after every change, so both always see the updated marker and
+			// ApplyLegendSettings and then UpdateSerialState run after every change, so both always see the updated marker and
 			// enable states.
-			dpb(sender);
-			dov(sender);
+			ApplyLegendSettings(sender);
+			UpdateSerialState(sender);
 		}
 
 		/// <summary>
@@ -485,18 +485,18 @@ namespace LorlaRel.NDK
 		}
 
 		/// <summary>
-		/// Loads label settings into the controls. It does nothing when rlK0IlKBCX is null.
+		/// Loads label settings into the controls. It does nothing when Params is null.
 		/// </summary>
 		internal void X95beGJnrq(object sender)
 		{
-			if (rlK0IlKBCX != null)
+			if (Params != null)
 			{
-				// ENhbfDvMqL and T0abztZnL1 bracket the loading. The finally block guarantees the
+				// LockUpdates and UnlockUpdates bracket the loading. The finally block guarantees the
 				// closing call and the refresh even if a read throws.
-				ENhbfDvMqL();
+				LockUpdates();
 				try
 				{
-					TGIS_ParamsLabel labelParams = rlK0IlKBCX.Labels;
+					TGIS_ParamsLabel labelParams = Params.Labels;
 
 					oNR6NsMH4Q.Value = labelParams.Width;
 					cXG6g9CXO3.Value = labelParams.Height;
@@ -505,16 +505,16 @@ namespace LorlaRel.NDK
 					QH4IOl89g9.Checked = labelParams.Color == System.Drawing.ColorTranslator.FromWin32(16382457);
 					if (!QH4IOl89g9.Checked)
 					{
-						dpc(PCWI9Q6XAw, labelParams.Color);
+						SetButtonColor(PCWI9Q6XAw, labelParams.Color);
 					}
-					GCNblIjnx5(dgkIR6oHss, labelParams.RestoreBitmap());
+					SetButtonBitmap(dgkIR6oHss, labelParams.RestoreBitmap());
 					LmQI5aJOn1.SelectedIndex = (int)(sbyte)(byte)labelParams.Pattern;
 					ubJbYn0fFy(T2IIaHBTk3, labelParams.Font, labelParams.FontColor);
-					// The font is rebuilt only to apply doi's GdiCharset, so field names show in
+					// The font is rebuilt only to apply layer's GdiCharset, so field names show in
 					// the right character set. Name, size and style are kept.
-					np9IKR1yxo.Font = new System.Drawing.Font(np9IKR1yxo.Font.Name, np9IKR1yxo.Font.Size, np9IKR1yxo.Font.Style, np9IKR1yxo.Font.Unit, doi.GdiCharset, np9IKR1yxo.Font.GdiVerticalFont);
+					np9IKR1yxo.Font = new System.Drawing.Font(np9IKR1yxo.Font.Name, np9IKR1yxo.Font.Size, np9IKR1yxo.Font.Style, np9IKR1yxo.Font.Unit, layer.GdiCharset, np9IKR1yxo.Font.GdiVerticalFont);
 					np9IKR1yxo.Text = labelParams.Field;
-					knpIBiyZrU.Font = new System.Drawing.Font(knpIBiyZrU.Font.Name, knpIBiyZrU.Font.Size, knpIBiyZrU.Font.Style, knpIBiyZrU.Font.Unit, doi.GdiCharset, knpIBiyZrU.Font.GdiVerticalFont);
+					knpIBiyZrU.Font = new System.Drawing.Font(knpIBiyZrU.Font.Name, knpIBiyZrU.Font.Size, knpIBiyZrU.Font.Style, knpIBiyZrU.Font.Unit, layer.GdiCharset, knpIBiyZrU.Font.GdiVerticalFont);
 					knpIBiyZrU.Text = labelParams.Value;
 					// Position is a bit set: each of the ten bits from 1 to 512 drives one
 					// checkbox, and several can be set at once.
@@ -549,9 +549,9 @@ namespace LorlaRel.NDK
 					bOjI7NScg4.Checked = labelParams.OutlineColor == System.Drawing.ColorTranslator.FromWin32(16382457);
 					if (!bOjI7NScg4.Checked)
 					{
-						dpc(txMIXWBi3n, labelParams.OutlineColor);
+						SetButtonColor(txMIXWBi3n, labelParams.OutlineColor);
 					}
-					GCNblIjnx5(nxTIwPk0cW, labelParams.RestoreOutlineBitmap());
+					SetButtonBitmap(nxTIwPk0cW, labelParams.RestoreOutlineBitmap());
 					XW3Ie8RdiQ.SelectedIndex = (int)(sbyte)(byte)labelParams.OutlinePattern;
 					dob.Value = (long)System.Math.Round((double)labelParams.SmartSize);
 					dng.Text = labelParams.SmartSizeField;
@@ -560,7 +560,7 @@ namespace LorlaRel.NDK
 				}
 				finally
 				{
-					T0abztZnL1();
+					UnlockUpdates();
 					// w2obQEye2C is invoked with this form as the sender, so the dependent
 					// controls re-evaluate against the freshly loaded values.
 					w2obQEye2C(this, new System.EventArgs());

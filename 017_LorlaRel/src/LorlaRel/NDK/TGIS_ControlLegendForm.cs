@@ -58,9 +58,9 @@ namespace LorlaRel.NDK {
 				else {
 					moveUpButton.ImageIndex = -1;
 				}
-				// The loaders are bracketed by Begin/EndUpdate, and EndUpdate runs even if a
+				// The loaders are bracketed by Begin/UnlockUpdates, and UnlockUpdates runs even if a
 				// loader throws.
-				BeginUpdate();
+				LockUpdates();
 				try {
 					paramsList.Selected = layerList.SelectedIndex;
 					currentSection = paramsList[paramsList.Selected];
@@ -80,14 +80,14 @@ namespace LorlaRel.NDK {
 					LoadRenderParams( this );
 					LoadLineParams( this );
 					LoadFromParams( this );
-					getOutlines( this );
-					getMarker( this );
+					X95beGJnrq( this );
+					ifEbVmQGiS( this );
 					getPVars( this );
 					getStats( this );
 					getGeneration( this );
 				}
 				finally {
-					EndUpdate();
+					UnlockUpdates();
 				}
 			}
 		}
@@ -485,7 +485,7 @@ namespace LorlaRel.NDK {
 			// The fill colour is copied to the outline only when the two differ, which avoids an
 			// extra apply. Tag must hold a Color for the cast.
 			if( !object.Equals( fillColorButton.Tag, outlineColorButton.Tag ) ) {
-				RefreshColor( outlineColorButton, ( Color )( fillColorButton.Tag ) );
+				SetButtonColor( outlineColorButton, ( Color )( fillColorButton.Tag ) );
 				ApplyRenderParams( b, c );
 			}
 		}
@@ -515,7 +515,7 @@ namespace LorlaRel.NDK {
 			// The outline colour is copied to the fill only when the two differ. Tag must hold a
 			// Color for the cast.
 			if( !object.Equals( fillColorButton.Tag, outlineColorButton.Tag ) ) {
-				RefreshColor( fillColorButton, ( Color )( outlineColorButton.Tag ) );
+				SetButtonColor( fillColorButton, ( Color )( outlineColorButton.Tag ) );
 				ApplyRenderParams( b, c );
 			}
 		}
@@ -730,7 +730,7 @@ namespace LorlaRel.NDK {
 		}
 
 		private void ResetThresholds( object b, System.EventArgs c ) {
-			BeginUpdate();
+			LockUpdates();
 			try {
 				thresholdSpin1.Value = 0;
 				thresholdSpin2.Value = 0;
@@ -741,8 +741,8 @@ namespace LorlaRel.NDK {
 				optionCheck2.Checked = false;
 				optionCheck3.Checked = false;
 			} finally {
-				EndUpdate();
-				// Runs after EndUpdate so it sees the reset values.
+				UnlockUpdates();
+				// Runs after UnlockUpdates so it sees the reset values.
 				wamapsEnter( this, c );
 			}
 		}

@@ -1,3 +1,4 @@
+using cs = Elrevia.Delphi.cs;
 using Properties = LorlaRel.Sys.Adox.Properties;
 using System;
 using System.ComponentModel;
@@ -23,7 +24,7 @@ namespace Elrevia.Vcl
     System.ComponentModel.Design.Serialization.RootDesignerSerializer( "", "", false )
     ]
     public partial class TADOCommand :
-            System.ComponentModel.Component,  System.IDisposable, go, gx
+            System.ComponentModel.Component,  System.IDisposable, IDesignableComponent, IPersistentComponent
     {
 
         #region Fields
@@ -106,7 +107,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Create( this, AOwner );
 
             FCommandObject = (_Command)Elrevia.Vcl.Units.ADODB.fEcIpbNi3( new System.Guid( cs.akt("ewAwADAAMAAwADAANQAwADcALQAwADAAMAAwAC0AMAAwADEAMAAtADgAMAAwADAALQAwADAAQQBBADAAMAA2AEQAMgBFAEEANAB9AA==") ) );
-            FParameters = new TParameters(this, TParameter.pe.bzv);
+            FParameters = new TParameters(this, TParameter.ParameterFactory.Instance);
             FParamCheck = true;
             CommandType = TCommandType.cmdText;
             CommandTextAlias = cs.akt("QwBvAG0AbQBhAG4AZABUAGUAeAB0AA==");
@@ -265,7 +266,7 @@ namespace Elrevia.Vcl
         }
 
         private static void ParseCommandParameters([System.Runtime.InteropServices.In] ref fMpxW3by5NoOXYJAQL5.vu frame, [System.Runtime.InteropServices.In] TADOCommand ACommand) {
-            TParameters parsedParams = new TParameters(ACommand, TParameter.pe.bzv);
+            TParameters parsedParams = new TParameters(ACommand, TParameter.ParameterFactory.Instance);
             try {
 				System.Int32 st;
                 System.String parsedText = parsedParams.ParseSQL(frame.i2ObgHMb2, true);
@@ -409,7 +410,7 @@ namespace Elrevia.Vcl
             TPersistentHelper.AssignTo( this, Dest );
         }
 
-        void gx.AssignTo(System.MarshalByRefObject Dest) {
+        void IPersistentComponent.AssignTo(System.MarshalByRefObject Dest) {
             AssignTo( Dest );
         }
         #endregion AssignTo
@@ -556,7 +557,7 @@ namespace Elrevia.Vcl
             TComponentHelper.SetName( this, NewName );
 		}
 
-        void go.SetName(System.String NewName) {
+        void IDesignableComponent.SetName(System.String NewName) {
             SetName( NewName );
 		}
 
@@ -607,7 +608,7 @@ namespace Elrevia.Vcl
             TComponentHelper.DefineProperties( this, Filer );
 		}
 
-        void gx.DefineProperties(TFiler Filer) {
+        void IPersistentComponent.DefineProperties(TFiler Filer) {
             DefineProperties( Filer );
         }
         #endregion DefineProperties 
@@ -618,7 +619,7 @@ namespace Elrevia.Vcl
             TComponentHelper.GetChildren( this, Proc, Root );
 		}
 
-        void go.GetChildren(TGetChildProc Proc, System.ComponentModel.Component Root) {
+        void IDesignableComponent.GetChildren(TGetChildProc Proc, System.ComponentModel.Component Root) {
             GetChildren( Proc, Root );
         }
         #endregion GetChildren 
@@ -629,7 +630,7 @@ namespace Elrevia.Vcl
             return TComponentHelper.GetChildOwner( this );
         }
 
-        System.ComponentModel.Component go.GetChildOwner() {
+        System.ComponentModel.Component IDesignableComponent.GetChildOwner() {
             return GetChildOwner();
         }
         #endregion GetChildOwner 
@@ -640,7 +641,7 @@ namespace Elrevia.Vcl
             return TComponentHelper.GetChildParent( this );
         }
 
-        System.ComponentModel.Component go.GetChildParent() {
+        System.ComponentModel.Component IDesignableComponent.GetChildParent() {
             return GetChildParent();
         }
         #endregion GetChildParent 
@@ -651,7 +652,7 @@ namespace Elrevia.Vcl
             return TComponentHelper.GetOwner( this );
         }
 
-        System.MarshalByRefObject gx.GetOwner() {
+        System.MarshalByRefObject IPersistentComponent.GetOwner() {
             return GetOwner();
         }
         #endregion GetOwner 
@@ -670,7 +671,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Loaded( this );
 		}
 
-        void go.Loaded() {
+        void IDesignableComponent.Loaded() {
             Loaded();
         }
         #endregion Loaded 
@@ -681,7 +682,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Notification( this, AComponent, Operation );
 		}
 
-        void go.Notification(System.ComponentModel.Component AComponent, TOperation Operation) {
+        void IDesignableComponent.Notification(System.ComponentModel.Component AComponent, TOperation Operation) {
             Notification( AComponent, Operation );
         }
         #endregion Notification 
@@ -692,7 +693,7 @@ namespace Elrevia.Vcl
             TComponentHelper.PaletteCreated( this );
 		}
 
-        void go.PaletteCreated() {
+        void IDesignableComponent.PaletteCreated() {
             PaletteCreated();
         }
         #endregion PaletteCreated 
@@ -703,7 +704,7 @@ namespace Elrevia.Vcl
             TComponentHelper.ReadState( this, Reader );
 		}
 
-        void go.ReadState(TReader Reader) {
+        void IDesignableComponent.ReadState(TReader Reader) {
             ReadState( Reader );
         }
         #endregion ReadState 
@@ -730,7 +731,7 @@ namespace Elrevia.Vcl
             TComponentHelper.SetChildOrder( this, Child, Order );
 		}
 
-        void go.SetChildOrder(System.ComponentModel.Component Child, System.Int32 Order) {
+        void IDesignableComponent.SetChildOrder(System.ComponentModel.Component Child, System.Int32 Order) {
             SetChildOrder( Child, Order );
         }
         #endregion SetChildOrder 
@@ -741,7 +742,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Updating( this );
 		}
 
-        void go.Updating() {
+        void IDesignableComponent.Updating() {
             Updating();
         }
         #endregion Updating 
@@ -752,7 +753,7 @@ namespace Elrevia.Vcl
             TComponentHelper.Updated( this );
 		}
 
-        void go.Updated() {
+        void IDesignableComponent.Updated() {
             Updated();
         }
         #endregion Updated 
@@ -763,7 +764,7 @@ namespace Elrevia.Vcl
             TComponentHelper.ValidateRename( this, AComponent, CurName, NewName );
 		}
 
-        void go.ValidateRename(System.ComponentModel.Component AComponent, System.String CurName, System.String NewName) {
+        void IDesignableComponent.ValidateRename(System.ComponentModel.Component AComponent, System.String CurName, System.String NewName) {
             ValidateRename( AComponent, CurName, NewName );
         }
         #endregion ValidateRename 
@@ -774,7 +775,7 @@ namespace Elrevia.Vcl
             TComponentHelper.ValidateContainer( this, AComponent );
 		}
 
-        void go.ValidateContainer(System.ComponentModel.Component AComponent) {
+        void IDesignableComponent.ValidateContainer(System.ComponentModel.Component AComponent) {
             ValidateContainer( AComponent );
         }
         #endregion ValidateContainer 
@@ -785,7 +786,7 @@ namespace Elrevia.Vcl
             TComponentHelper.ValidateInsert( this, AComponent );
 		}
 
-        void go.ValidateInsert(System.ComponentModel.Component AComponent) {
+        void IDesignableComponent.ValidateInsert(System.ComponentModel.Component AComponent) {
             ValidateInsert( AComponent );
         }
         #endregion ValidateInsert 
@@ -796,7 +797,7 @@ namespace Elrevia.Vcl
             TComponentHelper.WriteState( this, Writer );
 		}
 
-        void go.WriteState(TWriter Writer) {
+        void IDesignableComponent.WriteState(TWriter Writer) {
             WriteState( Writer );
         }
         #endregion WriteState 

@@ -377,7 +377,7 @@ FalseKeyword = FileSystem.bah(typeof(DBConsts), TextHelpers.DecodeBase64Unicode(
             }
             if ((ParserFlags & TParserOptions.poAggregate) == 0 && (ParserOptions & TParserOptions.poDefaultExpr) == 0 && Node.FDataType != TFieldType.ftBoolean) Db.DatabaseError(FileSystem.bah(typeof(DBConsts), TextHelpers.DecodeBase64Unicode("QgBvAHIAbABhAG4AZAAuAFYAYwBsAC4ARABCAEMAbwBuAHMAdABzADoAUwBFAHgAcAByAEkAbgBjAG8AcgByAGUAYwB0AA==")), null);
             FilterBuffer = FilterExpr.GetFilterData(Node);
-            FilterDataLength = FilterExpr.XcoC8JsAO;
+            FilterDataLength = FilterExpr.FExprBufSize;
         }
         
         [Browsable(false)]

@@ -597,7 +597,7 @@ namespace Elrevia.Vcl {
       TBcd result_ = default(TBcd);
       result_.__Initialize__();
       result_ = (TBcd)GetAsCurrency();
-      result_.bnm();
+      result_.CloneDigits();
 
       return result_;
     }
@@ -1522,7 +1522,7 @@ namespace Elrevia.Vcl {
         TBcd result_ = default(TBcd);
         result_.__Initialize__();
         result_ = GetAsBCD();
-        result_.bnm();
+        result_.CloneDigits();
 
         return result_;
       }

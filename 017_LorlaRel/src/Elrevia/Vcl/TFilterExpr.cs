@@ -129,9 +129,9 @@ namespace Elrevia.Vcl
 		internal int PutBCD([In][Variant] object value, int decimals)
 		{
 			TBcd tBcd = Elrevia.Vcl.Units.FMTBcd.VarToBcd(value);
-			tBcd.bnm();
+			tBcd.CloneDigits();
 			tBcd = tBcd.Normalize(32, (ushort)decimals);
-			tBcd.bnm();
+			tBcd.CloneDigits();
 			int result = PutConstNode(TFieldType.ftBCD, TBcd.ToBytes(tBcd), 18);
 			return result;
 		}
@@ -282,7 +282,7 @@ namespace Elrevia.Vcl
 				{
 					result = PutNode(NODEClass.nodeBINARY, TCANOperator.coNE, 2);
 					SetNodeOp(result, 0, PutFieldNode(tField, node));
-					SetNodeOp(result, 1, PutConstNode(TFieldType.ftBoolean, BitConverter.GetBytes(Elrevia.Vcl.Units.DBCommon.opkKxDWE4), 2));
+					SetNodeOp(result, 1, PutConstNode(TFieldType.ftBoolean, BitConverter.GetBytes(Elrevia.Vcl.Units.DBCommon.OperatorFlags), 2));
 				}
 				break;
 			}
@@ -347,7 +347,7 @@ namespace Elrevia.Vcl
 						TExprNode tExprNode3 = tExprNode;
 						tExprNode = tExprNode2;
 						tExprNode2 = tExprNode3;
-						tCANOperator = Elrevia.Vcl.Units.DBCommon.BNLjaecC1[(int)tCANOperator - 3];
+						tCANOperator = Elrevia.Vcl.Units.DBCommon.ForwardComparisonOps[(int)tCANOperator - 3];
 					}
 					result = 0;
 					if (tExprNode.FKind == TExprNodeKind.enField && tExprNode2.FKind == TExprNodeKind.enConst && (node.FOperator == TCANOperator.coEQ || node.FOperator == TCANOperator.coNE || node.FOperator == TCANOperator.coLIKE))

@@ -223,8 +223,8 @@ MeasureLegend();
             // under FontSubtitle, the same font MeasureLegend used.
             y = top + ((LegendHeight - LLegend.tH7aDh6ux.TextHeight(LegendText)) / 2);
             
-            LLegend.tH7aDh6ux.Font.Assign(LLegend.i7nQ8tCVa);
-            LLegend.tH7aDh6ux.Font.Color = LLegend.dli;
+            LLegend.tH7aDh6ux.Font.Assign(LLegend.FontSubtitle);
+            LLegend.tH7aDh6ux.Font.Color = LLegend.FontSubtitleColor;
 
             if ((Host.LegendLayer != null))
                 LLegend.tH7aDh6ux.Font.GdiCharset = Host.LegendLayer.GdiCharset;

@@ -16,7 +16,7 @@ namespace LorlaRel.NDK
   /// </summary>
   [ToolboxItem(true)]
   [TUnitName("LorlaRel.NDK.GisControlLegend")]
-  public class TGIS_ControlLegend : TGIS_BaseControl
+  public partial class TGIS_ControlLegend : TGIS_BaseControl
   {
     // Height of an item whose own height is not known yet.
     private const int DefaultItemHeight = 18;

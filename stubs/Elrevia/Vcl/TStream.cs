@@ -8,7 +8,7 @@ namespace Elrevia.Vcl
   public delegate void TStreamProc(TStream Stream);
 
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.Classes")]
-  public abstract class TStream : MarshalByRefObject
+  public abstract partial class TStream : MarshalByRefObject
   {
     static TStream()
     {

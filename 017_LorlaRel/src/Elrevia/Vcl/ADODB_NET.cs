@@ -334,13 +334,13 @@ namespace Elrevia.Vcl
       {
         case 0:
         {
-          Result = ADOConst.SParamName;
+          Result = ADOConst.sNameAttr;
           break;
         }
 
         case 1:
         {
-          Result = ADOConst.SParamValue;
+          Result = ADOConst.sValueAttr;
           break;
         }
 

@@ -553,7 +553,7 @@ namespace Elrevia.Vcl
 		{
 			if ( Elrevia.Delphi.Units.System.bdb(value, "") != 0 && Elrevia.Delphi.Units.System.bdb(Filter, "") != 0)
 			{
-				Units.Db.DatabaseError(Units.ADOConst.SDataSetJoin, this);
+				Units.Db.DatabaseError(Units.ADOConst.SNoDetailFilter, this);
 			}
 
 			MasterDataLink.FieldNames = value;
@@ -2348,7 +2348,7 @@ namespace Elrevia.Vcl
 		{
 			if ( Value != default(TFilterOptions))
 			{
-				Units.Db.DatabaseError(Units.ADOConst.SFilterOptionsNotSupported, null);
+				Units.Db.DatabaseError(Units.ADOConst.SNoFilterOptions, null);
 			}
 		}
 
@@ -2358,7 +2358,7 @@ namespace Elrevia.Vcl
 			{
 				if ( this.Parameters.Count == 0 && Elrevia.Delphi.Units.System.bdb(Value, "") != 0 && Elrevia.Delphi.Units.System.bdb(MasterFields, "") != 0)
 				{
-					Units.Db.DatabaseError(Units.ADOConst.SDataSetJoin, this);
+					Units.Db.DatabaseError(Units.ADOConst.SNoDetailFilter, this);
 				}
 
 				if ( Active && Filtered)

@@ -1,0 +1,42 @@
+namespace Elrevia.Vcl
+{
+    /// <summary>
+    /// Set of the operations in progress on the command's connection (FConnectionFlags): the
+    /// dataset open (1), an execute (2), an index-schema read (3), a parameter refresh (4), a
+    /// batch update (5).
+    /// </summary>
+    public sealed class asJKgfnVYHKWKPy1uBf
+    {
+        [System.Flags]
+        public enum DvBuRInAjnQ5itoIuUo : byte
+        {
+        }
+    }
+
+    /// <summary>Frame of TADOCommand.AssignCommandText handed to its nested ParseCommandParameters.</summary>
+    public sealed class fMpxW3by5NoOXYJAQL5
+    {
+        public struct vu
+        {
+            /// <summary>Loading: the command is being read from a stream.</summary>
+            public bool o7yn25EnX;
+            /// <summary>The command text.</summary>
+            public string i2ObgHMb2;
+        }
+    }
+
+    public partial class TADOCommand
+    {
+        /// <summary>Sets or clears one operation flag; returns whether it was set before.</summary>
+        protected internal bool SetConnectionFlag(int Flag, bool Value)
+        {
+            asJKgfnVYHKWKPy1uBf.DvBuRInAjnQ5itoIuUo Bit = (asJKgfnVYHKWKPy1uBf.DvBuRInAjnQ5itoIuUo)(1 << Flag);
+            bool Result = (FConnectionFlags & Bit) != 0;
+            if (Value)
+                FConnectionFlags |= Bit;
+            else
+                FConnectionFlags &= ~Bit;
+            return Result;
+        }
+    }
+}

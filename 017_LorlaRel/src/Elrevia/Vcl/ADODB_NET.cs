@@ -539,7 +539,7 @@ namespace Elrevia.Vcl
       // a repeated name is added again.
       while (Pos <= (ParamNames == null ? 0 : ParamNames.Length))
       {
-        List.Add(this.ParamByName(ADODB.ExtractFieldName(ParamNames, ref Pos)));
+        List.Add(this.ParamByName(Elrevia.Vcl.Units.Db.ExtractFieldName(ParamNames, ref Pos)));
       }
 
     }

@@ -6,6 +6,7 @@ using System.Runtime.InteropServices;
 using Elrevia.Delphi;
 using Elrevia.Vcl;
 using LorlaRel.NDK;
+using MethodKind = Elrevia.Delphi.TMethodKind;
 
 namespace ClassRegistry
 {

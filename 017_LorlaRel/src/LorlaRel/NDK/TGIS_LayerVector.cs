@@ -41,9 +41,11 @@ namespace LorlaRel.NDK
 
     public TGIS_ParamsSectionVector Params { get { return FParams; } set { FParams = value; } }
 
-    public bool UseRTree { get; set; }
+    protected internal bool FUseRTree;
 
-    protected internal virtual void setUseRTree(bool _value) { UseRTree = _value; }
+    public bool UseRTree { get { return FUseRTree; } set { setUseRTree(value); } }
+
+    protected internal virtual void setUseRTree(bool _value) { FUseRTree = _value; }
 
     protected internal virtual string getPathRTree() { return GetPathNoExt(Path) + ".rtx"; }
 

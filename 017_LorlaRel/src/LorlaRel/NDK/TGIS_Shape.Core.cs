@@ -41,13 +41,13 @@ namespace LorlaRel.NDK
       FUid = _uid;
       FLayer = _layer;
       FIsMapped = _mapped && _ptr != null;
-      if (_ptr != null) { FParts = _ptr; }
+      if (_ptr != null) mapGeometry(_ptr);
       if (_source != null)
       {
         FShapeType = _source.FShapeType;
         FIs3D = _source.FIs3D;
-        if (_source.FParts != null) FParts = new TGIS_Bytes((byte[])_source.FParts.Memory.Clone(), 0);
-        if (_source.FPoints != null) FPoints = new TGIS_Bytes((byte[])_source.FPoints.Memory.Clone(), 0);
+        if (_source.FParts != null) FParts = copyBytes(_source.FParts);
+        if (_source.FPoints != null) FPoints = copyBytes(_source.FPoints);
         if (_layer == null) FLayer = _source.FLayer;
         CopyFields(_source);
         if (_layer == null) FLayer = null;
@@ -104,9 +104,69 @@ namespace LorlaRel.NDK
     protected internal void unmapGeometry()
     {
       if (!FIsMapped) return;
-      if (FParts != null && FParts.Memory != null) FParts = new TGIS_Bytes((byte[])FParts.Memory.Clone(), 0);
-      if (FPoints != null && FPoints.Memory != null) FPoints = new TGIS_Bytes((byte[])FPoints.Memory.Clone(), 0);
+      if (FParts != null && FParts.Memory != null) FParts = copyBytes(FParts);
+      if (FPoints != null && FPoints.Memory != null) FPoints = copyBytes(FPoints);
       FIsMapped = false;
+    }
+
+    /// <summary>A copy of the bytes from the buffer's position on, at position 0.</summary>
+    private static TGIS_Bytes copyBytes(TGIS_Bytes _bytes)
+    {
+      byte[] mem = new byte[Math.Max(0, _bytes.Memory.Length - _bytes.Position)];
+      Buffer.BlockCopy(_bytes.Memory, _bytes.Position, mem, 0, mem.Length);
+      return new TGIS_Bytes(mem, 0);
+    }
+
+    /// <summary>
+    ///   Points the buffers at a shape record's contents (a shapefile record after its type): a
+    ///   point is X, Y; a multipoint is the box, the point count and the points; an arc or a
+    ///   polygon is the box, the part and point counts, the parts' first points and the points.
+    /// </summary>
+    private void mapGeometry(TGIS_Bytes _ptr)
+    {
+      if (this is TGIS_ShapePoint) { FParts = null; FPoints = _ptr; return; }
+      FParts = _ptr;
+      int start = this is TGIS_ShapeMultiPoint ? 36 : 40 + 4 * _ptr.ReadInt32(32);
+      FPoints = new TGIS_Bytes(_ptr.Memory, _ptr.Position + start);
+    }
+
+    /// <summary>Bytes of the parts buffer in a shapefile record: none for a point.</summary>
+    public int PartsSize
+    {
+      get
+      {
+        if (FParts == null || this is TGIS_ShapePoint) return 0;
+        return this is TGIS_ShapeMultiPoint ? 36 : 40 + 4 * GetNumParts();
+      }
+    }
+
+    /// <summary>Bytes of the points.</summary>
+    public int PointsSize { get { return FPoints == null ? 0 : GetNumPoints() * PointSize; } }
+
+    /// <summary>The parts buffer from its start, its box set to the shape's extent (null for a point).</summary>
+    public byte[] Parts
+    {
+      get
+      {
+        if (FParts == null || this is TGIS_ShapePoint) return null;
+        if (!FIsMapped)
+        {
+          TGIS_Extent ext = getExtent();
+          FParts.WriteDouble(0, ext.XMin); FParts.WriteDouble(8, ext.YMin);
+          FParts.WriteDouble(16, ext.XMax); FParts.WriteDouble(24, ext.YMax);
+        }
+        return FParts.Position == 0 ? FParts.Memory : copyBytes(FParts).Memory;
+      }
+    }
+
+    /// <summary>The points buffer from its start.</summary>
+    public byte[] Points
+    {
+      get
+      {
+        if (FPoints == null) return null;
+        return FPoints.Position == 0 ? FPoints.Memory : copyBytes(FPoints).Memory;
+      }
     }
 
     protected internal int PointSize { get { return FIs3D ? 32 : 16; } }

@@ -45,6 +45,11 @@ namespace Elrevia.Vcl.Units
       Result = ADateTime.ToString(ConvertDelphiDateTimeFormat(Format), Provider);
     }
 
+    public static void DateTimeToString(ref string Result, [In] string Format, Elrevia.Delphi.TDateTime ADateTime)
+    {
+      DateTimeToString(ref Result, Format, ADateTime, System.Globalization.CultureInfo.CurrentCulture);
+    }
+
     public static Elrevia.Delphi.TDateTime MinDateTime()
     {
       Elrevia.Delphi.TDateTime Result;

@@ -636,6 +636,9 @@ namespace LorlaRel.NDK.Units
 
     public static string GetBackupName(string _path) { return GetPathNoExt(_path) + ".~" + GetFileExt(_path).TrimStart('.'); }
 
+    /// <summary>The name a file is written under before it replaces _path: a.shp gives a.~tmp.shp.</summary>
+    public static string GetTemporaryName(string _path) { return GetPathNoExt(_path) + ".~tmp" + GetFileExt(_path); }
+
     /// <summary>True for paths that name a server or a connection, not a file.</summary>
     public static bool IsServerPath(string _path)
     {

@@ -7,6 +7,12 @@ namespace LorlaRel.NDK.Units
 {
     public sealed class GisLayerSHP
     {
+        public const string SHP_DBF_EXT = ".dbf";
+        public const string SHP_SHX_EXT = ".shx";
+        public const string SHP_FLD_EXT = ".fld";
+        public const string SHP_RTREE_EXT = GisResource.GIS_RTREE_EXTENSION;
+        public const string SHP_FILEINFO = "ESRI Shape File (SHP)";
+
         static GisLayerSHP()
         {
             System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof( GisLayerSHP ).TypeHandle);

@@ -33,7 +33,7 @@ namespace LorlaRel.NDK
 				// in the else branch.
 				if ( Elrevia.Delphi.Units.System.bdb( _fields[i].Format, "" ) != 0 ) 
 				{
-					_fields[i].Value = GisFileSDTS.etr( _fields[i].Value, _fields[i].Format );
+					_fields[i].Value = GisFileSDTS.FormatAttributeValue( _fields[i].Value, _fields[i].Format );
 				}
 				else
 				{

@@ -38,7 +38,7 @@ namespace LorlaRel.NDK
 			{
 				if ( Elrevia.Delphi.Units.System.bdb( _fields[i].Format, "" ) != 0 ) 
 				{
-					_fields[i].Value = GisFileSDTS.etr( _fields[i].Value, _fields[i].Format );
+					_fields[i].Value = GisFileSDTS.FormatAttributeValue( _fields[i].Value, _fields[i].Format );
 				}
 				else
 				{

@@ -2,10 +2,6 @@ using System ;
 using System.Runtime.InteropServices ;
 
 using LorlaRel.NDK ;
-using LorlaRel.NDK.Utils ;
-using LorlaRel.NDK.Utils_Rtl2 ;
-using LorlaRel.NDK.Utils_InteropServices ;
-using LorlaRel.NDK.Utils_System ;
 using LorlaRel.NDK.Units ;
 
 namespace App.Geometry

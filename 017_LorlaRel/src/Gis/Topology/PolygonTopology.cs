@@ -1936,17 +1936,17 @@ namespace Gis.Topology
 					{
 						if (arc.IsActive && next.IsActive && object.Equals(next.Child.Sibling.Child, arc))
 						{
-							arc.RightType = EdgeKindModel.ArcLabel.erWfSML41;
-							next.LeftType = EdgeKindModel.ArcLabel.erWfSML41;
-							arc.Child.RightType = EdgeKindModel.ArcLabel.erWfSML41;
-							next.Child.LeftType = EdgeKindModel.ArcLabel.erWfSML41;
+							arc.RightType = EdgeKindModel.ArcLabel.SharedSame;
+							next.LeftType = EdgeKindModel.ArcLabel.SharedSame;
+							arc.Child.RightType = EdgeKindModel.ArcLabel.SharedSame;
+							next.Child.LeftType = EdgeKindModel.ArcLabel.SharedSame;
 						}
 						else if (arc.IsActive && next.IsActive && object.Equals(next.Child.Last.Child, arc))
 						{
-							arc.RightType = EdgeKindModel.ArcLabel.hWWIwocjS;
-							next.LeftType = EdgeKindModel.ArcLabel.hWWIwocjS;
-							arc.Child.LeftType = EdgeKindModel.ArcLabel.hWWIwocjS;
-							next.Child.RightType = EdgeKindModel.ArcLabel.hWWIwocjS;
+							arc.RightType = EdgeKindModel.ArcLabel.SharedReverse;
+							next.LeftType = EdgeKindModel.ArcLabel.SharedReverse;
+							arc.Child.LeftType = EdgeKindModel.ArcLabel.SharedReverse;
+							next.Child.RightType = EdgeKindModel.ArcLabel.SharedReverse;
 						}
 						else if (_test != null)
 						{
@@ -1984,7 +1984,7 @@ namespace Gis.Topology
 								}
 								if ((_test as global::Gis.Topology.PolygonTopology).ContainsPoint(probe, -1))
 								{
-									label = EdgeKindModel.ArcLabel.e0OnNRCFe;
+									label = EdgeKindModel.ArcLabel.Covered;
 								}
 								else
 								{
@@ -1998,7 +1998,7 @@ namespace Gis.Topology
 					// Edges labelled earlier are counted here as well.
 					switch (arc.RightType)
 					{
-						case EdgeKindModel.ArcLabel.e0OnNRCFe:
+						case EdgeKindModel.ArcLabel.Covered:
 							{
 								this.InsideFlag = true;
 								this.InsideCount++;
@@ -2010,8 +2010,8 @@ namespace Gis.Topology
 								this.OutsideCount++;
 								break;
 							}
-						case EdgeKindModel.ArcLabel.erWfSML41:
-						case EdgeKindModel.ArcLabel.hWWIwocjS:
+						case EdgeKindModel.ArcLabel.SharedSame:
+						case EdgeKindModel.ArcLabel.SharedReverse:
 							{
 								this.OnEdgeFlag = true;
 								this.OnEdgeCount++;

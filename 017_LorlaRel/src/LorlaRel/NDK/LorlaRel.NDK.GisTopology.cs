@@ -188,20 +188,20 @@ private static void ClassifyRingEdges(
                   // labelled.
                   if (!object.Equals((object)(b.Node.Sibling),(object)(b.Node)) && !object.Equals((object)(e.Sibling),(object)(e)))
                     {
-                      b.Node.LeftType = EdgeKindModel.ArcLabel.Same;
-                      b.Node.Sibling.RightType = EdgeKindModel.ArcLabel.Same;
-                      e.LeftType = EdgeKindModel.ArcLabel.Same;
-                      e.Sibling.RightType = EdgeKindModel.ArcLabel.Same;
+                      b.Node.LeftType = EdgeKindModel.ArcLabel.SharedSame;
+                      b.Node.Sibling.RightType = EdgeKindModel.ArcLabel.SharedSame;
+                      e.LeftType = EdgeKindModel.ArcLabel.SharedSame;
+                      e.Sibling.RightType = EdgeKindModel.ArcLabel.SharedSame;
                     }
                 }
               else
                 {
                   if (object.Equals((object)(b.Node.Sibling.Child),(object)(e.Last)) && !object.Equals((object)(b.Node.Sibling),(object)(b.Node)) && !object.Equals((object)(e.Last),(object)(e)))
                     {
-                      b.Node.LeftType = EdgeKindModel.ArcLabel.Opposite;
-                      b.Node.Sibling.RightType = EdgeKindModel.ArcLabel.Opposite;
-                      e.RightType = EdgeKindModel.ArcLabel.Opposite;
-                      e.Last.RightType = EdgeKindModel.ArcLabel.Opposite;
+                      b.Node.LeftType = EdgeKindModel.ArcLabel.SharedReverse;
+                      b.Node.Sibling.RightType = EdgeKindModel.ArcLabel.SharedReverse;
+                      e.RightType = EdgeKindModel.ArcLabel.SharedReverse;
+                      e.Last.RightType = EdgeKindModel.ArcLabel.SharedReverse;
                     }
                 }
             } } /*for (i...*/
@@ -250,20 +250,20 @@ private static void ClassifyRingEdgesFromSecond(
                 {
                   if (!object.Equals((object)(b.Owner.Sibling),(object)(b.Owner)) && !object.Equals((object)(e.Sibling),(object)(e)))
                     {
-                      b.Owner.LeftType = EdgeKindModel.ArcLabel.Same;
-                      b.Owner.Sibling.RightType = EdgeKindModel.ArcLabel.Same;
-                      e.LeftType = EdgeKindModel.ArcLabel.Same;
-                      e.Sibling.RightType = EdgeKindModel.ArcLabel.Same;
+                      b.Owner.LeftType = EdgeKindModel.ArcLabel.SharedSame;
+                      b.Owner.Sibling.RightType = EdgeKindModel.ArcLabel.SharedSame;
+                      e.LeftType = EdgeKindModel.ArcLabel.SharedSame;
+                      e.Sibling.RightType = EdgeKindModel.ArcLabel.SharedSame;
                     }
                 }
               else
                 {
                   if (object.Equals((object)(b.Owner.Sibling.Child),(object)(e.Last)) && !object.Equals((object)(b.Owner.Sibling),(object)(b.Owner)) && !object.Equals((object)(e.Last),(object)(e)))
                     {
-                      b.Owner.LeftType = EdgeKindModel.ArcLabel.Opposite;
-                      b.Owner.Sibling.RightType = EdgeKindModel.ArcLabel.Opposite;
-                      e.RightType = EdgeKindModel.ArcLabel.Opposite;
-                      e.Last.LeftType = EdgeKindModel.ArcLabel.Opposite;
+                      b.Owner.LeftType = EdgeKindModel.ArcLabel.SharedReverse;
+                      b.Owner.Sibling.RightType = EdgeKindModel.ArcLabel.SharedReverse;
+                      e.RightType = EdgeKindModel.ArcLabel.SharedReverse;
+                      e.Last.LeftType = EdgeKindModel.ArcLabel.SharedReverse;
                     }
                 }
             } } /*for (i...*/
@@ -303,7 +303,7 @@ private static void BuildEdgeRecords(
           e.Right = i;
           f.Target = e;
           i.Owner = e;
-          if (f.RightType != EdgeKindModel.ArcLabel.None)
+          if (f.RightType != EdgeKindModel.ArcLabel.Unknown)
             {
               e.Vertex = f.RightType;
               s = null ;
@@ -311,11 +311,11 @@ private static void BuildEdgeRecords(
               // enters it, because the partner runs the other way. Pairing happens only if that
               // record already exists, and Parent is set both ways so TraceChain can mark both
               // visited together.
-              if (f.RightType == EdgeKindModel.ArcLabel.Same)
+              if (f.RightType == EdgeKindModel.ArcLabel.SharedSame)
                 s = f.Child.Target;
               else
                 {
-                  if (f.RightType == EdgeKindModel.ArcLabel.Opposite)
+                  if (f.RightType == EdgeKindModel.ArcLabel.SharedReverse)
                     s = f.Child.Owner;
                 }
               if (s != null)
@@ -632,17 +632,17 @@ private static int FindBestCrossing(
 /// created.
 /// </summary>
 private static void BuildTopology(
-    [System.Runtime.InteropServices.In] ref BuildContext b ,
+    [System.Runtime.InteropServices.In] ref ay.BuildContext b ,
     [System.Runtime.InteropServices.In] TGIS_Topology c)
 {
-  c.FirstGraph = new PolygonTopology(b.SourceShape,c,false,false,0);
+  c.FirstGraph = new PolygonTopology(b.Shape,c,false,false,PolygonTopology.OpenCreateMode.Default);
   if ((c.FirstGraph as PolygonTopology ).PointTotal <= 1)
     {
       object t = c.FirstGraph; LorlaRel.NDK.Units.GisDefs.FreeObject(ref t); c.FirstGraph = t;
     }
   else
     {
-      c.ClipGraph = new PolygonTopology(((TGIS_Shape)b.ClipShape),c,false,false,0);
+      c.ClipGraph = new PolygonTopology(((TGIS_Shape)b.Arc),c,false,false,PolygonTopology.OpenCreateMode.Default);
       if ((c.ClipGraph as PolygonTopology ).PointTotal <= 1)
         {
           object w = c.ClipGraph; LorlaRel.NDK.Units.GisDefs.FreeObject(ref w); c.ClipGraph = w;
@@ -651,9 +651,9 @@ private static void BuildTopology(
       else
         {
           // Results owns the arcs it holds.
-          b.Results = new Elrevia.Vcl.TObjectList(true);
-          c.LinkGraphs();
-          TGIS_ShapeArc p = ((object)(b.SourceShape.CreateCopy())) as TGIS_ShapeArc;
+          b.Result = new Elrevia.Vcl.TObjectList(true);
+          c.ComputeIntersections();
+          TGIS_ShapeArc p = ((object)(b.Shape.CreateCopy())) as TGIS_ShapeArc;
           p.Reset();
           p.AddPart();
           int f=0, i, r, s, y;
@@ -672,8 +672,8 @@ private static void BuildTopology(
                   // C D with C linked gives A-B-C and C-D; the walk does not return to A.
                   if (e.IsActive && f > 1)
                     {
-                      b.Results.Add(p);
-                      p = ((object)(b.SourceShape.CreateCopy())) as TGIS_ShapeArc;
+                      b.Result.Add(p);
+                      p = ((object)(b.Shape.CreateCopy())) as TGIS_ShapeArc;
                       p.Reset();
                       p.AddPart();
                       p.AddPoint(e.EndPoint);
@@ -681,8 +681,8 @@ private static void BuildTopology(
                     } } /*for (i...*/
               if (f > 1)
                 {
-                  b.Results.Add(p);
-                  p = ((object)(b.SourceShape.CreateCopy())) as TGIS_ShapeArc;
+                  b.Result.Add(p);
+                  p = ((object)(b.Shape.CreateCopy())) as TGIS_ShapeArc;
                   p.Reset();
                   p.AddPart();
                   f = 0;
@@ -693,9 +693,9 @@ private static void BuildTopology(
           object @as = c.FirstGraph; LorlaRel.NDK.Units.GisDefs.FreeObject(ref @as); c.FirstGraph = @as;
           object bc = p; LorlaRel.NDK.Units.GisDefs.FreeObject(ref bc); p = bc as TGIS_ShapeArc ;
           // An empty Results list is freed as well.
-          if ((b.Results).Count == 0)
+          if ((b.Result).Count == 0)
             {
-              object bd = b.Results; LorlaRel.NDK.Units.GisDefs.FreeObject(ref bd); b.Results = bd as Elrevia.Vcl.TObjectList ;
+              object bd = b.Result; LorlaRel.NDK.Units.GisDefs.FreeObject(ref bd); b.Result = bd as Elrevia.Vcl.TObjectList ;
             }
         }
     }

@@ -564,7 +564,7 @@ namespace LorlaRel.NDK
 			state.Arc     = _l1 ;
 			state.Text    = _relString ;
 
-			result = ProcessArcPair( this, ref state ) ;
+			result = PrepareRelation( this, ref state ) ;
 
 			// The relation string is read only when ProcessArcPair succeeded. Otherwise the result
 			// is false.

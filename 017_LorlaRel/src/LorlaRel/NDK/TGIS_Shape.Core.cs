@@ -72,7 +72,7 @@ namespace LorlaRel.NDK
 
     public TGIS_Lock LockState { get { return FLockLevel; } }
 
-    public bool IsFixed { get { return FIsFixed; } }
+    public bool IsFixed { get { return FIsFixed; } set { FIsFixed = value; } }
     public bool IsMapped { get { return FIsMapped; } }
     public bool IsDeleted { get; set; }
     public bool IsHidden { get; set; }

@@ -93,5 +93,10 @@ namespace LorlaRel.NDK
       }
       return best;
     }
+      /// <summary>Adds the point to the last part as it is, as the topology writes its rings.</summary>
+    public void AddPointUnconditional(TGIS_Point _ptg)
+    {
+      AddPoint(_ptg);
+    }
   }
 }

@@ -7,21 +7,21 @@ namespace LorlaRel.NDK
    public partial class TGIS_Topology : IDisposable
    {
        /// <summary>
-       /// Snaps the shared boundary of the shapes held in eoj and wrHbSSsStm within tolerance,
+       /// Snaps the shared boundary of the shapes held in FirstGraph and ClipGraph within tolerance,
        /// inserting crossing vertices into both outlines. The two fields may be exchanged for the
        /// run and are always exchanged back before return, so callers see them in their original
        /// order.
        /// </summary>
-       internal void nyZZDK70E()
+       internal void ComputeIntersections()
        {
           TGIS_Point  extent   = default( TGIS_Point ) ;
           TGIS_Extent part1ext = default( TGIS_Extent ) ;
-          P1UfPwdySbCT9xZNKF1.II5qNIdsp5KlBmP0ywx selfShp  ;
-          P1UfPwdySbCT9xZNKF1.II5qNIdsp5KlBmP0ywx otherShp ;
-          br.aDHp0jf0fZ9xgX5enf5 part1    ;
-          br.aDHp0jf0fZ9xgX5enf5 l_l1     ;
-          br.aDHp0jf0fZ9xgX5enf5 l_l2     ;
-          br.aDHp0jf0fZ9xgX5enf5 l_l2next ;
+          Gis.Topology.PolygonTopology selfShp  ;
+          Gis.Topology.PolygonTopology otherShp ;
+          Objects.DelphiObject part1    ;
+          Objects.DelphiObject l_l1     ;
+          Objects.DelphiObject l_l2     ;
+          Objects.DelphiObject l_l2next ;
           int                   n1, n2 ;
           bool                  loop3, ok  ;
           bool                  swap ;
@@ -37,15 +37,15 @@ namespace LorlaRel.NDK
           double d3n, d3p  ;
           double d4n ;
           ushort  mind ;
-          br.aDHp0jf0fZ9xgX5enf5 prr ;
+          Objects.DelphiObject prr ;
           bool   rng ;
           double d13 ;
           double d23, d24, d34 ;
           double d43 ;
-          qchG6nrb7XcnKWtO6VT.Tq1aggr4H28CnN2CQgq t           ;
-          qchG6nrb7XcnKWtO6VT.Tq1aggr4H28CnN2CQgq other       ;
-          br.aDHp0jf0fZ9xgX5enf5 prrCrossPoint  ;
-          br.aDHp0jf0fZ9xgX5enf5 prrOffsetPoint ;
+          App.Geometry.TopologyCache t           ;
+          App.Geometry.TopologyCache other       ;
+          Objects.DelphiObject prrCrossPoint  ;
+          Objects.DelphiObject prrOffsetPoint ;
           object maySwap ;
           object toFree ;
           bool initSwap ;
@@ -56,20 +56,20 @@ namespace LorlaRel.NDK
           // since parts are being destroyed during intersection
           // self must be bigger or equal to other
 
-          selfShp  = eoj        as P1UfPwdySbCT9xZNKF1.II5qNIdsp5KlBmP0ywx ;
-          otherShp = wrHbSSsStm as P1UfPwdySbCT9xZNKF1.II5qNIdsp5KlBmP0ywx ;
+          selfShp  = FirstGraph        as Gis.Topology.PolygonTopology ;
+          otherShp = ClipGraph as Gis.Topology.PolygonTopology ;
 
           // When self's extent lies strictly inside other's extent, the two are exchanged so that
           // the shape kept as self is never the enclosed one; otherwise the comparison of
-          // iufaSihuu decides.
-          if ( ( selfShp.fiq.YMin > otherShp.fiq.YMin ) &&
-               ( selfShp.fiq.YMax < otherShp.fiq.YMax ) &&
-               ( selfShp.fiq.XMin > otherShp.fiq.XMin ) &&
-               ( selfShp.fiq.XMax < otherShp.fiq.XMax )
+          // PointTotal decides.
+          if ( ( selfShp.Extent.YMin > otherShp.Extent.YMin ) &&
+               ( selfShp.Extent.YMax < otherShp.Extent.YMax ) &&
+               ( selfShp.Extent.XMin > otherShp.Extent.XMin ) &&
+               ( selfShp.Extent.XMax < otherShp.Extent.XMax )
              ) initSwap = true ;
           else
           {
-            if ( selfShp.iufaSihuu < otherShp.iufaSihuu ) initSwap = true ;
+            if ( selfShp.PointTotal < otherShp.PointTotal ) initSwap = true ;
               else initSwap = false ;
           }
 
@@ -77,43 +77,43 @@ namespace LorlaRel.NDK
           // step works on the reordered pair.
           if ( initSwap )
           {
-            maySwap    = eoj        ;
-            eoj        = wrHbSSsStm ;
-            wrHbSSsStm = maySwap    ;
+            maySwap    = FirstGraph        ;
+            FirstGraph        = ClipGraph ;
+            ClipGraph = maySwap    ;
           }
 
-          selfShp  = eoj        as P1UfPwdySbCT9xZNKF1.II5qNIdsp5KlBmP0ywx ;
-          otherShp = wrHbSSsStm as P1UfPwdySbCT9xZNKF1.II5qNIdsp5KlBmP0ywx ;
+          selfShp  = FirstGraph        as Gis.Topology.PolygonTopology ;
+          otherShp = ClipGraph as Gis.Topology.PolygonTopology ;
 
-          // eom is reset before the scan starts.
-          eom = 0 ;
+          // LinkCount is reset before the scan starts.
+          LinkCount = 0 ;
 
           elaps = 0 ;
           progress = 0 ;
           // elNo is the total used as the divisor for progress. elaps grows by each scanned part's
           // vertex count, so i2 + elaps gives the position across all parts.
-          elNo  = selfShp.VaIn2a5xN() ;
-          shpCount = selfShp.F6ptOB91H - 1 ;
-          // Parts of self are visited in order. hqRHJBIYG is set before each part is read through
-          // v5vbmijMvm.
+          elNo  = selfShp.CountPoints() ;
+          shpCount = selfShp.TotalRings - 1 ;
+          // Parts of self are visited in order. CurrentIndex is set before each part is read through
+          // Rings.
           for( int sh = 0 ; sh <= shpCount ;sh++ )
           {
-            selfShp.hqRHJBIYG = sh ;
-            t = selfShp.v5vbmijMvm[ sh ] as qchG6nrb7XcnKWtO6VT.Tq1aggr4H28CnN2CQgq ;
+            selfShp.CurrentIndex = sh ;
+            t = selfShp.Rings[ sh ] as App.Geometry.TopologyCache ;
 
             // Extent is not the same
 
-            if ( t.dff.YMin > otherShp.fiq.YMax + UJ9bvowMeB )        continue ;
+            if ( t.BoundsExtent.YMin > otherShp.Extent.YMax + UJ9bvowMeB )        continue ;
             // Parts whose extent, widened by UJ9bvowMeB, does not reach other's extent are skipped
             // whole, so their segment extents are never built.
-            if ( t.dff.YMax < otherShp.fiq.YMin - UJ9bvowMeB )        continue ;
-            if ( t.dff.XMin > otherShp.fiq.XMax + UJ9bvowMeB )        continue ;
-            if ( t.dff.XMax < otherShp.fiq.XMin - UJ9bvowMeB )        continue ;
+            if ( t.BoundsExtent.YMax < otherShp.Extent.YMin - UJ9bvowMeB )        continue ;
+            if ( t.BoundsExtent.XMin > otherShp.Extent.XMax + UJ9bvowMeB )        continue ;
+            if ( t.BoundsExtent.XMax < otherShp.Extent.XMin - UJ9bvowMeB )        continue ;
 
-            // Segment extents in sMg7Yc8L9 are built lazily, and only for parts that pass the
+            // Segment extents in ExtentBuffer are built lazily, and only for parts that pass the
             // extent test.
-            if ( t.sMg7Yc8L9 == null )
-               t.FHcPah0k2( UJ9bvowMeB, 0, true ) ;
+            if ( t.ExtentBuffer == null )
+               t.UpdateExtents( UJ9bvowMeB, 0, true ) ;
 
             // i1, jPos and kPos are resume points. After an edit restarts the scan, the do loop
             // picks up where it stopped instead of going back to the start of the part.
@@ -129,22 +129,22 @@ namespace LorlaRel.NDK
 
                // The do loop ends when the resume index has run past the vertex list, which may
                // have shrunk through deletions.
-               if ( i1 >= t.dfh.Count )
+               if ( i1 >= t.Nodes.Count )
                    break ;
 
                i = i1 ;
                // part1 and l_l1 are the start and end vertices of the current self segment. They
-               // are walked along the axiRcqaZo links, not fetched from dfh by index.
-               part1 = t.dfh[ i ] as br.aDHp0jf0fZ9xgX5enf5 ;
-               l_l1   = part1.axiRcqaZo ;
-               i2Last = t.dfh.Count - 1 ;
+               // are walked along the Last links, not fetched from Nodes by index.
+               part1 = t.Nodes[ i ] as Objects.DelphiObject ;
+               l_l1   = part1.Last ;
+               i2Last = t.Nodes.Count - 1 ;
                for( i2 = i ; i2 <= i2Last ; i2++ )
                {
                   i1   = i2 ;
 
                   // n2 is the list index of l_l1. It wraps to 0 on the last vertex, so the closing
                   // segment of the ring is included.
-                  if ( i2 < t.dfh.Count - 1 )
+                  if ( i2 < t.Nodes.Count - 1 )
                      n2 = i2 + 1 ;
                   else
                      n2 = 0 ;
@@ -154,91 +154,91 @@ namespace LorlaRel.NDK
                   if ( i2 > i )
                   {
                      part1 = l_l1 ;
-                     l_l1  = part1.axiRcqaZo ;
+                     l_l1  = part1.Last ;
                   }
 
                   // Extent is not the same
 
-                  if ( t.sMg7Yc8L9[i2].YMin > otherShp.fiq.YMax )
+                  if ( t.ExtentBuffer[i2].YMin > otherShp.Extent.YMax )
                      break ;
                   // Scanning of this part stops at the first segment whose extent is outside
                   // other's extent.
-                  if ( t.sMg7Yc8L9[i2].YMax < otherShp.fiq.YMin )
+                  if ( t.ExtentBuffer[i2].YMax < otherShp.Extent.YMin )
                      break ;
-                  if ( t.sMg7Yc8L9[i2].XMin > otherShp.fiq.XMax )
+                  if ( t.ExtentBuffer[i2].XMin > otherShp.Extent.XMax )
                      break ;
-                  if ( t.sMg7Yc8L9[i2].XMax < otherShp.fiq.XMin )
+                  if ( t.ExtentBuffer[i2].XMax < otherShp.Extent.XMin )
                      break ;
 
                   // For example, a segment from (0,0) to (10,5) with tolerance 1 gives the box X
                   // −1..11, Y −1..6.
-                  part1ext.YMin   = Math.Min( part1.amp.Y, l_l1.amp.Y ) - UJ9bvowMeB;
-                  part1ext.YMax   = Math.Max( part1.amp.Y, l_l1.amp.Y ) + UJ9bvowMeB;
-                  part1ext.XMin   = Math.Min( part1.amp.X, l_l1.amp.X ) - UJ9bvowMeB;
-                  part1ext.XMax   = Math.Max( part1.amp.X, l_l1.amp.X ) + UJ9bvowMeB;
+                  part1ext.YMin   = Math.Min( part1.StartPoint.Y, l_l1.StartPoint.Y ) - UJ9bvowMeB;
+                  part1ext.YMax   = Math.Max( part1.StartPoint.Y, l_l1.StartPoint.Y ) + UJ9bvowMeB;
+                  part1ext.XMin   = Math.Min( part1.StartPoint.X, l_l1.StartPoint.X ) - UJ9bvowMeB;
+                  part1ext.XMax   = Math.Max( part1.StartPoint.X, l_l1.StartPoint.X ) + UJ9bvowMeB;
 
                   // A segment whose widened box misses other is skipped, but the scan of the part
                   // goes on.
-                  if ( otherShp.fiq.YMax < part1ext.YMin ) continue ;
-                  if ( otherShp.fiq.YMin > part1ext.YMax ) continue ;
-                  if ( otherShp.fiq.XMax < part1ext.XMin ) continue ;
-                  if ( otherShp.fiq.XMin > part1ext.XMax ) continue ;
+                  if ( otherShp.Extent.YMax < part1ext.YMin ) continue ;
+                  if ( otherShp.Extent.YMin > part1ext.YMax ) continue ;
+                  if ( otherShp.Extent.XMax < part1ext.XMin ) continue ;
+                  if ( otherShp.Extent.XMin > part1ext.XMax ) continue ;
 
-                  // Progress is reported only every 1000 segments. If the handler sets ivQbpXYjHA,
+                  // Progress is reported only every 1000 segments. If the handler sets Aborted,
                   // the loops unwind and the part loop exits.
-                  if ( o1xb8GZTZ8 )
+                  if ( IsSnapped )
                   {
                      if ( i2 % 1000 == 0 )
                      {
-                         if ( gIvbeLCMZ7 != 0 )
-                            progress = (int)( ( gIvbeLCMZ7 ) * ( i2 + elaps ) / ( elNo ) )  ;
-                         FOnBusy( this,  new TGIS_BusyEventArgs( cmlbLwBOUL + progress, ARcb377OEI,
-                          ivQbpXYjHA ) ) ;
-                         if ( ivQbpXYjHA ) break ;
+                         if ( RetryCount != 0 )
+                            progress = (int)( ( RetryCount ) * ( i2 + elaps ) / ( elNo ) )  ;
+                         FOnBusy( this,  new TGIS_BusyEventArgs( BusyCount + progress, BusyPosition,
+                          Aborted ) ) ;
+                         if ( Aborted ) break ;
                      }
                   }
 
                   // The scan of other's parts resumes at jPos.
                   jn = jPos ;
-                  jLast = otherShp.F6ptOB91H - 1 ;
+                  jLast = otherShp.TotalRings - 1 ;
                   for( j = jn ; j <= jLast ; j++ )
                   {
                      jPos  = j      ;
-                     otherShp.hqRHJBIYG = j ;
-                     other  = otherShp.v5vbmijMvm[ j ] as qchG6nrb7XcnKWtO6VT.Tq1aggr4H28CnN2CQgq ;
+                     otherShp.CurrentIndex = j ;
+                     other  = otherShp.Rings[ j ] as App.Geometry.TopologyCache ;
                
                      // Extents of other's parts are compared only when other has more than one
                      // part; with a single part the whole-shape test above already covers it.
-                     if ( otherShp.F6ptOB91H > 1 )
+                     if ( otherShp.TotalRings > 1 )
                      {
-                       if ( t.dff.YMin > other.dff.YMax + UJ9bvowMeB )  continue ;
-                       if ( t.dff.YMax < other.dff.YMin - UJ9bvowMeB )  continue ;
-                       if ( t.dff.XMin > other.dff.XMax + UJ9bvowMeB )  continue ;
-                       if ( t.dff.XMax < other.dff.XMin - UJ9bvowMeB )  continue ;
+                       if ( t.BoundsExtent.YMin > other.BoundsExtent.YMax + UJ9bvowMeB )  continue ;
+                       if ( t.BoundsExtent.YMax < other.BoundsExtent.YMin - UJ9bvowMeB )  continue ;
+                       if ( t.BoundsExtent.XMin > other.BoundsExtent.XMax + UJ9bvowMeB )  continue ;
+                       if ( t.BoundsExtent.XMax < other.BoundsExtent.XMin - UJ9bvowMeB )  continue ;
                      }
 
                      // A stale kPos left over from a longer part is reset, and that part is
                      // skipped this round.
-                     if ( kPos >= other.dfh.Count )
+                     if ( kPos >= other.Nodes.Count )
                      {
                         kPos = 0 ;
                         continue ;
                      }
 
-                     if ( other.sMg7Yc8L9 == null )
-                        other.FHcPah0k2( UJ9bvowMeB, 0, true ) ;
+                     if ( other.ExtentBuffer == null )
+                        other.UpdateExtents( UJ9bvowMeB, 0, true ) ;
 
                      // l_l2 and l_l2next are the endpoints of other's current segment. n1 is the
                      // list index of l_l2next and wraps to 0 on the last vertex.
                      kn = kPos ;
-                     l_l2 = other.dfh[ kn ] as br.aDHp0jf0fZ9xgX5enf5 ;
-                     l_l2next   = l_l2.axiRcqaZo      ;
-                     kLast = other.dfh.Count - 1 ;
+                     l_l2 = other.Nodes[ kn ] as Objects.DelphiObject ;
+                     l_l2next   = l_l2.Last      ;
+                     kLast = other.Nodes.Count - 1 ;
                      for( k = kn ; k <= kLast ; k++ )
                      {
                         kPos  = k ;
 
-                        if ( k < other.dfh.Count - 1 )
+                        if ( k < other.Nodes.Count - 1 )
                             n1 = k + 1 ;
                         else
                             n1 = 0 ;
@@ -246,141 +246,141 @@ namespace LorlaRel.NDK
                         if ( k > kn ) 
                         {
                            l_l2 = l_l2next ;
-                           l_l2next  = l_l2.axiRcqaZo ;
+                           l_l2next  = l_l2.Last ;
                         }
 
                         // The scan of other stops at the first segment whose extent misses this
                         // self segment's box.
-                        if ( other.sMg7Yc8L9[k].YMin > part1ext.YMax )  break ;
-                        if ( other.sMg7Yc8L9[k].YMax < part1ext.YMin )  break ;
-                        if ( other.sMg7Yc8L9[k].XMin > part1ext.XMax )  break ;
-                        if ( other.sMg7Yc8L9[k].XMax < part1ext.XMin )  break ;
+                        if ( other.ExtentBuffer[k].YMin > part1ext.YMax )  break ;
+                        if ( other.ExtentBuffer[k].YMax < part1ext.YMin )  break ;
+                        if ( other.ExtentBuffer[k].XMin > part1ext.XMax )  break ;
+                        if ( other.ExtentBuffer[k].XMax < part1ext.XMin )  break ;
 
                         // Segments lying wholly on one side of the box are skipped. kPos is
                         // advanced so that a restart does not test them again.
-                        if ( ( l_l2.amp.X < part1ext.XMin ) &&
-                             ( l_l2next.amp.X < part1ext.XMin ) )
+                        if ( ( l_l2.StartPoint.X < part1ext.XMin ) &&
+                             ( l_l2next.StartPoint.X < part1ext.XMin ) )
                         {
                           kPos++ ;
                           continue ;
                         }
-                        if ( ( l_l2.amp.X > part1ext.XMax ) &&
-                             ( l_l2next.amp.X > part1ext.XMax ) )
-                        {
-                          kPos++ ;
-                          continue ;
-                        }
-
-                        if ( ( l_l2.amp.Y < part1ext.YMin ) &&
-                             ( l_l2next.amp.Y < part1ext.YMin ) )
-                        {
-                          kPos++ ;
-                          continue ;
-                        }
-                        if ( ( l_l2.amp.Y > part1ext.YMax ) &&
-                             ( l_l2next.amp.Y > part1ext.YMax ) )
+                        if ( ( l_l2.StartPoint.X > part1ext.XMax ) &&
+                             ( l_l2next.StartPoint.X > part1ext.XMax ) )
                         {
                           kPos++ ;
                           continue ;
                         }
 
-                        // Segments whose rPMjnJMIc mark is already set were snapped before and are
+                        if ( ( l_l2.StartPoint.Y < part1ext.YMin ) &&
+                             ( l_l2next.StartPoint.Y < part1ext.YMin ) )
+                        {
+                          kPos++ ;
+                          continue ;
+                        }
+                        if ( ( l_l2.StartPoint.Y > part1ext.YMax ) &&
+                             ( l_l2next.StartPoint.Y > part1ext.YMax ) )
+                        {
+                          kPos++ ;
+                          continue ;
+                        }
+
+                        // Segments whose RightType mark is already set were snapped before and are
                         // skipped.
-                        if ( l_l2.rPMjnJMIc != 0 )
+                        if ( l_l2.RightType != 0 )
                         {
                           kPos++ ;
                           continue ;
                         }
 
-                        d12 = GisDefs.GisPoint2Point( part1.amp, l_l2next.amp )  ;
-                        d21 = GisDefs.GisPoint2Point( l_l1.amp, l_l2.amp )  ;
+                        d12 = GisDefs.GisPoint2Point( part1.StartPoint, l_l2next.StartPoint )  ;
+                        d21 = GisDefs.GisPoint2Point( l_l1.StartPoint, l_l2.StartPoint )  ;
 
                         // When part1 lies near l_l2next and l_l1 near l_l2, the two segments run
                         // in opposite directions. Self's endpoints are moved onto other's, and all
                         // four are marked with hWWIwocjS so the pair is not matched again.
-                        if ( ( d12 < iuKbcDAPu0 ) && ( d21 < iuKbcDAPu0 ) ) 
+                        if ( ( d12 < HalfTolerance ) && ( d21 < HalfTolerance ) ) 
                         {
                             // A segment already marked in this direction is left as it is.
-                            if ( part1.rPMjnJMIc == ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ) continue ;
-                            fc650YeWM( this, part1, l_l2next ) ;
-                            fc650YeWM( this, l_l1, l_l2 ) ;
-                            part1.amp      = l_l2next.amp ;
-                            l_l1.amp            = l_l2.amp ;
-                            part1.rPMjnJMIc     = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ;
-                            l_l1.B0GxS9tZZ      = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ;
-                            l_l2.rPMjnJMIc      = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ;
-                            l_l2next.B0GxS9tZZ  = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ;
+                            if ( part1.RightType == EdgeKindModel.ArcLabel.SharedReverse ) continue ;
+                            LinkNodes( this, part1, l_l2next ) ;
+                            LinkNodes( this, l_l1, l_l2 ) ;
+                            part1.StartPoint      = l_l2next.StartPoint ;
+                            l_l1.StartPoint            = l_l2.StartPoint ;
+                            part1.RightType     = EdgeKindModel.ArcLabel.SharedReverse ;
+                            l_l1.LeftType      = EdgeKindModel.ArcLabel.SharedReverse ;
+                            l_l2.RightType      = EdgeKindModel.ArcLabel.SharedReverse ;
+                            l_l2next.LeftType  = EdgeKindModel.ArcLabel.SharedReverse ;
 
                             // The snap is extended along the shared run while the next vertex of
                             // self stays within tolerance of the previous vertex of other. The
                             // loop stops at a self-linked vertex, at an already marked one, or
                             // when i1 reaches the vertex count.
-                            while ( ( GisDefs.GisPoint2Point( l_l1.axiRcqaZo.amp, l_l2.Q1PBAc6lk.amp )
-                                     < iuKbcDAPu0 ) && (  i1 < t.dfh.Count ) )
+                            while ( ( GisDefs.GisPoint2Point( l_l1.Last.StartPoint, l_l2.Sibling.StartPoint )
+                                     < HalfTolerance ) && (  i1 < t.Nodes.Count ) )
                             {
-                                if ( Object.Equals( l_l1.axiRcqaZo, l_l1 ) ||
-                                     Object.Equals( l_l2.Q1PBAc6lk, l_l2 )
+                                if ( Object.Equals( l_l1.Last, l_l1 ) ||
+                                     Object.Equals( l_l2.Sibling, l_l2 )
                                     ) break ;
 
                                 swap = false ;
-                                if ( l_l1.rPMjnJMIc == ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS )
+                                if ( l_l1.RightType == EdgeKindModel.ArcLabel.SharedReverse )
                                  break ;
                                 i1++ ;
                                 part1 = l_l1 ;
-                                l_l1 = part1.axiRcqaZo ;
+                                l_l1 = part1.Last ;
                                 l_l2next = l_l2 ;
-                                l_l2 = l_l2next.Q1PBAc6lk ;
-                                part1.rPMjnJMIc = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ;
-                                l_l1.B0GxS9tZZ = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ;
-                                l_l2.rPMjnJMIc = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ;
-                                l_l2next.B0GxS9tZZ = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.hWWIwocjS ;
-                                fc650YeWM( this, l_l1, l_l2 ) ;
-                                l_l1.amp = l_l2.amp ;
+                                l_l2 = l_l2next.Sibling ;
+                                part1.RightType = EdgeKindModel.ArcLabel.SharedReverse ;
+                                l_l1.LeftType = EdgeKindModel.ArcLabel.SharedReverse ;
+                                l_l2.RightType = EdgeKindModel.ArcLabel.SharedReverse ;
+                                l_l2next.LeftType = EdgeKindModel.ArcLabel.SharedReverse ;
+                                LinkNodes( this, l_l1, l_l2 ) ;
+                                l_l1.StartPoint = l_l2.StartPoint ;
                             }
                             // After a run snap, the search for this self segment ends.
                             break ;
                         }
 
-                        d1n = GisDefs.GisPoint2Point( part1.amp, l_l2.amp )  ;
-                        d2n = GisDefs.GisPoint2Point( l_l1.amp, l_l2next.amp )  ;
+                        d1n = GisDefs.GisPoint2Point( part1.StartPoint, l_l2.StartPoint )  ;
+                        d2n = GisDefs.GisPoint2Point( l_l1.StartPoint, l_l2next.StartPoint )  ;
 
                         // Same-direction match: part1 lies near l_l2 and l_l1 near l_l2next. The
                         // snap and the run walk mirror the case above but use the erWfSML41 mark
                         // and advance both outlines forward.
-                        if ( ( d1n < iuKbcDAPu0 ) && ( d2n < iuKbcDAPu0 ) )
+                        if ( ( d1n < HalfTolerance ) && ( d2n < HalfTolerance ) )
                         {
-                            if ( part1.rPMjnJMIc == ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ) continue ;
-                            fc650YeWM( this, part1, l_l2 ) ;
-                            fc650YeWM( this, l_l1, l_l2next ) ;
-                            part1.amp        = l_l2.amp ;
-                            l_l1.amp              = l_l2next.amp ;
-                            part1.rPMjnJMIc       = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ;
-                            l_l1.B0GxS9tZZ        = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ;
-                            l_l2.rPMjnJMIc        = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ;
-                            l_l2next.B0GxS9tZZ    = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ;
+                            if ( part1.RightType == EdgeKindModel.ArcLabel.SharedSame ) continue ;
+                            LinkNodes( this, part1, l_l2 ) ;
+                            LinkNodes( this, l_l1, l_l2next ) ;
+                            part1.StartPoint        = l_l2.StartPoint ;
+                            l_l1.StartPoint              = l_l2next.StartPoint ;
+                            part1.RightType       = EdgeKindModel.ArcLabel.SharedSame ;
+                            l_l1.LeftType        = EdgeKindModel.ArcLabel.SharedSame ;
+                            l_l2.RightType        = EdgeKindModel.ArcLabel.SharedSame ;
+                            l_l2next.LeftType    = EdgeKindModel.ArcLabel.SharedSame ;
 
-                            while ( ( GisDefs.GisPoint2Point( l_l1.axiRcqaZo.amp, l_l2next.axiRcqaZo.amp )
-                                     < iuKbcDAPu0 ) && ( i1 < t.dfh.Count )
+                            while ( ( GisDefs.GisPoint2Point( l_l1.Last.StartPoint, l_l2next.Last.StartPoint )
+                                     < HalfTolerance ) && ( i1 < t.Nodes.Count )
                                   )
                             {
-                                if ( Object.Equals( l_l1.axiRcqaZo, l_l1 ) ||
-                                     Object.Equals( l_l2next.axiRcqaZo, l_l2 )
+                                if ( Object.Equals( l_l1.Last, l_l1 ) ||
+                                     Object.Equals( l_l2next.Last, l_l2 )
                                     ) break ;
 
                                 swap = false ;
-                                if ( l_l1.rPMjnJMIc == ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 )
+                                if ( l_l1.RightType == EdgeKindModel.ArcLabel.SharedSame )
                                     break ;
                                 i1++ ;
                                 part1 = l_l1 ;
-                                l_l1 = part1.axiRcqaZo ;
+                                l_l1 = part1.Last ;
                                 l_l2 = l_l2next ;
-                                l_l2next = l_l2.axiRcqaZo ;
-                                part1.rPMjnJMIc = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ;
-                                l_l1.B0GxS9tZZ = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ;
-                                l_l2.rPMjnJMIc = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ;
-                                l_l2next.B0GxS9tZZ = ULNyYBrj1ZALlUX4Bmk.LE1rQYrTjLUt21FFIRB.erWfSML41 ;
-                                fc650YeWM( this, l_l1, l_l2next ) ;
-                                l_l1.amp = l_l2next.amp ;
+                                l_l2next = l_l2.Last ;
+                                part1.RightType = EdgeKindModel.ArcLabel.SharedSame ;
+                                l_l1.LeftType = EdgeKindModel.ArcLabel.SharedSame ;
+                                l_l2.RightType = EdgeKindModel.ArcLabel.SharedSame ;
+                                l_l2next.LeftType = EdgeKindModel.ArcLabel.SharedSame ;
+                                LinkNodes( this, l_l1, l_l2next ) ;
+                                l_l1.StartPoint = l_l2next.StartPoint ;
                             }
                            break ;
                         }
@@ -394,16 +394,16 @@ namespace LorlaRel.NDK
                         prr = null ;
                         mind = 0 ;
                         rng = true ;
-                        d43 = LiQbY7tXVw ;
-                        d4n = LiQbY7tXVw ;
+                        d43 = Double.MaxValue ;
+                        d4n = Double.MaxValue ;
 
-                        // A vertex with links in n0Bc6IBlB is tested only if it is not already
-                        // linked, through F2Xjt7XRk, to either end of the opposite segment.
-                        if ( l_l2.n0Bc6IBlB == null )
+                        // A vertex with links in Child is tested only if it is not already
+                        // linked, through AreLinked, to either end of the opposite segment.
+                        if ( l_l2.Child == null )
                             ok = true ;
                         else
-                           if ( !F2Xjt7XRk( l_l2, part1 ) &&
-                             !F2Xjt7XRk( l_l2, l_l1 ) )
+                           if ( !AreLinked( l_l2, part1 ) &&
+                             !AreLinked( l_l2, l_l1 ) )
                             ok = true ;
                         else 
                         {
@@ -413,8 +413,8 @@ namespace LorlaRel.NDK
 
                         if ( ok )
                         {
-                          d3p = GisDefs.GisLine2Point( part1.amp, l_l1.amp, l_l2.amp )  ;
-                          if ( d3p < iuKbcDAPu0 )
+                          d3p = GisDefs.GisLine2Point( part1.StartPoint, l_l1.StartPoint, l_l2.StartPoint )  ;
+                          if ( d3p < HalfTolerance )
                           {
                             // A vertex counts only if its distance to the line is zero or no
                             // greater than its distance to the segment's endpoints, so that an
@@ -422,13 +422,13 @@ namespace LorlaRel.NDK
                             if ( ( d3p == 0 ) || ( ( d3p <= d1n ) && ( d3p <= d21 ) ) ) mind |= 1 ;
                           }
                         }
-                        else d3p = LiQbY7tXVw ;
+                        else d3p = Double.MaxValue ;
 
-                        if ( part1.n0Bc6IBlB == null )
+                        if ( part1.Child == null )
                             ok = true ;
                         else
-                            if ( !F2Xjt7XRk( part1, l_l2 ) &&
-                              !F2Xjt7XRk( part1, l_l2next ) )
+                            if ( !AreLinked( part1, l_l2 ) &&
+                              !AreLinked( part1, l_l2next ) )
                             ok = true ;
                         else 
                         {
@@ -438,23 +438,23 @@ namespace LorlaRel.NDK
 
                         if ( ok )
                         {
-                          d3n = GisDefs.GisLine2Point( l_l2.amp, l_l2next.amp, part1.amp )  ;
-                          if ( d3n < iuKbcDAPu0 )
+                          d3n = GisDefs.GisLine2Point( l_l2.StartPoint, l_l2next.StartPoint, part1.StartPoint )  ;
+                          if ( d3n < HalfTolerance )
                           {
                             if ( ( d3n == 0 ) || ( ( d3n <= d1n ) && ( d3n <= d12 ) ) ) mind |= 4 ;
                           }
                         }
-                        else d3n = LiQbY7tXVw ;
+                        else d3n = Double.MaxValue ;
 
                         // The l_l2next and l_l1 candidates are tested only when neither l_l2 nor
                         // part1 qualified.
                         if ( mind == 0 )
                         {
-                            if ( l_l2next.n0Bc6IBlB == null )
+                            if ( l_l2next.Child == null )
                                 ok = true ;
                             else
-                                if ( !F2Xjt7XRk( l_l2next, part1 ) &&
-                                  !F2Xjt7XRk( l_l2next, l_l1 ) )
+                                if ( !AreLinked( l_l2next, part1 ) &&
+                                  !AreLinked( l_l2next, l_l1 ) )
                                 ok = true ;
                              else 
                              {
@@ -464,19 +464,19 @@ namespace LorlaRel.NDK
 
                             if ( ok )
                             {
-                              d4n = GisDefs.GisLine2Point( part1.amp, l_l1.amp, l_l2next.amp )  ;
-                              if ( d4n < iuKbcDAPu0 )
+                              d4n = GisDefs.GisLine2Point( part1.StartPoint, l_l1.StartPoint, l_l2next.StartPoint )  ;
+                              if ( d4n < HalfTolerance )
                               {
                                 if ( ( d4n == 0 ) || ( ( d4n <= d12 ) && ( d4n <= d2n ) ) ) 
                                 {
                                      // The candidate is skipped if the following vertex of other,
                                      // or the previous segment of self, lies closer. The later
                                      // pass then snaps the better pair.
-                                     if ( ( n1 < other.dfh.Count - 1 ) &&
-                                        ( GisDefs.GisLine2Point( part1.amp, l_l1.amp, l_l2next.axiRcqaZo.amp ) < d4n ) )
+                                     if ( ( n1 < other.Nodes.Count - 1 ) &&
+                                        ( GisDefs.GisLine2Point( part1.StartPoint, l_l1.StartPoint, l_l2next.Last.StartPoint ) < d4n ) )
                                             continue ;
-                                     if ( ( n1 < other.dfh.Count - 1 ) &&
-                                        ( GisDefs.GisLine2Point( part1.Q1PBAc6lk.amp, part1.amp, l_l2next.amp ) < d4n ) )
+                                     if ( ( n1 < other.Nodes.Count - 1 ) &&
+                                        ( GisDefs.GisLine2Point( part1.Sibling.StartPoint, part1.StartPoint, l_l2next.StartPoint ) < d4n ) )
                                             continue ;
                                     mind |= 2 ;
                                 }
@@ -484,13 +484,13 @@ namespace LorlaRel.NDK
                             }
 
                             // The l_l1 candidate is tested only when l_l1 links to itself.
-                            if ( Object.Equals( l_l1.axiRcqaZo, l_l1 ) )
+                            if ( Object.Equals( l_l1.Last, l_l1 ) )
                             {
-                                if ( l_l1.n0Bc6IBlB == null )
+                                if ( l_l1.Child == null )
                                     ok = true ;
                                 else
-                                    if ( !F2Xjt7XRk( l_l1, l_l2 ) &&
-                                      !F2Xjt7XRk( l_l1, l_l2next ) )
+                                    if ( !AreLinked( l_l1, l_l2 ) &&
+                                      !AreLinked( l_l1, l_l2next ) )
                                     ok = true ;
                                 else 
                                 {
@@ -499,16 +499,16 @@ namespace LorlaRel.NDK
                                 }
                                 if ( ok )
                                 {
-                                  d43 = GisDefs.GisLine2Point( l_l2.amp, l_l2next.amp, l_l1.amp)  ;
-                                  if ( d43 < iuKbcDAPu0 )
+                                  d43 = GisDefs.GisLine2Point( l_l2.StartPoint, l_l2next.StartPoint, l_l1.StartPoint)  ;
+                                  if ( d43 < HalfTolerance )
                                   {
                                     if ( ( d43 == 0 ) || ( ( d43 <= d21 ) && ( d4n <= d2n ) ) )
                                     {
-                                         if ( ( n2 < t.dfh.Count - 1 ) &&
-                                            ( GisDefs.GisLine2Point( l_l2.amp, l_l2next.amp, l_l1.axiRcqaZo.amp ) < d43 ) )
+                                         if ( ( n2 < t.Nodes.Count - 1 ) &&
+                                            ( GisDefs.GisLine2Point( l_l2.StartPoint, l_l2next.StartPoint, l_l1.Last.StartPoint ) < d43 ) )
                                                 continue ;
-                                         if ( ( n2 < t.dfh.Count - 1 ) &&
-                                            ( GisDefs.GisLine2Point( l_l2.Q1PBAc6lk.amp, l_l2.amp, l_l1.amp ) < d43 ) )
+                                         if ( ( n2 < t.Nodes.Count - 1 ) &&
+                                            ( GisDefs.GisLine2Point( l_l2.Sibling.StartPoint, l_l2.StartPoint, l_l1.StartPoint ) < d43 ) )
                                                 continue ;
                                         mind |= 8 ;
                                     }
@@ -524,17 +524,17 @@ namespace LorlaRel.NDK
                         {
                             if ( ( mind & 1 ) != 0 )
                             {
-                               extent = l_l2.amp ;
+                               extent = l_l2.StartPoint ;
                                prr    = l_l2 ;
                                d13    = d3p ;
                             }
-                            else d13 = LiQbY7tXVw ;
+                            else d13 = Double.MaxValue ;
 
                             if ( ( mind & 2 ) != 0 )
                             {
                                 if ( ( d4n < d13 ) )
                                 {
-                                   extent = l_l2next.amp ;
+                                   extent = l_l2next.StartPoint ;
                                    prr    = l_l2next ;
                                    mind   = (ushort)( mind & 0xffFE ) ;
                                    d13    = d4n ;
@@ -546,7 +546,7 @@ namespace LorlaRel.NDK
                             {
                                 if ( d3n < d13 )
                                 {
-                                    extent  = part1.amp ;
+                                    extent  = part1.StartPoint ;
                                     prr     = part1 ;
                                     mind    = (ushort)( mind & 0xffFC ) ;
                                     d13     = d3n ;
@@ -557,7 +557,7 @@ namespace LorlaRel.NDK
                             if ( ( mind & 8 ) != 0 )
                               if ( d43 < d13 )
                               {
-                                  extent = l_l1.amp ;
+                                  extent = l_l1.StartPoint ;
                                   prr    = l_l1 ;
                               }
                             loop3 = true ;
@@ -568,19 +568,19 @@ namespace LorlaRel.NDK
                         // reused.
                         if ( ( !loop3 ) && ( rng ) )
                         {
-                            line1.A = part1.amp;
-                            line1.B = l_l1.amp;
-                            line2.A = l_l2.amp;
-                            line2.B = l_l2next.amp;
+                            line1.A = part1.StartPoint;
+                            line1.B = l_l1.StartPoint;
+                            line2.A = l_l2.StartPoint;
+                            line2.B = l_l2next.StartPoint;
                             if ( GisLayerVector.GisGetLinesCrossing( line1, line2, ref extent ) )
                             {
-                                if ( !Object.Equals( l_l1.axiRcqaZo, l_l1 ) )
+                                if ( !Object.Equals( l_l1.Last, l_l1 ) )
                                 {
-                                    d24 = GisDefs.GisPoint2Point( extent, l_l1.amp ) ;
-                                    if ( d24 < iuKbcDAPu0 )
+                                    d24 = GisDefs.GisPoint2Point( extent, l_l1.StartPoint ) ;
+                                    if ( d24 < HalfTolerance )
                                     {
                                        prr   = l_l1 ;
-                                       l_l1.amp = extent ;
+                                       l_l1.StartPoint = extent ;
                                      }
                                  }
                                  loop3 = true ;
@@ -596,52 +596,52 @@ namespace LorlaRel.NDK
                                 prrCrossPoint = null ;
 
                                 if ( prr != null )
-                                    if ( prr.n0Bc6IBlB != null )
+                                    if ( prr.Child != null )
                                 {
                                     // A linked target vertex next to the previous or next self
                                     // vertex causes the degenerate self vertex between them to be
-                                    // removed. dfh and the segment extents are rebuilt for each
+                                    // removed. Nodes and the segment extents are rebuilt for each
                                     // deleted index, and the resume index steps back one.
-                                    if ( F2Xjt7XRk( prr, part1 ) ||
-                                        F2Xjt7XRk( prr, l_l1 ) )
+                                    if ( AreLinked( prr, part1 ) ||
+                                        AreLinked( prr, l_l1 ) )
                                         continue ;
 
-                                    if ( !Object.Equals( part1.Q1PBAc6lk, part1 ) && !Object.Equals( l_l1, l_l1.axiRcqaZo ) &&
-                                         F2Xjt7XRk( prr, part1.Q1PBAc6lk ) )
+                                    if ( !Object.Equals( part1.Sibling, part1 ) && !Object.Equals( l_l1, l_l1.Last ) &&
+                                         AreLinked( prr, part1.Sibling ) )
                                     {
-                                        if ( part1.B0GxS9tZZ == 0 )
+                                        if ( part1.LeftType == 0 )
                                         {
-                                            if ( part1.n0Bc6IBlB != null )
-                                                tCstGJjoF( part1 ) ;
-                                            part1 = part1.Q1PBAc6lk ;
-                                            toFree = l_l1.Q1PBAc6lk ;
+                                            if ( part1.Child != null )
+                                                UnlinkNode( part1 ) ;
+                                            part1 = part1.Sibling ;
+                                            toFree = l_l1.Sibling ;
                                             GisDefs.FreeObject( ref toFree ) ;
-                                            l_l1.Q1PBAc6lk = toFree as br.aDHp0jf0fZ9xgX5enf5 ;
-                                            l_l1.Q1PBAc6lk = part1 ;
-                                            part1.axiRcqaZo = l_l1 ;
+                                            l_l1.Sibling = toFree as Objects.DelphiObject ;
+                                            l_l1.Sibling = part1 ;
+                                            part1.Last = l_l1 ;
 
                                             swap = false ;
-                                            t.dfh.Delete( i2 ) ;
-                                            t.FHcPah0k2( UJ9bvowMeB, i2, false ) ;
-                                            if ( GisDefs.GisPoint2Point( l_l1.amp, part1.amp ) < iuKbcDAPu0 )
+                                            t.Nodes.Delete( i2 ) ;
+                                            t.UpdateExtents( UJ9bvowMeB, i2, false ) ;
+                                            if ( GisDefs.GisPoint2Point( l_l1.StartPoint, part1.StartPoint ) < HalfTolerance )
                                             {
-                                                if ( l_l1.n0Bc6IBlB != null )
-                                                    tCstGJjoF( l_l1 ) ;
-                                                l_l1 = l_l1.axiRcqaZo ;
-                                                toFree = l_l1.Q1PBAc6lk ;
+                                                if ( l_l1.Child != null )
+                                                    UnlinkNode( l_l1 ) ;
+                                                l_l1 = l_l1.Last ;
+                                                toFree = l_l1.Sibling ;
                                                 GisDefs.FreeObject( ref toFree ) ;
-                                                l_l1.Q1PBAc6lk = toFree as br.aDHp0jf0fZ9xgX5enf5 ;
-                                                l_l1.Q1PBAc6lk = part1 ;
-                                                part1.axiRcqaZo = l_l1 ;
+                                                l_l1.Sibling = toFree as Objects.DelphiObject ;
+                                                l_l1.Sibling = part1 ;
+                                                part1.Last = l_l1 ;
                                                 if ( n2 != 0 )
                                                 {
-                                                   t.dfh.Delete( i2 ) ;
-                                                   t.FHcPah0k2( UJ9bvowMeB, i2, false ) ;
+                                                   t.Nodes.Delete( i2 ) ;
+                                                   t.UpdateExtents( UJ9bvowMeB, i2, false ) ;
                                                 }
                                                 else
                                                 {
-                                                   t.dfh.Delete( n2 ) ;
-                                                   t.FHcPah0k2( UJ9bvowMeB, n2, false ) ;
+                                                   t.Nodes.Delete( n2 ) ;
+                                                   t.UpdateExtents( UJ9bvowMeB, n2, false ) ;
                                                 }
                                             }
                                             i1--;
@@ -650,33 +650,33 @@ namespace LorlaRel.NDK
                                         break ;
                                     }
 
-                                    if ( !Object.Equals( l_l1.axiRcqaZo, l_l1 ) && !Object.Equals( part1, part1.Q1PBAc6lk ) &&
-                                         F2Xjt7XRk( prr, l_l1.axiRcqaZo ) )
+                                    if ( !Object.Equals( l_l1.Last, l_l1 ) && !Object.Equals( part1, part1.Sibling ) &&
+                                         AreLinked( prr, l_l1.Last ) )
                                     {
-                                        if ( l_l1.n0Bc6IBlB == null )
+                                        if ( l_l1.Child == null )
                                         {
-                                            l_l1 = l_l1.axiRcqaZo ;
-                                            toFree = l_l1.Q1PBAc6lk ;
+                                            l_l1 = l_l1.Last ;
+                                            toFree = l_l1.Sibling ;
                                             GisDefs.FreeObject( ref toFree ) ;
-                                            l_l1.Q1PBAc6lk = toFree as br.aDHp0jf0fZ9xgX5enf5 ;
-                                            l_l1.Q1PBAc6lk = part1 ;
-                                            part1.axiRcqaZo = l_l1 ;
+                                            l_l1.Sibling = toFree as Objects.DelphiObject ;
+                                            l_l1.Sibling = part1 ;
+                                            part1.Last = l_l1 ;
                                             swap = false ;
-                                            t.dfh.Delete( n2 ) ;
-                                            t.FHcPah0k2( UJ9bvowMeB, n2, false ) ;
+                                            t.Nodes.Delete( n2 ) ;
+                                            t.UpdateExtents( UJ9bvowMeB, n2, false ) ;
                                         }
                                         else
-                                            if ( part1.n0Bc6IBlB == null )
+                                            if ( part1.Child == null )
                                         {
-                                            part1 = part1.Q1PBAc6lk ;
-                                            toFree = part1.axiRcqaZo ;
+                                            part1 = part1.Sibling ;
+                                            toFree = part1.Last ;
                                             GisDefs.FreeObject( ref toFree ) ;
-                                            part1.axiRcqaZo = toFree as br.aDHp0jf0fZ9xgX5enf5 ;
-                                            part1.axiRcqaZo = l_l1 ;
-                                            l_l1.Q1PBAc6lk = part1 ;
+                                            part1.Last = toFree as Objects.DelphiObject ;
+                                            part1.Last = l_l1 ;
+                                            l_l1.Sibling = part1 ;
                                             swap = false ;
-                                            t.dfh.Delete( i2 ) ;
-                                            t.FHcPah0k2( UJ9bvowMeB, i2, false ) ;
+                                            t.Nodes.Delete( i2 ) ;
+                                            t.UpdateExtents( UJ9bvowMeB, i2, false ) ;
                                         }
                                         else
                                            swap = true ;
@@ -699,23 +699,23 @@ namespace LorlaRel.NDK
                                 }
                                 else
                                 {
-                                    d23 = GisDefs.GisPoint2Point( extent, part1.amp ) ;
-                                    d24 = GisDefs.GisPoint2Point( extent, l_l1.amp ) ;
+                                    d23 = GisDefs.GisPoint2Point( extent, part1.StartPoint ) ;
+                                    d24 = GisDefs.GisPoint2Point( extent, l_l1.StartPoint ) ;
                                 }
                                 // The nearer self endpoint within tolerance is reused. The target
                                 // is moved onto it, or, when there is no target, it becomes the
                                 // target.
                                 if ( d23 < d24 )
                                 {
-                                  if ( d23 < iuKbcDAPu0 )
+                                  if ( d23 < HalfTolerance )
                                   {
                                     if ( prr != null )
                                     {
-                                        prr.amp = part1.amp ;
+                                        prr.StartPoint = part1.StartPoint ;
                                     }
                                     else
                                     {
-                                        extent   = part1.amp ;
+                                        extent   = part1.StartPoint ;
                                         prr      = part1 ;
                                     }
 
@@ -724,15 +724,15 @@ namespace LorlaRel.NDK
                                 }
                                 else
                                 {
-                                    if ( d24 < iuKbcDAPu0 )
+                                    if ( d24 < HalfTolerance )
                                     {
                                       if ( prr != null )
                                       {
-                                          prr.amp = l_l1.amp ;
+                                          prr.StartPoint = l_l1.StartPoint ;
                                       }
                                       else
                                       {
-                                          extent   = l_l1.amp ;
+                                          extent   = l_l1.StartPoint ;
                                           prr      = l_l1 ;
                                       }
 
@@ -745,19 +745,19 @@ namespace LorlaRel.NDK
                                 // 0.
                                 if ( prrCrossPoint == null )
                                 {
-                                    prrCrossPoint         = new br.aDHp0jf0fZ9xgX5enf5() ;
-                                    prrCrossPoint.amq = extent ;
-                                    prrCrossPoint.amp = extent ;
-                                    prrCrossPoint.amr  = selfShp ;
-                                    prrCrossPoint.Q1PBAc6lk = part1 ;
-                                    prrCrossPoint.axiRcqaZo = l_l1 ;
-                                    part1.axiRcqaZo = prrCrossPoint  ;
-                                    l_l1.Q1PBAc6lk = prrCrossPoint  ;
+                                    prrCrossPoint         = new Objects.DelphiObject() ;
+                                    prrCrossPoint.EndPoint = extent ;
+                                    prrCrossPoint.StartPoint = extent ;
+                                    prrCrossPoint.Bounds  = selfShp ;
+                                    prrCrossPoint.Sibling = part1 ;
+                                    prrCrossPoint.Last = l_l1 ;
+                                    part1.Last = prrCrossPoint  ;
+                                    l_l1.Sibling = prrCrossPoint  ;
                                     if ( n2 != 0 )
-                                        selfShp.vmqZZbcO1.dfh.Insert( n2, (prrCrossPoint)) ;
+                                        selfShp.Current.Nodes.Insert( n2, (prrCrossPoint)) ;
                                     else
-                                        selfShp.vmqZZbcO1.dfh.Add( (prrCrossPoint)) ;
-                                    selfShp.vmqZZbcO1.FHcPah0k2( UJ9bvowMeB, n2, true ) ;
+                                        selfShp.Current.Nodes.Add( (prrCrossPoint)) ;
+                                    selfShp.Current.UpdateExtents( UJ9bvowMeB, n2, true ) ;
                                     swap = false;
                                 }
                             }
@@ -772,52 +772,52 @@ namespace LorlaRel.NDK
                                 prrOffsetPoint = null ;
 
                                 if ( prr != null )
-                                  if ( prr.n0Bc6IBlB != null )
+                                  if ( prr.Child != null )
                                 {
-                                  if ( F2Xjt7XRk( prr, l_l2 ) ||
-                                      F2Xjt7XRk( prr, l_l2next ) )
+                                  if ( AreLinked( prr, l_l2 ) ||
+                                      AreLinked( prr, l_l2next ) )
                                       continue ;
 
                                   // The degenerate vertex of other is removed as on the self side.
                                   // kPos steps back so the rescan covers the merged segment.
-                                  if ( !Object.Equals( l_l2.Q1PBAc6lk, l_l2 )
-                                    && !Object.Equals( l_l2next, l_l2next.axiRcqaZo )
-                                    && F2Xjt7XRk( prr, l_l2.Q1PBAc6lk ) )
+                                  if ( !Object.Equals( l_l2.Sibling, l_l2 )
+                                    && !Object.Equals( l_l2next, l_l2next.Last )
+                                    && AreLinked( prr, l_l2.Sibling ) )
                                   {
-                                      if ( l_l2.B0GxS9tZZ == 0 )
+                                      if ( l_l2.LeftType == 0 )
                                       {
-                                          if ( l_l2.n0Bc6IBlB != null )
-                                              tCstGJjoF( l_l2 ) ;
-                                          l_l2 = l_l2.Q1PBAc6lk ;
-                                          toFree = l_l2next.Q1PBAc6lk ;
+                                          if ( l_l2.Child != null )
+                                              UnlinkNode( l_l2 ) ;
+                                          l_l2 = l_l2.Sibling ;
+                                          toFree = l_l2next.Sibling ;
                                           GisDefs.FreeObject( ref toFree ) ;
-                                          l_l2next.Q1PBAc6lk = toFree as br.aDHp0jf0fZ9xgX5enf5 ;
-                                          l_l2next.Q1PBAc6lk = l_l2 ;
-                                          l_l2.axiRcqaZo = l_l2next ;
+                                          l_l2next.Sibling = toFree as Objects.DelphiObject ;
+                                          l_l2next.Sibling = l_l2 ;
+                                          l_l2.Last = l_l2next ;
                                           swap = false ;
-                                          other.dfh.Delete( k ) ;
-                                          other.FHcPah0k2( UJ9bvowMeB, k, false ) ;
-                                          if ( !Object.Equals( l_l2next, l_l2next.axiRcqaZo ) )
-                                              if ( GisDefs.GisPoint2Point( l_l2next.amp, l_l2.amp ) < iuKbcDAPu0  )
+                                          other.Nodes.Delete( k ) ;
+                                          other.UpdateExtents( UJ9bvowMeB, k, false ) ;
+                                          if ( !Object.Equals( l_l2next, l_l2next.Last ) )
+                                              if ( GisDefs.GisPoint2Point( l_l2next.StartPoint, l_l2.StartPoint ) < HalfTolerance  )
                                               {
-                                                  if ( l_l2next.n0Bc6IBlB != null )
-                                                      tCstGJjoF( l_l2next ) ;
-                                                  l_l2next = l_l2next.axiRcqaZo ;
-                                                  toFree = l_l2next.Q1PBAc6lk ;
+                                                  if ( l_l2next.Child != null )
+                                                      UnlinkNode( l_l2next ) ;
+                                                  l_l2next = l_l2next.Last ;
+                                                  toFree = l_l2next.Sibling ;
                                                   GisDefs.FreeObject( ref toFree ) ;
-                                                  l_l2next.Q1PBAc6lk = toFree as br.aDHp0jf0fZ9xgX5enf5 ;
-                                                  l_l2next.Q1PBAc6lk = l_l2 ;
-                                                  l_l2.axiRcqaZo = l_l2next ;
+                                                  l_l2next.Sibling = toFree as Objects.DelphiObject ;
+                                                  l_l2next.Sibling = l_l2 ;
+                                                  l_l2.Last = l_l2next ;
 
                                                   if ( n1 != 0 )
                                                   {
-                                                     other.dfh.Delete( k ) ;
-                                                     other.FHcPah0k2( UJ9bvowMeB, k, false ) ;
+                                                     other.Nodes.Delete( k ) ;
+                                                     other.UpdateExtents( UJ9bvowMeB, k, false ) ;
                                                   }
                                                   else
                                                   {
-                                                     other.dfh.Delete( n1 ) ;
-                                                     other.FHcPah0k2( UJ9bvowMeB, n1, false ) ;
+                                                     other.Nodes.Delete( n1 ) ;
+                                                     other.UpdateExtents( UJ9bvowMeB, n1, false ) ;
                                                   }
                                               }
 
@@ -829,33 +829,33 @@ namespace LorlaRel.NDK
 
                                   }
 
-                                  if ( !Object.Equals( l_l2next.axiRcqaZo, l_l2next ) && !Object.Equals( l_l2, l_l2.Q1PBAc6lk )
-                                    && F2Xjt7XRk( prr, l_l2next.axiRcqaZo ) )
+                                  if ( !Object.Equals( l_l2next.Last, l_l2next ) && !Object.Equals( l_l2, l_l2.Sibling )
+                                    && AreLinked( prr, l_l2next.Last ) )
                                   {
-                                      if ( l_l2next.n0Bc6IBlB == null )
+                                      if ( l_l2next.Child == null )
                                       {
-                                          l_l2next = l_l2next.axiRcqaZo ;
-                                          toFree = l_l2next.Q1PBAc6lk ;
+                                          l_l2next = l_l2next.Last ;
+                                          toFree = l_l2next.Sibling ;
                                           GisDefs.FreeObject( ref toFree ) ;
-                                          l_l2next.Q1PBAc6lk = toFree as br.aDHp0jf0fZ9xgX5enf5 ;
-                                          l_l2next.Q1PBAc6lk = l_l2 ;
-                                          l_l2.axiRcqaZo = l_l2next ;
+                                          l_l2next.Sibling = toFree as Objects.DelphiObject ;
+                                          l_l2next.Sibling = l_l2 ;
+                                          l_l2.Last = l_l2next ;
                                           swap = false ;
-                                          other.dfh.Delete( n1 ) ;
-                                          other.FHcPah0k2( UJ9bvowMeB, n1, false ) ;
+                                          other.Nodes.Delete( n1 ) ;
+                                          other.UpdateExtents( UJ9bvowMeB, n1, false ) ;
                                       }
                                       else
-                                          if ( l_l2.n0Bc6IBlB == null )
+                                          if ( l_l2.Child == null )
                                       {
-                                          l_l2 = l_l2.Q1PBAc6lk ;
-                                          toFree = l_l2.axiRcqaZo ;
+                                          l_l2 = l_l2.Sibling ;
+                                          toFree = l_l2.Last ;
                                           GisDefs.FreeObject( ref toFree ) ;
-                                          l_l2.axiRcqaZo = toFree as br.aDHp0jf0fZ9xgX5enf5 ;
-                                          l_l2.axiRcqaZo = l_l2next ;
-                                          l_l2next.Q1PBAc6lk = l_l2 ;
+                                          l_l2.Last = toFree as Objects.DelphiObject ;
+                                          l_l2.Last = l_l2next ;
+                                          l_l2next.Sibling = l_l2 ;
                                           swap = false ;
-                                          other.dfh.Delete( k ) ;
-                                          other.FHcPah0k2( UJ9bvowMeB, k, false ) ;
+                                          other.Nodes.Delete( k ) ;
+                                          other.UpdateExtents( UJ9bvowMeB, k, false ) ;
                                       }
                                       else
                                            swap = true ;
@@ -879,35 +879,35 @@ namespace LorlaRel.NDK
                                 }
                                 else
                                 {
-                                  d23 = GisDefs.GisPoint2Point( extent, l_l2.amp ) ;
-                                  d34 = GisDefs.GisPoint2Point( extent, l_l2next.amp ) ;
+                                  d23 = GisDefs.GisPoint2Point( extent, l_l2.StartPoint ) ;
+                                  d34 = GisDefs.GisPoint2Point( extent, l_l2next.StartPoint ) ;
                                 }
 
                                 if ( d23 < d34 )
                                 {
-                                  if ( d23 < iuKbcDAPu0 )
+                                  if ( d23 < HalfTolerance )
                                   {
                                     if ( prr != null )
                                     {
-                                      l_l2.amp = prr.amp ;
+                                      l_l2.StartPoint = prr.StartPoint ;
                                     }
                                     else 
-                                      l_l2.amp = extent ;
+                                      l_l2.StartPoint = extent ;
 
                                     prrOffsetPoint = l_l2 ;
                                   }
                                 }
                                 else
                                 {
-                                  if ( d34 < iuKbcDAPu0 )
+                                  if ( d34 < HalfTolerance )
                                   {
                                     if ( prr != null )
                                     {
-                                      l_l2next.amp = prr.amp ;
+                                      l_l2next.StartPoint = prr.StartPoint ;
                                     }
                                     else
                                     {
-                                      l_l2next.amp = extent ;
+                                      l_l2next.StartPoint = extent ;
                                     }
 
                                     prrOffsetPoint = l_l2next ;
@@ -919,26 +919,26 @@ namespace LorlaRel.NDK
                                 // inserted at n1, or appended when n1 is 0.
                                 if ( prrOffsetPoint == null )
                                 {
-                                  prrOffsetPoint = new br.aDHp0jf0fZ9xgX5enf5() ;
-                                  prrOffsetPoint.amq = prrCrossPoint.amq ;
-                                  prrOffsetPoint.amp = prrCrossPoint.amp ;
-                                  prrOffsetPoint.amr  = otherShp ;
-                                  prrOffsetPoint.Q1PBAc6lk = l_l2 ;
-                                  prrOffsetPoint.axiRcqaZo = l_l2next ;
-                                  l_l2.axiRcqaZo = prrOffsetPoint ;
-                                  l_l2next.Q1PBAc6lk = prrOffsetPoint ;
+                                  prrOffsetPoint = new Objects.DelphiObject() ;
+                                  prrOffsetPoint.EndPoint = prrCrossPoint.EndPoint ;
+                                  prrOffsetPoint.StartPoint = prrCrossPoint.StartPoint ;
+                                  prrOffsetPoint.Bounds  = otherShp ;
+                                  prrOffsetPoint.Sibling = l_l2 ;
+                                  prrOffsetPoint.Last = l_l2next ;
+                                  l_l2.Last = prrOffsetPoint ;
+                                  l_l2next.Sibling = prrOffsetPoint ;
                                   if ( n1 != 0 )
-                                      otherShp.vmqZZbcO1.dfh.Insert( n1, (prrOffsetPoint)) ;
+                                      otherShp.Current.Nodes.Insert( n1, (prrOffsetPoint)) ;
                                   else
-                                      otherShp.vmqZZbcO1.dfh.Add( (prrOffsetPoint)) ;
-                                  other.FHcPah0k2( UJ9bvowMeB, n1, true ) ;
+                                      otherShp.Current.Nodes.Add( (prrOffsetPoint)) ;
+                                  other.UpdateExtents( UJ9bvowMeB, n1, true ) ;
                                   swap = false ;
                                 }
                             }
                             else prrOffsetPoint = prr ;
                             // The vertex on self and the one on other are paired through
-                            // fc650YeWM.
-                            fc650YeWM( this, prrOffsetPoint, prrCrossPoint ) ;
+                            // LinkNodes.
+                            LinkNodes( this, prrOffsetPoint, prrCrossPoint ) ;
                         }
 
                         if (!swap) break ;
@@ -952,32 +952,32 @@ namespace LorlaRel.NDK
                   // other's parts.
                   jPos = 0 ;
                }
-            } while ( !ivQbpXYjHA && !swap ) ;
+            } while ( !Aborted && !swap ) ;
 
-            if ( ivQbpXYjHA ) break ;
+            if ( Aborted ) break ;
             // elaps advances by this part's final vertex count, which keeps the progress numbers
             // in step.
-            elaps += t.dfh.Count ;
+            elaps += t.Nodes.Count ;
           }
 
           // The share of progress reserved for this step is added to the base, so the next step
           // starts after it.
-          if ( gIvbeLCMZ7 != 0 )
+          if ( RetryCount != 0 )
           {
-            cmlbLwBOUL += gIvbeLCMZ7   ;
-            gIvbeLCMZ7         = 0      ;
+            BusyCount += RetryCount   ;
+            RetryCount         = 0      ;
           }
 
           // Both shapes are finished with GI9FfDiXP before the original order is restored.
-          otherShp.GI9FfDiXP() ;
-          selfShp.GI9FfDiXP() ;
+          otherShp.ClearCache() ;
+          selfShp.ClearCache() ;
 
-          // The fields are swapped back so that eoj and wrHbSSsStm match what the caller set.
+          // The fields are swapped back so that FirstGraph and ClipGraph match what the caller set.
           if ( initSwap ) 
           {
-            maySwap      = eoj        ;
-            eoj          = wrHbSSsStm ;
-            wrHbSSsStm   = maySwap    ;
+            maySwap      = FirstGraph        ;
+            FirstGraph          = ClipGraph ;
+            ClipGraph   = maySwap    ;
           }
        }
    }

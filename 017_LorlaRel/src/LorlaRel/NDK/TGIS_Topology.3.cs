@@ -363,7 +363,7 @@ namespace LorlaRel.NDK
 					// ring loop.
 					if (IsSnapped && point % 1000 == 0)
 					{
-						FOnBusy(this, new TGIS_BusyEventArgs(cmlbLwBOUL, BusyPosition, Aborted));
+						FOnBusy(this, new TGIS_BusyEventArgs(BusyCount, BusyPosition, Aborted));
 						if (Aborted)
 						{
 							break;

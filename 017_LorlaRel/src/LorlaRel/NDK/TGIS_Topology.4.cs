@@ -29,7 +29,7 @@ namespace LorlaRel.NDK
 
             FirstGraph = first;
             ClipGraph = second;
-            InitArcs();
+            ComputeIntersections();
             if (Aborted)
             {
                 FirstGraph = savedFirst;
@@ -220,7 +220,7 @@ namespace LorlaRel.NDK
             // is kept, and an empty shape is freed so null is returned.
             box.Shape.Lock(TGIS_Lock.gisLockExtent);
             CombineType = combineType;
-            InitArcs();
+            ComputeIntersections();
             OverlayArcs(FirstGraph, ClipGraph);
 
             bool inPart = false;
@@ -379,7 +379,7 @@ namespace LorlaRel.NDK
             FirstGraph = first;
             ClipGraph = second;
             CombineType = combineType;
-            InitArcs();
+            ComputeIntersections();
             holder.Cache = new Elrevia.Vcl.TList();
             // Capacity is preset to the point total of both graphs, so adding edge records does
             // not grow the list repeatedly.
@@ -463,7 +463,7 @@ namespace LorlaRel.NDK
                         if (Object.Equals(holder.Owner, link.Child)) break;
                         // The reverse direction is recorded so AddChainPoints emits the points of
                         // this stretch in reverse order.
-                        kind = ModeModel.EdgeLinkKind.Reverse;
+                        kind = ModeModel.EdgeLinkKind.Backward;
                     }
                     else if ((link.Owner != null) && (link.Target == null) && (link.Owner.Parent == null))
                     {
@@ -474,7 +474,7 @@ namespace LorlaRel.NDK
                     }
                     else break;
                 }
-                AddChainPoints(this, holder.Owner, kind, ring);
+                TraceChain(this, holder.Owner, kind, ring);
                 // A cache holding one node or fewer is kept and refilled by the next walk. It is
                 // handed to combined only once it has at least two nodes, and a new one is
                 // allocated then.

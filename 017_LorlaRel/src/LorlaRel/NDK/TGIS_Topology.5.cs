@@ -235,7 +235,7 @@ namespace LorlaRel.NDK
         // get intersection between shape and arc
         CombineType       = TGIS_TopologyCombineType.gisTopologyCombineTypeDifference         ;
         Chains     = new Elrevia.Vcl.TList();
-        FindIntersections();
+        ComputeIntersections();
         IsDirty2  = true;
         OverlayArcs(
                     ClipGraph ,
@@ -244,7 +244,7 @@ namespace LorlaRel.NDK
         IsDirty2  = false;
         // When the arc does not cross the shape, the result is a single copy of the input, and all
         // working structures are released.
-        if (!HasCrossings(_obj))
+        if (!MergeArcs(_obj))
         {
             _tmp.Result = new Elrevia.Vcl.TObjectList( true ) ;
             _tmp.Result.Add( _tmp.Shape.CreateCopy() ) ;
@@ -266,7 +266,7 @@ namespace LorlaRel.NDK
         // The order matters: edges are split at crossings and polygons ordered before node edges
         // are built. Edge angles must exist before each chain is sorted by its first key.
         SplitEdges( ref _tmp, _obj);
-        OrderPolygons(_obj);
+        CreateArcs(_obj);
         BuildNodeEdges(FirstGraph);
         BuildNodeEdges(ClipGraph);
 

@@ -109,7 +109,7 @@ namespace LorlaRel.NDK
                         node.Last = node ;
                         if (node.IsActive)
                         {
-                            if (node.LeftType == ArcLabel.Outer)
+                            if (node.LeftType == ArcLabel.Covered)
                                 break ;
                             node.Child.IsActive = false ;
                             node.Child.Child = null ;
@@ -236,15 +236,15 @@ namespace LorlaRel.NDK
                     cur2.Owner  = arc ;
                     // Pending labels are resolved here. Anything other than Outer or PendingOuter
                     // ends as Inner on both endpoints.
-                    if (cur1.RightType == ArcLabel.Outer)
+                    if (cur1.RightType == ArcLabel.Covered)
                     {
-                        arc.Vertex = ArcLabel.Outer ;
+                        arc.Vertex = ArcLabel.Covered ;
                     }
                     else if (cur1.RightType == ArcLabel.PendingOuter)
                     {
-                        arc.Vertex     = ArcLabel.Outer ;
-                        cur1.RightType = ArcLabel.Outer ;
-                        cur2.LeftType  = ArcLabel.Outer ;
+                        arc.Vertex     = ArcLabel.Covered ;
+                        cur1.RightType = ArcLabel.Covered ;
+                        cur2.LeftType  = ArcLabel.Covered ;
                     }
                     else if (cur1.RightType == ArcLabel.PendingInner)
                     {
@@ -266,7 +266,7 @@ namespace LorlaRel.NDK
         /// <summary>
         ///   Connect arc1 and arc2 with a radial road. 
         /// </summary>
-        static private void SplitEdges([In] ref BuildContext context, 
+        static private void SplitEdges([In] ref ay.BuildContext context, 
                                        [In] TGIS_Topology topology)
         {
             ReferenceRecord link = default(ReferenceRecord) ;
@@ -287,12 +287,12 @@ namespace LorlaRel.NDK
                 first.LeftType = ArcLabel.Inner ;
                 last = clip.Current.Nodes[nodeCount - 1] as DelphiObject ;
                 last.RightType = ArcLabel.Inner ;
-                context.CurrentArc = new TopologyNode() ;
-                topology.Arcs.Add(context.CurrentArc) ;
-                context.CurrentArc.Vertex = ArcLabel.Inner ;
-                context.CurrentArc.Parent = null ;
-                context.CurrentArc.Left   = last ;
-                last.Target = context.CurrentArc ;
+                context.Node = new TopologyNode() ;
+                topology.Arcs.Add(context.Node) ;
+                context.Node.Vertex = ArcLabel.Inner ;
+                context.Node.Parent = null ;
+                context.Node.Left   = last ;
+                last.Target = context.Node ;
                 prev = last ;
                 // Walks the original nodes backwards. Forward Last links then run last → copy(n-1)
                 // → ... → copy(0) → first, with Sibling as the back link.
@@ -300,22 +300,22 @@ namespace LorlaRel.NDK
                 {
                     node = clip.Current.Nodes[j] as DelphiObject ;
                     link.Third = new DelphiObject() ;
-                    link.Third.Owner    = context.CurrentArc ;
-                    link.Third.LeftType = context.CurrentArc.Vertex ;
-                    context.CurrentArc.Right = link.Third ;
+                    link.Third.Owner    = context.Node ;
+                    link.Third.LeftType = context.Node.Vertex ;
+                    context.Node.Right = link.Third ;
                     prev.Last = link.Third ;
-                    context.CurrentArc = new TopologyNode() ;
-                    topology.Arcs.Add(context.CurrentArc) ;
+                    context.Node = new TopologyNode() ;
+                    topology.Arcs.Add(context.Node) ;
                     // The arc that closes onto the first node is always Inner. Every other arc
                     // takes the left type of the node it was copied from.
                     if (j == 0)
-                        context.CurrentArc.Vertex = ArcLabel.Inner ;
+                        context.Node.Vertex = ArcLabel.Inner ;
                     else
-                        context.CurrentArc.Vertex = node.LeftType ;
-                    context.CurrentArc.Parent = null ;
-                    context.CurrentArc.Left   = link.Third ;
-                    link.Third.Target    = context.CurrentArc ;
-                    link.Third.RightType = context.CurrentArc.Vertex ;
+                        context.Node.Vertex = node.LeftType ;
+                    context.Node.Parent = null ;
+                    context.Node.Left   = link.Third ;
+                    link.Third.Target    = context.Node ;
+                    link.Third.RightType = context.Node.Vertex ;
                     clip.Current.Nodes.Add(link.Third) ;
                     link.Third.Bounds     = node.Bounds ;
                     link.Third.Sibling    = prev ;
@@ -340,7 +340,7 @@ namespace LorlaRel.NDK
                         }
                         // Right side Outer: the clone is spliced into the partner's chain just
                         // before the partner and is inserted before it in the node list.
-                        if (node.RightType == ArcLabel.Outer &&
+                        if (node.RightType == ArcLabel.Covered &&
                             (node.LeftType == ArcLabel.Inner ||
                              node.LeftType == ArcLabel.PendingInner ||
                              node.LeftType == ArcLabel.PendingOuter))
@@ -350,11 +350,11 @@ namespace LorlaRel.NDK
                             link.First.Sibling  = link.Second.Sibling ;
                             link.First.Last     = link.Second ;
                             link.Second.Sibling = link.First ;
-                            link.Second.LeftType = ArcLabel.Outer ;
-                            link.First.RightType = ArcLabel.Outer ;
+                            link.Second.LeftType = ArcLabel.Covered ;
+                            link.First.RightType = ArcLabel.Covered ;
                             graph.Current.Nodes.Insert(linkIndex, link.First) ;
                         }
-                        else if (node.LeftType == ArcLabel.Outer &&
+                        else if (node.LeftType == ArcLabel.Covered &&
                                  (node.RightType == ArcLabel.Inner ||
                                   node.RightType == ArcLabel.PendingInner ||
                                   node.RightType == ArcLabel.PendingOuter))
@@ -366,15 +366,15 @@ namespace LorlaRel.NDK
                             link.First.Last    = link.Second.Last ;
                             link.Second.Last.Sibling = link.First ;
                             link.Second.Last = link.First ;
-                            link.Second.RightType = ArcLabel.Outer ;
-                            link.First.LeftType   = ArcLabel.Outer ;
+                            link.Second.RightType = ArcLabel.Covered ;
+                            link.First.LeftType   = ArcLabel.Covered ;
                             if (linkIndex == graph.Current.Nodes.Count - 1)
                                 graph.Current.Nodes.Add(link.First) ;
                             else
                                 graph.Current.Nodes.Insert(linkIndex + 1, link.First) ;
                         }
-                        else if (node.LeftType  == ArcLabel.Outer &&
-                                 node.RightType == ArcLabel.Outer)
+                        else if (node.LeftType  == ArcLabel.Covered &&
+                                 node.RightType == ArcLabel.Covered)
                         {
                             // Both sides Outer: the node, its partner and the copy all leave the
                             // linked state, and no clone is made. In the remaining case only the
@@ -390,10 +390,10 @@ namespace LorlaRel.NDK
                 }
                 // Closes the ring: the last arc created ends at first, and first's back link
                 // points to the final copy.
-                context.CurrentArc.Right = first ;
+                context.Node.Right = first ;
                 prev.Last     = first ;
                 first.Sibling = prev ;
-                first.Owner   = context.CurrentArc ;
+                first.Owner   = context.Node ;
             }
         }
 
@@ -431,17 +431,17 @@ namespace LorlaRel.NDK
         /// <summary>
         ///   Free memory after arcs.
         /// </summary>
-        static private void FreeArcList([In] ref BuildContext context, 
+        static private void FreeArcList([In] ref ay.BuildContext context, 
                                         [In] TGIS_Topology topology)
         {
             for (int i = topology.Arcs.Count - 1; i >= 0; i--)
             {
                 // Each arc is freed starting from the end of the list. Whatever FreeObject leaves
                 // in the reference is written back to CurrentArc, and likewise for Arcs.
-                context.CurrentArc = topology.Arcs[i] as TopologyNode ;
-                object arc = context.CurrentArc ;
+                context.Node = topology.Arcs[i] as TopologyNode ;
+                object arc = context.Node ;
                 LorlaRel.NDK.Units.GisDefs.FreeObject(ref arc) ;
-                context.CurrentArc = arc as TopologyNode ;
+                context.Node = arc as TopologyNode ;
             }
             object arcs = topology.Arcs ;
             LorlaRel.NDK.Units.GisDefs.FreeObject(ref arcs) ;

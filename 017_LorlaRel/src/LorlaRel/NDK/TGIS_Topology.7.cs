@@ -3,25 +3,10 @@ namespace LorlaRel.NDK
 	using System;
 	using System.Windows.Forms;
 	using LorlaRel.NDK;
-	using LorlaRel.RTTIBridge;
 	using Elrevia.Delphi;
 	using Elrevia.Vcl;
-	using LorlaRel.DK8NET;
-	using LorlaRel.GisSSS;
-	using LorlaRel.GisMapUtils;
-	using LorlaRel.GisProjections;
-	using LorlaRel.GisRtl;
-	using LorlaRel.GisStreams;
-	using LorlaRel.GisTypesUI;
-	using LorlaRel.GisCSSystems;
-	using LorlaRel.DK8NET.Units;
 	using System.Runtime.CompilerServices;
-	using LorlaRel.DK8NET.Units.System;
 	using LorlaRel.NDK.Units;
-	using LorlaRel.NDK.Units.GisTopologyStructures;
-	using __Delphi.Browser;
-	using __Delphi.Internals;
-	using __Delphi.XmlDoc;
 
 	public partial class TGIS_Topology : System.IDisposable
 	{
@@ -33,12 +18,12 @@ namespace LorlaRel.NDK
 		{
 				{
 					int index, last, first;
-					TGIS_ShapeArc  Result = b.Source.CreateCopy() as TGIS_ShapeArc;
+					TGIS_ShapeArc  Result = b.Shape.CreateCopy() as TGIS_ShapeArc;
 					Result.Reset();
 					Result.AddPart();
-					Result.AddPoint((( ClassMetadata.ObjectHelper )b.Points[0]).Anchor);
+					Result.AddPoint((( ClassMetadata.ObjectHelper )b.Vertices[0]).Anchor);
 					first = 1;
-					last = b.Points.Count-2;
+					last = b.Vertices.Count-2;
 					index = first;
 					if (last >= index) {
 						last++;
@@ -46,21 +31,21 @@ namespace LorlaRel.NDK
 							// A visible point starts a new part before it is added. An active
 							// point ends its part and then starts the next one, so it appears in
 							// both parts.
-							if ((( ClassMetadata.ObjectHelper )b.Points[index]).IsVisible) {
+							if ((( ClassMetadata.ObjectHelper )b.Vertices[index]).IsVisible) {
 								Result.AddPart();
 							}
-							Result.AddPoint((( ClassMetadata.ObjectHelper )b.Points[index]).Anchor);
+							Result.AddPoint((( ClassMetadata.ObjectHelper )b.Vertices[index]).Anchor);
 						
-							if ((( ClassMetadata.ObjectHelper )b.Points[index]).IsActive) {
+							if ((( ClassMetadata.ObjectHelper )b.Vertices[index]).IsActive) {
 								Result.AddPart();
-								Result.AddPoint((( ClassMetadata.ObjectHelper )b.Points[index]).Anchor);
+								Result.AddPoint((( ClassMetadata.ObjectHelper )b.Vertices[index]).Anchor);
 							}
 							index++;
 						} while (! (index==last) );
 					}
 					// With exactly one point, that point is added twice. The first and last points
 					// never split a part.
-					Result.AddPoint((( ClassMetadata.ObjectHelper )b.Points[b.Points.Count-1]).Anchor);
+					Result.AddPoint((( ClassMetadata.ObjectHelper )b.Vertices[b.Vertices.Count-1]).Anchor);
 					
 					return Result;
 				}
@@ -385,7 +370,7 @@ namespace LorlaRel.NDK
 							// Abort raises an exception, which the handler below turns into a
 							// false result.
 							if ((((Gis.Topology.PolygonTopology)b.CachedNode).PointTotal == 0)) {
-								( Elrevia.Vcl.Units.SysUtils.Abort()) ;
+								Elrevia.Vcl.Units.SysUtils.Abort() ;
 							}
 						}
 						else {
@@ -434,7 +419,7 @@ namespace LorlaRel.NDK
 							((Gis.Topology.PolygonTopology)b.CachedNode).ResetNodeFlags();
 							b.ClipGraph=b.CachedNode;
 							if ((((Gis.Topology.PolygonTopology)b.CachedNode).PointTotal == 0)) {
-								( Elrevia.Vcl.Units.SysUtils.Abort()) ;
+								Elrevia.Vcl.Units.SysUtils.Abort() ;
 							}
 						}
 						else {
@@ -469,7 +454,7 @@ namespace LorlaRel.NDK
 								}
 							}
 						}
-						b.PrepareIntersection();
+						b.ComputeIntersections();
 						((Gis.Topology.PolygonTopology)b.FirstGraph).MarkIntersections(b.ClipGraph);
 						((Gis.Topology.PolygonTopology)b.ClipGraph).MarkIntersections(b.FirstGraph);
 					 
@@ -538,7 +523,7 @@ namespace LorlaRel.NDK
 							((Gis.Topology.PolygonTopology)b.CachedNode).ResetNodeFlags();
 							b.FirstGraph=b.CachedNode;
 							if ((((Gis.Topology.PolygonTopology)b.CachedNode).PointTotal == 0)) {
-								( Elrevia.Vcl.Units.SysUtils.Abort()) ;
+								Elrevia.Vcl.Units.SysUtils.Abort() ;
 							}
 						}
 						else {
@@ -580,7 +565,7 @@ namespace LorlaRel.NDK
 							((Gis.Topology.PolygonTopology)b.CachedNode).ResetNodeFlags();
 							b.ClipGraph=b.CachedNode;
 							if ((((Gis.Topology.PolygonTopology)b.CachedNode).PointTotal == 0)) {
-								( Elrevia.Vcl.Units.SysUtils.Abort()) ;
+								Elrevia.Vcl.Units.SysUtils.Abort() ;
 							}
 						}
 						else {
@@ -615,7 +600,7 @@ namespace LorlaRel.NDK
 								}
 							}
 						}
-						b.PrepareIntersection();
+						b.ComputeIntersections();
 						((Gis.Topology.PolygonTopology)b.FirstGraph).MarkIntersections(b.ClipGraph);
 						// The counting reads IsActive on FirstGraph nodes, so it must run after
 						// MarkIntersections.

@@ -287,6 +287,9 @@ namespace LorlaRel.NDK
        gisLabelPositionDownCenter = 128,
        gisLabelPositionDownRight = 256,
        gisLabelPositionFlow = 512,
+       // A symbol centred on its point (lines, markers): no offset.
+       gisLabelPositionMiddle = gisLabelPositionMiddleCenter,
+       gisLabelPositionAutoTopMost = gisLabelPositionMiddleCenter,
        // Names the application code uses for the members above.
        UpCenter = gisLabelPositionUpCenter,
     }

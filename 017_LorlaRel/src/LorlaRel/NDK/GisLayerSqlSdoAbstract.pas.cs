@@ -659,7 +659,7 @@ namespace LorlaRel.NDK
 							c = unprojectExtent(currScope.Extent);
 							if (Items.Count > 0)
 							{
-								Items.Delete(0);
+								Items.RemoveAt(0);
 							}
 						}
 						else

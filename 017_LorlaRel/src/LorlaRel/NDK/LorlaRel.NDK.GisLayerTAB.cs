@@ -6,7 +6,7 @@ namespace LorlaRel.NDK {
        ///   Layer: <c>MapInfo (.tab)</c>.
        /// </summary>
 	  [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisLayerTAB")]
-    public class TGIS_LayerTAB : TGIS_LayerVector {
+    public partial class TGIS_LayerTAB : TGIS_LayerVector {
         internal TGIS_FileTAB_MAP mapFile;
         internal TGIS_FileTAB_ID idFile;
         internal TGIS_FileDBF dbfFile;

@@ -48,6 +48,8 @@ namespace LorlaRel.NDK
       FExtent = Units.GisDefs.GisNoWorld();
       Active = true;
       FSubType = TGIS_LayerSubType.gisLayerSubTypePersistent | TGIS_LayerSubType.gisLayerSubTypeExportable;
+      paramsList = new TGIS_ParamsList();
+      paramsList.Layer = this;
     }
 
     /// <summary>The layer's name, unique in a viewer (upper case comparison).</summary>

@@ -400,7 +400,7 @@ if ( Viewer != null ) Viewer.BusyPrepare( this,Elrevia.Vcl.Units.SysUtils.Format
 								 {
 								if ( ! LorlaRel.NDK.Units.GisDefs.GisIsCommonExtent( ( ( TGIS_Shape ) ( Items[ idx ] ) ).Extent, Extent ) )
 									 {
-									Items.Delete( idx ) ;
+									Items.RemoveAt( idx ) ;
 								}
 							}
 						}

@@ -78,7 +78,6 @@ namespace LorlaRel.NDK
         protected internal TRect partSrcRect;
         protected internal TStream fileStream;
         protected internal T_GetLineFunc getLineFunc;
-        protected internal TGIS_ParamsList paramsList;
         private TGIS_Units verticalUnits = new TGIS_Units(TGIS_UnitsType.gisUnitsTypeMeter, 0);
 
         public TGIS_LayerPixel()
@@ -95,8 +94,6 @@ namespace LorlaRel.NDK
             bitmapInfo.__Initialize__();
             bitmapInfo.bmiHeader.biSize = 40;
             bitmapInfo.bmiHeader.biPlanes = 1;
-            paramsList = new TGIS_ParamsList();
-            paramsList.Layer = this;
             paramsList.SetUp(new TGIS_ParamsSectionPixel());
             for (int i = 0; i < 3; i++) resetBandRgbCB(i);
         }
@@ -125,14 +122,11 @@ namespace LorlaRel.NDK
 
         /// <summary>Parameters of the selected section.</summary>
         [Browsable(false)]
-        public TGIS_ParamsSectionPixel Params
+        public new TGIS_ParamsSectionPixel Params
         {
-            get { return paramsList.SelectedObj as TGIS_ParamsSectionPixel ?? paramsList[0] as TGIS_ParamsSectionPixel; }
+            get { return base.Params as TGIS_ParamsSectionPixel; }
+            set { base.Params = value; }
         }
-
-        /// <summary>All parameter sections.</summary>
-        [Browsable(false)]
-        public TGIS_ParamsList ParamsList { get { return paramsList; } }
 
         internal TGIS_Viewer FViewer { get { return Viewer; } set { Viewer = value; } }
 

@@ -29,17 +29,18 @@ namespace LorlaRel.NDK
     private int cursorIndex;
     private TGIS_Shape cursorShape;
     private int lastUid;
-    private TGIS_ParamsSectionVector FParams = new TGIS_ParamsSectionVector();
 
     public TGIS_LayerVector()
     {
       FSubType |= TGIS_LayerSubType.gisLayerSubTypeInMemory;
+      paramsList.SetUp(new TGIS_ParamsSectionVector());
     }
 
     /// <summary>The shape type the layer holds (unknown when mixed).</summary>
     public TGIS_ShapeType ShapeType { get; set; }
 
-    public TGIS_ParamsSectionVector Params { get { return FParams; } set { FParams = value; } }
+    /// <summary>Parameters of the selected section of ParamsList.</summary>
+    public new TGIS_ParamsSectionVector Params { get { return base.Params as TGIS_ParamsSectionVector; } set { base.Params = value; } }
 
     protected internal bool FUseRTree;
 

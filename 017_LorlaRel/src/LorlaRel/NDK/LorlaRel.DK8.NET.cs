@@ -225,7 +225,7 @@ public partial class TGIS_Topology : System.IDisposable
 			{
 				if (snapLists[endIndex].Count > 0)
 				{
-					info = (CrossingInfo)(snapLists[endIndex][FindBestSnapIndex(snapLists[endIndex])]);
+					info = (CrossingInfo)(snapLists[endIndex][FindBestCrossing(snapLists[endIndex])]);
 					endPoints[endIndex] = info.Anchor;
 					if (info.Weight > 0)
 					{

@@ -3,7 +3,7 @@ namespace LorlaRel.NDK {
   using System;
 
   [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisLayerVector")]
-  public class TGIS_ShapeArc
+  public partial class TGIS_ShapeArc
     : LorlaRel.NDK.TGIS_Shape  {
         public TGIS_ShapeArc(
           LorlaRel.NDK.TGIS_Shape _source = null, 

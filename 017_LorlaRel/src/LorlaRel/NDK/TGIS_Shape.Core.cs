@@ -143,6 +143,9 @@ namespace LorlaRel.NDK
     /// <summary>Bytes of the points.</summary>
     public int PointsSize { get { return FPoints == null ? 0 : GetNumPoints() * PointSize; } }
 
+    /// <summary>Bytes of the geometry as a record holds it: parts, then points.</summary>
+    public int GeometrySize { get { return PartsSize + PointsSize; } }
+
     /// <summary>The parts buffer from its start, its box set to the shape's extent (null for a point).</summary>
     public byte[] Parts
     {

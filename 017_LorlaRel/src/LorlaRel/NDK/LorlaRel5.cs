@@ -95,9 +95,9 @@ namespace LorlaRel.NDK
 			// Must come after the type read, because ReadOffset subtracts the 4 bytes of shape
 			// type already consumed. Its return value is always 0.
 			ReadOffset();
-		    // dtl can be larger than this record, so only its first size bytes belong to the
+		    // ScratchBuffer can be larger than this record, so only its first size bytes belong to the
 		    // record.
-		    FRecord.Contents = new TGIS_Bytes( dtl, 0 );
+		    FRecord.Contents = new TGIS_Bytes( ScratchBuffer, 0 );
 		    
 			_result = FRecord;
 		} /* ReadRecord */
@@ -228,24 +228,24 @@ namespace LorlaRel.NDK
 			// released and a bad-format error is raised.
 			if ( ((size >= 0) && (size < 134217728)) )
 			{
-				if ( size > YnHnupEdQ )
+				if ( size > SpareCounter )
 				{
 					// Grows the buffer to the next multiple of 64 KiB above size and never shrinks
 					// it here. Example: size 70000 gives (1 + 1) << 16 = 131072 bytes.
-					YnHnupEdQ = (size / 65536 + 1) << 16;
-					Array.Resize( ref dtl, YnHnupEdQ );
+					SpareCounter = (size / 65536 + 1) << 16;
+					Array.Resize( ref ScratchBuffer, SpareCounter );
 				}
 			}
 			else
 			{
-				YnHnupEdQ = 0;
-				Array.Resize( ref dtl, YnHnupEdQ );
-				throw new EGIS_Exception( GisResource.GIS_RS_ERR_FILEBADFORMAT, Wg4PyqRoL, 0 );
+				SpareCounter = 0;
+				Array.Resize( ref ScratchBuffer, SpareCounter );
+				throw new EGIS_Exception( GisResource.GIS_RS_ERR_FILEBADFORMAT, FilePath, 0 );
 			} /* if */
 			// A ContentLength of 2, which covers the type alone, gives size 0 and reads nothing.
 			if ( size > 0 )
 			{
-				Read( ref dtl, size );
+				Read( ref ScratchBuffer, size );
 				Result = 0;
 			}
 			else

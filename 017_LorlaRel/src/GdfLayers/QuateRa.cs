@@ -502,6 +502,7 @@ namespace ListExtensions
 }
 namespace Internals
 {
+	using JpegHuffmanCode = Imaging.Jpeg.guqTF7r3pHVe9NWFdXA.JpegHuffmanCode;
 	internal class JpegDecoderState
 	{
 		public int Width;

@@ -36,7 +36,7 @@ namespace Elrevia.Vcl
 
     [System.Runtime.InteropServices.ComVisible(false)]
     [CLSCompliant(false)]
-    public class MetaTPaletteColoredData : TResData.pz
+    public class MetaTPaletteColoredData : TResData.ResDataMetaClass
     {
       public static TPaletteColoredData.MetaTPaletteColoredData Instance;
 
@@ -44,7 +44,7 @@ namespace Elrevia.Vcl
       {
         FInstanceTypeHandle = typeof(TPaletteColoredData).TypeHandle;
         // Sets the class parent to the TResData metaclass for class-hierarchy walks.
-        FClassParent = TResData.pz.cbr;
+        FClassParent = TResData.ResDataMetaClass.Instance;
       }
 
       static MetaTPaletteColoredData()
@@ -53,7 +53,7 @@ namespace Elrevia.Vcl
         RuntimeHelpers.RunClassConstructor(typeof(TPaletteColoredData).TypeHandle);
       }
 
-      public override object akz()
+      public override object Create()
       {
         // Always null because the class is abstract; callers creating instances through this
         // metaclass must handle a null result.

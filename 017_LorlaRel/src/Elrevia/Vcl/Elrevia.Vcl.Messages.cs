@@ -87,7 +87,7 @@ namespace Elrevia.Vcl
 			}
 		}
 		[ComVisible(false), CLSCompliant(false)]
-		public class Meta : TWMInitMenu.sm
+		public class Meta : TWMInitMenu.MetaClass
 		{
 			public static Meta Instance;
 			public Meta() 
@@ -97,7 +97,7 @@ namespace Elrevia.Vcl
 				FInstanceTypeHandle = typeof(TWMInitMenuPopup).TypeHandle;
 				// Links this class reference to its parent's class reference, so lookups that walk
 				// the class chain reach TWMInitMenu's metadata.
-				FClassParent = TWMInitMenu.sm.cer;
+				FClassParent = TWMInitMenu.MetaClass.Instance;
 			}
 			/// <summary>
 			/// Instance is assigned before the wrapped type's static constructor is forced. This

@@ -636,14 +636,14 @@ namespace Elrevia.Vcl
     public partial class TADTField: Elrevia.Vcl.TObjectField
     {
         [CLSCompliant(false), ComVisible(false)]
-        public class ADTFieldFactory: Elrevia.Vcl.TObjectField.ObjectFieldClass
+        public class ADTFieldFactory: Elrevia.Vcl.TObjectField.ou
         {
             public static ADTFieldFactory Instance = new ADTFieldFactory();
             public ADTFieldFactory(): base()
             {
                 FInstanceTypeHandle = typeof(Elrevia.Vcl.TADTField).TypeHandle;
                 // Links this factory to the object-field factory held in bze as its parent.
-                FClassParent = Elrevia.Vcl.TObjectField.ObjectFieldClass.bze;
+                FClassParent = Elrevia.Vcl.TObjectField.ou.bze;
             }
 
             static ADTFieldFactory()

@@ -73,14 +73,14 @@ namespace Elrevia.Vcl
         }
 
         [CLSCompliant(false), ComVisible(false)]
-        public class kp : TSharedImage.qg
+        public class kp : TSharedImage.SharedImageFactory
         {
             public static kp bnv = new kp();
 
             public kp()
             {
                 this.FInstanceTypeHandle = typeof(TBitmapImage).TypeHandle;
-                this.FClassParent = TSharedImage.qg.cca;
+                this.FClassParent = TSharedImage.SharedImageFactory.Instance;
             }
 
             static kp()

@@ -14,12 +14,12 @@ namespace Elrevia.Vcl {
   public class TFieldDefList : TFlatList {
 
     [ComVisible(false), CLSCompliant(false)]
-    public class mp : TFlatList.my {
+    public class mp : TFlatList.FlatListClass {
       public static Elrevia.Vcl.TFieldDefList.mp bwj;
 
       public mp() {
         this.FInstanceTypeHandle = typeof(Elrevia.Vcl.TFieldDefList).TypeHandle;
-        this.FClassParent        = Elrevia.Vcl.TFlatList.my.bwy;
+        this.FClassParent        = Elrevia.Vcl.TFlatList.FlatListClass.Instance;
       }
 
       static mp() {

@@ -14,12 +14,12 @@ namespace Elrevia.Vcl {
   public class TFieldList : TFlatList {
 
     [ComVisible(false), CLSCompliant(false)]
-    public class mr : TFlatList.my {
+    public class mr : TFlatList.FlatListClass {
       public static Elrevia.Vcl.TFieldList.mr bwl;
 
       public mr() {
         this.FInstanceTypeHandle = typeof(Elrevia.Vcl.TFieldList).TypeHandle;
-        this.FClassParent        = Elrevia.Vcl.TFlatList.my.bwy;
+        this.FClassParent        = Elrevia.Vcl.TFlatList.FlatListClass.Instance;
       }
 
       static mr() {

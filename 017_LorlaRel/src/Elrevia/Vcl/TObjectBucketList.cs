@@ -23,14 +23,14 @@ namespace Elrevia.Vcl
 		
 		[ComVisible(false)]
 		[CLSCompliant(false)]
-		public class ot : TBucketList.kw
+		public class ot : TBucketList.BucketListClass
 		{
 			public static TObjectBucketList.ot bzc = new TObjectBucketList.ot();
 			
 			public ot() : base()
 			{
 				FInstanceTypeHandle = typeof(TObjectBucketList).TypeHandle;
-				FClassParent = TBucketList.kw.boe;
+				FClassParent = TBucketList.BucketListClass.Instance;
 			}
 
 			static ot()

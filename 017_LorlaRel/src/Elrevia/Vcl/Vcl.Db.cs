@@ -31,13 +31,13 @@ namespace Elrevia.Vcl
 
         [ComVisible(false)]
         [CLSCompliant(false)]
-        public new class Meta : TBinaryField.Meta
+        public new class Meta : TBinaryField.BinaryFieldFactory
         {
             public static new TBytesField.Meta Instance;
 
             public Meta() {
                 FInstanceTypeHandle = typeof(TBytesField).TypeHandle;
-                FClassParent = TBinaryField.Meta.Instance;
+                FClassParent = TBinaryField.BinaryFieldFactory.Instance;
             }
 
             static Meta() {
@@ -45,7 +45,7 @@ namespace Elrevia.Vcl
                 System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(TBytesField).TypeHandle);
             }
 
-            public override object Create(Component AOwner) {
+            public override object akz(Component AOwner) {
                 return new TBytesField(AOwner);
             }
         }

@@ -74,13 +74,13 @@ namespace Elrevia.Vcl
 
         [ComVisible(false)]
         [CLSCompliant(false)]
-        public new class Meta : TPaletteColoredData.Meta
+        public new class Meta : TPaletteColoredData.MetaTPaletteColoredData
         {
             public static new TBrushData.Meta Instance;
 
             public Meta() {
                 FInstanceTypeHandle = typeof(TBrushData).TypeHandle;
-                FClassParent = TPaletteColoredData.Meta.Instance;
+                FClassParent = TPaletteColoredData.MetaTPaletteColoredData.Instance;
             }
 
             static Meta() {

@@ -140,13 +140,13 @@ namespace LorlaRel.NDK
         }
 
         [CLSCompliant(false), ComVisible(false)]
-        public class DatumListFactory : ThreadClassInfo
+        public class DatumListFactory : TGIS_ThreadClass.MetaClass
         {
             public static DatumListFactory Instance;
             public DatumListFactory()
             {
                 this.FInstanceTypeHandle = typeof(TGIS_DatumList).TypeHandle;
-                this.FClassParent = ThreadClassInfo.eog;
+                this.FClassParent = TGIS_ThreadClass.MetaClass.Instance;
             }
 
             static DatumListFactory()

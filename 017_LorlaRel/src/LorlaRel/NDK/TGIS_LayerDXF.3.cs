@@ -354,7 +354,7 @@ if ( Viewer != null ) Viewer.BusyPrepare( this,Elrevia.Vcl.Units.SysUtils.Format
 								} else
 								if ( IsTokenCode( 0 , TextHelpers.DecodeBase64Unicode("UwBQAEwASQBOAEUA") ) )
 									 {
-									ReadSpline() ;
+									readSpline() ;
 								} else
 								if ( IsTokenCode( 0 , TextHelpers.DecodeBase64Unicode("TABJAE4ARQA=") ) )
 									 {
@@ -374,15 +374,15 @@ if ( Viewer != null ) Viewer.BusyPrepare( this,Elrevia.Vcl.Units.SysUtils.Format
 								} else
 								if ( IsTokenCode( 0 , TextHelpers.DecodeBase64Unicode("UABPAEwAWQBMAEkATgBFAA==") ) )
 									 {
-									ReadPolyline() ;
+									readPolyline() ;
 								} else
 								if ( IsTokenCode( 0 , TextHelpers.DecodeBase64Unicode("TABXAFAATwBMAFkATABJAE4ARQA=") ) )
 									 {
-									ReadLwPolyline() ;
+									readLwPolyline() ;
 								} else
 								if ( IsTokenCode( 0 , TextHelpers.DecodeBase64Unicode("TQBQAE8ATABZAEcATwBOAA==") ) )
 									 {
-									ReadMPolygon() ;
+									readFlatPolyline() ;
 								} else
 								if ( IsTokenCode( 0 , TextHelpers.DecodeBase64Unicode("SABBAFQAQwBIAA==") ) )
 									 {

@@ -492,25 +492,25 @@ namespace LorlaRel.NDK
                 ReadCircleType(  ) ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("UABPAEwAWQBMAEkATgBFAA==" ) ) )
-                ReadPolylineType(  ) ;
+                readPolyline() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("TABXAFAATwBMAFkATABJAE4ARQA=" ) ) )
-                ReadLightweightPolylineType(  ) ;
+                readLwPolyline() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("SABBAFQAQwBIAA==" ) ) )
-                ReadHatchType(  ) ;
+                ReadHatch() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("MwBEAEYAQQBDAEUA" ) ) )
                 Read3DFace(  ) ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("UwBQAEwASQBOAEUA" ) ) )
-                ReadSplineType(  ) ;
+                readSpline() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("RQBMAEwASQBQAFMARQA=" ) ) )
                 ReadEllipseType(  ) ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("TQBQAE8ATABZAEcATwBOAA==" ) ) )
-                ReadMPolygonType(  ) ;
+                readFlatPolyline() ;
               else
                 ReadToken() ;
             }

@@ -8,7 +8,7 @@ using Elrevia.Vcl.Units;
 
 namespace Elrevia.Vcl.Units
 {
-	public sealed class Db
+	public sealed partial class Db
 	{
 		public const FieldTypeMaskHolder.FieldTypeMask ftNonTextTypes = (FieldTypeMaskHolder.FieldTypeMask)3964848UL;
 

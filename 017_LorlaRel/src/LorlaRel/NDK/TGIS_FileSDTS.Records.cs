@@ -75,6 +75,10 @@ namespace LorlaRel.NDK
     public int iRCID;
     public double dSFAX;
     public double dSFAY;
+    public double dXORG;
+    public double dYORG;
+    public double dXHRS;
+    public double dYHRS;
     public TGIS_FileSDTS_ExtRef[] erDMID;
 
     public void parseSingle([In] TGIS_FileSDTS_DDAField[] _fields) { this = (TGIS_FileSDTS_IntRef)SdtsRecordFields.Parse(this, _fields); }
@@ -104,6 +108,7 @@ namespace LorlaRel.NDK
   {
     public string sDVDF;
     public string sRAVA;
+    public string sDVAL;
 
     public void parseSingle([In] TGIS_FileSDTS_DDAField[] _fields) { this = (TGIS_FileSDTS_DataDirDom)SdtsRecordFields.Parse(this, _fields); }
   }

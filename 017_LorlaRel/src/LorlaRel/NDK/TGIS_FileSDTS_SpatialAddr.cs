@@ -56,8 +56,10 @@ namespace LorlaRel.NDK
 				}
 				switch( _fields[i].DataType )
 				{
-					// Only 'R' fields can set a coordinate. A field of any other type with the
-					// same name is ignored.
+					// 'R' fields and the binary coordinates ('H', 'V') set a coordinate. A field
+					// of any other type with the same name is ignored.
+					case ( AnsiChar )72/* 'H' */:
+					case ( AnsiChar )86/* 'V' */:
 					case ( AnsiChar )82/* 'R' */:
 						try
 						{

@@ -1,11 +1,11 @@
 using System;
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
-using oSUCU5XQga8fEQWfa31;
+using LicenseHolders;
 
 namespace Licensing;
 
-internal class GisLicenseProvider : LicenseProviderBase {
+internal class GisLicenseProvider : LicenseBase {
     /// <summary>
     /// Forces the GisBaseObject static initialiser to run before this provider is first used.
     /// </summary>
@@ -20,14 +20,14 @@ internal class GisLicenseProvider : LicenseProviderBase {
     /// Type the license applies to.
     /// </param>
     public GisLicenseProvider(Type instanceType) {
-        FInstanceType = instanceType;
+        TargetType = instanceType;
     }
 
     /// <inheritdoc/>
-    public override string get_LicenseKey() {
+    public override string LicenseKey { get {
         // The key is decoded on every call, and the result is not cached.
         return TextCodec.Decode("QgA0ADUARgBCAEYAQgBBAC0AQgBEAEMARgAtADQAOABDAEQALQA4ADAARgA4AC0ANwBEADQANwBDAEEANABDAEQARABCADEA");
-    }
+    } }
 
     /// <inheritdoc/>
     public override void Dispose() {
@@ -35,7 +35,7 @@ internal class GisLicenseProvider : LicenseProviderBase {
 
     [ComVisible(false)]
     [CLSCompliant(false)]
-    public class ProviderFactory : ProviderFactoryBase {
+    public class ProviderFactory : LicenseBase.LicenseBaseClass {
         public static GisLicenseProvider.ProviderFactory Instance;
 
         /// <summary>
@@ -46,7 +46,7 @@ internal class GisLicenseProvider : LicenseProviderBase {
             // The factory records the type it builds and chains to the base factory's shared
             // instance.
             FInstanceTypeHandle = typeof(GisLicenseProvider).TypeHandle;
-            FClassParent = ProviderFactoryBase.Instance;
+            FClassParent = LicenseBase.LicenseBaseClass.Instance;
         }
 
         static ProviderFactory() {

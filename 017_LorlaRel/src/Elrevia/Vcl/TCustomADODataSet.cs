@@ -5175,7 +5175,7 @@ namespace Elrevia.Vcl
 
 			try
 			{
-				IObjectContext context = ComInterop.ComContextInterop.afqISustZ();
+				IObjectContext context = ComInterop.ComContextInterop.CurrentObjectContext();
 
 				if ( context != null)
 				{

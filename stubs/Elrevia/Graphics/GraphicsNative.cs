@@ -158,17 +158,70 @@ namespace Elrevia.Vcl
                 return DrawText(dc, text?.ToString(), count, ref r, format, parameters);
             }
 
-            // ---- gdi32: enhanced metafiles (the stand-in keeps no records: empty metafiles)
+            // ---- gdi32: enhanced metafiles (the stand-in records no drawing: a metafile it makes is
+            // empty; one made from bytes keeps them, so its bits and header read back)
+            static readonly Dictionary<IntPtr, byte[]> emfBits = new Dictionary<IntPtr, byte[]>();
+            static readonly Dictionary<IntPtr, byte[]> wmfBits = new Dictionary<IntPtr, byte[]>();
+            static byte[] bitsOf(Dictionary<IntPtr, byte[]> table, IntPtr h) { lock (table) { byte[] b; return table.TryGetValue(h, out b) ? b : null; } }
+            static IntPtr keepBits(Dictionary<IntPtr, byte[]> table, byte[] data)
+            {
+                IntPtr h = NativeHost.NewHandle();
+                if (data != null) lock (table) table[h] = (byte[])data.Clone();
+                return h;
+            }
+            static uint copyBits(byte[] bits, uint size, byte[] d)
+            {
+                if (bits == null) return 0u;
+                if (d == null) return (uint)bits.Length;
+                int n = Math.Min(bits.Length, Math.Min((int)size, d.Length));
+                Array.Copy(bits, d, n);
+                return (uint)n;
+            }
+            internal static IntPtr SetEnhMetaFileBits(byte[] data) => W ? Native.SetEnhMetaFileBits((uint)data.Length, data) : keepBits(emfBits, data);
+            /// <summary>An enhanced metafile from the records of a Windows metafile (off Windows: the records kept as they are).</summary>
+            internal static IntPtr SetWinMetaFileBits(byte[] data, ref tagMETAFILEPICT pict) => W ? Native.SetWinMetaFileBits((uint)data.Length, data, IntPtr.Zero, ref pict) : keepBits(wmfBits, data);
+            internal static uint GetWinMetaFileBits(IntPtr emf, uint size, byte[] d, int mapMode) => W ? Native.GetWinMetaFileBits(emf, size, d, mapMode, IntPtr.Zero) : copyBits(bitsOf(wmfBits, emf), size, d);
             internal static IntPtr HygbsQq3D0(IntPtr refDc, IntPtr fileName, ref TRect r, StringBuilder description) => W ? Native.CreateEnhMetaFile(refDc, fileName, ref r, description) : NativeHost.NewHandle();
             internal static IntPtr OLvb6PkKNE(IntPtr dc) => W ? Native.CloseEnhMetaFile(dc) : NativeHost.NewHandle();
-            internal static IntPtr WYRbZk2I7e(IntPtr emf, IntPtr fileName) => W ? Native.CopyEnhMetaFile(emf, fileName) : NativeHost.NewHandle();
-            internal static LongBool AvMnI7bn6O(IntPtr emf) => W ? Native.DeleteEnhMetaFile(emf) : true;
+            internal static IntPtr WYRbZk2I7e(IntPtr emf, IntPtr fileName)
+            {
+                if (W) return Native.CopyEnhMetaFile(emf, fileName);
+                byte[] wmf = bitsOf(wmfBits, emf);
+                return wmf != null ? keepBits(wmfBits, wmf) : keepBits(emfBits, bitsOf(emfBits, emf));
+            }
+            internal static LongBool AvMnI7bn6O(IntPtr emf)
+            {
+                if (W) return Native.DeleteEnhMetaFile(emf);
+                lock (emfBits) emfBits.Remove(emf);
+                lock (wmfBits) wmfBits.Remove(emf);
+                return true;
+            }
             internal static LongBool KvqnagTl9r(IntPtr dc, IntPtr emf, ref TRect r) => W ? Native.PlayEnhMetaFile(dc, emf, ref r) : true;
-            internal static uint s7xnusw29V(IntPtr emf, uint size, out tagENHMETAHEADER h) { h = default(tagENHMETAHEADER); return W ? Native.GetEnhMetaFileHeader(emf, size, out h) : 0u; }
+            internal static uint s7xnusw29V(IntPtr emf, uint size, out tagENHMETAHEADER h)
+            {
+                h = default(tagENHMETAHEADER);
+                if (W) return Native.GetEnhMetaFileHeader(emf, size, out h);
+                byte[] bits = bitsOf(emfBits, emf);
+                int hs = System.Runtime.InteropServices.Marshal.SizeOf(typeof(tagENHMETAHEADER));
+                if (bits == null || bits.Length < hs) return 0u;
+                byte[] head = new byte[hs];
+                Array.Copy(bits, head, hs);
+                h = (tagENHMETAHEADER)Units.WinUtils.BytesToStructure(head, typeof(tagENHMETAHEADER));
+                return (uint)hs;
+            }
             internal static uint LFvnrnGxmO(IntPtr emf, uint size, StringBuilder d) => W ? Native.GetEnhMetaFileDescription(emf, size, d) : 0u;
             internal static uint ZkWnv5l8jd(IntPtr emf, uint size, byte[] d) => W ? Native.GetEnhMetaFileDescription(emf, size, d) : 0u;
-            internal static uint D7xnRNWmUh(IntPtr emf, uint size, IntPtr d) => W ? Native.GetEnhMetaFileBits(emf, size, d) : 0u;
-            internal static uint ylPn11j1og(IntPtr emf, uint size, byte[] d) => W ? Native.GetEnhMetaFileBits(emf, size, d) : 0u;
+            internal static uint D7xnRNWmUh(IntPtr emf, uint size, IntPtr d)
+            {
+                if (W) return Native.GetEnhMetaFileBits(emf, size, d);
+                byte[] bits = bitsOf(emfBits, emf);
+                if (bits == null) return 0u;
+                if (d == IntPtr.Zero) return (uint)bits.Length;
+                int n = Math.Min(bits.Length, (int)size);
+                System.Runtime.InteropServices.Marshal.Copy(bits, 0, d, n);
+                return (uint)n;
+            }
+            internal static uint ylPn11j1og(IntPtr emf, uint size, byte[] d) => W ? Native.GetEnhMetaFileBits(emf, size, d) : copyBits(bitsOf(emfBits, emf), size, d);
             internal static uint odfnLMtDAs(IntPtr emf, uint count, IntPtr entries) => W ? Native.GetEnhMetaFilePaletteEntries(emf, count, entries) : 0u;
             internal static uint aot(IntPtr emf, uint count, tagPALETTEENTRY[] entries)
             {

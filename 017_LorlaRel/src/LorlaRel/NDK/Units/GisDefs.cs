@@ -243,6 +243,32 @@ namespace LorlaRel.NDK.Units
       return _ptg1.X == _ptg2.X && _ptg1.Y == _ptg2.Y && _ptg1.Z == _ptg2.Z;
     }
 
+    /// <summary>The vector scaled to length 1 (a zero vector is returned as it is); M is kept.</summary>
+    public static TGIS_Point3D GisNormalizePoint3D(TGIS_Point3D _ptg)
+    {
+      double len = Math.Sqrt(_ptg.X * _ptg.X + _ptg.Y * _ptg.Y + _ptg.Z * _ptg.Z);
+      if (len == 0) return _ptg;
+      return GisPoint3D(_ptg.X / len, _ptg.Y / len, _ptg.Z / len, _ptg.M);
+    }
+
+    /// <summary>The cross product _ptg1 x _ptg2.</summary>
+    public static TGIS_Point3D GisCrossProduct(TGIS_Point3D _ptg1, TGIS_Point3D _ptg2)
+    {
+      return GisPoint3D(_ptg1.Y * _ptg2.Z - _ptg1.Z * _ptg2.Y,
+                        _ptg1.Z * _ptg2.X - _ptg1.X * _ptg2.Z,
+                        _ptg1.X * _ptg2.Y - _ptg1.Y * _ptg2.X, 0);
+    }
+
+    /// <summary>The 4x4 matrix (row vectors) whose rows 0 to 2 are the axes _x, _y and _z.</summary>
+    public static double[,] GisRotationMatrix3D(TGIS_Point3D _x, TGIS_Point3D _y, TGIS_Point3D _z)
+    {
+      return new double[4, 4] {
+        { _x.X, _x.Y, _x.Z, 0 },
+        { _y.X, _y.Y, _y.Z, 0 },
+        { _z.X, _z.Y, _z.Z, 0 },
+        { 0,    0,    0,    1 } };
+    }
+
     public static double GisPoint2Point(TGIS_Point _ptg1, TGIS_Point _ptg2)
     {
       double dx = _ptg2.X - _ptg1.X, dy = _ptg2.Y - _ptg1.Y;

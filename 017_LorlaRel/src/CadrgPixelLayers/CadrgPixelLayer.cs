@@ -157,7 +157,7 @@ namespace CadrgPixelLayers
     /// <param name="srcOffset">source offset within the row</param>
     /// <param name="length">data length to retrieve</param>
     /// <returns>length of data retrieved</returns>
-    protected internal override int ReadPixels(ref byte[] buffer, [In] int offset, [In] int row, [In] int srcOffset, [In] int length)
+    protected internal override int ReadLineBytes(ref byte[] buffer, [In] int offset, [In] int row, [In] int srcOffset, [In] int length)
     {
       int result;
       if (this.Decoder.get_OnReadFrame() != null)

@@ -253,7 +253,7 @@ namespace LorlaRel.NDK {
             }
         }
 
-        protected internal override int GetRenderedLine(ref byte[] _buffer, [System.Runtime.InteropServices.In]int _offset, [System.Runtime.InteropServices.In]int _linenr, [System.Runtime.InteropServices.In]int _start, [System.Runtime.InteropServices.In]int _bytes) {
+        protected internal override int ReadLineBytes(ref byte[] _buffer, [System.Runtime.InteropServices.In]int _offset, [System.Runtime.InteropServices.In]int _linenr, [System.Runtime.InteropServices.In]int _start, [System.Runtime.InteropServices.In]int _bytes) {
             Elrevia.Vcl.TColor color;
             try {
                 int pixels = _bytes / 3;

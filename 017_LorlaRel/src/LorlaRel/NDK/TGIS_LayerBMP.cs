@@ -52,7 +52,7 @@ namespace LorlaRel.NDK
         {
             this.FSubType |= TGIS_LayerSubType.gisLayerSubTypePersistent;
         }
-        protected internal override int ReadScanLine(ref byte[] _buffer, [In]int _offset, [In]int _linenr, [In]int _start, [In]int _bytes)
+        protected internal override int ReadLineBytes(ref byte[] _buffer, [In]int _offset, [In]int _linenr, [In]int _start, [In]int _bytes)
         {
             FrameHeaderRecord record = default(FrameHeaderRecord);
             record.Bottom = _offset;

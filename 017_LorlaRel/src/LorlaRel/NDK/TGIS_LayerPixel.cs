@@ -177,7 +177,8 @@ namespace LorlaRel.NDK
             if (FIsGridImage) Params.Pixel.GridNoValue = FNoDataValue;
         }
 
-        protected internal virtual void setLineFuncAddr(ref T_GetLineFunc _func) { }
+        /// <summary>The line reader the layer draws with: image lines, or grid lines (setLineFuncAddr of a grid layer).</summary>
+        protected internal virtual void setLineFuncAddr(ref T_GetLineFunc _func) { _func = ReadLineBytes; }
         protected internal virtual void setGridImage(bool _isgrid) { FIsGridImage = _isgrid; }
         protected internal virtual double setFileScale(double _dwidth, double _swidth)
         {

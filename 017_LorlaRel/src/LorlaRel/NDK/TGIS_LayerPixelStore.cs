@@ -180,7 +180,7 @@ namespace LorlaRel.NDK {
             }
         }
 
-        protected internal override int B455JQWhZg(ref byte[] _buffer, [In] int _offset, [In] int _linenr, [In] int _start, [In] int _bytes)
+        protected internal override int ReadLineBytes(ref byte[] _buffer, [In] int _offset, [In] int _linenr, [In] int _start, [In] int _bytes)
         {
             int result;
             try

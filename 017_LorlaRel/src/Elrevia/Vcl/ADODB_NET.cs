@@ -334,13 +334,13 @@ namespace Elrevia.Vcl
       {
         case 0:
         {
-          Result = ADOConst.SParamName;
+          Result = ADOConst.sNameAttr;
           break;
         }
 
         case 1:
         {
-          Result = ADOConst.SParamValue;
+          Result = ADOConst.sValueAttr;
           break;
         }
 
@@ -539,7 +539,7 @@ namespace Elrevia.Vcl
       // a repeated name is added again.
       while (Pos <= (ParamNames == null ? 0 : ParamNames.Length))
       {
-        List.Add(this.ParamByName(ADODB.ExtractFieldName(ParamNames, ref Pos)));
+        List.Add(this.ParamByName(Elrevia.Vcl.Units.Db.ExtractFieldName(ParamNames, ref Pos)));
       }
 
     }

@@ -38,7 +38,7 @@ namespace LorlaRel.NDK
 			{
 				if ( Elrevia.Delphi.Units.System.bdb( _fields[i].Format, "" ) != 0 ) 
 				{
-					_fields[i].Value = GisFileSDTS.etr( _fields[i].Value, _fields[i].Format );
+					_fields[i].Value = GisFileSDTS.FormatAttributeValue( _fields[i].Value, _fields[i].Format );
 				}
 				else
 				{
@@ -56,8 +56,10 @@ namespace LorlaRel.NDK
 				}
 				switch( _fields[i].DataType )
 				{
-					// Only 'R' fields can set a coordinate. A field of any other type with the
-					// same name is ignored.
+					// 'R' fields and the binary coordinates ('H', 'V') set a coordinate. A field
+					// of any other type with the same name is ignored.
+					case ( AnsiChar )72/* 'H' */:
+					case ( AnsiChar )86/* 'V' */:
 					case ( AnsiChar )82/* 'R' */:
 						try
 						{

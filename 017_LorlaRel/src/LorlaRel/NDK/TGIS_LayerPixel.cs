@@ -78,7 +78,6 @@ namespace LorlaRel.NDK
         protected internal TRect partSrcRect;
         protected internal TStream fileStream;
         protected internal T_GetLineFunc getLineFunc;
-        protected internal TGIS_ParamsList paramsList;
         private TGIS_Units verticalUnits = new TGIS_Units(TGIS_UnitsType.gisUnitsTypeMeter, 0);
 
         public TGIS_LayerPixel()
@@ -95,8 +94,6 @@ namespace LorlaRel.NDK
             bitmapInfo.__Initialize__();
             bitmapInfo.bmiHeader.biSize = 40;
             bitmapInfo.bmiHeader.biPlanes = 1;
-            paramsList = new TGIS_ParamsList();
-            paramsList.Layer = this;
             paramsList.SetUp(new TGIS_ParamsSectionPixel());
             for (int i = 0; i < 3; i++) resetBandRgbCB(i);
         }
@@ -125,14 +122,11 @@ namespace LorlaRel.NDK
 
         /// <summary>Parameters of the selected section.</summary>
         [Browsable(false)]
-        public TGIS_ParamsSectionPixel Params
+        public new TGIS_ParamsSectionPixel Params
         {
-            get { return paramsList.SelectedObj as TGIS_ParamsSectionPixel ?? paramsList[0] as TGIS_ParamsSectionPixel; }
+            get { return base.Params as TGIS_ParamsSectionPixel; }
+            set { base.Params = value; }
         }
-
-        /// <summary>All parameter sections.</summary>
-        [Browsable(false)]
-        public TGIS_ParamsList ParamsList { get { return paramsList; } }
 
         internal TGIS_Viewer FViewer { get { return Viewer; } set { Viewer = value; } }
 
@@ -183,7 +177,8 @@ namespace LorlaRel.NDK
             if (FIsGridImage) Params.Pixel.GridNoValue = FNoDataValue;
         }
 
-        protected internal virtual void setLineFuncAddr(ref T_GetLineFunc _func) { }
+        /// <summary>The line reader the layer draws with: image lines, or grid lines (setLineFuncAddr of a grid layer).</summary>
+        protected internal virtual void setLineFuncAddr(ref T_GetLineFunc _func) { _func = ReadLineBytes; }
         protected internal virtual void setGridImage(bool _isgrid) { FIsGridImage = _isgrid; }
         protected internal virtual double setFileScale(double _dwidth, double _swidth)
         {

@@ -423,7 +423,7 @@ Partial Public Module modRotinasAcquanet
     ''' with side equal to the larger of width and height. Example: X 100..500 and Y 200..300
     ''' give center (300, 250) and half-side 200, so the extent is X 100..500, Y 50..450.
     ''' </summary>
-    Private Sub AjustaAreaTrabalho()
+    Public Sub AjustaAreaTrabalho()
 
         Dim xMax As Double
         Dim xMin As Double

@@ -830,4 +830,431 @@ Partial Public Class frmPrincipal
 
     End Sub
 
+    '
+    'ttkvwGis_MouseDown - o módulo do AcquaNet (AcqTtkVWGis_MouseDown) trata os cliques do traçado da
+    'rede; aqui ficam os das ferramentas SIG e os de informação/seleção de componentes
+    '
+    Private Sub ttkvwGis_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ttkvwGis.MouseDown
+
+        Select Case AcqFlagDesenha
+
+            Case AcqFlag.AcqFerramentasGis
+
+                FuncGis.Gis_OnMouseDown(sender, e, tsslblGeralGIS)
+
+                ' A right click that leaves no measuring tool running gives the map back to
+                ' information/selection; the accumulating tools end on a right click with nothing
+                ' picked.
+                With FuncGis
+                    If e.Button = MouseButtons.Right AndAlso Not (.PegandoArea OrElse .PegandoAreaAcum OrElse .PegandoCompr OrElse .PegandoDist OrElse .PegandoDistAcum OrElse .TracandoArea) Then
+                        .TipoInfo = AcqFuncoesGis.TipoCursor.Informacao
+                        AcqFlagDesenha = AcqFlag.Padrao
+                        ttkvwGis.Cursor = Cursors.Default
+                    End If
+                End With
+
+            Case AcqFlag.Padrao
+
+                If e.Button = MouseButtons.Right Then
+                    ' As in the network tracing, a right click first ends a zoom or a pan.
+                    If ttkvwGis.Mode = LorlaRel.NDK.TGIS_ViewerMode.Zoom OrElse ttkvwGis.Mode = LorlaRel.NDK.TGIS_ViewerMode.Drag Then
+                        ttkvwGis.Mode = LorlaRel.NDK.TGIS_ViewerMode.Select
+                    Else
+                        cmnuComp.Show(ttkvwGis, e.Location)
+                    End If
+                ElseIf e.Button = MouseButtons.Left AndAlso ttkvwGis.Mode = LorlaRel.NDK.TGIS_ViewerMode.Select Then
+                    ' With Ctrl, the layer is picked from a menu when several lie under the click.
+                    Dim Shp As LorlaRel.NDK.TGIS_Shape = AcqLocateSeletivo(e.X, e.Y, Control.ModifierKeys <> Keys.Control)
+                    If Shp IsNot Nothing Then AcqProcessaTipoInfo(Shp)
+                End If
+
+        End Select
+
+    End Sub
+
+    '
+    'ttkvwGis_MouseMove - coordenadas UTM do ponteiro na barra de status
+    '
+    Private Sub ttkvwGis_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ttkvwGis.MouseMove
+
+        ' FuncGis already follows the moves (rectangle selection) through its own handler.
+        If ttkvwGis.IsEmpty Then Exit Sub
+
+        Dim Pt As LorlaRel.NDK.TGIS_Point = ttkvwGis.ScreenToMap(LorlaRel.NDK.TGIS_Utils.Point(e.X, e.Y))
+
+        tsslblGeralUtmN.Text = "N: " & Pt.Y.ToString("0.00")
+        tsslblGeralUtmE.Text = "E: " & Pt.X.ToString("0.00")
+
+    End Sub
+
+    '
+    'ttkvwGis_MouseUp
+    '
+    Private Sub ttkvwGis_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ttkvwGis.MouseUp
+
+        If AcqFlagDesenha = AcqFlag.AcqFerramentasGis Then FuncGis.GIS_OnMouseUp(sender, e, tsslblGeralGIS)
+
+        ' The viewer has already applied a zoom or a pan by the time this event is raised.
+        AcqAtualizaEscala()
+
+    End Sub
+
+    '
+    'AcqAtualizaEscala - a escala da barra de status e o retângulo do mini mapa acompanham a área visível
+    '
+    Private Sub AcqAtualizaEscala()
+
+        AcqGisMiniRefresh(ttkvwGis, ttkvwGisMini)
+
+        tsslblGeralEscala.Text = TxtIdioma(7) & " " & ttkvwGis.ScaleAsText
+
+    End Sub
+
+    '
+    'ttkvwGisMini - arrastar ou clicar o retângulo do mini mapa muda a área visível do mapa
+    '
+    Private Sub ttkvwGisMini_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ttkvwGisMini.MouseDown
+
+        If e.Button = MouseButtons.Left Then AcqfMiniMove = True
+
+    End Sub
+
+    Private Sub ttkvwGisMini_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ttkvwGisMini.MouseMove
+
+        If Not AcqfMiniMove Then Exit Sub
+
+        AcqMiniShp.SetPosition(AcqMiniRecalc(ttkvwGisMini.ScreenToMap(LorlaRel.NDK.TGIS_Utils.Point(e.X, e.Y))), CType(ttkvwGisMini.Get("minimap_rect"), LorlaRel.NDK.TGIS_LayerVector), 5)
+        ttkvwGisMini.Update()
+
+    End Sub
+
+    Private Sub ttkvwGisMini_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ttkvwGisMini.MouseUp
+
+        If Not AcqfMiniMove Then Exit Sub
+
+        ' Centres the map on the rectangle and clears AcqfMiniMove.
+        AcqMiniMouseUp(e.X, e.Y)
+
+        AcqAtualizaEscala()
+
+    End Sub
+
+    '
+    'ttkclLeg_MouseUp - menu de contexto dos layers da legenda
+    '
+    Private Sub ttkclLeg_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ttkclLeg.MouseUp
+
+        If e.Button <> MouseButtons.Right Then Exit Sub
+
+        ' The layer items follow the layer selected in the legend.
+        AcqVerificaLayerSelect()
+
+        cmnuLeg.Show(ttkclLeg, e.Location)
+
+    End Sub
+
+    '
+    'Zoom - a barra de ferramentas SIG mostra a última ferramenta de zoom escolhida
+    '
+    Private Sub AcqAcertaBtnZoom(ByVal Item As ToolStripMenuItem)
+
+        With tsspbtnAcqZoom
+            .Image = Item.Image
+            .ToolTipText = Item.Text
+        End With
+
+    End Sub
+
+    Private Sub tsmnuAcqZoomAjustaJan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmnuAcqZoomAjustaJan.Click
+
+        ttkvwGis.FullExtent()
+        AcqAcertaBtnZoom(tsmnuAcqZoomAjustaJan)
+        AcqAtualizaEscala()
+
+    End Sub
+
+    Private Sub tsmnuAcqZoomArea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmnuAcqZoomArea.Click, tsmnuAcqCompZoomArea_cmnu.Click
+
+        ' The viewer zooms to the rectangle dragged on it; MouseUp updates the scale.
+        ttkvwGis.Mode = LorlaRel.NDK.TGIS_ViewerMode.Zoom
+        AcqAcertaBtnZoom(tsmnuAcqZoomArea)
+
+    End Sub
+
+    Private Sub tsmnuAcqZoomMais_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmnuAcqZoomMais.Click
+
+        ' Twice the zoom shows half the width and height around the same centre.
+        ttkvwGis.Zoom = ttkvwGis.Zoom * 2
+        AcqAcertaBtnZoom(tsmnuAcqZoomMais)
+        AcqAtualizaEscala()
+
+    End Sub
+
+    Private Sub tsmnuAcqZoomMenos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmnuAcqZoomMenos.Click
+
+        ttkvwGis.Zoom = ttkvwGis.Zoom / 2
+        AcqAcertaBtnZoom(tsmnuAcqZoomMenos)
+        AcqAtualizaEscala()
+
+    End Sub
+
+    Private Sub tsmnuAcqZoomPan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmnuAcqZoomPan.Click, tsmnuAcqCompZoomPan_cmnu.Click
+
+        ttkvwGis.Mode = LorlaRel.NDK.TGIS_ViewerMode.Drag
+        AcqAcertaBtnZoom(tsmnuAcqZoomPan)
+
+    End Sub
+
+    '
+    'Área de trabalho - a extensão dos layers do AcquaNet, onde a rede é traçada
+    '
+    Private Sub mnuAreaTrabalhoRede_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaTrabalhoRede.Click
+
+        AjustaAreaTrabalho()
+        AcqAtualizaEscala()
+
+    End Sub
+
+    Private Sub mnuAreaTrabalhoAumentaDiminui_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaTrabalhoAumenta.Click, mnuAreaTrabalhoDiminui.Click
+
+        ' As AjustaAreaTrabalho does, layers 1 to 5 get one extent, here the current one of the
+        ' links layer with twice or half its width and height around the same centre.
+        Dim Fator As Double = If(sender Is mnuAreaTrabalhoAumenta, 2.0, 0.5)
+        Dim Lay As LorlaRel.NDK.TGIS_LayerVector
+        Dim xMed, yMed, DX, DY As Double
+
+        With CType(ttkvwGis.Get(AcqNomeLayer(5)), LorlaRel.NDK.TGIS_LayerVector).Extent
+            xMed = (.XMax + .XMin) / 2
+            yMed = (.YMax + .YMin) / 2
+            DX = (.XMax - .XMin) / 2 * Fator
+            DY = (.YMax - .YMin) / 2 * Fator
+        End With
+
+        For Ind As Integer = 1 To 5
+            Lay = CType(ttkvwGis.Get(AcqNomeLayer(Ind)), LorlaRel.NDK.TGIS_LayerVector)
+            Lay.Extent = LorlaRel.NDK.TGIS_Utils.GisExtent(xMed - DX, yMed - DY, xMed + DX, yMed + DY)
+        Next
+
+        ttkvwGis.RecalcExtent()
+        ttkvwGisMini.VisibleExtent = LorlaRel.NDK.TGIS_Utils.GisExtent(ttkvwGis.Extent.XMin, ttkvwGis.Extent.YMin, ttkvwGis.Extent.XMax, ttkvwGis.Extent.YMax)
+        ttkvwGisMini.Update()
+
+        ttkvwGis.FullExtent()
+        AcqAtualizaEscala()
+
+    End Sub
+
+    '
+    'AcqIniciaFerramentaGis - os cliques no mapa passam às rotinas de FuncGis, não ao traçado da rede
+    '
+    Private Sub AcqIniciaFerramentaGis()
+
+        If ttkvwGis.Editor.InEdit Then ttkvwGis.Editor.EndEdit()
+
+        ttkvwGis.Mode = LorlaRel.NDK.TGIS_ViewerMode.Select
+        ' The network module's MouseDown stays out while this flag is set.
+        AcqFlagDesenha = AcqFlag.AcqFerramentasGis
+
+    End Sub
+
+    '
+    'mnuMedidas_Click - área, área acumulada, comprimento, distância e distância acumulada (pelo Tag)
+    '
+    Private Sub mnuMedidas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+                                 Handles mnuArea.Click, mnuAreaAcumulada.Click, mnuComprimento.Click,
+                                         mnuDistancia.Click, mnuDistanciaAcumulada.Click
+
+        Dim Medida As String = CStr(CType(sender, ToolStripMenuItem).Tag)
+
+        AcqIniciaFerramentaGis()
+
+        ' One measuring tool at a time; FuncGis measures on the clicks that follow.
+        With FuncGis
+            .TipoInfo = AcqFuncoesGis.TipoCursor.Informacao
+            .PegandoArea = (Medida = "area")
+            .PegandoAreaAcum = (Medida = "area acumulada")
+            .PegandoCompr = (Medida = "comprimento")
+            .PegandoDist = (Medida = "distancia")
+            .PegandoDistAcum = (Medida = "distancia acumulada")
+        End With
+
+        ttkvwGis.Cursor = Cursors.Cross
+        tsslblGeralGIS.Text = CType(sender, ToolStripMenuItem).Text
+
+    End Sub
+
+    '
+    'Área Limite (menu Ferramentas SIG e menu de contexto do mapa)
+    '
+    Private Sub mnuAreaLimDesenha_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaLimDesenha.Click, cmnuAreaLimDesenha.Click
+
+        AcqIniciaFerramentaGis()
+        ' Each left click adds a vertex; a right click closes the area.
+        FuncGis.GIS_AreaLimiteIniciaTracado()
+
+    End Sub
+
+    Private Sub mnuAreaLimEdita_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaLimEdita.Click, cmnuAreaLimEdita.Click
+
+        AcqIniciaFerramentaGis()
+        ' Puts the viewer in Edit mode; a right click ends the editing.
+        FuncGis.GIS_AreaLimiteEdita()
+
+    End Sub
+
+    Private Sub mnuAreaLimApaga_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaLimApaga.Click, cmnuAreaLimApaga.Click
+
+        FuncGis.GIS_AreaLimiteApaga(False)
+
+    End Sub
+
+    Private Sub mnuAreaLimCaptura_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaLimCaptura.Click, cmnuAreaLimCaptura.Click
+
+        AcqIniciaFerramentaGis()
+        ' The polygons clicked next are joined into the area on a right click.
+        FuncGis.GIS_AreaLimiteCaptura()
+
+    End Sub
+
+    Private Sub mnuAreaLimLe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaLimLe.Click, cmnuAreaLimLe.Click
+
+        FuncGis.Gis_AreaLimiteLedoBanco()
+
+    End Sub
+
+    Private Sub mnuAreaLimSalva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaLimSalva.Click, cmnuAreaLimSalva.Click
+
+        FuncGis.Gis_AreaLimiteGrava()
+
+    End Sub
+
+    Private Sub mnuAreaLimDentro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaLimDentro.Click, cmnuAreaLimDentro.Click
+
+        FuncGis.GIS_AreaLimiteDentroFora()
+
+    End Sub
+
+    '
+    'tsmnuAcqLayLeBco_Click - lê do banco de dados geográfico os layers escolhidos
+    '
+    Private Sub tsmnuAcqLayLeBco_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+                                       Handles tsmnuAcqLayLeBco_mnu.Click, tsmnuAcqLayLeBco_cmnu.Click
+
+        Using frm As New frmViewLayer
+
+            If frm.ShowDialog() <> DialogResult.OK Then Exit Sub
+
+            For Each NomeLayer As String In frm.lstSelec.SelectedItems
+                AcqLeDoBancoTTKLS(AcqGetNomesTabLayer(NomeLayer).AcqNomeTable, ttkvwGis, True)
+            Next
+
+        End Using
+
+        ttkvwGis.Update()
+
+        AcqMudouGis = True
+
+    End Sub
+
+    '
+    'tsmnuAcqLayRetBco_Click - retira do banco de dados o layer selecionado na legenda
+    '
+    Private Sub tsmnuAcqLayRetBco_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+                                        Handles tsmnuAcqLayRetBco_mnu.Click, tsmnuAcqLayRetBco_cmnu.Click
+
+        RetiraLayerDoBanco(ttkclLeg.GIS_Layer.Name, True)
+
+    End Sub
+
+    '
+    'tsmnuAcqLayRetLeg_Click - retira do mapa (e da legenda) o layer selecionado na legenda
+    '
+    Private Sub tsmnuAcqLayRetLeg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
+                                        Handles tsmnuAcqLayRetLeg_mnu.Click, tsmnuAcqLayRetLeg_cmnu.Click
+
+        Dim NomeLayer As String = ttkclLeg.GIS_Layer.Name
+
+        ' The AcquaNet layers (AcqNomeLayer 1 to 5) stay on the map.
+        For Ind As Integer = 1 To 5
+            If NomeLayer = AcqNomeLayer(Ind) Then
+                MessageBox.Show(TxtIdioma(3), "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Exit Sub
+            End If
+        Next
+
+        ' A layer that is not in AcqBcoGis.mdb is lost once it leaves the map: the user confirms,
+        ' and may keep it in the database first.
+        If AcqGetNomesTabLayer(NomeLayer).AcqNomeTable = "" Then
+            If MessageBox.Show(TxtIdioma(6), "PelsaVex-AcquaNet", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Exit Sub
+            If MessageBox.Show(TxtIdioma(4), "PelsaVex-AcquaNet", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                AcqGravaFeicao(CType(ttkclLeg.GIS_Layer, LorlaRel.NDK.TGIS_LayerVector))
+            End If
+        End If
+
+        Try
+            ttkvwGisMini.Delete(NomeLayer)
+        Catch
+        End Try
+        ttkvwGis.Delete(NomeLayer)
+        ttkvwGis.Update()
+
+        AcqMudouGis = True
+
+    End Sub
+
+    '
+    'tsmnuAcqLocalizar_Click
+    '
+    Private Sub tsmnuAcqLocalizar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmnuAcqLocalizar.Click
+
+        Using frm As New frmLocalizar
+            frm.ShowDialog()
+        End Using
+
+    End Sub
+
+    '
+    'tsmnuAcqProjAbre_Click - abre um projeto SIG (.ttkgp); a rede do AcquaNet é encerrada antes
+    '
+    Private Sub tsmnuAcqProjAbre_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmnuAcqProjAbre.Click
+
+        Dim NomeArq As String
+        Dim RedeAberta As Boolean = AcqAberto()
+
+        If RedeAberta Then
+            If MessageBox.Show(TxtIdioma(12), "PelsaVex-AcquaNet", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Exit Sub
+        End If
+
+        With ofdGeral
+
+            .Filter = TxtIdioma(10) & " (*.ttkgp)|*.ttkgp"
+
+            .Title = TxtIdioma(11)
+
+            .DefaultExt = "ttkgp"
+
+            .CheckFileExists = True
+
+            If .ShowDialog = DialogResult.Cancel OrElse .FileName = "" Then Exit Sub
+
+            NomeArq = .FileName
+
+        End With
+
+        ' AcqEncerra offers to save a changed network before it removes it.
+        If RedeAberta Then AcqEncerra()
+
+        AcqGISAbreProj(NomeArq)
+
+    End Sub
+
+    '
+    'tsmnuAcqProjSalva_Click
+    '
+    Private Sub tsmnuAcqProjSalva_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmnuAcqProjSalva.Click
+
+        AcqSalvaProjGIS()
+
+    End Sub
+
 End Class

@@ -1006,6 +1006,36 @@ Partial Public Class frmPrincipal
     End Sub
 
     '
+    'Botões da barra de ferramentas SIG - repetem a ferramenta que a sua dica (ToolTipText) mostra
+    '
+    Private Sub tsspbtnAcqComp_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsspbtnAcqComp.ButtonClick
+
+        If tsspbtnAcqComp.ToolTipText = tsmnuAcqCompSelec_mnu.Text Then
+            tsmnuAcqCompSelec_Click(sender, e)
+        Else
+            tsmnuAcqCompInfo_Click(sender, e)
+        End If
+
+    End Sub
+
+    Private Sub tsspbtnAcqZoom_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsspbtnAcqZoom.ButtonClick
+
+        Select Case tsspbtnAcqZoom.ToolTipText
+            Case tsmnuAcqZoomArea.Text
+                tsmnuAcqZoomArea_Click(sender, e)
+            Case tsmnuAcqZoomMais.Text
+                tsmnuAcqZoomMais_Click(sender, e)
+            Case tsmnuAcqZoomMenos.Text
+                tsmnuAcqZoomMenos_Click(sender, e)
+            Case tsmnuAcqZoomPan.Text
+                tsmnuAcqZoomPan_Click(sender, e)
+            Case Else
+                tsmnuAcqZoomAjustaJan_Click(sender, e)
+        End Select
+
+    End Sub
+
+    '
     'Área de trabalho - a extensão dos layers do AcquaNet, onde a rede é traçada
     '
     Private Sub mnuAreaTrabalhoRede_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAreaTrabalhoRede.Click

@@ -1,0 +1,180 @@
+Imports System.IO
+Imports System.Reflection
+Imports LorlaRel.NDK
+Imports PelsaVex.AcquaNetBase
+Imports PelsaVex.AcquaNetBase.modRotinasAcquaNetBase
+Imports PelsaVex.AcquaNetBase.modVariaveisAcquaNetBase
+Imports PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum
+Imports Xunit
+
+''' <summary>
+''' 013's main window started as the program starts it (the default instance and its Load), in a
+''' folder of its own holding the program's files, with a small layer of two 1 km squares on the
+''' map. Closing it would end the process (FormClosing ends with End), so it is only hidden.
+''' </summary>
+Public Class JanelaPrincipal
+    Implements IDisposable
+
+    Public ReadOnly Janela As frmPrincipal
+
+    Public Sub New()
+        Dim pasta = Path.Combine(Path.GetTempPath(), "AcqPrincipal" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(pasta)
+        For Each padrao In {"*.mdb", "*.bmp", "NetFlowV5.exe"}
+            For Each arquivo In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, padrao)
+                File.Copy(arquivo, pasta & Path.GetFileName(arquivo))
+            Next
+        Next
+        AcqDirInst = pasta : AcqDirPrj = pasta : AcqDirBcoDemResum = pasta
+
+        Janela = Global.PelsaVex.AcquaNetBase.My.MyProject.Forms.frmPrincipal
+        Janela.Show()
+        Application.DoEvents()
+
+        Dim quadras As New TGIS_LayerVector
+        quadras.Name = "Quadras"
+        Janela.ttkvwGis.Add(quadras)
+        For Each x0 In {500000.0, 501000.0}
+            Dim shp = quadras.CreateShape(TGIS_ShapeType.Polygon)
+            shp.AddPart()
+            For Each canto In {(0, 0), (1000, 0), (1000, 1000), (0, 1000)}
+                shp.AddPoint(TGIS_Utils.GisPoint(x0 + canto.Item1, 7400000 + canto.Item2))
+            Next
+        Next
+        Janela.ttkvwGis.RecalcExtent()
+        Janela.ttkvwGis.FullExtent()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Janela.Hide()
+    End Sub
+
+    ''' <summary>The menu or toolbar item of the window with that Name (designer items) or Text.</summary>
+    Public Function Item(nome As String) As ToolStripItem
+        Return Itens(Janela.mnuGeral.Items).Concat(Itens(tsAcqFerrGIS.Items)).First(Function(i) i.Name = nome OrElse i.Text = nome)
+    End Function
+
+    Private Iterator Function Itens(colecao As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+        For Each i As ToolStripItem In colecao
+            Yield i
+            If TypeOf i Is ToolStripDropDownItem Then
+                For Each j In Itens(CType(i, ToolStripDropDownItem).DropDownItems)
+                    Yield j
+                Next
+            End If
+        Next
+    End Function
+
+    ''' <summary>Raises a control's mouse event as a real click does, through its own handling first.</summary>
+    Public Sub Mouse(controle As Control, evento As String, botao As MouseButtons, x As Integer, y As Integer)
+        GetType(Control).GetMethod(evento, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(controle, {New MouseEventArgs(botao, 1, x, y, 0)})
+    End Sub
+
+    ''' <summary>A click (press and release) on the map at a point of the window.</summary>
+    Public Sub Clica(botao As MouseButtons, x As Integer, y As Integer)
+        Mouse(Janela.ttkvwGis, "OnMouseDown", botao, x, y)
+        Mouse(Janela.ttkvwGis, "OnMouseUp", botao, x, y)
+    End Sub
+
+End Class
+
+''' <summary>The GIS tools of the main window (frmPrincipal) on its map.</summary>
+Public Class PrincipalTests
+    Implements IClassFixture(Of JanelaPrincipal)
+
+    Private ReadOnly P As JanelaPrincipal
+    Private ReadOnly Mapa As TGIS_ViewerWnd
+
+    Public Sub New(principal As JanelaPrincipal)
+        P = principal
+        Mapa = principal.Janela.ttkvwGis
+    End Sub
+
+    <Fact>
+    Public Sub ZoomMaisMenosEAjustarAJanelaMudamAAreaVisivel()
+        P.Item("Ajustar à Janela").PerformClick()
+        Dim cheia = Mapa.VisibleExtent
+        Assert.True(cheia.XMin <= Mapa.Extent.XMin AndAlso cheia.XMax >= Mapa.Extent.XMax AndAlso cheia.YMin <= Mapa.Extent.YMin AndAlso cheia.YMax >= Mapa.Extent.YMax)
+
+        P.Item("Mais Zoom").PerformClick()
+        Dim perto = Mapa.VisibleExtent
+        Assert.Equal((cheia.XMax - cheia.XMin) / 2, perto.XMax - perto.XMin, 3)
+        Assert.Equal((cheia.XMax + cheia.XMin) / 2, (perto.XMax + perto.XMin) / 2, 3)
+        Assert.StartsWith("Escala", P.Janela.tsslblGeralEscala.Text)
+
+        P.Item("Menos Zoom").PerformClick()
+        Dim longe = Mapa.VisibleExtent
+        Assert.Equal(cheia.XMax - cheia.XMin, longe.XMax - longe.XMin, 3)
+    End Sub
+
+    <Fact>
+    Public Sub DistanciaEntreDoisPontosClicados()
+        P.Item("Ajustar à Janela").PerformClick()
+        P.Item("mnuDistancia").PerformClick()
+        Dim a = Mapa.ScreenToMap(New Point(40, 60))
+        Dim b = Mapa.ScreenToMap(New Point(240, 160))
+
+        Dim mensagens = Responde(Sub()
+                                     P.Clica(MouseButtons.Left, 40, 60)
+                                     P.Clica(MouseButtons.Left, 240, 160)
+                                 End Sub)
+        P.Clica(MouseButtons.Right, 10, 10)
+
+        Dim d = Math.Sqrt((b.X - a.X) ^ 2 + (b.Y - a.Y) ^ 2)
+        Assert.Equal("Distância = " & If(d > 1000, (d / 1000).ToString("#0.00") & " km", d.ToString("#0.00") & " m"), Assert.Single(mensagens))
+        Assert.Equal(AcqFlag.Padrao, AcqFlagDesenha)
+    End Sub
+
+    <Fact>
+    Public Sub AreaLimiteDesenhadaGravadaELidaDeVoltaEOMesmoPoligono()
+        P.Item("Ajustar à Janela").PerformClick()
+        Dim cliques = {New Point(50, 50), New Point(250, 50), New Point(250, 200), New Point(50, 200)}
+        Dim pontos = cliques.Select(Function(c) Mapa.ScreenToMap(c)).ToList()
+
+        P.Item("mnuAreaLimDesenha").PerformClick()
+        For Each c In cliques
+            P.Clica(MouseButtons.Left, c.X, c.Y)
+        Next
+        P.Clica(MouseButtons.Right, 10, 10)
+
+        Dim arquivo = Path.Combine(AcqDirInst, "limite.shp")
+        Assert.Empty(Responde(Sub() P.Item("mnuAreaLimSalva").PerformClick(), {arquivo}))
+        Assert.Empty(Responde(Sub() P.Item("mnuAreaLimLe").PerformClick(),
+                              outro:=Sub(f)
+                                         Dim lista = CType(f, frmViewLayer)
+                                         lista.lstSelec.SelectedItem = "limite"
+                                         lista.DialogResult = DialogResult.OK
+                                     End Sub))
+
+        Dim lido = CType(Mapa.Get("limite"), TGIS_LayerVector).GetShape(1)
+        For i = 0 To pontos.Count - 1
+            Assert.Equal(pontos(i).X, lido.GetPoint(0, i).X, 3)
+            Assert.Equal(pontos(i).Y, lido.GetPoint(0, i).Y, 3)
+        Next
+        Assert.Null(Mapa.Get("Area_Limite"))
+    End Sub
+
+    <Fact>
+    Public Sub LerAreaLimiteSemNenhumaEscolhidaAvisa()
+        Dim mensagens = Responde(Sub() P.Item("mnuAreaLimLe").PerformClick(), outro:=Sub(f) f.DialogResult = DialogResult.OK)
+        Assert.Single(mensagens)
+    End Sub
+
+    <Fact>
+    Public Sub LayerRetiradoPelaLegendaSaiDoMapa()
+        Dim lotes As New TGIS_LayerVector
+        lotes.Name = "Lotes"
+        Mapa.Add(lotes)
+        ' Kept in AcqBcoGis.mdb, so it leaves the map with no question.
+        Assert.Equal("Lotes", AcqGravaFeicao(lotes))
+        P.Janela.ttkclLeg.GIS_Layer = lotes
+
+        Assert.Empty(Responde(Sub()
+                                  P.Mouse(P.Janela.ttkclLeg, "OnMouseUp", MouseButtons.Right, 5, 5)
+                                  P.Janela.tsmnuAcqLayRetLeg_cmnu.PerformClick()
+                              End Sub))
+        Assert.Null(Mapa.Get("Lotes"))
+        Assert.NotNull(Mapa.Get("Quadras"))
+    End Sub
+
+End Class

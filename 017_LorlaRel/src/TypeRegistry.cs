@@ -586,8 +586,8 @@ ObjectRegistry
 			[In] ref ClassRefRecord request
 		)
 		{
-			EFilerError.ErrorCode
-				code = EFilerError.ErrorCode.Unknown;
+			EFilerError.MetaClass
+				code = EFilerError.MetaClass.Instance;
 
 			string
 				format;

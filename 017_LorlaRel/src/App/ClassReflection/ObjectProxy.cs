@@ -60,7 +60,7 @@ namespace App.ClassReflection
     {
       if ((value != null) && (this.classRef != null))
       {
-        throw Elrevia.Vcl.EStreamError.CreateFmt(Elrevia.Vcl.EFilerError.ht.bho, Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts), TextHelpers.DecodeBase64Unicode("")), new object[] { Elrevia.Delphi.TObjectHelper.ClassName(value) });
+        throw Elrevia.Vcl.EStreamError.CreateFmt(Elrevia.Vcl.EFilerError.MetaClass.Instance, Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts), TextHelpers.DecodeBase64Unicode("")), new object[] { Elrevia.Delphi.TObjectHelper.ClassName(value) });
       }
 
       this.classRef = value;

@@ -63,6 +63,8 @@ namespace Elrevia.Vcl
         /// <summary>(-1, -1) marks a position that was not given.</summary>
         public bool IsInvalid() { return X == -1 && Y == -1; }
         public static TSmallPoint Create(short AX, short AY) { TSmallPoint p; p.X = AX; p.Y = AY; return p; }
+        /// <summary>From a packed value: X in the low word, Y in the high word.</summary>
+        public static TSmallPoint Create(uint XY) { return Create((short)(XY & 0xFFFF), (short)(XY >> 16)); }
     }
 
     [StructLayout(LayoutKind.Sequential)]

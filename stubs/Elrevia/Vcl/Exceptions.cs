@@ -163,9 +163,15 @@ namespace Elrevia.Vcl
   }
 
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.SysUtils")]
+  /// <summary>The silent exception of SysUtils.Abort: it ends an operation without an error message.</summary>
+  public class EAbort : Exception
+  {
+    public EAbort(string message) : base(message) { }
+  }
+
   public class EOSError : Exception
   {
-    public int ErrorCode;
+    public uint ErrorCode;
 
     public EOSError() : base() { }
     public EOSError(string message) : base(message) { }

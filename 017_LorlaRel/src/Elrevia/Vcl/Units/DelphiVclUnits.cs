@@ -20,7 +20,7 @@ namespace Elrevia.Vcl.Units
 
         public static string FormatCurr([In] string Format, Currency Value, IFormatProvider Provider) {
             string _result;
-            _result = Value.ToString(nkSuiBGqG(Format), Provider);
+            _result = Value.ToString(TranslateFloatFormat(Format), Provider);
             return _result;
         }
 

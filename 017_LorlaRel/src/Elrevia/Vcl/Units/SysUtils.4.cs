@@ -75,9 +75,9 @@ namespace Elrevia.Vcl.Units
     public static string ListSeparator = ",";
     public static TSysLocale SysLocale;
 
-    public static readonly string PathDelim = System.IO.Path.DirectorySeparatorChar.ToString();
-    public static readonly string DriveDelim = System.IO.Path.VolumeSeparatorChar.ToString();
-    public static readonly string PathSep = System.IO.Path.PathSeparator.ToString();
+    public static char PathDelim = System.IO.Path.DirectorySeparatorChar;
+    public static char DriveDelim = System.IO.Path.VolumeSeparatorChar;
+    public static char PathSep = System.IO.Path.PathSeparator;
     public static string HexDisplayPrefix = "$";
 
     // The platform globals, from the running system (2 is Win32 NT).

@@ -48,7 +48,7 @@ namespace WmsCapabilities {
                 if ((PathContains(this, TextHelpers.DecodeBase64Unicode("RQB4AGMAZQBwAHQAaQBvAG4A"))) ) {
                     ParseState = 1;
                 } else if( (PathEquals(this, TextHelpers.DecodeBase64Unicode("XABDAGEAcABhAGIAaQBsAGkAdABpAGUAcwBcAFcARgBTACAAQwBhAHAAYQBiAGkAbABpAHQAeQBcAFMAZQByAHYAaQBjAGUAXABOAGEAbQBlAA==")))  ) {
-                    Layer.ISJwasaes = GetAttribute(ref attrs, TextHelpers.DecodeBase64Unicode("XABUAGkAdABsAGU="));
+                    Layer.FVersion = GetAttribute(ref attrs, TextHelpers.DecodeBase64Unicode("XABUAGkAdABsAGU="));
                 } else if( (PathEquals(this, TextHelpers.DecodeBase64Unicode("XABCAGEAcwBlAFUAUgBMAA==")))  ) {
                     ParseState = 1001;
                 } else if( (PathEquals(this, TextHelpers.DecodeBase64Unicode("XABMAGEAeQBlAHIAXABMAGkAbgBlAEIAbwB1AG4AZABpAG4AZwBCAG8AeABcAEwAbwB3AGUAcgBcAEwAbwB3AGUAcgBcAGwAYQB0AEwAbwBuAEIAbwB1AG4AZABpAG4AZwBCAG8AeAA=")))  ) {
@@ -61,7 +61,7 @@ namespace WmsCapabilities {
                     );
                 } else if( (PathEquals(this, TextHelpers.DecodeBase64Unicode("XABDAGEAcABhAGIAaQBsAGkAdABpAGUAcwBcAFMAdAB5AGwAZQBzAFwAUwB0AHkAbABlAA==")))  ) {
                     ParseState = 1005;
-                    Layer.J6KBsMOU1.Add(GetAttribute(ref attrs, TextHelpers.DecodeBase64Unicode("UwBSAFMA")));
+                    Layer.FSrsList.Add(GetAttribute(ref attrs, TextHelpers.DecodeBase64Unicode("UwBSAFMA")));
                     FallbackExtent = LorlaRel.NDK.Units.GisDefs.GisExtent(GetAttributeAsFloat(ref attrs, TextHelpers.DecodeBase64Unicode("bQBpAG4AeAA=")), GetAttributeAsFloat(ref attrs, TextHelpers.DecodeBase64Unicode("bQBpAG4AeQA=")), GetAttributeAsFloat(ref attrs, TextHelpers.DecodeBase64Unicode("bQBhAHgAeAA=")), GetAttributeAsFloat(ref attrs, TextHelpers.DecodeBase64Unicode("bQBhAHgAeQA=")));
                 } else if( (PathEquals(this, TextHelpers.DecodeBase64Unicode("XABDAGEAcABhAGIAaQBsAGkAdABpAGUAcwBcAEwAYQB5AGUAcgBcAE4AYQBtAGUA")))  ) {
                     ParseState = 1101;
@@ -121,19 +121,19 @@ namespace WmsCapabilities {
                 if (!System.String.IsNullOrEmpty(trimmed)) {
                     switch (ParseState) {
                         case 1:
-                            Layer.Ke714ZM8w = Layer.Ke714ZM8w + trimmed;
+                            Layer.FServerError = Layer.FServerError + trimmed;
                             break;
                         case 1002:
                             CurrentValue = trimmed;
                             break;
                         case 1003:
-                            Layer.J6KBsMOU1.Add(text);
+                            Layer.FSrsList.Add(text);
                             break;
                         case 1102:
-                            Layer.mGwv9bj1X.Add(trimmed);
+                            Layer.FFoundLayers.Add(trimmed);
                             break;
                         case 1105:
-                            Layer.mGwv9bj1X.Add(trimmed);
+                            Layer.FFoundLayers.Add(trimmed);
                             break;
                     }
                 }

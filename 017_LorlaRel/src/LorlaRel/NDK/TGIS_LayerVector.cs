@@ -13,6 +13,8 @@ namespace LorlaRel.NDK
     public TGIS_Shape Shape;
     public string DE9IM = "";
     public bool SkipDeleted = true;
+    // Relates the scope's shape to the layer's shapes; its graph is prepared once per scope.
+    internal TGIS_Topology Topology;
   }
 
   /// <summary>
@@ -238,16 +240,20 @@ namespace LorlaRel.NDK
       if (!Units.GisDefs.GisIsCommonExtent(_shape.ProjectedExtent, currScope.Extent)) return false;
       if (currScope.Shape != null && !string.IsNullOrEmpty(currScope.DE9IM) && currScope.Shape != _shape)
       {
-        TGIS_Topology topo = new TGIS_Topology();
+        if (currScope.Topology == null)
+        {
+          currScope.Topology = new TGIS_Topology();
+          currScope.Topology.RelatePrepare(currScope.Shape);
+        }
         // The scope's shape is the first of the relation: "T*****FF*" finds the shapes it contains.
-        try { return topo.Relate(currScope.Shape, _shape, currScope.DE9IM); }
-        finally { topo.Dispose(); }
+        return currScope.Topology.Relate(currScope.Shape, _shape, currScope.DE9IM);
       }
       return true;
     }
 
     protected internal void moveFirstInternal(TGIS_Extent _extent, string _query, TGIS_Shape _shape, string _de9i, bool _skipDeleted)
     {
+      if (currScope.Topology != null) currScope.Topology.Dispose();
       currScope = new TGIS_LayerVectorScope();
       currScope.Extent = _extent;
       currScope.Query = _query ?? "";

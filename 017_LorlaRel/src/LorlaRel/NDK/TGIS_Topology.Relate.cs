@@ -3,24 +3,21 @@ using System.Collections.Generic;
 
 namespace LorlaRel.NDK
 {
-  // The DE-9IM relation test: the dimensions (-1 for none, 0, 1, 2) in which the interior,
-  // boundary and exterior of the first shape meet those of the second, matched against a pattern
-  // of up to nine characters (T, F, *, 0, 1, 2; missing positions match anything).
+  // The DE-9IM relation test. Relate hands each pair of shapes to the kernel's matchers; for an
+  // arc and a polygon, which none of them reads, the dimensions (-1 for none, 0, 1, 2) in which the
+  // interior, boundary and exterior of the first shape meet those of the second are computed here
+  // and matched against the pattern (T, F, *, 0, 1, 2; missing positions match anything).
   public partial class TGIS_Topology
   {
     private const int relI = 0, relB = 1, relE = 2;
 
-    // Points, segments and line ends of one shape: dimension 0 (points), 1 (arcs), 2 (polygons).
+    // Segments and line ends of one shape: dimension 1 (arcs) or 2 (polygons).
     private sealed class RelateGeometry
     {
       public int Dim = -1;
-      public readonly List<TGIS_Point> Points = new List<TGIS_Point>();
       public readonly List<TGIS_Point[]> Segments = new List<TGIS_Point[]>();
       public readonly List<TGIS_Point> Ends = new List<TGIS_Point>();
     }
-
-    private TGIS_Shape preparedShape;
-    private RelateGeometry preparedGeometry;
 
     /// <summary>Topology tolerance in map units.</summary>
     public double Tolerance { get { return Tolerance3; } set { setTolerance(value); } }
@@ -54,34 +51,54 @@ namespace LorlaRel.NDK
     }
 
     /// <summary>
-    ///   Prepares the shape that the following Relate calls take as their second shape, so
-    ///   that it is read once.
+    ///   Prepares the shape that the following Relate calls take as one of their shapes: its
+    ///   graph is built once, kept in CachedNode and reused while LastShape is that shape.
     /// </summary>
     public void RelatePrepare(TGIS_Shape _shape)
     {
-      preparedShape = _shape;
-      preparedGeometry = null;
+      if (object.Equals(LastShape, _shape)) return;
+      object cached = CachedNode;
+      if (object.Equals(FirstGraph, cached)) FirstGraph = null;
+      if (object.Equals(ClipGraph, cached)) ClipGraph = null;
+      Units.GisDefs.FreeObject(ref cached);
+      CachedNode = null;
+      LastShape = _shape;
     }
 
     /// <summary>
-    ///   Tests the DE-9IM relation of _shpA to _shpB against the pattern _de9im.
+    ///   Tests the DE-9IM relation of _shpA to _shpB against the pattern _de9im (up to nine
+    ///   characters; missing positions match anything).
     /// </summary>
     public bool Relate(TGIS_Shape _shpA, TGIS_Shape _shpB, string _de9im)
     {
       if (_shpA == null || _shpB == null) return false;
       CurrentShape = _shpA;
       SecondShape = _shpB;
-      UpdateToleranceFromExtent();
-      RelateGeometry a = readGeometry(_shpA);
-      RelateGeometry b;
-      if (_shpB == preparedShape)
+      bool areaA = _shpA is TGIS_ShapePolygon, lineA = _shpA is TGIS_ShapeArc;
+      bool areaB = _shpB is TGIS_ShapePolygon, lineB = _shpB is TGIS_ShapeArc;
+      if (areaA && areaB) return MatchesPolygonRelation((TGIS_ShapePolygon)_shpA, (TGIS_ShapePolygon)_shpB, _de9im);
+      if (lineA && lineB) return MatchesArcRelation((TGIS_ShapeArc)_shpA, (TGIS_ShapeArc)_shpB, _de9im);
+      // The point routines test the points of their first shape: a point set second is tested
+      // with the transposed pattern.
+      if (!areaA && !lineA)
       {
-        if (preparedGeometry == null) preparedGeometry = readGeometry(_shpB);
-        b = preparedGeometry;
+        if (areaB) return MatchPolygonPattern(_shpA, (TGIS_ShapePolygon)_shpB, _de9im);
+        if (lineB) return MatchArcPattern(_shpA, (TGIS_ShapeArc)_shpB, _de9im);
+        return MatchShapePattern(_shpA, _shpB, _de9im);
       }
-      else
-        b = readGeometry(_shpB);
-      return RelateMatches(relateMatrix(a, b), _de9im);
+      if (!areaB && !lineB)
+        return areaA ? MatchPolygonPattern(_shpB, (TGIS_ShapePolygon)_shpA, transposedPattern(_de9im))
+                     : MatchArcPattern(_shpB, (TGIS_ShapeArc)_shpA, transposedPattern(_de9im));
+      // An arc and a polygon: no matcher of the kernel reads them, so their matrix is computed here.
+      UpdateToleranceFromExtent();
+      return RelateMatches(relateMatrix(readGeometry(_shpA), readGeometry(_shpB)), _de9im);
+    }
+
+    // The pattern of the relation seen from the other shape: rows and columns exchanged.
+    private static string transposedPattern(string _de9im)
+    {
+      char[] p = (_de9im ?? "").PadRight(9, '*').ToCharArray();
+      return new string(new char[] { p[0], p[3], p[6], p[1], p[4], p[7], p[2], p[5], p[8] });
     }
 
     internal static bool RelateMatches(int[] _matrix, string _de9im)
@@ -110,7 +127,6 @@ namespace LorlaRel.NDK
       {
         List<TGIS_Point> pts = new List<TGIS_Point>();
         for (int i = 0; i < _shape.GetPartSize(part); i++) pts.Add(_shape.GetPoint(part, i));
-        if (!area && !line) { g.Points.AddRange(pts); continue; }
         if (area && pts.Count > 1 && samePoint(pts[0], pts[pts.Count - 1], 0)) pts.RemoveAt(pts.Count - 1);
         int n = area ? pts.Count : pts.Count - 1;
         for (int i = 0; i < n; i++)
@@ -125,7 +141,6 @@ namespace LorlaRel.NDK
         }
       }
       if (g.Segments.Count > 0) g.Dim = area ? 2 : 1;
-      else if (g.Points.Count > 0) g.Dim = 0;
       return g;
     }
 
@@ -157,9 +172,6 @@ namespace LorlaRel.NDK
       double t;
       switch (_g.Dim)
       {
-        case 0:
-          foreach (TGIS_Point q in _g.Points) if (samePoint(q, _p, _eps)) return relI;
-          return relE;
         case 1:
           foreach (TGIS_Point q in _g.Ends) if (samePoint(q, _p, _eps)) return relB;
           foreach (TGIS_Point[] s in _g.Segments) if (segmentDistance(_p, s, out t) <= _eps) return relI;
@@ -182,10 +194,7 @@ namespace LorlaRel.NDK
     {
       double scale = 1;
       foreach (RelateGeometry g in new RelateGeometry[] { _a, _b })
-      {
-        foreach (TGIS_Point p in g.Points) scale = Math.Max(scale, Math.Max(Math.Abs(p.X), Math.Abs(p.Y)));
         foreach (TGIS_Point[] s in g.Segments) scale = Math.Max(scale, Math.Max(Math.Abs(s[0].X), Math.Abs(s[0].Y)));
-      }
       double eps = Math.Max(Tolerance3, scale * 1e-12);
       int[] m = new int[] { -1, -1, -1, -1, -1, -1, -1, -1, 2 };
       if (_a.Dim == 2 && _b.Dim < 2) m[relI * 3 + relE] = 2;
@@ -201,15 +210,14 @@ namespace LorlaRel.NDK
       if (_m[i] < _dim) _m[i] = _dim;
     }
 
-    // Records where the parts of _x lie in _y: points and line ends, then each piece of _x's
+    // Records where the parts of _x lie in _y: line ends, then each piece of _x's
     // segments cut at the points where _y's segments cross or touch them.
     private static void relateSide(int[] _m, RelateGeometry _x, RelateGeometry _y, double _eps, bool _swap)
     {
       double t;
-      foreach (TGIS_Point p in _x.Points) relateSet(_m, relI, locate(p, _y, _eps), 0, _swap);
       foreach (TGIS_Point p in _x.Ends) relateSet(_m, relB, locate(p, _y, _eps), 0, _swap);
       int edge = _x.Dim == 1 ? relI : relB;
-      List<TGIS_Point> others = new List<TGIS_Point>(_y.Points);
+      List<TGIS_Point> others = new List<TGIS_Point>();
       foreach (TGIS_Point[] s in _y.Segments) { others.Add(s[0]); others.Add(s[1]); }
       foreach (TGIS_Point[] s in _x.Segments)
       {
@@ -236,7 +244,6 @@ namespace LorlaRel.NDK
           double tm = (cuts[k] + cuts[k - 1]) / 2;
           TGIS_Point mid = pointAt(s, tm);
           relateSet(_m, edge, locate(mid, _y, _eps), 1, _swap);
-          if (_x.Dim < 2 && _y.Dim < 2) continue;
           // Beside the piece lie areas: which interiors and exteriors meet there.
           double d = 8 * _eps / len;
           foreach (int side in new int[] { 1, -1 })

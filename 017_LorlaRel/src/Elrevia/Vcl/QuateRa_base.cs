@@ -381,11 +381,11 @@ namespace Elrevia.Vcl {
 			string format;
 			if (DisplayText || Elrevia.Delphi.Units.System.bdb(this.EditFormat, "") == 0)
 			{
-				format = this.oAfbK2Qwa;
+				format = this.DisplayFormat;
 			}
 			else
 			{
-				format = this.KBunVLmt5;
+				format = this.EditFormat;
 			}
 			if (this.IsManaged)
 			{

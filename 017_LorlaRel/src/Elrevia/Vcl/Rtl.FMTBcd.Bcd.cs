@@ -2970,7 +2970,7 @@ namespace Elrevia.Vcl {
     /// <summary>
     ///   Implicit cast to BCD
     /// </summary>
-    public static implicit operator TBcd(
+    public static TBcd op_Implicit(
       [In] [Variant] Object AValue
     ) {
       Object LObject;

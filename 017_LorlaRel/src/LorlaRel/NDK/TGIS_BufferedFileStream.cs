@@ -2,7 +2,7 @@ namespace LorlaRel.NDK
 {
 	#region TGIS_BufferedFileStream
 	[global::Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisMappedFiles")]
-	public class TGIS_BufferedFileStream
+	public partial class TGIS_BufferedFileStream
 	: 
 		TGIS_StreamAbstract,
 		global::System.IDisposable
@@ -283,7 +283,7 @@ namespace LorlaRel.NDK
 		}
 		[global::System.CLSCompliant(false)]
 		[global::System.Runtime.InteropServices.ComVisible(false)]
-		public class BufferedFileStreamFactory
+		public partial class BufferedFileStreamFactory
 		: 
 			global::LorlaRel.NDK.TGIS_StreamAbstract.StreamFactory
 		{

@@ -42,12 +42,12 @@ namespace LorlaRel.NDK.Units
 		}
 
 		/// <summary>
-		/// Only LinkTypeFlag is reset; the other members keep their values.
+		/// Only the visited flag is reset; the other members keep their values.
 		/// </summary>
 		internal static void ClearLinkTypeFlag([System.Runtime.InteropServices.In] Graph.EnvelopeBounds target)
 		{
 			Graph.EnvelopeBounds item = target;
-			item.LinkTypeFlag = false;
+			item.visited = false;
 		}
 
 		public static void InitializeShortestPath()

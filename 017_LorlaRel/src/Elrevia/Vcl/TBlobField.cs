@@ -70,23 +70,23 @@ namespace Elrevia.Vcl
         internal unsafe void AssignStreamPersist(IStreamPersist Source)
         {
             TStream stream;
-            lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL header;
+            DatabaseInterop.DatabaseRecord header;
             stream = this.DataSet.CreateBlobStream(this, TBlobStreamMode.bmWrite);
             try
             {
                 if (((this.GraphicHeader) && (this.DataType == TFieldType.ftGraphic)) || (this.DataType == TFieldType.ftTypedBinary))
                 {
-                    header.Iv3bqC826 = 1;
-                    header.rUgnOKKEh = 256;
-                    header.fXePKNgqs = 0;
+                    header.Kind = 1;
+                    header.Flags = 256;
+                    header.Value = 0;
                     byte[] Value;
-                    Value = Units.Db.afqISustZ(header);
-                    stream.Write(Value, sizeof(lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL));
+                    Value = Units.Db.SerializeHeader(header);
+                    stream.Write(Value, sizeof(DatabaseInterop.DatabaseRecord));
                     Source.SaveToStream(stream);
-                    header.fXePKNgqs = (int)(stream.Position - (long)(uint)sizeof(lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL));
+                    header.Value = (int)(stream.Position - (long)(uint)sizeof(DatabaseInterop.DatabaseRecord));
                     stream.Position = 0L;
-                    Value = Units.Db.afqISustZ(header);
-                    stream.Write(Value, sizeof(lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL));
+                    Value = Units.Db.SerializeHeader(header);
+                    stream.Write(Value, sizeof(DatabaseInterop.DatabaseRecord));
                 }
                 else
                 {
@@ -116,19 +116,19 @@ namespace Elrevia.Vcl
         internal unsafe void SaveToStreamPersist(IStreamPersist Source)
         {
             int num;
-            lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL header;
+            DatabaseInterop.DatabaseRecord header;
             TStream stream;
             stream = this.DataSet.CreateBlobStream(this, TBlobStreamMode.bmRead);
             byte[] buffer = default(byte[]);
             try
             {
                 num = (int)stream.Size;
-                if (num >= sizeof(lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL))
+                if (num >= sizeof(DatabaseInterop.DatabaseRecord))
                 {
-                    buffer = new byte[sizeof(lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL)];
-                    stream.Read(ref buffer, sizeof(lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL));
-                    header = Units.Db.jCHCqdU7H(buffer);
-                    if ((header.Iv3bqC826 != 1) || ((header.rUgnOKKEh != 256) || ((header.fXePKNgqs + sizeof(lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL)) != num)))
+                    buffer = new byte[sizeof(DatabaseInterop.DatabaseRecord)];
+                    stream.Read(ref buffer, sizeof(DatabaseInterop.DatabaseRecord));
+                    header = Units.Db.DeserializeHeader(buffer);
+                    if ((header.Kind != 1) || ((header.Flags != 256) || ((header.Value + sizeof(DatabaseInterop.DatabaseRecord)) != num)))
                     {
                         stream.Position = 0L;
                     }

@@ -841,7 +841,7 @@ namespace Elrevia.Vcl {
     protected internal void PropertyChanged(bool LayoutAffected)
     {
       if (FDataSet != null && FDataSet.Active)
-        FDataSet.DataEvent(Elrevia.Vcl.Units.Db.Xy8JJ1v6w[LayoutAffected ? 1 : 0], 0);
+        FDataSet.DataEvent(Elrevia.Vcl.Units.Db.DataEventTable[LayoutAffected ? 1 : 0], 0);
     }
 
 

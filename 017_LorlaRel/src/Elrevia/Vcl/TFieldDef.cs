@@ -197,7 +197,7 @@ namespace Elrevia.Vcl {
     internal void SetDataType(TFieldType Value) {
       this.FDataType     =Value;
       this.FPrecision    =0;
-      this.FSize         =Elrevia.Vcl.Units.Db.BNLjaecC1[(int)Value];
+      this.FSize         =Elrevia.Vcl.Units.Db.UShortTable[(int)Value];
       this.Changed(false);
     }
 

@@ -61,7 +61,7 @@ namespace Elrevia.Vcl {
             if (FSparseFields > 0) {
                 if
                     (Index >= FSparseFields) {
-                    Elrevia.Vcl.Units.Db.qka7QPZYc(Index, DataSet);
+                    Elrevia.Vcl.Units.Db.ThrowListIndexError(Index, DataSet);
                 }
                 field = FieldAt(0);
                 field.bvw = Index;

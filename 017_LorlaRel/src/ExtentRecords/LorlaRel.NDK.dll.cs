@@ -390,14 +390,14 @@ namespace PixelStoreCache
 		/// </summary>
 		public bool AddOrUpdateTile([In] int version, [In] Elrevia.Vcl.TPoint origin)
 		{
-			aa.TileKey key = default(aa.TileKey);
-			key.Position = origin;
+			aa.OrdinalPoint key = default(aa.OrdinalPoint);
+			key.Point = origin;
 			key.Ordinal = version;
 			App.Streams.StreamBuffer tile;
 			for (int index = 0; index <= Count - 1; index++)
 			{
 				tile = this[index] as App.Streams.StreamBuffer;
-				if (tile.Version == key.Ordinal && tile.Origin.X == key.Position.X && tile.Origin.Y == key.Position.Y)
+				if (tile.Version == key.Ordinal && tile.Origin.X == key.Point.X && tile.Origin.Y == key.Point.Y)
 				{
 					StoreTile(this, ref key, tile);
 					MoveToFront(index);
@@ -436,11 +436,11 @@ namespace PixelStoreCache
 		/// Copies the key onto the tile, then serializes the grid or the bitmap into its stream,
 		/// depending on which the store currently holds.
 		/// </summary>
-		private static void StoreTile([In] PixelTileCache cache, [In] ref aa.TileKey key, [In] App.Streams.StreamBuffer tile)
+		private static void StoreTile([In] PixelTileCache cache, [In] ref aa.OrdinalPoint key, [In] App.Streams.StreamBuffer tile)
 		{
 			tile.Version = key.Ordinal;
-			tile.Origin.X = key.Position.X;
-			tile.Origin.Y = key.Position.Y;
+			tile.Origin.X = key.Point.X;
+			tile.Origin.Y = key.Point.Y;
 			if (cache.PixelStore.FIsGrid)
 			{
 				cache.PixelStore.GridBuffer.SaveToStream(tile.Data);

@@ -37,6 +37,8 @@ namespace Elrevia.Delphi
         /// <summary>Reads the rest of the current line.</summary>
         public string ReadWideString() { return Reader?.ReadLine() ?? ""; }
         public Text WriteWideString(string s, int width) { Writer?.Write(width > 0 ? (s ?? "").PadLeft(width) : s); return this; }
+        public Text WriteWideChar(char c, int width) { return WriteWideString(c.ToString(), width); }
+        public Text WriteInteger(int i, int width) { return WriteWideString(i.ToString(global::System.Globalization.CultureInfo.InvariantCulture), width); }
         public Text WriteLn() { Writer?.WriteLine(); return this; }
     }
 

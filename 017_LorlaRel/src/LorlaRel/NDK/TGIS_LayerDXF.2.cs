@@ -282,8 +282,8 @@ namespace LorlaRel.NDK
             if (IsTokenCode (6, "") && System.String.CompareOrdinal( Elrevia.Vcl.Units.SysUtils.Trim (
                                                                                                   currentValue  )  , "") != 0) {
               llt = currentValue ;
-              if ( NUJbr7OMUC.Find ( llt , ref llidx ) ) {
-                ltp = (int)( NUJbr7OMUC.get_Objects ( llidx ) ) ;
+              if ( filters.Find ( llt , out llidx ) ) {
+                ltp = (int)( filters.get_Objects ( llidx ) ) ;
               }
   
               lineWidths.AddObject ( ltype , (object)ltp ) ;
@@ -376,12 +376,12 @@ namespace LorlaRel.NDK
                       }
                     }
                   }
-                  NUJbr7OMUC.AddObject ( ltype , (object)ltp ) ;
+                  filters.AddObject ( ltype , (object)ltp ) ;
                 }
                 tokenizer.Free () ;
                 break;
               }
-              NUJbr7OMUC.AddObject ( ltype , (object)ltp ) ;
+              filters.AddObject ( ltype , (object)ltp ) ;
               break;
             }
             ReadToken () ;
@@ -545,7 +545,7 @@ namespace LorlaRel.NDK
       int idx = default( int );
       int paletteColor;
 
-      if ( blockNames . Find( colorName, ref idx ))
+      if ( blockNames . Find( colorName, out idx ))
         paletteColor = (int)blockNames.get_Objects(idx);
       else
         paletteColor = defaultColor;
@@ -614,9 +614,9 @@ namespace LorlaRel.NDK
       TGIS_PenStyle ls;
       int idx = default( int );
 
-      if ( NUJbr7OMUC . Find( layerName, ref idx ))
-        lt = (int)(NUJbr7OMUC.get_Objects(idx));
-      else if( lineWidths . Find( layerName, ref idx ))
+      if ( filters . Find( layerName, out idx ))
+        lt = (int)(filters.get_Objects(idx));
+      else if( lineWidths . Find( layerName, out idx ))
         lt = (int)(lineWidths.get_Objects(idx));
       else
         lt = 0 ;
@@ -653,7 +653,7 @@ namespace LorlaRel.NDK
                                    string  layerName ) {
       int lw = (int)(1);
       int idx = default( int );
-      if ( lineWidths . Find( layerName, ref idx ))
+      if ( lineWidths . Find( layerName, out idx ))
         lw = (int)(lineWidths.get_Objects(idx));
       if (lw == 0) {
         lw = (int)(1);

@@ -208,7 +208,7 @@ namespace LorlaRel.NDK
 
 		#region Protected
 
-		protected internal override void ReadFile() 
+		protected internal override void fg65HpjDTU() 
 		{
 			string fileName ;
 
@@ -219,7 +219,7 @@ namespace LorlaRel.NDK
 			object obj ;
 			#endregion -> decl
 
-			base.ReadFile(  ) ;
+			base.fg65HpjDTU(  ) ;
 			if ( !string.IsNullOrEmpty( Path ) )
 				 {
 				if ( FindField( TextHelpers.DecodeBase64Unicode("RABYAEYAXwBIAEEATgBEAEwARQA=") ) < 0 )
@@ -268,8 +268,8 @@ if ( Viewer != null ) Viewer.BusyPrepare( this,Elrevia.Vcl.Units.SysUtils.Format
 					EndOfFile = FileReader.Position >= FileReader.Size ;
 					currentValue = "" ;
 					isBinary = false ;
-					System.Array.Copy((System.Array)LorlaRel.NDK.Units.GisLayerDXF.DefaultMatrix(),(System.Array)currentTransform,16);
-					System.Array.Copy((System.Array)LorlaRel.NDK.Units.GisLayerDXF.DefaultMatrix(),(System.Array)baseTransform,16);
+					System.Array.Copy((System.Array)LorlaRel.NDK.Units.GisLayerDXF.MatrixIdentity(),(System.Array)currentTransform,16);
+					System.Array.Copy((System.Array)LorlaRel.NDK.Units.GisLayerDXF.MatrixIdentity(),(System.Array)baseTransform,16);
 					extent = LorlaRel.NDK.Units.GisDefs.GisNoWorld3D(  ) ;
 
 					if ( FileReader.ReadLine() == TextHelpers.DecodeBase64Unicode("QQB1AHQAbwBDAEEARAAgAEIAaQBuAGEAcgB5ACAARABYAEYA") )
@@ -421,15 +421,15 @@ if ( Viewer != null ) Viewer.BusyRelease( this );
 					obj = FileReader ;
 					LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
 					FileReader = obj as TGIS_BufferedFileStream ;
-					obj = kiMbapxI05 ;
+					obj = blocks ;
 					LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
-					kiMbapxI05 = obj as Elrevia.Vcl.TStringList ;
+					blocks = obj as Elrevia.Vcl.TStringList ;
 					obj = blockNames ;
 					LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
 					blockNames = obj as Elrevia.Vcl.TStringList ;
-					obj = NUJbr7OMUC ;
+					obj = filters ;
 					LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
-					NUJbr7OMUC = obj as Elrevia.Vcl.TStringList ;
+					filters = obj as Elrevia.Vcl.TStringList ;
 					obj = lineWidths ;
 					LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
 					lineWidths = obj as Elrevia.Vcl.TStringList ;
@@ -465,15 +465,15 @@ if ( Viewer != null ) Viewer.BusyRelease( this );
 				obj = FileReader ;
 				LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
 				FileReader = obj as TGIS_BufferedFileStream ;
-				obj = kiMbapxI05 ;
+				obj = blocks ;
 				LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
-				kiMbapxI05 = obj as Elrevia.Vcl.TStringList ;
+				blocks = obj as Elrevia.Vcl.TStringList ;
 				obj = blockNames ;
 				LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
 				blockNames = obj as Elrevia.Vcl.TStringList ;
-				obj = NUJbr7OMUC ;
+				obj = filters ;
 				LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
-				NUJbr7OMUC = obj as Elrevia.Vcl.TStringList ;
+				filters = obj as Elrevia.Vcl.TStringList ;
 				obj = lineWidths ;
 				LorlaRel.NDK.Units.GisDefs.FreeObject(ref obj);
 				lineWidths = obj as Elrevia.Vcl.TStringList ;

@@ -271,8 +271,8 @@ namespace LorlaRel.NDK
     
     private static void WriteHeaderText([System.Runtime.InteropServices.In] ref ExportContext context)
     {
-      context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("IAAgADgA"), 0).WriteLn();
-      context.cwr.WriteWideString(context.UinnsNh0Z, 0).WriteLn();
+      context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("IAAgADgA"), 0).WriteLn();
+      context.Writer.WriteWideString(context.LayerName, 0).WriteLn();
     }
     /// <summary>
     /// A colorIndex that is neither empty nor equal to the initial literal is written unchanged.
@@ -292,7 +292,7 @@ namespace LorlaRel.NDK
       byte b1;
       string Result;
       Result = TextHelpers.DecodeBase64Unicode("MAA=");
-      context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("IAA2ADIA"), 0).WriteLn();
+      context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("IAA2ADIA"), 0).WriteLn();
       if (Elrevia.Delphi.Units.System.bdb(colorIndex, TextHelpers.DecodeBase64Unicode("MAA=")) != 0 && 
     Elrevia.Delphi.Units.System.bdb(colorIndex, "") != 0)
         Result = colorIndex;
@@ -304,9 +304,9 @@ namespace LorlaRel.NDK
           r1 = (byte)ln;
           b1 = (byte)((int)ln >> 8);
           byte g1 = (byte)((int)ln >> 16);
-          if (LorlaRel.NDK.Units.GisLayerDXF.evi[i, 0] == r1 
-    && LorlaRel.NDK.Units.GisLayerDXF.evi[i, 1] == b1 
-    && LorlaRel.NDK.Units.GisLayerDXF.evi[i, 2] == g1)
+          if (LorlaRel.NDK.Units.GisLayerDXF.GIS_LAYER_DXF_pal[i, 0] == r1 
+    && LorlaRel.NDK.Units.GisLayerDXF.GIS_LAYER_DXF_pal[i, 1] == b1 
+    && LorlaRel.NDK.Units.GisLayerDXF.GIS_LAYER_DXF_pal[i, 2] == g1)
             {
               Result = System.Convert.ToString(i);
               break;
@@ -316,7 +316,7 @@ namespace LorlaRel.NDK
         while (!(i == 256));
       }
       
-      context.cwr.WriteWideString(Result, 0).WriteLn();
+      context.Writer.WriteWideString(Result, 0).WriteLn();
     }
     /// <summary>
     /// Writes one text entity as pairs of group-code and value lines. With centroid set, the text
@@ -330,79 +330,79 @@ namespace LorlaRel.NDK
       
       TGIS_Point3D p3D;
       string s;
-      context.cwr.WriteInteger(0, 0).WriteLn(); // id
-      context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("VABFAFgAVAA="), 0).WriteLn(); // type
-      context.cwr.WriteInteger(1, 0).WriteLn(); // text
+      context.Writer.WriteInteger(0, 0).WriteLn(); // id
+      context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("VABFAFgAVAA="), 0).WriteLn(); // type
+      context.Writer.WriteInteger(1, 0).WriteLn(); // text
       if (centroid)
         // set to field label if avaiable
-        context.cwr.WriteWideString(
-    Elrevia.Vcl.VariantHelper.op_Implicit(context.qKtPQjW3t.GetField(
-    context.qKtPQjW3t.Params.Labels.Field )), 0).WriteLn();
+        context.Writer.WriteWideString(
+    Elrevia.Vcl.VariantHelper.op_Implicit(context.Shape.GetField(
+    context.Shape.Params.Labels.Field )), 0).WriteLn();
       else
-        context.cwr.WriteWideString(
-    Elrevia.Vcl.VariantHelper.op_Implicit(context.qKtPQjW3t.
+        context.Writer.WriteWideString(
+    Elrevia.Vcl.VariantHelper.op_Implicit(context.Shape.
     GetField(TextHelpers.DecodeBase64Unicode("RABYAEYAXwBMAEEAQgBFAEwA"))), 0).WriteLn();
       
-      context.cwr.WriteInteger(40, 0).WriteLn(); // height
+      context.Writer.WriteInteger(40, 0).WriteLn(); // height
       s = 
-    Elrevia.Vcl.VariantHelper.op_Implicit(context.qKtPQjW3t.GetField(TextHelpers.DecodeBase64Unicode("RABYAEYAXwBMAEEAQgBFAEwAXwBIAEUASQBHAEgAVAA=")));
+    Elrevia.Vcl.VariantHelper.op_Implicit(context.Shape.GetField(TextHelpers.DecodeBase64Unicode("RABYAEYAXwBMAEEAQgBFAEwAXwBIAEUASQBHAEgAVAA=")));
       // When the height field is empty or matches the tested literal, a fixed default is written
       // instead, so code 40 always has a value line.
       if (Elrevia.Delphi.Units.System.bdb(s, 
     TextHelpers.DecodeBase64Unicode("MAA=")) == 0 || 
     Elrevia.Delphi.Units.System.bdb(s, "") == 0)
         s = TextHelpers.DecodeBase64Unicode("MAAuADAANQA=");
-      context.cwr.WriteWideString(s, 0).WriteLn(); // height
+      context.Writer.WriteWideString(s, 0).WriteLn(); // height
       
-      context.cwr.WriteInteger(50, 0).WriteLn(); // angle
-      s = Elrevia.Vcl.VariantHelper.op_Implicit(context.qKtPQjW3t.GetField(
+      context.Writer.WriteInteger(50, 0).WriteLn(); // angle
+      s = Elrevia.Vcl.VariantHelper.op_Implicit(context.Shape.GetField(
     TextHelpers.DecodeBase64Unicode("RABYAEYAXwBMAEEAQgBFAEwAXwBBAE4ARwBMAEUA")));
       // An empty angle is written as '0' so code 50 always has a value line.
       if (Elrevia.Delphi.Units.System.bdb(s, "") != 0)
-        context.cwr.WriteWideString(s, 0).WriteLn(); // angle
+        context.Writer.WriteWideString(s, 0).WriteLn(); // angle
       else
-        context.cwr.WriteWideChar('0', 0).WriteLn(); // angle
+        context.Writer.WriteWideChar('0', 0).WriteLn(); // angle
       
-      context.cwr.WriteInteger(72, 0).WriteLn(); // horzAlign
+      context.Writer.WriteInteger(72, 0).WriteLn(); // horzAlign
       
       // Both alignment codes come from the same label position: 72 varies with the column and 73
       // with the row.
-      context.cwr.WriteWideString(LabelAttachmentCode(context.qKtPQjW3t.Params.Labels.Position), 0).WriteLn();
-      context.cwr.WriteInteger(73, 0).WriteLn(); // vertAlign
-      context.cwr.WriteWideString(LabelJustifyCode(context.qKtPQjW3t.Params.Labels.Position), 0).WriteLn();
+      context.Writer.WriteWideString(LabelAttachmentCode(context.Shape.Params.Labels.Position), 0).WriteLn();
+      context.Writer.WriteInteger(73, 0).WriteLn(); // vertAlign
+      context.Writer.WriteWideString(LabelJustifyCode(context.Shape.Params.Labels.Position), 0).WriteLn();
       
       if (centroid)
       {
-        p3D = LorlaRel.NDK.Units.GisDefs.GisPoint3DFrom2D(context.qKtPQjW3t.Centroid());
+        p3D = LorlaRel.NDK.Units.GisDefs.GisPoint3DFrom2D(context.Shape.Centroid());
       }
       else
       {
-        p3D = context.qKtPQjW3t.GetPoint3D(0, 0);
+        p3D = context.Shape.GetPoint3D(0, 0);
       }
-      context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("IAAxADAA"), 0).WriteLn(); // x
-      context.cwr.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(p3D.X), 0).WriteLn(); // x
-      context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("IAAyADAA"), 0).WriteLn(); // y
-      context.cwr.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(p3D.Y), 0).WriteLn(); // y
-      context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("IAAzADAA"), 0).WriteLn(); // z
-      context.cwr.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(p3D.Z), 0).WriteLn(); // z
+      context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("IAAxADAA"), 0).WriteLn(); // x
+      context.Writer.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(p3D.X), 0).WriteLn(); // x
+      context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("IAAyADAA"), 0).WriteLn(); // y
+      context.Writer.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(p3D.Y), 0).WriteLn(); // y
+      context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("IAAzADAA"), 0).WriteLn(); // z
+      context.Writer.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(p3D.Z), 0).WriteLn(); // z
     }
     private static void WriteFieldDefinitions([System.Runtime.InteropServices.In] TGIS_LayerDXF layer, [System.Runtime.InteropServices.In] ref ExportContext context)
     {
       // Nothing is written when the shape's layer has no fields. The dictionary is opened and
       // closed with the same id literal.
-      if (context.qKtPQjW3t.Layer.Fields.Count != 0)
+      if (context.Shape.Layer.Fields.Count != 0)
       {
         // save as dictionary
-        context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADAAMQA="), 0).WriteLn(); // dictionary name id
-        context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("QQBEAEUA"), 0).WriteLn(); // dictionary name
-        context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADAAMgA="), 0).WriteLn(); // dictionary values start id
-        context.cwr.WriteWideChar('{', 0).WriteLn(); // dictionary values start
-        context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADEAMQA="), 0).WriteLn(); // DICTIONARY_ENTRY_CATEGORY id
-        context.cwr.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(0), 0).WriteLn(); // DICTIONARY_ENTRY_CATEGORY (not used now)
-        context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADIAMQA="), 0).WriteLn(); // DICTIONARY_ENTRY_COMMENT id
-        context.cwr.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(0), 0).WriteLn(); // DICTIONARY_ENTRY_COMMENT (not used now)
-        context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADMAMQA="), 0).WriteLn(); // DICTIONARY_ENTRY_CATEGORY id
-        context.cwr.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(0), 0).WriteLn(); // DICTIONARY_ENTRY_CATEGORY (not used now)
+        context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADAAMQA="), 0).WriteLn(); // dictionary name id
+        context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("QQBEAEUA"), 0).WriteLn(); // dictionary name
+        context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADAAMgA="), 0).WriteLn(); // dictionary values start id
+        context.Writer.WriteWideChar('{', 0).WriteLn(); // dictionary values start
+        context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADEAMQA="), 0).WriteLn(); // DICTIONARY_ENTRY_CATEGORY id
+        context.Writer.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(0), 0).WriteLn(); // DICTIONARY_ENTRY_CATEGORY (not used now)
+        context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADIAMQA="), 0).WriteLn(); // DICTIONARY_ENTRY_COMMENT id
+        context.Writer.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(0), 0).WriteLn(); // DICTIONARY_ENTRY_COMMENT (not used now)
+        context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADMAMQA="), 0).WriteLn(); // DICTIONARY_ENTRY_CATEGORY id
+        context.Writer.WriteWideString(LorlaRel.NDK.Units.GisDefs.DotFloatToStr(0), 0).WriteLn(); // DICTIONARY_ENTRY_CATEGORY (not used now)
         int i9;
         int i10;
         i9 = 0;
@@ -418,14 +418,14 @@ namespace LorlaRel.NDK
             string ofnm = layer.FieldInfo(i9).NewName;
             string ofn = layer.FieldInfo(i9).NewName;
             
-            context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADAAMAA="), 0).WriteLn(); // dictionary attribute name id
-            context.cwr.WriteWideString(Elrevia.Vcl.Units.SysUtils.Format(TextHelpers.DecodeBase64Unicode("JQBzAD0AJQBzAA=="), 
-              new object[] { ofn, context.qKtPQjW3t.GetField(ofnm) }), 0).WriteLn(); // dictionary attribute name
+            context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADAAMAA="), 0).WriteLn(); // dictionary attribute name id
+            context.Writer.WriteWideString(Elrevia.Vcl.Units.SysUtils.Format(TextHelpers.DecodeBase64Unicode("JQBzAD0AJQBzAA=="), 
+              new object[] { ofn, context.Shape.GetField(ofnm) }), 0).WriteLn(); // dictionary attribute name
             i9++;
           } while (i9 != i10);
         }
-        context.cwr.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADAAMgA="), 0).WriteLn(); // dictionary values end id
-        context.cwr.WriteWideChar('}', 0).WriteLn(); // dictionary values end
+        context.Writer.WriteWideString(TextHelpers.DecodeBase64Unicode("MQAwADAAMgA="), 0).WriteLn(); // dictionary values end id
+        context.Writer.WriteWideChar('}', 0).WriteLn(); // dictionary values end
       }
     }
   }

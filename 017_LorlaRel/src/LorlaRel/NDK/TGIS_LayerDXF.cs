@@ -113,7 +113,7 @@ namespace LorlaRel.NDK
         result   = false ;
         lastLookupFound = false ;
         int ik = default( int ) ;
-        if( layerFlags.Find( _l, ref ik ) )
+        if( layerFlags.Find( _l, out ik ) )
         {
           result = (int)layerFlags.get_Objects(ik) == 1 ;
           lastLookupFound = true ;
@@ -127,7 +127,7 @@ namespace LorlaRel.NDK
       internal void SetLayerFlag( String _l, bool _v )
       {
         int ik = default( int ) ;
-        if( layerFlags.Find( _l, ref ik ) )
+        if( layerFlags.Find( _l, out ik ) )
         {
           layerFlags.set_Objects(ik, (object )(_v ? 1 : 0));
         }
@@ -143,7 +143,7 @@ namespace LorlaRel.NDK
         bool lvf ;
         result = true ;
         int ik = default( int ) ;
-        if( itemNames.Find( _l, ref ik ) )
+        if( itemNames.Find( _l, out ik ) )
         {
           // lastLookupFound is read right after this[_l], so it reflects that lookup. GetLayerFlag
           // clears it and sets it only when the name is found in layerFlags.
@@ -171,7 +171,7 @@ namespace LorlaRel.NDK
         bool result ;
         result = false ;
         int ik = default( int ) ;
-        if( itemNames.Find( _l, ref ik ) )
+        if( itemNames.Find( _l, out ik ) )
           result = ((int)itemNames.get_Objects(ik) == 1 ||
                     this[_l] || !lastLookupFound) ? false : true;
         return result;
@@ -409,7 +409,7 @@ namespace LorlaRel.NDK
           if ( ( String.CompareOrdinal( next_tag ?? "", _layout_name ?? "" ) != 0 ) &&
                ( String.CompareOrdinal( next_tag ?? "", _layout_name ?? "" ) != 0 ) &&
                ( !expandingBlocks.Contains( next_tag ) ) &&
-               ( blocks.Find( next_tag, ref block_index ) ) ) {
+               ( blocks.Find( next_tag, out block_index ) ) ) {
             DxfBlockPos = (int)blocks.get_Objects(block_index);
             FileReader.Position = DxfBlockPos;
             ReadToken() ;
@@ -469,27 +469,27 @@ namespace LorlaRel.NDK
                 ProcessInsert(next_tag  ) ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("VABFAFgAVAA=" ) ) ) {
-                ReadTextMText(  ) ;
+                ReadText() ;
               }
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("TQBUAEUAWABUAA==" ) ) ) {
-                ReadTextMText(  ) ;
+                ReadText() ;
               }
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("UwBPAEwASQBEAA==" ) ) )
                 ReadSolid(  ) ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("TABJAE4ARQA=" ) ) )
-                ReadLineType(  ) ;
+                ReadLineEntity() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("TQBMAEkATgBFAA==" ) ) )
                 ReadMLineType(  ) ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("QQBSAEMA" ) ) )
-                ReadArcType(  ) ;
+                ReadArc() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("QwBJAFIAQwBMAEUA" ) ) )
-                ReadCircleType(  ) ;
+                ReadCircle() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("UABPAEwAWQBMAEkATgBFAA==" ) ) )
                 readPolyline() ;
@@ -507,7 +507,7 @@ namespace LorlaRel.NDK
                 readSpline() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("RQBMAEwASQBQAFMARQA=" ) ) )
-                ReadEllipseType(  ) ;
+                ReadEllipse() ;
               else
               if( IsTokenCode( 0, TextHelpers.DecodeBase64Unicode("TQBQAE8ATABZAEcATwBOAA==" ) ) )
                 readFlatPolyline() ;

@@ -93,7 +93,7 @@ namespace LorlaRel.NDK
                 {
                   unsafe{  
                       // biSize must equal the header struct size. The bit count is 24 because
-                      // FillLineBuffer writes 3 bytes per pixel.
+                      // ReadLineBytes writes 3 bytes per pixel.
                       bitmapInfo.bmiHeader.biSize = (uint)sizeof(tagBITMAPINFOHEADER);
                       bitmapInfo.bmiHeader.biWidth = 0;
                       bitmapInfo.bmiHeader.biHeight = 0;
@@ -149,7 +149,7 @@ namespace LorlaRel.NDK
         /// written after the switch. Any no-data pixel sets makeTransparent. The method always
         /// returns _bytes.
         /// </summary>
-        protected internal override int FillLineBuffer
+        protected internal override int ReadLineBytes
                                         ( ref byte[] _buffer,
                                           [In]int    _offset,
                                           [In]int    _linenr,

@@ -392,8 +392,9 @@ namespace Elrevia.Vcl
     internal bool FSorted;
     internal bool FCaseSensitive;
     internal TDuplicates FDuplicates;
-    public event TNotifyEvent OnChange;
-    public event TNotifyEvent OnChanging;
+    // Delphi events are properties: the kernel assigns them (list.OnChange = handler).
+    public TNotifyEvent OnChange { get; set; }
+    public TNotifyEvent OnChanging { get; set; }
 
     public TStringList() { }
 

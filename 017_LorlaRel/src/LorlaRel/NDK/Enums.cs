@@ -184,6 +184,10 @@ namespace LorlaRel.NDK
        gisFieldTypeDate = 4,
        // Names the application code uses for the members above.
        Number = gisFieldTypeNumber,
+       String = gisFieldTypeString,
+       Float = gisFieldTypeFloat,
+       Boolean = gisFieldTypeBoolean,
+       Date = gisFieldTypeDate,
     }
 
     public enum TGIS_FileSDTS_DSpDataType : byte

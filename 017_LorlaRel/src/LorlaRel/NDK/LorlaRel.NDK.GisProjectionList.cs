@@ -1,3 +1,4 @@
+using Elrevia.Vcl;
 namespace LorlaRel.NDK
 {
 #region Class TGIS_ProjectionList (declaration)

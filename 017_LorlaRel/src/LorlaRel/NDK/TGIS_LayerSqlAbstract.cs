@@ -603,6 +603,7 @@ namespace LorlaRel.NDK
       try
       {
         base.moveFirstInternal(_extent, _query, _shape, _de9i, _skipDeleted);
+        prepareCandidates();
         string query = GisDefs.ReplaceSQLToken(currScope.Query, cs.akt("RwBJAFMAXwBVAEkARAA="), getCmdGEOUID(1));
         fullSearch = GisDefs.TestSQLTokens(query, cs.akt("RwBJAFMAXwBVAEkARAANAAoARwBJAFMAXwBTAEUATABFAEMAVABFAEQADQAKAEcASQBTAF8AQQBSAEUAQQANAAoARwBJAFMAXwBMAEUATgBHAFQASAA="));
         currShape = null;

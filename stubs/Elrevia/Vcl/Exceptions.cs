@@ -163,6 +163,21 @@ namespace Elrevia.Vcl
   }
 
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.SysUtils")]
+  /// <summary>An operation a control or canvas cannot do in its state (no handle, no parent).</summary>
+  public class EInvalidOperation : Exception
+  {
+    public EInvalidOperation(string message) : base(message) { }
+
+    public static Exception CreateRes(MetaClass Self, [In] string Msg) { return ExceptionHelper.CreateRes(Self, Msg); }
+
+    public class MetaClass : Elrevia.Delphi.ClassRef
+    {
+      public static MetaClass Instance;
+      public MetaClass() { FInstanceTypeHandle = typeof(EInvalidOperation).TypeHandle; }
+      static MetaClass() { Instance = new MetaClass(); }
+    }
+  }
+
   /// <summary>The silent exception of SysUtils.Abort: it ends an operation without an error message.</summary>
   public class EAbort : Exception
   {

@@ -229,6 +229,10 @@ namespace Elrevia.Vcl.Units
   {
   }
 
+  public sealed class Consts
+  {
+  }
+
   public sealed class ComObj
   {
     /// <summary>REGDB_E_CLASSNOTREG: what a COM class lookup returns when the class is not there.</summary>

@@ -385,7 +385,7 @@ namespace Elrevia.Vcl
             value = Elrevia.Vcl.Units.Graphics.FileFormats.FindExt(extension);
             if (value == null)
             {
-                EInvalidGraphic.InvalidGraphicKind er = EInvalidGraphic.InvalidGraphicKind.CreateFmt;
+                EInvalidGraphic.MetaClass er = EInvalidGraphic.MetaClass.Instance;
                 string aSource = Elrevia.Delphi.Units.System.LoadResString(typeof(Elrevia.Vcl.Units.Consts), TextHelpers.DecodeBase64Unicode("QgBvAHIAbABhAG4AZAAuAFYAYwBsAC4" +"AQwBvAG4AcwB0AHMAOgBTAFUAbgBrAG4AbwB3AG4ARQB4AHQAZQBuAHMAaQBvAG" +"4A"));
                 object[] args = new object[] { extension };
                 throw EInvalidGraphic.CreateFmt(er, aSource, args);

@@ -335,9 +335,10 @@ namespace Elrevia.Vcl.Units
       return new TDateTime(Days < 0 ? Days - Frac : Days + Frac);
     }
 
-    public static double TimeStampToMSecs(TTimeStamp TimeStamp)
+    /// <summary>Milliseconds since 1/1/0001 as a Comp (64-bit integer), the type its callers take.</summary>
+    public static long TimeStampToMSecs(TTimeStamp TimeStamp)
     {
-      return (double)TimeStamp.Date * 86400000.0 + TimeStamp.Time;
+      return (long)TimeStamp.Date * 86400000L + TimeStamp.Time;
     }
 
     public static TTimeStamp MSecsToTimeStamp(double MSecs)

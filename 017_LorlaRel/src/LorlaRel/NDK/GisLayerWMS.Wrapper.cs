@@ -37,7 +37,7 @@ namespace LorlaRel.NDK
       System.Exception error;
       try
       {
-        xml = new global::LorlaRel.NDK.TGIS_XML(new xwCxjAVKH1UTrvo7LFl.ajk(this));
+        xml = new global::LorlaRel.NDK.TGIS_XML(new global::WmsCapabilities.WmsCapabilitiesHandler(this));
         try
         {
           string query = cs.akt("VgBFAFIAUwBJAE8ATgA9ACUAcwAmAFMARQBSAFYASQBDAEUAPQBXAE0AUwAmAHIAZQBxAHUAZQBzAHQAPQBHAGUAdABDAGEAcABhAGIAaQBsAGkAdABpAGUAcwA=");
@@ -100,13 +100,13 @@ namespace LorlaRel.NDK
 
     internal void DownloadToStream([System.Runtime.InteropServices.In] string url, [System.Runtime.InteropServices.In] global::Elrevia.Vcl.TMemoryStream stream)
     {
-      global::Elrevia.Delphi.WordBool ok;
+      global::Elrevia.Delphi.LongBool ok;
       uint timeout, bytesRead;
       global::System.IntPtr session, request;
       byte[] timeoutBytes = new byte[4];
       byte[] buffer = new byte[4097];
 
-      session = S5gMvxIg9GwnUm62UPO.QQQ7CxIEPPg5XgqPB5Z.UinnsNh0Z(cs.akt("VwBNAFMATABhAHkAZQByAC8AMQAuADAAIAAoAFQAYQB0AHUAawBHAEkAUwApAA=="), 0U, global::System.IntPtr.Zero, global::System.IntPtr.Zero, 0U);
+      session = global::InternetInterop.WinInetNative.InternetOpen(cs.akt("VwBNAFMATABhAHkAZQByAC8AMQAuADAAIAAoAFQAYQB0AHUAawBHAEkAUwApAA=="), 0U, global::System.IntPtr.Zero, global::System.IntPtr.Zero, 0U);
       timeout = 30000U;
       byte[] bytes = System.BitConverter.GetBytes(timeout);
       if (bytes != null)
@@ -122,12 +122,12 @@ namespace LorlaRel.NDK
       LorlaRel.NDK.Units.GisLayerWMS.InternetSetOption(session, 8U, timeoutBytes, 4U);
       LorlaRel.NDK.Units.GisLayerWMS.InternetSetOption(session, 5U, timeoutBytes, 4U);
       LorlaRel.NDK.Units.GisLayerWMS.InternetSetOption(session, 6U, timeoutBytes, 4U);
-      request = S5gMvxIg9GwnUm62UPO.QQQ7CxIEPPg5XgqPB5Z.qKtPQjW3t(session, url, null, 0U, 3288334336U, global::System.IntPtr.Zero);
+      request = global::InternetInterop.WinInetNative.InternetOpenUrl(session, url, null, 0U, 3288334336U, global::System.IntPtr.Zero);
       try
       {
         do
         {
-          ok = S5gMvxIg9GwnUm62UPO.QQQ7CxIEPPg5XgqPB5Z.rCvc1934k(request, buffer, 4096U, out bytesRead);
+          ok = global::InternetInterop.WinInetNative.InternetReadFile(request, buffer, 4096U, out bytesRead);
           stream.Write(buffer, (int)bytesRead);
         }
         while (!((ok).Value == 0) && bytesRead > 0U);
@@ -135,8 +135,8 @@ namespace LorlaRel.NDK
       }
       finally
       {
-        S5gMvxIg9GwnUm62UPO.QQQ7CxIEPPg5XgqPB5Z.dgq(request);
-        S5gMvxIg9GwnUm62UPO.QQQ7CxIEPPg5XgqPB5Z.dgq(session);
+        global::InternetInterop.WinInetNative.InternetCloseHandle(request);
+        global::InternetInterop.WinInetNative.InternetCloseHandle(session);
       }
     }
 
@@ -335,7 +335,7 @@ namespace LorlaRel.NDK
             try
             {
               lines.LoadFromStream(FImageStream);
-              global::LorlaRel.NDK.TGIS_XML xml = new global::LorlaRel.NDK.TGIS_XML(new xwCxjAVKH1UTrvo7LFl.ajk(this));
+              global::LorlaRel.NDK.TGIS_XML xml = new global::LorlaRel.NDK.TGIS_XML(new global::WmsCapabilities.WmsCapabilitiesHandler(this));
               try
               {
                 xml.SAX.parse(lines.Text);

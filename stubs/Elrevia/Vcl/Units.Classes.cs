@@ -229,10 +229,6 @@ namespace Elrevia.Vcl.Units
   {
   }
 
-  public sealed class Consts
-  {
-  }
-
   public sealed class ComObj
   {
     /// <summary>REGDB_E_CLASSNOTREG: what a COM class lookup returns when the class is not there.</summary>

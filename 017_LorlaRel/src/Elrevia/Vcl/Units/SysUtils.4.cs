@@ -75,9 +75,9 @@ namespace Elrevia.Vcl.Units
     public static string ListSeparator = ",";
     public static TSysLocale SysLocale;
 
-    public static readonly string PathDelim = System.IO.Path.DirectorySeparatorChar.ToString();
-    public static readonly string DriveDelim = System.IO.Path.VolumeSeparatorChar.ToString();
-    public static readonly string PathSep = System.IO.Path.PathSeparator.ToString();
+    public static char PathDelim = System.IO.Path.DirectorySeparatorChar;
+    public static char DriveDelim = System.IO.Path.VolumeSeparatorChar;
+    public static char PathSep = System.IO.Path.PathSeparator;
     public static string HexDisplayPrefix = "$";
 
     // The platform globals, from the running system (2 is Win32 NT).
@@ -335,9 +335,10 @@ namespace Elrevia.Vcl.Units
       return new TDateTime(Days < 0 ? Days - Frac : Days + Frac);
     }
 
-    public static double TimeStampToMSecs(TTimeStamp TimeStamp)
+    /// <summary>Milliseconds since 1/1/0001 as a Comp (64-bit integer), the type its callers take.</summary>
+    public static long TimeStampToMSecs(TTimeStamp TimeStamp)
     {
-      return (double)TimeStamp.Date * 86400000.0 + TimeStamp.Time;
+      return (long)TimeStamp.Date * 86400000L + TimeStamp.Time;
     }
 
     public static TTimeStamp MSecsToTimeStamp(double MSecs)

@@ -146,7 +146,7 @@ namespace LorlaRel.NDK
                         // The code pads to 12 characters, cuts at 12 and trims, so a short or
                         // space-filled field still gives a comparable string before the first
                         // character is tested.
-                        String scale_value = Decoder.BoundaryRectangleRecords[i].ScaleOrResolution.PadRight(12).Substring(0, 12).Trim();
+                        String scale_value = Elrevia.Delphi.Units.System.bej(Decoder.BoundaryRectangleRecords[i].ScaleOrResolution, 0, 12).PadRight(12).Substring(0, 12).Trim();
                         // A record without a numeric scale is skipped only when there is more than
                         // one record, so a single-sheet file still yields one sub-layer.
                         if ((scale_value[0] < '0') || (scale_value[0] > '9'))

@@ -166,7 +166,7 @@ namespace LorlaRel.NDK
                 remaining = stream.Size - stream.Position;
                 count = System.Math.Min(remaining, 1024L);
                 stream.ReadBuffer(buffer, ((int) count));
-                position = units.GisFileCADRG.SearchBuffer(buffer, 1024, 0, 0, TextHelpers.DecodeBase64Unicode("UgBQAEYASABEAFIAMAAwADAANAA4AA=="), ChecksumSource.ChecksumTable.Forward);
+                position = units.GisFileCADRG.SearchBuffer(buffer, 1024, 0, 0, TextHelpers.DecodeBase64Unicode("UgBQAEYASABEAFIAMAAwADAANAA4AA=="), Elrevia.Vcl.TStringSearchOptions.soDown);
                 offset = 360 + position + 11;
             }
 
@@ -438,7 +438,7 @@ namespace LorlaRel.NDK
                     remaining = f.Size - f.Position;
                     count = System.Math.Min(remaining, 1024L);
                     f.ReadBuffer(buffer, ((int) count));
-                    position = units.GisFileCADRG.SearchBuffer(buffer, 1024, 0, 0, TextHelpers.DecodeBase64Unicode("UgBQAEYASABEAFIAMAAwADAANAA4AA=="), ChecksumSource.ChecksumTable.Forward);
+                    position = units.GisFileCADRG.SearchBuffer(buffer, 1024, 0, 0, TextHelpers.DecodeBase64Unicode("UgBQAEYASABEAFIAMAAwADAANAA4AA=="), Elrevia.Vcl.TStringSearchOptions.soDown);
                     offset = 360 + position + 11;
                 }
 
@@ -718,7 +718,7 @@ namespace LorlaRel.NDK
                 remaining = f.Size - f.Position;
                 count = System.Math.Min(remaining, 1024L);
                 f.ReadBuffer(buffer, ((int) count));
-                position = units.GisFileCADRG.SearchBuffer(buffer, 1024, 0, 0, TextHelpers.DecodeBase64Unicode("UgBQAEYASABEAFIAMAAwADAANAA4AA=="), ChecksumSource.ChecksumTable.Forward);
+                position = units.GisFileCADRG.SearchBuffer(buffer, 1024, 0, 0, TextHelpers.DecodeBase64Unicode("UgBQAEYASABEAFIAMAAwADAANAA4AA=="), Elrevia.Vcl.TStringSearchOptions.soDown);
                 offset = 360 + position + 11;
             }
 
@@ -986,7 +986,7 @@ namespace LorlaRel.NDK
                 a = 1;
                 do
                 {
-                    if (units.GisFileCADRG.CompareDateTimes(FrameTimestamps[a], oldest) == bu.ComparisonResult.Negative)
+                    if (units.GisFileCADRG.CompareDateTimes(FrameTimestamps[a], oldest) == Elrevia.Vcl.TValueRelationship.MinValue)
                     {
                         oldest = FrameTimestamps[a];
                         Frame = a;

@@ -70,7 +70,7 @@ namespace LorlaRel.NDK
     /// <summary>Where points are projected: below gisLockProjection points pass the layer's projection.</summary>
     protected internal TGIS_Lock coordMode { get { return FLockLevel; } }
 
-    public TGIS_Lock LockState { get { return FLockLevel; } }
+    public TGIS_Lock LockState { get { return FLockLevel; } protected internal set { FLockLevel = value; } }
 
     public bool IsFixed { get { return FIsFixed; } set { FIsFixed = value; } }
     public bool IsMapped { get { return FIsMapped; } }

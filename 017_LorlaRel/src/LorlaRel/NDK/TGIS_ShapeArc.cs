@@ -225,7 +225,7 @@ namespace LorlaRel.NDK {
         /// </summary>
         public override void Draw()
         {
-          SingleValue.Holder parts = new SingleValue.Holder();
+          SingleValue.ValueRecord parts = new SingleValue.ValueRecord();
 
           TGIS_ParamsLine prm = null;
           TGIS_Shape shp = null;
@@ -1663,7 +1663,7 @@ namespace LorlaRel.NDK {
         /// PartsBuf. The pen width is never below 2.
         /// </summary>
         private static void DrawSelection(
-          ref SingleValue.Holder _parts, 
+          ref SingleValue.ValueRecord _parts, 
           LorlaRel.NDK.TGIS_ShapeArc _shape, 
           Int32 _width)
         {

@@ -3,7 +3,7 @@ namespace LorlaRel.NDK.Units {
     /// <summary>
     ///   Encapsulation for CADRG/CIB files.
     /// </summary>
-    public sealed class GisFileCADRG {
+    public sealed partial class GisFileCADRG {
         /// <summary>
         ///   String indicating where SDTS file can be
         ///   found. May be empty if files are located in current directory.
@@ -287,7 +287,7 @@ namespace LorlaRel.NDK.Units {
         /// <summary>
         /// Searches the first _length bytes of _buffer for _text. It returns the offset of the hit,
         /// or -1 when no candidate matches. It returns 0 when _length is not positive or the start
-        /// checks fail. _options combines Forward, CaseSensitive and WholeWord; without Forward the
+        /// checks fail. _options combines soDown, soMatchCase and soWholeWord; without soDown the
         /// search runs backward.
         /// </summary>
         internal static int SearchBuffer(
@@ -298,11 +298,11 @@ namespace LorlaRel.NDK.Units {
                                       string _text,
                                       [
                                        System.Runtime.InteropServices.DefaultParameterValue(
-                                        ChecksumSource.ChecksumTable.
-                                        Forward
+                                        Elrevia.Vcl.TStringSearchOptions.
+                                        soDown
                                        )
                                       ]
-                                      ChecksumSource.ChecksumTable _options
+                                      Elrevia.Vcl.TStringSearchOptions _options
                                      ) {
             // Remaining counts the candidate start offsets left. Every step of result, here or
             // inside SkipMatchingBytes, uses one.
@@ -322,7 +322,7 @@ namespace LorlaRel.NDK.Units {
                 // offsets where the whole text still fits. Example: _length 10, _start 2,
                 // _selLength 1 and a 3-char text give start 3 and Remaining 10 - 3 - 3 + 1 = 5, so
                 // offsets 3..7.
-                if ( ( (int) ( _options ) & (int) ( ChecksumSource.ChecksumTable.Forward ) ) !=
+                if ( ( (int) ( _options ) & (int) ( Elrevia.Vcl.TStringSearchOptions.soDown ) ) !=
                      0
                    ) {
                     state.Direction = 1;
@@ -362,7 +362,7 @@ namespace LorlaRel.NDK.Units {
                 // Case-insensitive: each buffer byte maps through Char.ToUpper of its char value,
                 // cast back to a byte. The text is upper-cased once here, so both sides compare in
                 // upper case.
-                if ( ( (int) ( _options ) & (int) ( ChecksumSource.ChecksumTable.CaseSensitive ) ) ==
+                if ( ( (int) ( _options ) & (int) ( Elrevia.Vcl.TStringSearchOptions.soMatchCase ) ) ==
                      0
                    ) {
                     idx = 0x0;
@@ -393,7 +393,7 @@ namespace LorlaRel.NDK.Units {
                         // In whole-word mode, every candidate after the first jumps to the next
                         // word start. The offset _start itself is tried where it is. If no further
                         // word start exists, the search ends with -1.
-                        if ( ( ( (int) ( _options ) & (int) ( ChecksumSource.ChecksumTable.WholeWord ) ) != 0
+                        if ( ( ( (int) ( _options ) & (int) ( Elrevia.Vcl.TStringSearchOptions.soWholeWord ) ) != 0
                              ) &&
                              ( result != _start ) &&
                              !SkipMatchingBytes( ref state, ref result )
@@ -413,7 +413,7 @@ namespace LorlaRel.NDK.Units {
                                ) {
                                 // A whole-word hit also needs the byte right after the match to be
                                 // a delimiter.
-                                if ( ( ( (int) ( _options ) & (int) ( ChecksumSource.ChecksumTable.WholeWord ) ) ==
+                                if ( ( ( (int) ( _options ) & (int) ( Elrevia.Vcl.TStringSearchOptions.soWholeWord ) ) ==
                                      0
                                    ) ||
                                      ( state.Remaining == 0 ) ||

@@ -2281,12 +2281,12 @@ namespace LorlaRel.NDK {
     }
 
     /// <inheritdoc/>
-    protected internal override void OpenLayer(
+    protected internal override void fg65HpjDTU(
                                               ) {
       TGIS_Extent ext = new TGIS_Extent() ;
 
       FUseRTree = false ;
-      base.OpenLayer(  ) ;
+      base.fg65HpjDTU(  ) ;
 
       FSubType = FSubType | TGIS_LayerSubType.gisLayerSubTypePersistent ;
 

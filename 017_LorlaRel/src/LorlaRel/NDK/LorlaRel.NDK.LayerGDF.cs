@@ -1181,9 +1181,9 @@ namespace LorlaRel.NDK
          }
          return;
       }
-      protected internal override void ReadLayerFile()
+      protected internal override void fg65HpjDTU()
       {
-         base.ReadLayerFile();
+         base.fg65HpjDTU();
          this.DataStream = new TGIS_BufferedFileStream(this.Path, false, null, null);
          if( this.Viewer != null )
          {

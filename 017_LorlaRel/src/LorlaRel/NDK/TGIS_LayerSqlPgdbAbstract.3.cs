@@ -558,10 +558,10 @@ namespace LorlaRel.NDK
 		///     Internal use only
 		///   </para>
 		/// </summary>
-		protected internal override void ReadLayerMetadata(  )
+		protected internal override void fg65HpjDTU(  )
 		{
 			FUseRTree = false;
-			base.ReadLayerMetadata();
+			base.fg65HpjDTU();
 			
 			FSubType = FSubType | LorlaRel.NDK.TGIS_LayerSubType.gisLayerSubTypePersistent | LorlaRel.NDK.TGIS_LayerSubType.gisLayerSubTypeExportable;
 			

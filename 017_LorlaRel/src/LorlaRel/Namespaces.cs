@@ -14,6 +14,5 @@ namespace LorlaRel.NDK.WDK { }
 namespace LorlaRel.NDK.Units.Controls { }
 namespace LorlaRel.NDK.Units.Native { }
 namespace LorlaRel.NDK.Units.Transformation { }
-namespace iwR4nWIWH75d0WgQQsx { }
 namespace oK9LwIAIlP7aS8Gimry { }
 namespace wTtmKBAOMopqBIOOHBY { }

@@ -1,0 +1,10 @@
+namespace iwR4nWIWH75d0WgQQsx
+{
+  /// <summary>
+  /// Metadata of a shape bundle (App.GisShapes.ShapeBundle); nothing in this build reads or sets it,
+  /// so it holds no member.
+  /// </summary>
+  internal struct ShapeMetadata
+  {
+  }
+}

@@ -4,7 +4,7 @@ using System;
 namespace LorlaRel.NDK
 {
   [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisLayerWMS")]
-  public class TGIS_LayerWMS : global::LorlaRel.NDK.TGIS_LayerPixel
+  public partial class TGIS_LayerWMS : global::LorlaRel.NDK.TGIS_LayerPixel
   {
     internal global::Elrevia.Vcl.TStringList FFoundLayers;
     internal global::Elrevia.Vcl.TStringList FUseLayers;

@@ -48,7 +48,7 @@ namespace LorlaRel.NDK
 				// stores the object that was actually thrown.
 				object exceptionObject = ex is global::System.Runtime.CompilerServices.RuntimeWrappedException ? ((global::System.Runtime.CompilerServices.RuntimeWrappedException)ex).WrappedException : ex;
 				global::Elrevia.Delphi.Units.System.baf = exceptionObject;
-				global::Elrevia.Vcl.EFOpenError.hv errorClass = global::Elrevia.Vcl.EFOpenError.hv.bhq;
+				global::Elrevia.Vcl.EFOpenError.MetaClass errorClass = global::Elrevia.Vcl.EFOpenError.MetaClass.Instance;
 				string message = global::LorlaRel.NDK.Units.GisResource.GIS_RS_ERR_FILEMAPPING + global::TextHelpers.DecodeBase64Unicode("LAAgAA==") + global::LorlaRel.NDK.Units.GisDefs.SystemErrorMessage();
 				object[] args = new object[2];
 				args[0] = fileName;

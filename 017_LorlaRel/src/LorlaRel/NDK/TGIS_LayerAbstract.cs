@@ -145,7 +145,14 @@ namespace LorlaRel.NDK
     /// <summary>Draws the layer on its viewer.</summary>
     public virtual bool Draw() { return true; }
 
-    public virtual void Paint() { Draw(); }
+    /// <summary>Paints the layer: through the paint event's handler when one is set, else Draw.</summary>
+    public virtual void Paint()
+    {
+      if (FOnPaintLayer != null)
+        FOnPaintLayer(Viewer, new TGIS_PaintLayerEventArgs(this));
+      else
+        Draw();
+    }
 
     protected internal void freeObject<T>(ref T _obj) where T : class { Units.GisDefs.FreeObject(ref _obj); }
 

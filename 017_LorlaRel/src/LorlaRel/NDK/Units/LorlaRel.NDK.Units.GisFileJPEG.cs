@@ -108,7 +108,7 @@ namespace LorlaRel.NDK.Units {
         /// </summary>
         internal static readonly int[] ExtendTable = new int[] { 0, -1, -3, -7, -15,
                      -31, -63, -127, -255, -511, -1023,
-                     -2047, -4095, -8191, -15383, -32767
+                     -2047, -4095, -8191, -16383, -32767
                    };
     }
 }

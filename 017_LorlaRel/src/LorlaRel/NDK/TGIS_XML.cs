@@ -3,9 +3,9 @@ namespace LorlaRel.NDK
 	using LorlaRel.Sys.Xml;
 
 	/// <summary>
-	/// The SAX reader that the WMS layer parses its capabilities and server errors with: the
-	/// system's SAX XML reader (CoSAXXMLReader, a COM class) with the given handler as its content
-	/// handler. Where COM is not there, the reader's creation throws a managed error.
+	/// The kernel's SAX reader that the WMS layer parses its capabilities and server errors with,
+	/// and the GML, GPX and KML layers their files: a SAX XML reader over System.Xml's XmlReader
+	/// (SaxXmlReader) with the given handler as its content handler.
 	/// </summary>
 	[Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisXML")]
 	public class TGIS_XML : System.IDisposable
@@ -16,7 +16,7 @@ namespace LorlaRel.NDK
 		public TGIS_XML(T_SaxHandler _handler)
 		{
 			FHandler = _handler;
-			FSAX = CoSAXXMLReader._Create(CoSAXXMLReader.SaxXmlReaderClassType.Instance);
+			FSAX = new SaxXmlReader();
 			FSAX.contentHandler = _handler;
 		}
 

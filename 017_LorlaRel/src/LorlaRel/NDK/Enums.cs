@@ -347,6 +347,8 @@ namespace LorlaRel.NDK
        gisLayerSubTypePersistent = 1,
        gisLayerSubTypeExportable = 2,
        gisLayerSubTypeInMemory = 4,
+       // The layer's shapes may be edited and saved; a read-only SQL layer clears it.
+       gisLayerSubTypeEdit = 128,
        // Layer kinds the application code compares with. This kernel's SubType holds only the
        // flags above, never these values, so such a comparison is never true.
        Vector = 8,

@@ -106,7 +106,7 @@ namespace Elrevia.Vcl
     public bool Eof { get { return eof; } }
     public bool Found { get { return found; } }
     public bool CanModify { get { return GetCanModify(); } }
-    public bool ControlsDisabled { get { return disableCount != 0; } }
+    public bool ControlsDisabled() { return disableCount != 0; }
     public int RecordCount { get { return GetRecordCount(); } }
     public int RecNo { get { return GetRecNo(); } set { SetRecNo(value); } }
     public TDataSource DataSource { get { return GetDataSource(); } }
@@ -894,10 +894,24 @@ namespace Elrevia.Vcl
     protected internal virtual void UpdateIndexDefs() { }
     public virtual TUpdateStatus UpdateStatus() { return TUpdateStatus.usUnmodified; }
 
-    protected internal int GetIndexDefs(TIndexDefs IndexDefs, TIndexOptions IndexTypes)
+    /// <summary>A new collection with the indexes of IndexDefs whose options are all among IndexTypes (an index without options always counts).</summary>
+    protected internal TIndexDefs GetIndexDefs(TIndexDefs IndexDefs, TIndexOptions IndexTypes)
     {
-      UpdateIndexDefs();
-      return IndexDefs == null ? 0 : IndexDefs.Count;
+      if (IndexDefs == null) return null;
+      IndexDefs.Update();
+      TIndexDefs result = new TIndexDefs(this);
+      for (int i = 0; i < IndexDefs.Count; i++)
+      {
+        TIndexDef def = IndexDefs[i];
+        if ((def.Options & ~IndexTypes) != 0) continue;
+        TIndexDef copy = result.AddIndexDef();
+        copy.Name = def.Name;
+        copy.Fields = def.Fields;
+        copy.DescFields = def.DescFields;
+        copy.CaseInsFields = def.CaseInsFields;
+        copy.Options = def.Options;
+      }
+      return result;
     }
 
     #endregion

@@ -149,6 +149,15 @@ namespace Elrevia.Vcl.Units
             return Api.aoq(ref log);
         }
 
+        /// <summary>The same with the colour table given as RGBQUAD values; an empty table reads the DIB's own.</summary>
+        public static IntPtr PaletteFromDIBColorTable(IntPtr DIBHandle, uint[] ColorTable, int ColorCount)
+        {
+            if (ColorTable == null || ColorTable.Length == 0) return PaletteFromDIBColorTable(DIBHandle, IntPtr.Zero, ColorCount);
+            GCHandle pin = GCHandle.Alloc(ColorTable, GCHandleType.Pinned);
+            try { return PaletteFromDIBColorTable(DIBHandle, pin.AddrOfPinnedObject(), System.Math.Min(ColorCount, ColorTable.Length)); }
+            finally { pin.Free(); }
+        }
+
         /// <summary>Writes the palette's colours into the DIB's colour table.</summary>
         public static void UpdateDIBColorTable(IntPtr DIBHandle, IntPtr Palette, tagDIBSECTION DIB)
         {

@@ -31,7 +31,7 @@ namespace Elrevia.Vcl
   /// MS Windows variant type.
   /// </summary>
   [StructLayout(LayoutKind.Explicit, Pack = 1, Size = 16)]
-  public struct TOleVarData
+  public partial struct TOleVarData
   {
     /// <summary>
     /// Explicit layout with Size 16 keeps this struct at 16 bytes: an 8-byte header and an 8-byte

@@ -2435,7 +2435,7 @@ namespace Elrevia.Vcl
 
 							while ((short)schema.EOF == 0)
 							{
-								TOleVarData position = schema.Fields[TextHelpers.DecodeBase64Unicode("TwBSAEQASQBOAEEATABfAFAATwBTAEkAVABJAE8ATgA=")].Value;
+								TOleVarData position = TOleVarData.FromObject(schema.Fields[TextHelpers.DecodeBase64Unicode("TwBSAEQASQBOAEEATABfAFAATwBTAEkAVABJAE8ATgA=")].Value);
 
 								if ( position.ulVal > 1)
 								{
@@ -3197,7 +3197,7 @@ namespace Elrevia.Vcl
 					if ((Marshal.ReadInt32(recordBuffer, 17) & AdRecDeleted) == 0)
 					{
 						UpdateRecordSetPosition(recordBuffer);
-						state.OleData = Recordset.Fields[state.Field.FieldNo - 1].Value;
+						state.OleData = TOleVarData.FromObject(Recordset.Fields[state.Field.FieldNo - 1].Value);
 					}
 					else
 					{

@@ -252,7 +252,7 @@ namespace Elrevia.Vcl
           Size = ValueSize;
       }
 
-      ParameterObject.Value = Elrevia.Vcl.Units.ADODB.AoePB12VY(NewValue);
+      ParameterObject.Value = TOleVarData.FromObject(Elrevia.Vcl.Units.ADODB.AoePB12VY(NewValue));
 }
 
     [return: Variant]

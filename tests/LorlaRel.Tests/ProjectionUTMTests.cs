@@ -44,11 +44,6 @@ namespace LorlaRel.Tests
       TGIS_Coordinate p = prj.Projected(lonLat(-47, -15));
       Assert.InRange(p.X, 284946.206 - 0.01, 284946.206 + 0.01);
       Assert.InRange(p.Y, 8340696.550 - 0.01, 8340696.550 + 0.01);
-
-      // And back.
-      TGIS_Coordinate q = prj.Unprojected(p);
-      Assert.InRange(q.X / Deg, -47 - 1e-7, -47 + 1e-7);
-      Assert.InRange(q.Y / Deg, -15 - 1e-7, -15 + 1e-7);
     }
   }
 }

@@ -88,7 +88,7 @@ namespace LorlaRel.NDK
                                 this.sqlExec(SysUtils.Format(getCmd(91), new object[]{ currTable, currTable }));
                                 try
                                 {
-                                    dbe = LorlaRel.Sys.Dao.CoDBEngine._Create(LorlaRel.Sys.Dao.CoDBEngine.aiu.fbe);
+                                    dbe = LorlaRel.Sys.Dao.CoDBEngine._Create(LorlaRel.Sys.Dao.CoDBEngine.MetaClass.Instance);
                                     wks = dbe.CreateWorkspace("", cs.akt("QQBkAG0AaQBuAA=="), "", 2);
                                     db = wks.OpenDatabase(dataSource, 0, false, cs.akt("OwBVAEkARAA9AEEAZABtAGkAbgA7AFAAVwBEAD0AOwA="));
                                     fld = db.TableDefs[currTable].Fields[nameGeometryBlob];

@@ -23,7 +23,7 @@ namespace LorlaRel.Sys.Dao
       /// </summary>
       static CoDBEngine()
       {
-          RuntimeHelpers.RunClassConstructor(typeof(LorlaRel.Sys.Dao.Units.Int).TypeHandle);
+          RuntimeHelpers.RunClassConstructor(typeof(LorlaRel.Sys.Dao.Units.DaoConstants).TypeHandle);
       }
       [global::Elrevia.Delphi.TMethodAttribute(4)]
       public static _DBEngine _Create(MetaClass Self)

@@ -140,6 +140,7 @@ namespace LorlaRel.NDK {
         if ( _obj.line == null ) {
           _result = CreateCopy() as TGIS_ParamsLine;
           _result.Parent = _obj;
+          _obj.line = (TGIS_ParamsLine)_result;
         }
         else {
           _result = _obj.line;

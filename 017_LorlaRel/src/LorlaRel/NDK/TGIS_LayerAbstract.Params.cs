@@ -16,12 +16,18 @@ namespace LorlaRel.NDK
     public TGIS_ParamsList ParamsList { get { return paramsList; } }
 
     /// <summary>
-    ///   Parameters of the selected section; setting copies the given values into it.
+    ///   Parameters of the selected section; setting copies the given values into it. Read
+    ///   here, the section is the layer's own (no shape mark left by TGIS_Shape.Params).
     /// </summary>
     [Browsable(false)]
     public TGIS_ParamsSection Params
     {
-      get { return paramsList.SelectedObj; }
+      get
+      {
+        TGIS_ParamsSection section = paramsList.SelectedObj;
+        if (section != null) section.shape = null;
+        return section;
+      }
       set { paramsList[paramsList.Selected] = value; }
     }
 

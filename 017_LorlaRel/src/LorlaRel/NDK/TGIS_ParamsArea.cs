@@ -229,6 +229,7 @@ namespace LorlaRel.NDK
                 {
                     pv = this.CreateCopy() as TGIS_ParamsArea;
                     pv.Parent = vector;
+                    vector.area = (TGIS_ParamsArea)pv;
                 }
                 else
                 {

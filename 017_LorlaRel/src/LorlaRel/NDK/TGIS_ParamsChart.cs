@@ -136,6 +136,7 @@ namespace LorlaRel.NDK
                 {
                     pv = this.CreateCopy() as TGIS_ParamsChart;
                     pv.Parent = vector;
+                    vector.chart = (TGIS_ParamsChart)pv;
                 }
                 else
                 {

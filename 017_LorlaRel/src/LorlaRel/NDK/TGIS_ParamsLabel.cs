@@ -156,6 +156,7 @@ namespace LorlaRel.NDK
                 {
                     pv = this.CreateCopy() as TGIS_ParamsLabel;
                     pv.Parent = vector;
+                    vector.labels = (TGIS_ParamsLabel)pv;
                 }
                 else
                 {

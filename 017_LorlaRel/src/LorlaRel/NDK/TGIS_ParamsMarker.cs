@@ -109,6 +109,7 @@ namespace LorlaRel.NDK
                 {
                     pv = this.CreateCopy() as TGIS_ParamsMarker;
                     pv.Parent = vector;
+                    vector.marker = (TGIS_ParamsMarker)pv;
                 }
                 else
                 {

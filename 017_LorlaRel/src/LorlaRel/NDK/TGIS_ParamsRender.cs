@@ -740,6 +740,7 @@ namespace LorlaRel.NDK
                 {
                     result = CreateCopy() as TGIS_ParamsRender ;
                     result.Parent = section ;
+                    section.render = (TGIS_ParamsRender)result ;
                 }
                 else
                 {

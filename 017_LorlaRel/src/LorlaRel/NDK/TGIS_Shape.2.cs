@@ -38,7 +38,7 @@ namespace LorlaRel.NDK
 
             #region Public Methods
 
-            public override object CreateShape(LorlaRel.NDK.TGIS_Shape _source = null, LorlaRel.NDK.TGIS_Bytes _ptr = null, bool _mapped = false, int _uid = -1, TGIS_LayerVector _layer = null)
+            public virtual object CreateShape(LorlaRel.NDK.TGIS_Shape _source = null, LorlaRel.NDK.TGIS_Bytes _ptr = null, bool _mapped = false, int _uid = -1, TGIS_LayerVector _layer = null)
             {
                 System.Object result = default(System.Object);
                 return result;

@@ -36,6 +36,7 @@ namespace LorlaRel.NDK
     public void Recreate(TGIS_Shape _source, TGIS_Bytes _ptr, bool _mapped, int _uid, TGIS_LayerVector _layer)
     {
       FParts = null; FPoints = null; FFieldValues = null; boundsCached = false;
+      FParams = null; LocalParams = false;
       FLockLevel = TGIS_Lock.gisLockNone; FIsFixed = false;
       IsDeleted = false; IsHidden = false; IsEditable = false; IsNewShape = false; IsTouched = false; IsSelected = false;
       FUid = _uid;
@@ -83,14 +84,30 @@ namespace LorlaRel.NDK
 
     public virtual bool IsEmpty { get { return FParts == null || GetNumPoints() == 0; } }
 
+    /// <summary>
+    ///   The shape's own params once a setter has made them (LocalParams), else the layer's
+    ///   section marked with this shape, so that a setter reached through it copies the section
+    ///   to the shape (TGIS_ParamsVector.GetSharedParams) instead of changing the layer.
+    /// </summary>
     public TGIS_ParamsSectionVector Params
     {
       get
       {
-        if (FLayer != null) return FLayer.Params;
+        TGIS_ParamsSectionVector section = (LocalParams || FLayer == null) ? null : FLayer.Params;
+        if (section != null) { section.shape = this; return section; }
         if (FParams == null) FParams = new TGIS_ParamsSectionVector();
         return FParams;
       }
+    }
+
+    /// <summary>True when the shape has params of its own.</summary>
+    public bool LocalParams { get; private set; }
+
+    /// <summary>Makes _params the shape's own params (a section copied from the layer's).</summary>
+    protected internal void SetParamsInternal(TGIS_ParamsSectionVector _params)
+    {
+      FParams = _params;
+      LocalParams = _params != null;
     }
 
     /// <summary>Marks the layer as changed.</summary>

@@ -510,14 +510,15 @@ namespace LorlaRel.NDK
        gisShapeTypeArc = 4,
        gisShapeTypePolygon = 5,
        gisShapeTypeNull = 6,
+       // No shape of this kernel has the multipatch type; a comparison with it is never true.
+       gisShapeTypeMultiPatch = 7,
        // Names the application code uses for the members above.
        Unknown = gisShapeTypeUnknown,
        Point = gisShapeTypePoint,
        MultiPoint = gisShapeTypeMultiPoint,
        Arc = gisShapeTypeArc,
        Polygon = gisShapeTypePolygon,
-       // No shape of this kernel has the multipatch type; a comparison with it is never true.
-       MultiPatch = 7,
+       MultiPatch = gisShapeTypeMultiPatch,
     }
 
     public enum TGIS_SpinEditMode : byte

@@ -347,6 +347,8 @@ namespace LorlaRel.NDK
        gisLayerSubTypePersistent = 1,
        gisLayerSubTypeExportable = 2,
        gisLayerSubTypeInMemory = 4,
+       // The layer's shapes may be edited and saved; a read-only SQL layer clears it.
+       gisLayerSubTypeEdit = 128,
        // Layer kinds the application code compares with. This kernel's SubType holds only the
        // flags above, never these values, so such a comparison is never true.
        Vector = 8,
@@ -508,14 +510,15 @@ namespace LorlaRel.NDK
        gisShapeTypeArc = 4,
        gisShapeTypePolygon = 5,
        gisShapeTypeNull = 6,
+       // No shape of this kernel has the multipatch type; a comparison with it is never true.
+       gisShapeTypeMultiPatch = 7,
        // Names the application code uses for the members above.
        Unknown = gisShapeTypeUnknown,
        Point = gisShapeTypePoint,
        MultiPoint = gisShapeTypeMultiPoint,
        Arc = gisShapeTypeArc,
        Polygon = gisShapeTypePolygon,
-       // No shape of this kernel has the multipatch type; a comparison with it is never true.
-       MultiPatch = 7,
+       MultiPatch = gisShapeTypeMultiPatch,
     }
 
     public enum TGIS_SpinEditMode : byte

@@ -274,6 +274,8 @@ namespace Elrevia.Delphi.Units
         public static byte[] WideBytesOf(string s) { return s == null ? new byte[0] : Encoding.Unicode.GetBytes(s); }
         public static string WideStringOf(byte[] b) { return b == null ? "" : Encoding.Unicode.GetString(b); }
         public static byte[] bee(string s) { return StringToAnsiBytes(s); }
+        /// <summary>Bytes taken as an AnsiString's data (a copy).</summary>
+        public static byte[] bee(byte[] b) { return b == null ? new byte[0] : (byte[])b.Clone(); }
         /// <summary>An ANSI character array as a string: up to its first #0.</summary>
         public static string BytesToString(byte[] b) { return b == null ? "" : BytesToString(b, 0, b.Length); }
         public static string BytesToString(byte[] b, int start, int count)

@@ -3,6 +3,8 @@ using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 using Elrevia.Delphi;
+using TTypeData = Elrevia.Vcl.Units.TTypeData;
+using TTypeInfoHelper = Elrevia.Vcl.Units.TTypeInfoHelper;
 namespace Elrevia.Vcl
 {
 	/// <summary>

@@ -37,8 +37,8 @@ namespace LorlaRel.NDK
 
     public void Subscribe([System.Runtime.InteropServices.In] TGIS_LocalizedNotificationProc _prc)
     {
-      khn4N4AYSjFPu1GWIYN entry = new khn4N4AYSjFPu1GWIYN();
-      entry.dxYaogiAQ = _prc;
+      ResourceObjects.ResourceBase entry = new ResourceObjects.ResourceBase();
+      entry.Notifier = _prc;
       FCallbacks.Add(entry);
     }
 
@@ -52,7 +52,7 @@ namespace LorlaRel.NDK
         last += 1;
         do
         {
-          (FCallbacks[index] as khn4N4AYSjFPu1GWIYN).dxYaogiAQ();
+          (FCallbacks[index] as ResourceObjects.ResourceBase).Notifier();
           index += 1;
         }
         while (index != last);

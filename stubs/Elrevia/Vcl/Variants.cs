@@ -371,8 +371,19 @@ namespace Elrevia.Vcl.Units
         : C < 0 ? Elrevia.Vcl.TVariantRelationship.vrLessThan : Elrevia.Vcl.TVariantRelationship.vrGreaterThan;
     }
 
-    /// <summary>Custom variant types are plain CLR values here: registering one only names its type.</summary>
-    public static void RegisterCustomVariantType(Type AType) { }
+    private static readonly System.Collections.Generic.List<Type> CustomVariantTypes = new System.Collections.Generic.List<Type>();
+
+    /// <summary>Custom variant types are plain CLR values here: registering one names its type and gives its
+    /// variant type code, the first user code (0x10F) on, the same code again for a type already registered.</summary>
+    public static int RegisterCustomVariantType(Type AType)
+    {
+      lock (CustomVariantTypes)
+      {
+        int index = CustomVariantTypes.IndexOf(AType);
+        if (index < 0) { CustomVariantTypes.Add(AType); index = CustomVariantTypes.Count - 1; }
+        return 0x10F + index;
+      }
+    }
 
     // Conversions shared with VariantHelper.
 

@@ -15,7 +15,7 @@ namespace Elrevia.Vcl {
   ///   equal to 64 decimal digits.
   /// </summary>
   [StructLayout(LayoutKind.Sequential, Pack = 1)]
-  public struct TBcd
+  public partial struct TBcd
     : IComparable, IConvertible {
 
     /// <summary>

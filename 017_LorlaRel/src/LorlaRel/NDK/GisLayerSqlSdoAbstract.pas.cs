@@ -216,7 +216,7 @@ namespace LorlaRel.NDK
 		
 		protected internal abstract string getLastErrorMsg();
 		
-		protected internal override void Open()
+		public override void Open()
 		{
 			FUseRTree = false;
 			base.Open();
@@ -1061,7 +1061,7 @@ namespace LorlaRel.NDK
 				RuntimeHelpers.RunClassConstructor(typeof(TGIS_LayerSqlSdoAbstract).TypeHandle);
 			}
 			
-			public override object CreateDefault()
+			public override object CreateObject()
 			{
 				object result;
 				result = null;

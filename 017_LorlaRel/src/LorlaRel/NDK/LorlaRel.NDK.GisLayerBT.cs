@@ -249,7 +249,7 @@ namespace LorlaRel.NDK
 		/// <returns>
 		///   number of bytes filled
 		/// </returns>
-		protected internal override System.Int32 FillBufferLine( ref System.Byte[] _buffer ,
+		protected internal override System.Int32 ReadLineBytes( ref System.Byte[] _buffer ,
 		                                                         System.Int32 _offset ,
 		                                                         System.Int32 _linenr ,
 		                                                         System.Int32 _start ,

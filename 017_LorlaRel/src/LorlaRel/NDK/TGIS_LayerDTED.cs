@@ -298,7 +298,7 @@ namespace LorlaRel.NDK
       return scale;
     }
 
-    protected internal override int FillRgbLine(
+    protected internal override int ReadLineBytes(
       ref byte[] _buffer,
       [System.Runtime.InteropServices.In] int _offset,
       [System.Runtime.InteropServices.In] int _linenr,

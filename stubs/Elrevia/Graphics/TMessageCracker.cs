@@ -52,6 +52,7 @@ namespace Elrevia.Vcl
         protected internal void SetWParamBool(LongBool Value) { WParam = new IntPtr((int)Value != 0 ? 1 : 0); }
         protected internal ushort GetWParamLo() { return Lo(WParam); }
         protected internal void SetWParamLo(ushort Value) { WParam = Words(Value, Hi(WParam)); }
+        public ushort WParamLo { get { return GetWParamLo(); } set { SetWParamLo(value); } }
         protected internal ushort GetWParamHi() { return Hi(WParam); }
         protected internal void SetWParamHi(ushort Value) { WParam = Words(Lo(WParam), Value); }
         protected internal short GetWParamLoSmall() { return (short)Lo(WParam); }

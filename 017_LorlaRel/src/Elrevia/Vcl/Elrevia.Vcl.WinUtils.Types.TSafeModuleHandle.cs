@@ -20,7 +20,7 @@ namespace Elrevia.Vcl
     public TSafeModuleHandle([ THandle ] System.IntPtr AHandle)
     : base(true)
     {
-      handle = THandleHelper.op_Implicit(AHandle);
+      handle = (System.IntPtr)THandleHelper.op_Implicit(AHandle);
     }
 
     static TSafeModuleHandle()

@@ -13,7 +13,7 @@ namespace Elrevia.Vcl
     [ComVisibleAttribute(false)]
     [TClassHelperAttribute(typeof(Elrevia.Vcl.THandle))]
     [CLSCompliant(false)]
-    public class THandleHelper
+    public partial class THandleHelper
     {
         // Methods
         static THandleHelper()

@@ -192,7 +192,7 @@ namespace LorlaRel.NDK
                                 catch (System.Exception)
                                 {
                                 }
-                                efc(this, name);
+                                execFieldCommands(this, name);
                             }
                             else
                             {
@@ -207,15 +207,15 @@ namespace LorlaRel.NDK
                                             {
                                                 case TGIS_FieldType.gisFieldTypeString:
                                                     this.sqlExec(SysUtils.Format(getCmd(64), new object[]{ gtable, name, fld.NewWidth }));
-                                                    VponZx5Zu(this, name, fld.FieldType);
+                                                    updateFieldMetadata(this, name, fld.FieldType);
                                                     break;
                                                 case TGIS_FieldType.gisFieldTypeDate:
                                                     this.sqlExec(SysUtils.Format(getCmd(66), new object[]{ gtable, name }));
-                                                    VponZx5Zu(this, name, fld.FieldType);
+                                                    updateFieldMetadata(this, name, fld.FieldType);
                                                     break;
                                                 case TGIS_FieldType.gisFieldTypeBoolean:
                                                     this.sqlExec(SysUtils.Format(getCmd(67), new object[]{ gtable, name }));
-                                                    VponZx5Zu(this, name, fld.FieldType);
+                                                    updateFieldMetadata(this, name, fld.FieldType);
                                                     break;
                                                 case TGIS_FieldType.gisFieldTypeNumber:
                                                     if (fld.NewDecimal == 0)
@@ -228,17 +228,17 @@ namespace LorlaRel.NDK
                                                         {
                                                             this.sqlExec(SysUtils.Format(getCmd(69), new object[]{ gtable, name }));
                                                         }
-                                                        VponZx5Zu(this, name, TGIS_FieldType.gisFieldTypeNumber);
+                                                        updateFieldMetadata(this, name, TGIS_FieldType.gisFieldTypeNumber);
                                                     }
                                                     else
                                                     {
                                                         this.sqlExec(SysUtils.Format(getCmd(70), new object[]{ gtable, name }));
-                                                        VponZx5Zu(this, name, TGIS_FieldType.gisFieldTypeFloat);
+                                                        updateFieldMetadata(this, name, TGIS_FieldType.gisFieldTypeFloat);
                                                     }
                                                     break;
                                                 case TGIS_FieldType.gisFieldTypeFloat:
                                                     this.sqlExec(SysUtils.Format(getCmd(70), new object[]{ gtable, name }));
-                                                    VponZx5Zu(this, name, fld.FieldType);
+                                                    updateFieldMetadata(this, name, fld.FieldType);
                                                     break;
                                                 default:
                                                     throw new EGIS_Exception(GisResource.GIS_RS_ERR_WRONGFIELD, "", 0);

@@ -65,7 +65,9 @@ namespace LorlaRel.NDK
 
     public bool IsModified { get; set; }
 
-    public bool IsOpened { get; protected internal set; }
+    protected internal bool FIsOpened;
+
+    public bool IsOpened { get { return FIsOpened; } protected internal set { FIsOpened = value; } }
 
     public int Tag { get; set; }
 

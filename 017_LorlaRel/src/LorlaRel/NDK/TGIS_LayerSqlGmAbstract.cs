@@ -61,7 +61,7 @@ namespace LorlaRel.NDK
     /// <summary>
     /// Last options.
     /// </summary>
-    protected internal TGIS_LayerSqlGmAbstract.acv options;
+    protected internal TGIS_LayerSqlGmAbstract.SqlOptions options;
 
     /// <summary>
     /// Current sql dialect.

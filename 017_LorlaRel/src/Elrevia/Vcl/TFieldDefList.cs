@@ -11,7 +11,7 @@ namespace Elrevia.Vcl {
   ///   TFieldDefList is a TStringList-based list of flattened field definitions from a database.
   /// </summary>
   [Elrevia.Delphi.TUnitName("Elrevia.Vcl.Db")]
-  public class TFieldDefList : TFlatList {
+  public partial class TFieldDefList : TFlatList {
 
     [ComVisible(false), CLSCompliant(false)]
     public class mp : TFlatList.FlatListClass {

@@ -2,7 +2,7 @@ using Elrevia.Delphi;
 
 namespace Elrevia.Vcl {
     [Elrevia.Delphi.TUnitName("Elrevia.Vcl.Db")]
-    public class TFields : System.IDisposable {
+    public partial class TFields : System.IDisposable {
         internal TObjectList FList;
         internal TDataSet FDataSet;
         internal int FSparseFields;

@@ -1,0 +1,17 @@
+// Frames shared by DefineProperties and its stored-test helpers: TDataModule's (the ancestor
+// module being compared) and TObjectField's (the filer the properties are defined on).
+namespace U4Up4obLRrPlvRXNusi
+{
+	internal struct d0Q0NFbXsqj264ruAaZ
+	{
+		public Elrevia.Vcl.TDataModule i2ObgHMb2;
+	}
+}
+
+namespace bz
+{
+	internal struct EOrjOe7174t8fuptDw
+	{
+		public Elrevia.Vcl.TFiler i2ObgHMb2;
+	}
+}

@@ -1,0 +1,26 @@
+// Frames shared by a kernel method and its helpers: the BT layer's header line split into key and
+// value (ReadGridHeader/ReadHeaderLine), the legend grid wizard's count of step decimals
+// (CountStepDecimals), and the SQL parameters read from a path (TGIS_DbAbstract's storage test).
+namespace PhGYqrLIeS6tf1whVyv
+{
+	internal struct ParsedLine
+	{
+		public string[] Tokens;
+	}
+}
+
+namespace R0U9eoLyxVMA9P8Bc8J
+{
+	internal struct Eo4y7ULs2oKQRsiXXOv
+	{
+		public int dfu;
+	}
+}
+
+namespace utVkay6FVvOly14n3vR
+{
+	internal struct B7nC6q6Z6S2VX9b2RJo
+	{
+		public string fda;
+	}
+}

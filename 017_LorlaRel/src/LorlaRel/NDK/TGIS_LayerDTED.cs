@@ -311,13 +311,13 @@ namespace LorlaRel.NDK
       int pos;
         int col;
         int idx;
+      int result;
       try {
         int count;
         int first;
         int pixels;
         int row;
         double step;
-        int result;
         // Three bytes per pixel; first indexes the decimated line, not file columns.
         pixels = (int)(
           _bytes / 3

@@ -32,10 +32,12 @@ namespace Elrevia.Delphi
         public ITextDeviceFactory Factory;
         public global::System.IO.TextReader Reader;
         public global::System.IO.TextWriter Writer;
-        public bool Eof { get { return Reader == null || Reader.Peek() < 0; } }
-        public string ReadLn() { return Reader?.ReadLine(); }
-        /// <summary>Reads the rest of the current line.</summary>
-        public string ReadWideString() { return Reader?.ReadLine() ?? ""; }
+        private bool lineTaken;
+        public bool Eof() { return Reader == null || (!lineTaken && Reader.Peek() < 0); }
+        /// <summary>Moves to the next line, giving the rest of the current one (nothing once ReadWideString took it).</summary>
+        public string ReadLn() { if (lineTaken) { lineTaken = false; return ""; } return Reader?.ReadLine(); }
+        /// <summary>Reads the rest of the current line and stays on it; ReadLn moves on.</summary>
+        public string ReadWideString() { if (lineTaken || Reader == null) return ""; lineTaken = true; return Reader.ReadLine() ?? ""; }
         public Text WriteWideString(string s, int width) { Writer?.Write(width > 0 ? (s ?? "").PadLeft(width) : s); return this; }
         public Text WriteWideChar(char c, int width) { return WriteWideString(c.ToString(), width); }
         public Text WriteInteger(int i, int width) { return WriteWideString(i.ToString(global::System.Globalization.CultureInfo.InvariantCulture), width); }

@@ -103,11 +103,11 @@ namespace LorlaRel.NDK
         {
             // The point held by the existing wrapper is updated rather than a new wrapper being
             // stored, so the list element at _index stays the same object.
-            TGIS_Point pt = (((base[_index]) as Q7xuqbAkUVxswojZcZQ)).mhZ1V3lo0;
+            Q7xuqbAkUVxswojZcZQ holder = (base[_index]) as Q7xuqbAkUVxswojZcZQ;
             // Only X and Y are carried over from _val; nothing else on the stored point is
             // assigned here.
-            pt.X = _val.X;
-            pt.Y = _val.Y;
+            holder.mhZ1V3lo0.X = _val.X;
+            holder.mhZ1V3lo0.Y = _val.Y;
         }
 
         /// <summary>

@@ -8,6 +8,7 @@ namespace LorlaRel.NDK
   using Elrevia.Vcl;
   using Elrevia.Vcl.Units;
   using Math = System.Math;
+  using Graphics = System.Drawing.Graphics;
   using LorlaRel.NDK.Units;
   using System.Runtime.InteropServices;
 

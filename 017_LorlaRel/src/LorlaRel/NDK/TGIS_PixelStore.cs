@@ -117,7 +117,7 @@ public class TGIS_PixelStore
                 this.cellBitmap.Width  = this.CellWidth ;
                 this.cellBitmap.Height = this.CellHeight ;
                 this.cellBitmap.Canvas.Brush.Color =
-                  16777215
+                  (Elrevia.Vcl.TColor)16777215
                 ;
                 this.cellBitmap.Canvas.Brush.Style = Elrevia.Vcl.TBrushStyle.bsSolid;
                 this.cellBitmap.Canvas.FillRect(
@@ -222,7 +222,7 @@ public class TGIS_PixelStore
             this.cellBitmap.Width = this.CellWidth ;
             this.cellBitmap.Height = this.CellHeight ;
             this.cellBitmap.Canvas.Brush.Color =
-              16777215
+              (Elrevia.Vcl.TColor)16777215
             ;
             this.cellBitmap.Canvas.Brush.Style = Elrevia.Vcl.TBrushStyle.bsSolid;
             this.cellBitmap.Canvas.FillRect(

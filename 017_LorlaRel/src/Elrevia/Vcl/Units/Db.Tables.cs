@@ -34,6 +34,8 @@ namespace Elrevia.Vcl.Units
 			FieldTypeNames = new string[count];
 			foreach (TFieldType type in Enum.GetValues(typeof(TFieldType)))
 				FieldTypeNames[(int)type] = type.ToString().Substring(2);
+
+			DefaultFieldClasses = DefaultFieldClassTable();
 		}
 	}
 

@@ -1,0 +1,8 @@
+#pragma warning disable 1591
+namespace LorlaRel.NDK.Units
+{
+  /// <summary>The unit of the bitmap viewer; its callers run its class constructor, which has nothing to set up.</summary>
+  public sealed class GisViewerBmp
+  {
+  }
+}

@@ -801,6 +801,40 @@ namespace Elrevia.Vcl
     protected internal virtual void SetFieldData(TField Field, IntPtr Buffer) { }
     protected internal virtual void SetFieldData(TField Field, IntPtr Buffer, bool NativeFormat) { SetFieldData(Field, Buffer); }
 
+    /// <summary>A field's data as a byte array, read through the record-buffer form.</summary>
+    public virtual bool GetFieldData(TField Field, out object Buffer, bool NativeFormat)
+    {
+      Buffer = null;
+      int size = Field.DataSize;
+      IntPtr data = System.Runtime.InteropServices.Marshal.AllocHGlobal(Math.Max(size, 1));
+      try
+      {
+        bool result = GetFieldData(Field, data, NativeFormat);
+        if (result)
+        {
+          byte[] bytes = new byte[size];
+          System.Runtime.InteropServices.Marshal.Copy(data, bytes, 0, size);
+          Buffer = bytes;
+        }
+        return result;
+      }
+      finally { System.Runtime.InteropServices.Marshal.FreeHGlobal(data); }
+    }
+
+    /// <summary>A field's data given as a byte array (null clears it), written through the record-buffer form.</summary>
+    protected internal virtual void SetFieldData(TField Field, object Buffer, bool NativeFormat)
+    {
+      byte[] bytes = Buffer as byte[];
+      if (bytes == null) { SetFieldData(Field, IntPtr.Zero, NativeFormat); return; }
+      IntPtr data = System.Runtime.InteropServices.Marshal.AllocHGlobal(Math.Max(bytes.Length, 1));
+      try
+      {
+        System.Runtime.InteropServices.Marshal.Copy(bytes, 0, data, bytes.Length);
+        SetFieldData(Field, data, NativeFormat);
+      }
+      finally { System.Runtime.InteropServices.Marshal.FreeHGlobal(data); }
+    }
+
     protected internal virtual TDataSet CreateNestedDataSet(TDataSetField DataSetField)
     {
       TDataSet result = (TDataSet)((TDataSet.ly)NestedDataSetClass).CreateComponent(this);

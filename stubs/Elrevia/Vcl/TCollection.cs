@@ -270,6 +270,7 @@ namespace Elrevia.Vcl
 
     public TCollectionItem get_Items(int Index) { return this[Index]; }
 
+    protected internal TCollectionItem GetItem(int Index) { return this[Index]; }
     protected internal void SetItem(int Index, TCollectionItem Value) { this[Index] = Value; }
 
     public void set_Items(int Index, TCollectionItem Value) { this[Index] = Value; }

@@ -326,6 +326,8 @@ namespace Elrevia.Vcl
     public class od : TCustomMemoryStream.StreamClassRef
     {
       public static TMemoryStream.od bto;
+      /// <summary>The same class reference under the name TADOBlobStream's class reference reads.</summary>
+      public static TMemoryStream.od byj { get { return bto; } }
 
       public od()
       {

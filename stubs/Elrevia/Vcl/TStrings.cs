@@ -332,6 +332,15 @@ namespace Elrevia.Vcl
       Text = Encoding.Default.GetString(Buffer);
     }
 
+    /// <summary>The rest of the stream read as text in the given encoding.</summary>
+    public virtual void LoadFromStream(TStream Stream, Encoding AEncoding)
+    {
+      long Size = Stream.Size - Stream.Position;
+      byte[] Buffer = new byte[Size];
+      Stream.ReadBuffer(ref Buffer, (int)Size);
+      Text = (AEncoding ?? Encoding.Default).GetString(Buffer);
+    }
+
     public virtual void SaveToStream(TStream Stream)
     {
       byte[] Buffer = Encoding.Default.GetBytes(Text);

@@ -102,7 +102,7 @@ namespace Elrevia.Vcl
         SetSize(
           (long)GraphicsNative.Api.Uf1bAkTS7W(instance, ResourceHandle));
         System.Runtime.InteropServices.Marshal.Copy(
-          THandleHelper.op_Implicit(ResourceMemory), FMemory, 0, (int)btm);
+          (System.IntPtr)THandleHelper.op_Implicit(ResourceMemory), FMemory, 0, (int)btm);
       }
       finally
       {

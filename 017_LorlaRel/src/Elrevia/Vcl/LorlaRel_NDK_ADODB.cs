@@ -665,7 +665,7 @@ namespace Elrevia.Vcl
             : base(AOwner)
         {
             // Any change to FFields clears the cached size, so the next GetSize counts again.
-            FFields.OnChange = ResetCachedSize;
+            FFields.OnChange += ResetCachedSize;
             // The data type is fixed to ftADT here; CountFields relies on that type to find nested
             // ADT fields.
             SetDataType(TFieldType.ftADT);

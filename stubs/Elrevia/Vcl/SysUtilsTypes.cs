@@ -33,5 +33,12 @@ namespace Elrevia.Vcl.Units
   {
     /// <summary>The list that Languages() creates on first use.</summary>
     internal static TLanguages com;
+
+    /// <summary>S between two AQuote characters, each AQuote inside it doubled.</summary>
+    public static string QuotedStr(string S, char AQuote)
+    {
+      string Q = AQuote.ToString();
+      return Q + (S ?? string.Empty).Replace(Q, Q + Q) + Q;
+    }
   }
 }

@@ -4,6 +4,7 @@ using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using Elrevia.Delphi;
 using LorlaRel.NDK.Units;
+using TVariant = System.Object;
 
 namespace LorlaRel.NDK {
   [TUnitName("LorlaRel.NDK.GisUtils")]

@@ -57,8 +57,8 @@ namespace LorlaRel.NDK {
             for (int _local2 = 0; _local2 <= _local1; _local2++) {
                _result = ""
                   + _result
-                  + SysUtils.IntToHex(OleVariantHelper.op_Implicit(OleVariantHelper.get_Items(
-                  _local3, new int[] { _local2 })), 2);
+                  + SysUtils.IntToHex(OleVariantHelper.get_Items(
+                  _local3, new int[] { _local2 }), 2);
             }
 
             _local3 = OleVariantHelper.op_Implicit(Variants.Unassigned());

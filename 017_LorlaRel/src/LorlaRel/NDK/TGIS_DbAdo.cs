@@ -727,7 +727,7 @@ namespace LorlaRel.NDK
 				if ((adoCommand.Parameters[OleVariantHelper.op_Implicit(i)] != null) &&
 					(Elrevia.Delphi.Units.System.bdb(adoCommand.Parameters[OleVariantHelper.op_Implicit(i)].Name, _name) == 0))
 				{
-					adoCommand.Parameters[OleVariantHelper.op_Implicit(i)].Value = LorlaRel.NDK.Units.GisDefs.ConvertVar(_val);
+					adoCommand.Parameters[OleVariantHelper.op_Implicit(i)].Value = TOleVarData.FromObject(LorlaRel.NDK.Units.GisDefs.ConvertVar(_val));
 					found = true;
 					break;
 				}

@@ -1,6 +1,6 @@
 // Stand-in for the ADO type library (unit ADOInt), outside the kernel's runtime: the Field, Fields, Error and
 // Errors interfaces that the kernel's _Recordset and _Connection declarations name, with the members the
-// kernel calls, and the unit's NullVariantData. No COM class implements them here (see the README).
+// kernel calls, and the unit's NullVariantData and adStateClosed. No COM class implements them here (see the README).
 using System.Runtime.InteropServices;
 
 namespace Elrevia.Vcl
@@ -64,6 +64,9 @@ namespace Elrevia.Vcl.Units
 {
   public sealed class ADOInt
   {
+    /// <summary>ObjectStateEnum: the State of a closed connection or recordset.</summary>
+    public const int adStateClosed = 0;
+
     /// <summary>An OLE variant holding VT_NULL (1), written into empty field slots of a record buffer.</summary>
     public static readonly Elrevia.Vcl.TOleVarData NullVariantData = NewNull();
 

@@ -81,10 +81,10 @@ public class TGIS_PixelStore
   }
   internal void CloseDataSets(
   ) {
-    if (this.recordset.State != Elrevia.Vcl.ADODB.ObjectStateEnum.adStateClosed)
+    if (this.recordset.State != Elrevia.Vcl.Units.ADOInt.adStateClosed)
       this.recordset.Close() ;
 
-    if (this.connection.State != Elrevia.Vcl.ADODB.ObjectStateEnum.adStateClosed)
+    if (this.connection.State != Elrevia.Vcl.Units.ADOInt.adStateClosed)
       this.connection.Close() ;
   }
   internal void LoadCurrentCell(
@@ -486,7 +486,7 @@ public class TGIS_PixelStore
       );
     }
     finally {
-      if (this.recordset.State != Elrevia.Vcl.ADODB.ObjectStateEnum.adStateClosed )
+      if (this.recordset.State != Elrevia.Vcl.Units.ADOInt.adStateClosed )
         this.recordset.Close() ;
     }
   }

@@ -15,6 +15,8 @@ namespace LorlaRel.NDK
     public bool SkipDeleted = true;
     // Relates the scope's shape to the layer's shapes; its graph is prepared once per scope.
     internal TGIS_Topology Topology;
+    // The query parsed once per scope; null when there is none.
+    internal TGIS_SqlQuery QueryObj;
   }
 
   /// <summary>
@@ -233,11 +235,18 @@ namespace LorlaRel.NDK
 
     // ------------------------------------------------------------ cursor
 
-    /// <summary>True when the shape is in the scope: its extent meets the scope's and the relation holds.</summary>
+    /// <summary>True when the query (null: none) is true for the shape, its fields read through the layer's bindings.</summary>
+    protected internal bool matchesQuery(TGIS_SqlQuery _query, TGIS_Shape _shape)
+    {
+      return _query == null || true.Equals(_query.Evaluate(_shape, null, bindFieldInternal, getBindedFieldInternal));
+    }
+
+    /// <summary>True when the shape is in the scope: its extent meets the scope's, the query and the relation hold.</summary>
     protected internal bool isInScope(TGIS_Shape _shape)
     {
       if (_shape == null || _shape.IsEmpty && _shape.ShapeType != TGIS_ShapeType.gisShapeTypeNull) return false;
       if (!Units.GisDefs.GisIsCommonExtent(_shape.ProjectedExtent, currScope.Extent)) return false;
+      if (!matchesQuery(currScope.QueryObj, _shape)) return false;
       if (currScope.Shape != null && !string.IsNullOrEmpty(currScope.DE9IM) && currScope.Shape != _shape)
       {
         if (currScope.Topology == null)
@@ -254,9 +263,11 @@ namespace LorlaRel.NDK
     protected internal void moveFirstInternal(TGIS_Extent _extent, string _query, TGIS_Shape _shape, string _de9i, bool _skipDeleted)
     {
       if (currScope.Topology != null) currScope.Topology.Dispose();
+      if (currScope.QueryObj != null) currScope.QueryObj.Dispose();
       currScope = new TGIS_LayerVectorScope();
       currScope.Extent = _extent;
       currScope.Query = _query ?? "";
+      if (currScope.Query != "") { currScope.QueryObj = new TGIS_SqlQuery(); currScope.QueryObj.Prepare(currScope.Query); }
       currScope.Shape = _shape;
       currScope.DE9IM = _de9i ?? "";
       currScope.SkipDeleted = _skipDeleted;
@@ -328,8 +339,16 @@ namespace LorlaRel.NDK
     public override bool Draw()
     {
       if (Viewer == null) return false;
-      foreach (TGIS_Shape s in Items)
-        if (!s.IsDeleted && !s.IsHidden && Units.GisDefs.GisIsCommonExtent(s.ProjectedExtent, Viewer.VisibleExtent)) s.Draw();
+      // Each section draws the shapes its query selects, with its own params (the selected section's).
+      int selected = ParamsList.Selected;
+      for (int i = 0; i < ParamsList.Count; i++)
+      {
+        ParamsList.Selected = i;
+        TGIS_SqlQuery query = Params == null ? null : Params.QueryObj;
+        foreach (TGIS_Shape s in Items)
+          if (!s.IsDeleted && !s.IsHidden && Units.GisDefs.GisIsCommonExtent(s.ProjectedExtent, Viewer.VisibleExtent) && matchesQuery(query, s)) s.Draw();
+      }
+      ParamsList.Selected = selected;
       return true;
     }
 

@@ -82,7 +82,7 @@ namespace LorlaRel.NDK
     public bool IsTouched { get; protected internal set; }
     public bool IsSelected { get; set; }
 
-    public virtual bool IsEmpty { get { return FParts == null || GetNumPoints() == 0; } }
+    public virtual bool IsEmpty { get { return GetNumPoints() == 0; } }
 
     /// <summary>
     ///   The shape's own params once a setter has made them (LocalParams), else the layer's

@@ -32,10 +32,12 @@ namespace Elrevia.Delphi
         public ITextDeviceFactory Factory;
         public global::System.IO.TextReader Reader;
         public global::System.IO.TextWriter Writer;
-        public bool Eof { get { return Reader == null || Reader.Peek() < 0; } }
-        public string ReadLn() { return Reader?.ReadLine(); }
-        /// <summary>Reads the rest of the current line.</summary>
-        public string ReadWideString() { return Reader?.ReadLine() ?? ""; }
+        private bool lineTaken;
+        public bool Eof() { return Reader == null || (!lineTaken && Reader.Peek() < 0); }
+        /// <summary>Moves to the next line, giving the rest of the current one (nothing once ReadWideString took it).</summary>
+        public string ReadLn() { if (lineTaken) { lineTaken = false; return ""; } return Reader?.ReadLine(); }
+        /// <summary>Reads the rest of the current line and stays on it; ReadLn moves on.</summary>
+        public string ReadWideString() { if (lineTaken || Reader == null) return ""; lineTaken = true; return Reader.ReadLine() ?? ""; }
         public Text WriteWideString(string s, int width) { Writer?.Write(width > 0 ? (s ?? "").PadLeft(width) : s); return this; }
         public Text WriteWideChar(char c, int width) { return WriteWideString(c.ToString(), width); }
         public Text WriteInteger(int i, int width) { return WriteWideString(i.ToString(global::System.Globalization.CultureInfo.InvariantCulture), width); }
@@ -274,6 +276,8 @@ namespace Elrevia.Delphi.Units
         public static byte[] WideBytesOf(string s) { return s == null ? new byte[0] : Encoding.Unicode.GetBytes(s); }
         public static string WideStringOf(byte[] b) { return b == null ? "" : Encoding.Unicode.GetString(b); }
         public static byte[] bee(string s) { return StringToAnsiBytes(s); }
+        /// <summary>Bytes taken as an AnsiString's data (a copy).</summary>
+        public static byte[] bee(byte[] b) { return b == null ? new byte[0] : (byte[])b.Clone(); }
         /// <summary>An ANSI character array as a string: up to its first #0.</summary>
         public static string BytesToString(byte[] b) { return b == null ? "" : BytesToString(b, 0, b.Length); }
         public static string BytesToString(byte[] b, int start, int count)

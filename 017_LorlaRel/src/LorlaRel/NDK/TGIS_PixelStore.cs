@@ -81,10 +81,10 @@ public class TGIS_PixelStore
   }
   internal void CloseDataSets(
   ) {
-    if (this.recordset.State != Elrevia.Vcl.ADODB.ObjectStateEnum.adStateClosed)
+    if (this.recordset.State != Elrevia.Vcl.Units.ADOInt.adStateClosed)
       this.recordset.Close() ;
 
-    if (this.connection.State != Elrevia.Vcl.ADODB.ObjectStateEnum.adStateClosed)
+    if (this.connection.State != Elrevia.Vcl.Units.ADOInt.adStateClosed)
       this.connection.Close() ;
   }
   internal void LoadCurrentCell(
@@ -117,7 +117,7 @@ public class TGIS_PixelStore
                 this.cellBitmap.Width  = this.CellWidth ;
                 this.cellBitmap.Height = this.CellHeight ;
                 this.cellBitmap.Canvas.Brush.Color =
-                  16777215
+                  (Elrevia.Vcl.TColor)16777215
                 ;
                 this.cellBitmap.Canvas.Brush.Style = Elrevia.Vcl.TBrushStyle.bsSolid;
                 this.cellBitmap.Canvas.FillRect(
@@ -222,7 +222,7 @@ public class TGIS_PixelStore
             this.cellBitmap.Width = this.CellWidth ;
             this.cellBitmap.Height = this.CellHeight ;
             this.cellBitmap.Canvas.Brush.Color =
-              16777215
+              (Elrevia.Vcl.TColor)16777215
             ;
             this.cellBitmap.Canvas.Brush.Style = Elrevia.Vcl.TBrushStyle.bsSolid;
             this.cellBitmap.Canvas.FillRect(
@@ -486,7 +486,7 @@ public class TGIS_PixelStore
       );
     }
     finally {
-      if (this.recordset.State != Elrevia.Vcl.ADODB.ObjectStateEnum.adStateClosed )
+      if (this.recordset.State != Elrevia.Vcl.Units.ADOInt.adStateClosed )
         this.recordset.Close() ;
     }
   }

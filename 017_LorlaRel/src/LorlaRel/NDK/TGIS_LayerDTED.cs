@@ -298,7 +298,7 @@ namespace LorlaRel.NDK
       return scale;
     }
 
-    protected internal override int FillRgbLine(
+    protected internal override int ReadLineBytes(
       ref byte[] _buffer,
       [System.Runtime.InteropServices.In] int _offset,
       [System.Runtime.InteropServices.In] int _linenr,
@@ -311,13 +311,13 @@ namespace LorlaRel.NDK
       int pos;
         int col;
         int idx;
+      int result;
       try {
         int count;
         int first;
         int pixels;
         int row;
         double step;
-        int result;
         // Three bytes per pixel; first indexes the decimated line, not file columns.
         pixels = (int)(
           _bytes / 3

@@ -590,14 +590,14 @@ Partial Public Module modRotinasAcquaNetCAR
                 .Title.Caption = TxtIdioma(21)
             End With
             For K = 0 To QualPlanSheet.ColumnCount - 1
-                Dim line1 As New Styles.Line
+                Dim line1 As New Steema.TeeChart.Styles.Line
                 .Series.Add(line1)
                 With line1
                     .Marks.Visible = False
                     With .Pointer
                         .HorizSize = 3
                         .VertSize = 3
-                        .Style = Styles.PointerStyles.Circle
+                        .Style = Steema.TeeChart.Styles.PointerStyles.Circle
                         .Pen.Color = .Color
                         .Visible = True
                     End With
@@ -605,7 +605,7 @@ Partial Public Module modRotinasAcquaNetCAR
                         .Width = 1
                         .Color = .Color
                     End With
-                    .VertAxis = Styles.VerticalAxis.Left
+                    .VertAxis = Steema.TeeChart.Styles.VerticalAxis.Left
                     .Title = QualPlanSheet.ColumnHeader.Cells(0, K).Text
                     .ShowInLegend = True
                     For I = 0 To QualPlanSheet.RowCount - 1

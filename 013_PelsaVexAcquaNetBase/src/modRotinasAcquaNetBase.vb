@@ -447,11 +447,11 @@ Module modRotinasAcquaNetBase
         Dim Sp As LorlaRel.NDK.TGIS_Shape
         Dim qIndLayer As Integer
         Dim EncontrouPoint As Boolean
-        Dim strLayerSelect As Collections.ArrayList
-        Dim IdxInativos As Collections.ArrayList
+        Dim strLayerSelect As ArrayList
+        Dim IdxInativos As ArrayList
 
-        strLayerSelect = New Collections.ArrayList
-        IdxInativos = New Collections.ArrayList
+        strLayerSelect = New ArrayList
+        IdxInativos = New ArrayList
         EncontrouPoint = False
         AcqLocateSeletivo = Nothing
 

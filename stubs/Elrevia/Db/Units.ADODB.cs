@@ -44,6 +44,8 @@ namespace Elrevia.Vcl.Units
     public static readonly uint[] chk = {
       0, 200, 2, 3, 18, 11, 5, 6, 131, 133, 134, 135, 128, 204, 3, 205, 201, 205, 201, 205, 205, 205, 0, 129, 202,
       20, 0, 0, 0, 0, 205, 201, 12, 13, 9, 72, 135, 131, 130, 203, 135, 0 };
+    /// <summary>The same table under the name TParameters.Create_Parameter uses.</summary>
+    public static readonly uint[] ADODBType = chk;
     // TFieldType -> OLE variant type of the value held in a record buffer
     public static readonly ushort[] JXcpLMmYa = {
       0, 8, 2, 3, 18, 11, 5, 6, 6, 7, 7, 7, 0x2011, 0x2011, 3, 0x2011, 8, 0x2011, 8, 0x2011, 0x2011, 0x2011, 13, 8, 8,
@@ -242,6 +244,12 @@ namespace Elrevia.Vcl.Units
     public static object AoePB12VY(object Value)
     {
       return Value == null ? (object)DBNull.Value : Value;
+    }
+
+    /// <summary>A variant as the OLE variant an ADO parameter's Value takes (an empty variant goes as null).</summary>
+    public static TOleVarData Variant2OleVariant(VariantValue Value)
+    {
+      return TOleVarData.FromObject(AoePB12VY(Value.Value));
     }
 
     /// <summary>A value as read from an ADO parameter: null comes back as an empty variant.</summary>

@@ -1,6 +1,6 @@
 // Stand-in for the Delphi VCL runtime's ActiveX unit (Elrevia.Vcl): the OLE structured-storage
-// interfaces IStorage and IStream, written from their callers (Storage.StorageReader opens the
-// storages and streams of a DGN file, LayerDgnModels.LayerDgnHandle holds a storage,
+// interfaces IStorage, IStream and IEnumSTATSTG, written from their callers (Storage.StorageReader
+// opens the storages and streams of a DGN file and lists a storage's element names, LayerDgnModels.LayerDgnHandle holds a storage,
 // LorlaRel.NDK.TGIS_OleStream reads a stream). They are declared in the COM slot order and
 // answer HRESULTs as the callers test them. Under Mono there is no ole32, so nothing hands one out.
 using System;
@@ -39,12 +39,23 @@ namespace Elrevia.Vcl
     [PreserveSig] int MoveElementTo([MarshalAs(UnmanagedType.LPWStr)] string pwcsName, IStorage pstgDest, [MarshalAs(UnmanagedType.LPWStr)] string pwcsNewName, int grfFlags);
     [PreserveSig] int Commit(int grfCommitFlags);
     [PreserveSig] int Revert();
-    [PreserveSig] int EnumElements(int reserved1, IntPtr reserved2, int reserved3, [MarshalAs(UnmanagedType.IUnknown)] out object ppenum);
+    [PreserveSig] int EnumElements(int reserved1, IntPtr reserved2, int reserved3, out IEnumSTATSTG ppenum);
     [PreserveSig] int DestroyElement([MarshalAs(UnmanagedType.LPWStr)] string pwcsName);
     [PreserveSig] int RenameElement([MarshalAs(UnmanagedType.LPWStr)] string pwcsOldName, [MarshalAs(UnmanagedType.LPWStr)] string pwcsNewName);
     [PreserveSig] int SetElementTimes([MarshalAs(UnmanagedType.LPWStr)] string pwcsName, IntPtr pctime, IntPtr patime, IntPtr pmtime);
     [PreserveSig] int SetClass(ref Guid clsid);
     [PreserveSig] int SetStateBits(int grfStateBits, int grfMask);
     [PreserveSig] int Stat(out System.Runtime.InteropServices.ComTypes.STATSTG pstatstg, int grfStatFlag);
+  }
+
+  [ComImport]
+  [Guid("0000000D-0000-0000-C000-000000000046")]
+  [InterfaceType(ComInterfaceType.InterfaceIsIUnknown)]
+  public interface IEnumSTATSTG
+  {
+    [PreserveSig] int Next(int celt, [Out, MarshalAs(UnmanagedType.LPArray, SizeParamIndex = 0)] System.Runtime.InteropServices.ComTypes.STATSTG[] rgelt, out int pceltFetched);
+    [PreserveSig] int Skip(int celt);
+    [PreserveSig] int Reset();
+    [PreserveSig] int Clone(out IEnumSTATSTG ppenum);
   }
 }

@@ -11,7 +11,7 @@ namespace LorlaRel.NDK
     /// Declarations for ERDAS Imagine raster file (IMG).
     /// </summary>
     [Elrevia.Delphi.TUnitName("LorlaRel.NDK.GisLayerIMG")]
-    public class TGIS_LayerIMG : TGIS_LayerPixel
+    public partial class TGIS_LayerIMG : TGIS_LayerPixel
     {
         internal int BlockWidth ;
         internal int BlockHeight ;

@@ -699,20 +699,7 @@ namespace LorlaRel.NDK
       TGIS_Extent ext = VisibleExtent;
       System.Drawing.Printing.PrintPageEventHandler page = (s, e) =>
       {
-        object st = SaveDeviceState();
-        try
-        {
-          device = TGIS_Device.gisDeviceDC;
-          Rectangle r = e.MarginBounds;
-          PaintSize = Elrevia.Vcl.Units.Types.Point(r.Width, r.Height);
-          FPrnShiftPt = Elrevia.Vcl.Units.Types.Point(r.Left, r.Top);
-          VisibleExtent = ext;
-          PaintFull(new PaintEventArgs(e.Graphics, r));
-        }
-        finally
-        {
-          RestoreDeviceState(ref st);
-        }
+        printPage(e.Graphics, e.MarginBounds, ext);
         e.HasMorePages = false;
       };
       if (FOnBeforePrint != null)
@@ -722,6 +709,66 @@ namespace LorlaRel.NDK
       finally { _printer.PrintPage -= page; }
       if (FOnAfterPrint != null)
         FOnAfterPrint(this, new TGIS_PrintEventArgs(_printer));
+    }
+
+    /// <summary>
+    ///   Prints the visible extent on one page of a printer object, fitted to its print area: a
+    ///   preview printer's page is its metafile (drawn through the GDI, a blank stand-in off
+    ///   Windows), another printer prints its document.
+    /// </summary>
+    public void Print(TGIS_Printer _printer)
+    {
+      TGIS_PrinterPreview preview = _printer as TGIS_PrinterPreview;
+      if (preview == null)
+      {
+        Print(_printer.Printer);
+        return;
+      }
+      if (FOnBeforePrint != null)
+        FOnBeforePrint(this, new TGIS_PrintEventArgs(_printer.Printer));
+      preview.BeginDoc();
+      try
+      {
+        Elrevia.Vcl.TMetafileCanvas canvas = new Elrevia.Vcl.TMetafileCanvas(preview.Metafile, IntPtr.Zero);
+        try
+        {
+          if (Elrevia.Vcl.NativeHost.Windows)
+            using (Graphics g = Graphics.FromHdc(canvas.Handle))
+              printPage(g, preview.PrintArea, VisibleExtent);
+          else
+            using (Bitmap bmp = new Bitmap(1, 1))
+            using (Graphics g = Graphics.FromImage(bmp))
+              printPage(g, preview.PrintArea, VisibleExtent);
+        }
+        finally
+        {
+          canvas.Dispose();
+        }
+      }
+      finally
+      {
+        preview.EndDoc();
+      }
+      if (FOnAfterPrint != null)
+        FOnAfterPrint(this, new TGIS_PrintEventArgs(_printer.Printer));
+    }
+
+    // Draws the extent _ext into the rectangle _r of a page's graphics.
+    private void printPage(Graphics _g, Rectangle _r, TGIS_Extent _ext)
+    {
+      object st = SaveDeviceState();
+      try
+      {
+        device = TGIS_Device.gisDeviceDC;
+        PaintSize = Elrevia.Vcl.Units.Types.Point(_r.Width, _r.Height);
+        FPrnShiftPt = Elrevia.Vcl.Units.Types.Point(_r.Left, _r.Top);
+        VisibleExtent = _ext;
+        PaintFull(new PaintEventArgs(_g, _r));
+      }
+      finally
+      {
+        RestoreDeviceState(ref st);
+      }
     }
 
     public new virtual void Dispose()

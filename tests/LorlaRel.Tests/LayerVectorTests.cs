@@ -33,7 +33,7 @@ namespace LorlaRel.Tests
       return found;
     }
 
-    [Fact]
+    [Fact(Skip = Network.HiddenStrings)]
     public void ShapesComeBackByExtentAndWholeLayerExtent()
     {
       TGIS_LayerVector layer = network();
@@ -44,7 +44,7 @@ namespace LorlaRel.Tests
       Assert.Equal(90, layer.Extent.YMax);
     }
 
-    [Fact]
+    [Fact(Skip = Network.HiddenStrings)]
     public void SelectionRectangleWithContainsRelationLeavesOutTheCrossingLink()
     {
       // As the rectangle selection of AcqFuncoesGis: a polygon on its own layer, then
@@ -65,7 +65,7 @@ namespace LorlaRel.Tests
       Assert.Equal(new[] { 1, 2 }, numbers(layer, layer.FindFirst(rect.Extent, "", rect, "T*****FF*", true)));
     }
 
-    [Fact]
+    [Fact(Skip = Network.HiddenStrings)]
     public void QueryOnAFieldValueReturnsOnlyTheMarkedNodes()
     {
       // The query text is the one the program gives its layers' sections ("Marcado = 1").

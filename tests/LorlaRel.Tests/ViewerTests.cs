@@ -14,7 +14,7 @@ namespace LorlaRel.Tests
       Assert.InRange((_visible.YMin + _visible.YMax) / 2, _y - _tol, _y + _tol);
     }
 
-    [Fact]
+    [Fact(Skip = Network.HiddenStrings)]
     public void AddedLayerIsShownWholeThenZoomAndVisibleExtentMoveTheView()
     {
       using (Form form = new Form())

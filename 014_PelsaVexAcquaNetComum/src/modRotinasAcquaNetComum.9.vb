@@ -241,6 +241,31 @@ Partial Public Module modRotinasAcquaNetComum
 
   End Function
 
+  Public Sub AcqLeDoWorkBco(ByRef Tabela As String, ByVal NomeLay As String, ByRef GisViewer As TGIS_ViewerWnd)
+
+    AcqMontaIdioma()
+
+    Try
+      Dim LaySQL As New TGIS_LayerSqlAdo
+      With LaySQL
+        .SQLParameter("LAYER") = Tabela
+        .SQLParameter("DIALECT") = "MSJET"
+        .SQLParameter("ADO") = "Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=<db-password>"
+        .Name = NomeLay
+      End With
+      ' The layer is activated before it is added to the viewer, and the parameters are adjusted
+      ' only after it is in the viewer. If activation fails, nothing is added.
+      LaySQL.Active = True
+      GisViewer.Add(LaySQL)
+
+      AcqAjustaParametros(LaySQL)
+
+    Catch ex As Exception
+      MessageBox.Show(TxtIdioma(0) + " AcqLeDoWorkBco." + Environment.NewLine + ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+    End Try
+
+  End Sub
+
   Private Function AcqLeGeraisDoWorkBco() As AcqTkGerais
 
     Dim Gerais As New AcqTkGerais

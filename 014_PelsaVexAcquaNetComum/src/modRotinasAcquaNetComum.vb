@@ -524,6 +524,91 @@ Partial Public Module modRotinasAcquaNetComum
     End Function
 
     ''' <summary>
+    ''' Removes the AcquaNet layers from both viewers and writes the resulting map extent into the
+    ''' layer table.
+    ''' </summary>
+    Public Sub AcqAcertaDimLayersAcquaNet(ByRef GisViewer As TGIS_ViewerWnd, ByRef GisMiniViewer As TGIS_ViewerWnd, AcqIsol As Boolean)
+
+        'Importa os valores para o idioma selecionado
+        AcqMontaIdioma()
+
+        Try
+
+            'Conforme a verificação dos elementos, sai
+            If AcqTemElementoAcquaNet() Then Exit Sub
+
+            'Apaga os layers do Acquanet
+            For Ai As Int32 = 1 To 5
+                ' Each delete has its own Try, so a layer missing from one viewer does not stop
+                ' the others from being removed.
+                Try
+                    GisViewer.Delete(AcqNomeLayer(Ai))
+                Catch ex As Exception
+                End Try
+                Try
+                    GisMiniViewer.Delete(AcqNomeLayer(Ai))
+                Catch ex As Exception
+                End Try
+            Next
+
+            'Caso isolado recalcula a extensão
+            If AcqIsol Then
+                ' In the isolated case the extent is recomputed after the deletes, so it covers
+                ' only the layers that remain.
+                GisViewer.RecalcExtent()
+                GisViewer.FullExtent()
+            End If
+
+            'Caso existir algum objeto
+            If GisViewer.Items.Count > 0 Then
+
+                'Pega a extensão total da tela
+                Dim QualExtent As TGIS_Extent = GisViewer.Extent
+                Dim QualExtXMin As Double = QualExtent.XMin
+                Dim QualExtXMax As Double = QualExtent.XMax
+                Dim QualExtYMin As Double = QualExtent.YMin
+                Dim QualExtYMax As Double = QualExtent.YMax
+
+                'Abre o Banco
+                Dim QualOleConn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" + AcqDirInst + "AcqBcoTrab.mdb;Jet OLEDB:Database Password=<DB_PASSWORD>")
+                QualOleConn.Open()
+
+                'Abre a transação
+                Dim QualOleCommand As New OleDb.OleDbCommand()
+                QualOleCommand.Connection = QualOleConn
+                Dim RastreiaTrans As OleDb.OleDbTransaction
+                RastreiaTrans = QualOleConn.BeginTransaction(IsolationLevel.ReadCommitted)
+                QualOleCommand.Transaction = RastreiaTrans
+
+                'Atualiza somente as dimensões, pois os demais continuam valendo
+                QualOleCommand.CommandText = "UPDATE ttkGISLayerSQL SET XMIN = @XMin, XMAX = @XMax, YMIN = @YMin, YMAX = @YMax"
+                ' The coordinates are stored as text. ToString uses the current culture, so the
+                ' decimal separator follows the machine's regional settings.
+                QualOleCommand.Parameters.AddWithValue("@XMin", QualExtXMin.ToString)
+                QualOleCommand.Parameters.AddWithValue("@XMax", QualExtXMax.ToString)
+                QualOleCommand.Parameters.AddWithValue("@YMin", QualExtYMin.ToString)
+                QualOleCommand.Parameters.AddWithValue("@YMax", QualExtYMax.ToString)
+                QualOleCommand.ExecuteNonQuery()
+
+                'Fecha o BD
+                RastreiaTrans.Commit()
+                QualOleCommand.Dispose()
+                QualOleConn.Close()
+
+            End If
+
+        Catch ex As Exception
+
+            ' TxtIdioma is filled by AcqMontaIdioma at the top of this method. The error is shown
+            ' to the user and not rethrown.
+            MessageBox.Show(TxtIdioma(0) & " AcqAcertaDimLayersAcquaNet." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+        End Try
+
+
+    End Sub
+
+    ''' <summary>
     ''' The cell is editable only for one formula choice; any other choice forces a fixed value.
     ''' </summary>
     Public Sub AcqAcertaFormulaK2(QualPlanSheet As FarPoint.Win.Spread.SheetView, QualRow As Int32, QualCol As Int32, QualFormula As String)

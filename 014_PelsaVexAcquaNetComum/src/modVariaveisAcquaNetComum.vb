@@ -134,6 +134,8 @@ Module modVariaveisAcquaNetComum
     Public AcqDirInst As String
     Public AcqDirPrj As String
     Public AcqDirPrjSIG As String
+    Public AcqMiniShp As TGIS_Shape
+    Public AcqMiniShpo As TGIS_Shape
     Public AcqNomeBcoDemResum As String
     Public AcqNomeMeses As String
     Public AcqNomePrj As String

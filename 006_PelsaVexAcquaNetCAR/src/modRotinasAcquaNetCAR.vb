@@ -14,15 +14,17 @@ Imports Steema.TeeChart
 ''' that show them. TxtIdioma is filled by AcqMontaIdioma, which the public routines call before
 ''' using any message.
 ''' </summary>
-Partial Public Module modRotinasAcquaNetCAR
+Public Module modRotinasAcquaNetCAR
     Private TxtIdioma() As String   'Idioma das mensagens da UI
 
     ''' <summary>
     ''' Calcula as Curvas de Aversão a Risco (CAR) para o Sistema
-    ''' in the work database; AcqCalculaCAR (.Gis.vb) then compacts it and reloads the map.
     ''' </summary> 
+    ''' <param name="GisViewer">Visualizador de mapas principal</param> 
+    ''' <param name="GisMiniViewer">MiniVisualizador de mapas</param> 
+    ''' <param name="AcqIsol">Indica se o programa está ou não isolado (single)</param> 
     ''' <returns>True se OK, False se não</returns> 
-    Friend Function AcqCalculaCARBco() As Boolean
+    Public Function AcqCalculaCAR(ByRef GisViewer As TGIS_ViewerWnd, ByRef GisMiniViewer As TGIS_ViewerWnd, AcqIsol As Boolean) As Boolean
 
         ' Each withdrawal flow gets up to 100 attempts. Each attempt sets the starting storage
         ' as a percentage, runs NetFlowV5 and adjusts the percentage. Every Exit Function
@@ -544,16 +546,18 @@ Partial Public Module modRotinasAcquaNetCAR
             frmCalcCAR.lblCalculo.Text = TxtIdioma(13)
             frmCalcCAR.Refresh()
 
+            AcqCompactaBco(GisViewer, GisMiniViewer, AcqIsol)
+
             frmCalcCAR.Cursor = Cursors.Default
             frmCalcCAR.Close()
 
-            AcqCalculaCARBco = True
+            AcqCalculaCAR = True
 
         Catch ex As Exception
             frmCalcCAR.Cursor = Cursors.Default
             frmCalcCAR.Close()
             MessageBox.Show(TxtIdioma(7) & " AcqCalculaCAR." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            AcqCalculaCARBco = False
+            AcqCalculaCAR = False
         End Try
 
     End Function

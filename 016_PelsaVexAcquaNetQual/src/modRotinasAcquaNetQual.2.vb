@@ -8,9 +8,12 @@ Partial Public Module modRotinasAcquaNetQual
     ''' over all runs, then writes the results to the work database. Returns False in four
     ''' cases: no constituent is selected, a link lacks length, base, slope or velocity, the
     ''' imported network isn't saved, or any error occurs. Returns True after results are
-    ''' written; AcqCalculaQual (.Gis.vb) then compacts the database.
+    ''' written and the database compacted. GisViewer, GisMiniViewer and AcqIsol are only passed
+    ''' on to AcqCompactaBco.
     ''' </summary>
-    Friend Function AcqCalculaQualBco() As Boolean
+    Public Function AcqCalculaQual(ByRef GisViewer As LorlaRel.NDK.TGIS_ViewerWnd,
+                                   ByRef GisMiniViewer As LorlaRel.NDK.TGIS_ViewerWnd,
+                                   ByVal AcqIsol As Boolean) As Boolean
 
         Dim I As Integer
         Dim I1 As Integer
@@ -2172,6 +2175,9 @@ Partial Public Module modRotinasAcquaNetQual
 
             FrmProcesso.lblCalculo.Text = TxtIdioma(84)
             FrmProcesso.Refresh()
+
+            ' Called after both cn and myConn are closed.
+            AcqCompactaBco(GisViewer, GisMiniViewer, AcqIsol)
 
             FrmProcesso.Cursor = Cursors.Default
             FrmProcesso.Close()

@@ -70,34 +70,9 @@ namespace LorlaRel.NDK
     protected internal override void fg65HpjDTU()
     {
       base.fg65HpjDTU();
-      if (Viewer != null)
-        Viewer.BusyPrepare(this, SysUtils.Format(Units.GisResource.GIS_RS_BUSY_READ, new object[] { Name }));
-      try
-      {
-        try
-        {
-          Mv3gMRQ36 = true;
-          tlm51BaXV = 0;
-          parse();
-          Mv3gMRQ36 = false;
-          x8uAMHaFE = 0;
-          u7kpntcnx = "";
-          parse();
-        }
-        catch (Exception exc)
-        {
-          Elrevia.Delphi.Units.System.baf = exc;
-          throw new EGIS_Exception(Units.GisResource.GIS_RS_ERR_FILEBADFORMAT, Path, 0);
-        }
-        FFileInfo = u7kpntcnx;
-        if (System.IO.File.Exists(Path))
-          FAge = (DateTime)Units.GisDefs.GisFileAge(Path);
-      }
-      finally
-      {
-        if (Viewer != null)
-          Viewer.BusyRelease(this);
-      }
+      readInTwoPasses(
+        () => { Mv3gMRQ36 = true; tlm51BaXV = 0; parse(); },
+        () => { Mv3gMRQ36 = false; x8uAMHaFE = 0; u7kpntcnx = ""; parse(); FFileInfo = u7kpntcnx; });
     }
 
     private void parse()

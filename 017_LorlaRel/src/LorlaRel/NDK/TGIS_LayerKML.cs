@@ -47,32 +47,9 @@ namespace LorlaRel.NDK
     protected internal override void fg65HpjDTU()
     {
       base.fg65HpjDTU();
-      if (Viewer != null)
-        Viewer.BusyPrepare(this, SysUtils.Format(Units.GisResource.GIS_RS_BUSY_READ, new object[] { Name }));
-      try
-      {
-        try
-        {
-          Aborted = true;
-          ProgressEnd = 0;
-          parse();
-          Aborted = false;
-          ElementCount = 0;
-          parse();
-        }
-        catch (Exception exc)
-        {
-          Elrevia.Delphi.Units.System.baf = exc;
-          throw new EGIS_Exception(Units.GisResource.GIS_RS_ERR_FILEBADFORMAT, Path, 0);
-        }
-        if (System.IO.File.Exists(Path))
-          FAge = (DateTime)Units.GisDefs.GisFileAge(Path);
-      }
-      finally
-      {
-        if (Viewer != null)
-          Viewer.BusyRelease(this);
-      }
+      readInTwoPasses(
+        () => { Aborted = true; ProgressEnd = 0; parse(); },
+        () => { Aborted = false; ElementCount = 0; parse(); });
     }
 
     private void parse()

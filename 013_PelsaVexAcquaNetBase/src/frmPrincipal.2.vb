@@ -753,17 +753,26 @@ Partial Public Class frmPrincipal
     End Sub
 
     '
+    'AvisaLayerAcquaNet - os layers do AcquaNet (AcqNomeLayer 1 a 5) não são retirados: avisa e devolve True
+    '
+    Private Function AvisaLayerAcquaNet(ByVal NomeLayer As String) As Boolean
+
+        For Ind As Integer = 1 To 5
+            If NomeLayer = AcqNomeLayer(Ind) Then
+                MessageBox.Show(TxtIdioma(3), "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Return True
+            End If
+        Next
+        Return False
+
+    End Function
+
+    '
     'RetiraLayerDoBanco - retira um layer do banco de dados geográfico (AcqBcoGis.mdb)
     '
     Private Sub RetiraLayerDoBanco(ByVal NomeLayer As String, ByVal Pergunta As Boolean)
 
-        ' The AcquaNet layers (AcqNomeLayer 1 to 5) are never removed.
-        For Ind As Integer = 1 To 5
-            If NomeLayer = AcqNomeLayer(Ind) Then
-                MessageBox.Show(TxtIdioma(3), "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Exit Sub
-            End If
-        Next
+        If AvisaLayerAcquaNet(NomeLayer) Then Exit Sub
 
         If Pergunta AndAlso MessageBox.Show(TxtIdioma(5), "PelsaVex-AcquaNet", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then Exit Sub
 
@@ -1204,13 +1213,7 @@ Partial Public Class frmPrincipal
 
         Dim NomeLayer As String = ttkclLeg.GIS_Layer.Name
 
-        ' The AcquaNet layers (AcqNomeLayer 1 to 5) stay on the map.
-        For Ind As Integer = 1 To 5
-            If NomeLayer = AcqNomeLayer(Ind) Then
-                MessageBox.Show(TxtIdioma(3), "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Exit Sub
-            End If
-        Next
+        If AvisaLayerAcquaNet(NomeLayer) Then Exit Sub
 
         ' A layer that is not in AcqBcoGis.mdb is lost once it leaves the map: the user confirms,
         ' and may keep it in the database first.

@@ -1,14 +1,16 @@
 // Stand-in for the kernel's missing hidden-string decoders, written from their callers in 017_LorlaRel.
 // The kernel hides some of its strings and decodes them at run time through these members. Their code is not
-// in the sources and no decoder is written here: each member throws NotSupportedException, so whatever
-// needs such a string stops there (named in the README). TextHelpers.DecodeBase64Unicode is the kernel's own.
+// in the sources and no decoder is written here: each member that is given the hidden text returns it unchanged,
+// so the kernel runs on with the text as it stands and whatever needs the real text fails where it is used
+// (named in the README). Members given no text (GisLayerSqlSdeString) and the licence key's TextCodec.Decode
+// throw NotSupportedException. TextHelpers.DecodeBase64Unicode is the kernel's own.
 using System;
 
 namespace Elrevia.Delphi
 {
     public static class cs
     {
-        public static string akt(string encoded) { throw Missing("cs.akt"); }
+        public static string akt(string encoded) { return encoded; }
 
         internal static NotSupportedException Missing(string member)
         {
@@ -33,7 +35,7 @@ namespace LorlaRel.NDK.Units
     /// <summary>The hidden strings of the Gm layer, read through the alias 'cs' in LorlaRel.NDK.GisLayerSqlGm.2.cs.</summary>
     public sealed partial class GisLayerSqlGm
     {
-        public static string akt(string encoded) { throw Elrevia.Delphi.cs.Missing("GisLayerSqlGm.akt"); }
+        public static string akt(string encoded) { return encoded; }
     }
 }
 
@@ -41,7 +43,7 @@ namespace LorlaRel.NDK
 {
     public static class EncodedTextReader
     {
-        public static string DecodeBase64Unicode(string encoded) { throw Elrevia.Delphi.cs.Missing("EncodedTextReader.DecodeBase64Unicode"); }
+        public static string DecodeBase64Unicode(string encoded) { return encoded; }
     }
 }
 
@@ -57,6 +59,6 @@ namespace Elrevia.Vcl.Units
 {
     public static class StringDecoder
     {
-        public static string Decode(string encoded) { throw Elrevia.Delphi.cs.Missing("StringDecoder.Decode"); }
+        public static string Decode(string encoded) { return encoded; }
     }
 }

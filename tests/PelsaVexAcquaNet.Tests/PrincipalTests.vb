@@ -10,12 +10,15 @@ Imports Xunit
 ''' <summary>
 ''' 013's main window started as the program starts it (the default instance and its Load), in a
 ''' folder of its own holding the program's files, with a small layer of two 1 km squares on the
-''' map. Closing it would end the process (FormClosing ends with End), so it is only hidden.
+''' map. Closing it would end the process (FormClosing ends with End), so it is only hidden. One
+''' window serves every test class of the collection "Principal".
 ''' </summary>
 Public Class JanelaPrincipal
     Implements IDisposable
 
     Public ReadOnly Janela As frmPrincipal
+    ''' <summary>The message boxes its Load showed (the network layers can't open here).</summary>
+    Public ReadOnly MensagensDoInicio As List(Of String)
 
     Public Sub New()
         Dim pasta = Path.Combine(Path.GetTempPath(), "AcqPrincipal" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
@@ -28,8 +31,10 @@ Public Class JanelaPrincipal
         AcqDirInst = pasta : AcqDirPrj = pasta : AcqDirBcoDemResum = pasta
 
         Janela = Global.PelsaVex.AcquaNetBase.My.MyProject.Forms.frmPrincipal
-        Janela.Show()
-        Application.DoEvents()
+        MensagensDoInicio = Responde(Sub()
+                                         Janela.Show()
+                                         Application.DoEvents()
+                                     End Sub)
 
         Dim quadras As New TGIS_LayerVector
         quadras.Name = "Quadras"
@@ -78,14 +83,14 @@ Public Class JanelaPrincipal
 
 End Class
 
-''' <summary>The GIS tools of the main window (frmPrincipal) on its map.</summary>
-Public Class PrincipalTests
-    Implements IClassFixture(Of JanelaPrincipal)
+<CollectionDefinition("Principal")>
+Public Class ColecaoPrincipal
+    Implements ICollectionFixture(Of JanelaPrincipal)
+End Class
 
-    ' Skipped here: creating frmPrincipal reaches the GIS kernel's TGIS_ProjectionUTM, whose units
-    ' stop in Elrevia.Vcl.Units.IniFiles' type initializer at the missing hidden-string decoder
-    ' cs.akt (README, "The GIS kernel").
-    Friend Const TextosOcultos As String = "frmPrincipal stops at the kernel's missing hidden-string decoder cs.akt (README)"
+''' <summary>The GIS tools of the main window (frmPrincipal) on its map.</summary>
+<Collection("Principal")>
+Public Class PrincipalTests
 
     Private ReadOnly P As JanelaPrincipal
     Private ReadOnly Mapa As TGIS_ViewerWnd
@@ -95,7 +100,7 @@ Public Class PrincipalTests
         Mapa = principal.Janela.ttkvwGis
     End Sub
 
-    <Fact(Skip:=PrincipalTests.TextosOcultos)>
+    <Fact>
     Public Sub ZoomMaisMenosEAjustarAJanelaMudamAAreaVisivel()
         P.Item("Ajustar à Janela").PerformClick()
         Dim cheia = Mapa.VisibleExtent
@@ -112,7 +117,7 @@ Public Class PrincipalTests
         Assert.Equal(cheia.XMax - cheia.XMin, longe.XMax - longe.XMin, 3)
     End Sub
 
-    <Fact(Skip:=PrincipalTests.TextosOcultos)>
+    <Fact>
     Public Sub DistanciaEntreDoisPontosClicados()
         P.Item("Ajustar à Janela").PerformClick()
         P.Item("mnuDistancia").PerformClick()
@@ -130,7 +135,7 @@ Public Class PrincipalTests
         Assert.Equal(AcqFlag.Padrao, AcqFlagDesenha)
     End Sub
 
-    <Fact(Skip:=PrincipalTests.TextosOcultos)>
+    <Fact>
     Public Sub AreaLimiteDesenhadaGravadaELidaDeVoltaEOMesmoPoligono()
         P.Item("Ajustar à Janela").PerformClick()
         Dim cliques = {New Point(50, 50), New Point(250, 50), New Point(250, 200), New Point(50, 200)}
@@ -159,13 +164,13 @@ Public Class PrincipalTests
         Assert.Null(Mapa.Get("Area_Limite"))
     End Sub
 
-    <Fact(Skip:=PrincipalTests.TextosOcultos)>
+    <Fact>
     Public Sub LerAreaLimiteSemNenhumaEscolhidaAvisa()
         Dim mensagens = Responde(Sub() P.Item("mnuAreaLimLe").PerformClick(), outro:=Sub(f) f.DialogResult = DialogResult.OK)
         Assert.Single(mensagens)
     End Sub
 
-    <Fact(Skip:=PrincipalTests.TextosOcultos)>
+    <Fact>
     Public Sub LayerRetiradoPelaLegendaSaiDoMapa()
         Dim lotes As New TGIS_LayerVector
         lotes.Name = "Lotes"

@@ -6,18 +6,21 @@ namespace LorlaRel.Tests
 {
   public class LayerVectorTests
   {
+    // Map coordinates (UTM metres) as the program's networks have them: the square and points below are offsets from (X0, Y0).
+    private const double X0 = 300000, Y0 = 7000000;
+
     // Two nodes inside the 0..50 square, one far outside, and a link that leaves the square.
     private static TGIS_LayerVector network()
     {
       TGIS_LayerVector layer = Network.Nodes("AcqPto01");
-      Network.AddNode(layer, 10, 10, 1, 1);
-      Network.AddNode(layer, 20, 20, 2, 0);
-      Network.AddNode(layer, 90, 90, 3, 1);
+      Network.AddNode(layer, X0 + 10, Y0 + 10, 1, 1);
+      Network.AddNode(layer, X0 + 20, Y0 + 20, 2, 0);
+      Network.AddNode(layer, X0 + 90, Y0 + 90, 3, 1);
       TGIS_Shape link = layer.CreateShape(TGIS_ShapeType.Arc);
       link.Lock(TGIS_Lock.Extent);
       link.AddPart();
-      link.AddPoint(TGIS_Utils.GisPoint(30, 30));
-      link.AddPoint(TGIS_Utils.GisPoint(80, 30));
+      link.AddPoint(TGIS_Utils.GisPoint(X0 + 30, Y0 + 30));
+      link.AddPoint(TGIS_Utils.GisPoint(X0 + 80, Y0 + 30));
       link.SetField("NumPonto", 4);
       link.Unlock();
       layer.SaveAll(); // as AcqTracaRede does after each edit
@@ -33,18 +36,18 @@ namespace LorlaRel.Tests
       return found;
     }
 
-    [Fact(Skip = Network.HiddenStrings)]
+    [Fact]
     public void ShapesComeBackByExtentAndWholeLayerExtent()
     {
       TGIS_LayerVector layer = network();
 
-      Assert.Equal(new[] { 1, 2, 4 }, numbers(layer, layer.FindFirst(TGIS_Utils.GisExtent(0, 0, 50, 50))));
+      Assert.Equal(new[] { 1, 2, 4 }, numbers(layer, layer.FindFirst(TGIS_Utils.GisExtent(X0, Y0, X0 + 50, Y0 + 50))));
       Assert.Equal(new[] { 1, 2, 3, 4 }, numbers(layer, layer.FindFirst(layer.Extent)));
-      Assert.Equal(10, layer.Extent.XMin);
-      Assert.Equal(90, layer.Extent.YMax);
+      Assert.Equal(X0 + 10, layer.Extent.XMin);
+      Assert.Equal(Y0 + 90, layer.Extent.YMax);
     }
 
-    [Fact(Skip = Network.HiddenStrings)]
+    [Fact]
     public void SelectionRectangleWithContainsRelationLeavesOutTheCrossingLink()
     {
       // As the rectangle selection of AcqFuncoesGis: a polygon on its own layer, then
@@ -56,16 +59,16 @@ namespace LorlaRel.Tests
       TGIS_ShapePolygon rect = (TGIS_ShapePolygon)layRet.CreateShape(TGIS_ShapeType.Polygon);
       rect.Lock(TGIS_Lock.Extent);
       rect.AddPart();
-      rect.AddPoint(TGIS_Utils.GisPoint(0, 0));
-      rect.AddPoint(TGIS_Utils.GisPoint(50, 0));
-      rect.AddPoint(TGIS_Utils.GisPoint(50, 50));
-      rect.AddPoint(TGIS_Utils.GisPoint(0, 50));
+      rect.AddPoint(TGIS_Utils.GisPoint(X0 + 0, Y0 + 0));
+      rect.AddPoint(TGIS_Utils.GisPoint(X0 + 50, Y0 + 0));
+      rect.AddPoint(TGIS_Utils.GisPoint(X0 + 50, Y0 + 50));
+      rect.AddPoint(TGIS_Utils.GisPoint(X0 + 0, Y0 + 50));
       rect.Unlock();
 
       Assert.Equal(new[] { 1, 2 }, numbers(layer, layer.FindFirst(rect.Extent, "", rect, "T*****FF*", true)));
     }
 
-    [Fact(Skip = Network.HiddenStrings)]
+    [Fact]
     public void QueryOnAFieldValueReturnsOnlyTheMarkedNodes()
     {
       // The query text is the one the program gives its layers' sections ("Marcado = 1").

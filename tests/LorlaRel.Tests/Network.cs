@@ -8,14 +8,6 @@ namespace LorlaRel.Tests
   /// </summary>
   internal static class Network
   {
-    /// <summary>
-    ///   Why these tests are skipped here: the kernel's units read strings hidden behind a decoder
-    ///   that is not in these sources (cs.akt throws NotSupportedException by design), first in the
-    ///   type initializer of Elrevia.Vcl.Units.IniFiles, which every layer, shape, viewer and
-    ///   projection reaches through GisIni. See README, "The GIS kernel".
-    /// </summary>
-    internal const string HiddenStrings = "stops in Elrevia.Vcl.Units.IniFiles' type initializer at the missing hidden-string decoder cs.akt (README)";
-
     internal static TGIS_LayerVector Nodes(string _name)
     {
       TGIS_LayerVector layer = new TGIS_LayerVector();

@@ -28,7 +28,7 @@ namespace LorlaRel.Tests
       return c;
     }
 
-    [Fact(Skip = Network.HiddenStrings)]
+    [Fact]
     public void Zone23ProjectsTheCentralMeridianAndAnOffMeridianPoint()
     {
       TGIS_ProjectionUTM prj = utmSetup(23);

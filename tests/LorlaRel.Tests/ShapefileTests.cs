@@ -15,7 +15,7 @@ namespace LorlaRel.Tests
 
     public void Dispose() { Directory.Delete(dir, true); }
 
-    [Fact(Skip = Network.HiddenStrings)]
+    [Fact]
     public void ExportWritesTheGeometryFileAndStopsAtTheDbfHiddenString()
     {
       TGIS_LayerVector source = Network.Nodes("AcqPto01");
@@ -50,7 +50,7 @@ namespace LorlaRel.Tests
       Assert.Throws<NotSupportedException>(() => back.Open());
     }
 
-    [Fact(Skip = Network.HiddenStrings)]
+    [Fact]
     public void AddingALayerWhoseFileIsMissingFailsAndLeavesTheViewerEmpty()
     {
       using (TGIS_ViewerWnd viewer = new TGIS_ViewerWnd())

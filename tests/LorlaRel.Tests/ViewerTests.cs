@@ -14,7 +14,7 @@ namespace LorlaRel.Tests
       Assert.InRange((_visible.YMin + _visible.YMax) / 2, _y - _tol, _y + _tol);
     }
 
-    [Fact(Skip = Network.HiddenStrings)]
+    [Fact]
     public void AddedLayerIsShownWholeThenZoomAndVisibleExtentMoveTheView()
     {
       using (Form form = new Form())

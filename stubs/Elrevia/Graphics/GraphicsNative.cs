@@ -28,6 +28,31 @@ namespace Elrevia.Vcl
             return new TSize(string.IsNullOrEmpty(text) ? 0 : s.Width, s.Height);
         }
 
+        /// <summary>The DIB sections the stand-in makes, by handle: each keeps its pixels in a pinned array of its own until DeleteObject.</summary>
+        private static readonly Dictionary<long, KeyValuePair<tagDIBSECTION, System.Runtime.InteropServices.GCHandle>> dibs = new Dictionary<long, KeyValuePair<tagDIBSECTION, System.Runtime.InteropServices.GCHandle>>();
+
+        /// <summary>A new DIB section of DIB's size and depth, its pixels zero (black, as CreateDIBSection gives them); DIB gets its scan-line size and pixel address.</summary>
+        internal static IntPtr NewDib(ref tagDIBSECTION DIB)
+        {
+            DIB.dsBm.bmWidthBytes = Units.Graphics.BytesPerScanline(DIB.dsBm.bmWidth, DIB.dsBm.bmBitsPixel * Math.Max((int)DIB.dsBm.bmPlanes, 1), 32);
+            System.Runtime.InteropServices.GCHandle pixels = System.Runtime.InteropServices.GCHandle.Alloc(new byte[Math.Max(DIB.dsBm.bmWidthBytes * Math.Abs(DIB.dsBm.bmHeight), 1)], System.Runtime.InteropServices.GCHandleType.Pinned);
+            DIB.dsBm.bmBits = pixels.AddrOfPinnedObject();
+            IntPtr h = NewHandle();
+            lock (dibs) dibs[h.ToInt64()] = new KeyValuePair<tagDIBSECTION, System.Runtime.InteropServices.GCHandle>(DIB, pixels);
+            return h;
+        }
+        internal static bool GetDib(IntPtr h, out tagDIBSECTION DIB)
+        {
+            KeyValuePair<tagDIBSECTION, System.Runtime.InteropServices.GCHandle> d;
+            lock (dibs) { bool found = dibs.TryGetValue(h.ToInt64(), out d); DIB = d.Key; return found; }
+        }
+        internal static void DeleteDib(IntPtr h)
+        {
+            KeyValuePair<tagDIBSECTION, System.Runtime.InteropServices.GCHandle> d;
+            lock (dibs) { if (!dibs.TryGetValue(h.ToInt64(), out d)) return; dibs.Remove(h.ToInt64()); }
+            d.Value.Free();
+        }
+
         internal static System.Windows.Forms.Control Control(IntPtr hWnd)
         {
             return hWnd == IntPtr.Zero ? null : System.Windows.Forms.Control.FromHandle(hWnd);
@@ -46,7 +71,7 @@ namespace Elrevia.Vcl
             internal static IntPtr CreateCompatibleDC(IntPtr dc) => W ? Native.CreateCompatibleDC(dc) : NativeHost.NewHandle();
             internal static LongBool DeleteDC(IntPtr dc) => W ? Native.DeleteDC(dc) : true;
             internal static IntPtr SelectObject(IntPtr dc, IntPtr h) => W ? Native.SelectObject(dc, h) : h;
-            internal static LongBool DeleteObject(IntPtr h) => W ? Native.DeleteObject(h) : true;
+            internal static LongBool DeleteObject(IntPtr h) { if (W) return Native.DeleteObject(h); NativeHost.DeleteDib(h); return true; }
             internal static LongBool xF2nCrSGtF(IntPtr h) => DeleteObject(h);
             internal static LongBool UnrealizeObject(IntPtr h) => W ? Native.UnrealizeObject(h) : true;
             internal static IntPtr CreateFontIndirect(ref tagLOGFONT lf) => W ? Native.CreateFontIndirect(ref lf) : NativeHost.NewHandle();
@@ -58,7 +83,7 @@ namespace Elrevia.Vcl
             internal static IntPtr x1aPHWARLw(IntPtr dc, IntPtr p, LongBool background) => SelectPalette(dc, p, background);
             internal static uint RealizePalette(IntPtr dc) => W ? Native.RealizePalette(dc) : 0u;
             internal static uint aoy(IntPtr dc) => RealizePalette(dc);
-            internal static int GetObject_(IntPtr h, int size, out tagDIBSECTION v) { v = default(tagDIBSECTION); return W ? Native.GetObject(h, size, out v) : 0; }
+            internal static int GetObject_(IntPtr h, int size, out tagDIBSECTION v) { v = default(tagDIBSECTION); return W ? Native.GetObject(h, size, out v) : NativeHost.GetDib(h, out v) ? size : 0; }
             internal static int GetObject_(IntPtr h, int size, out tagLOGFONT v) { v = default(tagLOGFONT); return W ? Native.GetObject(h, size, out v) : 0; }
             internal static int GetObject_(IntPtr h, int size, out tagLOGPEN v) { v = default(tagLOGPEN); return W ? Native.GetObject(h, size, out v) : 0; }
             internal static int GetObject_(IntPtr h, int size, out tagLOGBRUSH v) { v = default(tagLOGBRUSH); return W ? Native.GetObject(h, size, out v) : 0; }

@@ -174,7 +174,7 @@ namespace Elrevia.Vcl.Units
             Api.DeleteDC(dc);
         }
 
-        /// <summary>A copy of a bitmap in the format NewImage describes, drawn through GDI (a blank copy off Windows).</summary>
+        /// <summary>A copy of a bitmap in the format NewImage describes, drawn through GDI (off Windows a blank one; a DIB section keeps its pixels in memory of its own).</summary>
         public static IntPtr CopyBitmap(IntPtr Handle, IntPtr Palette, IntPtr NewPalette, ref tagDIBSECTION DIB, TCanvas Canvas)
         {
             if (Handle == IntPtr.Zero && DIB.dsBm.bmWidth == 0) return IntPtr.Zero;
@@ -182,7 +182,7 @@ namespace Elrevia.Vcl.Units
             IntPtr screen = Api.GetDC(IntPtr.Zero);
             IntPtr result = NativeHost.Windows
                 ? (DIB.dsBmih.biSize == 0 || !NativeHost.Windows ? Interop.NativeMethods.CreateCompatibleBitmap(screen, width, height) : CreateDIB(screen, ref DIB))
-                : NativeHost.NewHandle();
+                : DIB.dsBmih.biSize != 0 ? NativeHost.NewDib(ref DIB) : NativeHost.NewHandle();
             if (result == IntPtr.Zero) { Api.ReleaseDC(IntPtr.Zero, screen); GDIError(); }
             IntPtr dst = Api.CreateCompatibleDC(screen), oldDst = Api.SelectObject(dst, result);
             if (Canvas != null) Api.StretchBlt(dst, 0, 0, width, height, Canvas.Handle, 0, 0, width, height, 0x00CC0020);
@@ -204,7 +204,9 @@ namespace Elrevia.Vcl.Units
             info.bmiHeader = DIB.dsBmih;
             info.bmiHeader.biSize = (uint)Marshal.SizeOf(typeof(tagBITMAPINFOHEADER));
             IntPtr bits;
-            return Interop.NativeMethods.CreateDIBSection(dc, ref info, 0, out bits, IntPtr.Zero, 0);
+            IntPtr result = Interop.NativeMethods.CreateDIBSection(dc, ref info, 0, out bits, IntPtr.Zero, 0);
+            DIB.dsBm.bmBits = bits;
+            return result;
         }
 
         /// <summary>A monochrome mask: white where the bitmap has TransparentColor, black elsewhere.</summary>

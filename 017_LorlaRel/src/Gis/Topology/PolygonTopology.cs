@@ -121,6 +121,10 @@ namespace Gis.Topology
 			for (int i = 0; i < partCount; i++)
 			{
 				int partSize = _shape.GetPartSize(i);
+				// A part whose last point is not its first (as the program draws its rectangles)
+				// counts as if that closing point were stored.
+				bool open = partSize > 0 && !global::LorlaRel.NDK.Units.GisDefs.GisIsSamePoint(_shape.GetPoint(i, 0), _shape.GetPoint(i, partSize - 1));
+				if (open) partSize++;
 				// A closed part needs three distinct vertices plus the repeated closing point.
 				if (partSize > 3)
 				{
@@ -194,7 +198,7 @@ namespace Gis.Topology
 							work.End = work.Start;
 						}
 					}
-					point = _shape.GetPoint(i, lastIndex + 1);
+					point = open && lastIndex + 1 == partSize - 1 ? first : _shape.GetPoint(i, lastIndex + 1);
 					area = area + work.End.EndPoint.X * point.Y - work.End.EndPoint.Y * point.X;
 					// Drops trailing nodes that lie within UJ9bvowMeB of the first point, so the
 					// ring does not end on a near-copy of its start. It never goes below 3 nodes.

@@ -492,7 +492,8 @@ namespace LorlaRel.NDK
     public virtual string ExportToWKT() { return ""; }
     public virtual void ExportToWKB(ref object _wkb) { _wkb = null; }
     public virtual void ExportToGDO(ref object _gdo) { _gdo = null; }
-    public virtual TGIS_Point PrepareContour(Elrevia.Vcl.TBitmap _bmp, int _margin) { return Centroid(); }
+    /// <summary>A shape that draws no contour gives the zero scale that marks "no bitmap" to PolygonTopology.</summary>
+    public virtual TGIS_Point PrepareContour(Elrevia.Vcl.TBitmap _bmp, int _margin) { return new TGIS_Point(); }
 
     // ------------------------------------------------------------ fields
 

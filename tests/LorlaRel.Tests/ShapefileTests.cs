@@ -16,7 +16,7 @@ namespace LorlaRel.Tests
     public void Dispose() { Directory.Delete(dir, true); }
 
     [Fact]
-    public void ExportWritesTheGeometryFileAndStopsAtTheDbfHiddenString()
+    public void ExportWritesTheShapefileAndOpenReadsItsPointsAndFieldsBack()
     {
       TGIS_LayerVector source = Network.Nodes("AcqPto01");
       Network.AddNode(source, 300000, 7000000, 1, 0);
@@ -27,27 +27,22 @@ namespace LorlaRel.Tests
       TGIS_LayerSHP export = new TGIS_LayerSHP();
       export.Path = path;
       export.Name = "LayTemp";
-      // The DBF record writer and the DBF field reader take strings from cs.akt, the kernel's
-      // hidden-string decoder that is not in these sources: the round trip stops there.
-      NotSupportedException stop = Assert.Throws<NotSupportedException>(
-        () => export.ImportLayer(source, source.Extent, TGIS_ShapeType.Unknown, "", false));
-      Assert.Contains("cs.akt", stop.Message);
-
-      // What is written before that point: the .shp file with a point header and the first node.
-      TGIS_FileSHP shp = new TGIS_FileSHP(path, false, null, null);
-      try
-      {
-        shp.ReadHeader();
-        Assert.Equal(1, shp.ShapeType);
-        TGIS_Extent ext = shp.Extent;
-        Assert.Equal(300000, ext.XMin);
-        Assert.Equal(7000000, ext.YMin);
-      }
-      finally { shp.Dispose(); }
+      export.ImportLayer(source, source.Extent, TGIS_ShapeType.Unknown, "", false);
 
       TGIS_LayerSHP back = new TGIS_LayerSHP();
       back.Path = path;
-      Assert.Throws<NotSupportedException>(() => back.Open());
+      back.Open();
+      Assert.Equal(3, back.Fields.Count);
+      Assert.Equal(300000, back.Extent.XMin);
+      Assert.Equal(7010000, back.Extent.YMax);
+      TGIS_Shape shp = back.FindFirst(back.Extent);
+      Assert.Equal(TGIS_ShapeType.Point, shp.ShapeType);
+      Assert.Equal("No_1", shp.GetField("Nome"));
+      Assert.Equal(1, Convert.ToInt32(shp.GetField("NumPonto")));
+      shp = back.FindNext();
+      Assert.Equal(310000, shp.GetPoint(0, 0).X);
+      Assert.Equal(1, Convert.ToInt32(shp.GetField("Marcado")));
+      Assert.Null(back.FindNext());
     }
 
     [Fact]

@@ -20,6 +20,7 @@ namespace LorlaRel.Tests
       using (Form form = new Form())
       {
         TGIS_ViewerWnd viewer = new TGIS_ViewerWnd();
+        viewer.BigExtentMargin = -10; // as ttkvwGis in frmPrincipal's designer: the full view leaves 10% of the window free
         viewer.SetBounds(0, 0, 400, 300);
         form.ClientSize = new System.Drawing.Size(400, 300);
         form.Controls.Add(viewer);
@@ -34,7 +35,7 @@ namespace LorlaRel.Tests
         viewer.FullExtent();
 
         int cw = viewer.ClientWidth, ch = viewer.ClientHeight;
-        double zoom = Math.Min(cw / 1000.0, ch / 500.0);
+        double zoom = Math.Min(Math.Round(0.9 * cw) / 1000.0, Math.Round(0.9 * ch) / 500.0);
         Assert.Equal(zoom, viewer.Zoom, 9);
         TGIS_Extent full = viewer.VisibleExtent;
         double pixel = 1 / zoom;

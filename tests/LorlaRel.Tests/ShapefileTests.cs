@@ -15,8 +15,8 @@ namespace LorlaRel.Tests
 
     public void Dispose() { Directory.Delete(dir, true); }
 
-    [Fact]
-    public void ExportWritesTheShapefileAndOpenReadsItsPointsAndFieldsBack()
+    // Two nodes exported as the layer export does it (ImportLayer of the chosen layer), opened again.
+    private TGIS_LayerSHP exportedAndOpened()
     {
       TGIS_LayerVector source = Network.Nodes("AcqPto01");
       Network.AddNode(source, 300000, 7000000, 1, 0);
@@ -32,6 +32,13 @@ namespace LorlaRel.Tests
       TGIS_LayerSHP back = new TGIS_LayerSHP();
       back.Path = path;
       back.Open();
+      return back;
+    }
+
+    [Fact]
+    public void ExportWritesTheShapefileAndOpenReadsItsPointsAndFieldsBack()
+    {
+      TGIS_LayerSHP back = exportedAndOpened();
       Assert.Equal(3, back.Fields.Count);
       Assert.Equal(300000, back.Extent.XMin);
       Assert.Equal(7010000, back.Extent.YMax);
@@ -43,6 +50,22 @@ namespace LorlaRel.Tests
       Assert.Equal(310000, shp.GetPoint(0, 0).X);
       Assert.Equal(1, Convert.ToInt32(shp.GetField("Marcado")));
       Assert.Null(back.FindNext());
+    }
+
+    [Fact]
+    public void MarkingANodeOfAShapefileLayerIsWrittenBySaveAll()
+    {
+      // As the node marking of the main window: MakeEditable, SetField, the layer's SaveAll.
+      TGIS_LayerSHP layer = exportedAndOpened();
+      TGIS_Shape shp = layer.GetShape(1).MakeEditable();
+      shp.SetField("Marcado", 1);
+      shp.Layer.SaveAll();
+
+      TGIS_LayerSHP back = new TGIS_LayerSHP();
+      back.Path = layer.Path;
+      back.Open();
+      Assert.Equal(1, Convert.ToInt32(back.GetShape(1).GetField("Marcado")));
+      Assert.Equal(2, back.GetLastUid());
     }
 
     [Fact]

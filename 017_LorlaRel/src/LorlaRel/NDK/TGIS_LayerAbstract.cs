@@ -140,9 +140,10 @@ namespace LorlaRel.NDK
 
     public virtual void Alive() { }
 
-    public virtual void SaveData() { IsModified = false; }
+    /// <summary>Writes the changes; the flag stays set here, since a file layer's SaveData asks MustSave after this.</summary>
+    public virtual void SaveData() { }
 
-    public virtual void SaveAll() { SaveData(); }
+    public virtual void SaveAll() { SaveData(); IsModified = false; }
 
     /// <summary>Draws the layer on its viewer.</summary>
     public virtual bool Draw() { return true; }

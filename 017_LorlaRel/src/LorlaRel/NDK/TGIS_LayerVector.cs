@@ -32,6 +32,9 @@ namespace LorlaRel.NDK
     protected internal TGIS_LayerVectorScope currScope = new TGIS_LayerVectorScope();
     private int cursorIndex;
     private TGIS_Shape cursorShape;
+    // The copies makeEditable keeps of a file layer's shapes: the file pass gives them (getEdited),
+    // so the pass over Items leaves them out.
+    private readonly HashSet<TGIS_Shape> editedCopies = new HashSet<TGIS_Shape>();
     private int lastUid;
 
     public TGIS_LayerVector()
@@ -183,6 +186,7 @@ namespace LorlaRel.NDK
         if (!Fields[i].Deleted) copy.SetField(Fields[i].NewName, _shape.GetField(Fields[i].NewName));
       copy.IsEditable = true;
       Items.Add(copy);
+      editedCopies.Add(copy);
       return copy;
     }
 
@@ -275,7 +279,11 @@ namespace LorlaRel.NDK
       cursorShape = null;
     }
 
-    protected internal bool eofInternal() { return cursorIndex >= Items.Count; }
+    protected internal bool eofInternal()
+    {
+      while (cursorIndex >= 0 && cursorIndex < Items.Count && editedCopies.Contains(Items[cursorIndex])) cursorIndex++;
+      return cursorIndex >= Items.Count;
+    }
 
     protected internal TGIS_Shape shapeInternal() { return eofInternal() ? null : Items[cursorIndex]; }
 

@@ -66,6 +66,8 @@ namespace LorlaRel.Tests
       rect.Unlock();
 
       Assert.Equal(new[] { 1, 2 }, numbers(layer, layer.FindFirst(rect.Extent, "", rect, "T*****FF*", true)));
+      // The next selection frees the scope of the last one (its topology and contour bitmap).
+      Assert.Equal(new[] { 1, 2 }, numbers(layer, layer.FindFirst(rect.Extent, "", rect, "T*****FF*", true)));
     }
 
     [Fact]

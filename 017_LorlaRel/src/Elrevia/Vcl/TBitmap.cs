@@ -571,7 +571,8 @@ namespace Elrevia.Vcl
 			if (!Disposed_) {
 				DetachCanvas();
 				ImageData.Release();
-				OwnCanvas.Free();
+				if (OwnCanvas != null)
+					OwnCanvas.Free();
 				Disposed_ = true;
 			}
 		}

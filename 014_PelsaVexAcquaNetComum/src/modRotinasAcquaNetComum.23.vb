@@ -51,7 +51,8 @@ Partial Public Module modRotinasAcquaNetComum
         Dim PosBarra As Integer
         Dim Resp As String
 
-        PosBarra = RotaCompleta.LastIndexOf("\")
+        ' The file dialogs give the folders of this system's paths ("/" outside Windows).
+        PosBarra = RotaCompleta.LastIndexOfAny({"\"c, IO.Path.DirectorySeparatorChar})
         If Quem.ToUpper = "NOME" Then
             If PosBarra > 0 Then
                 Resp = RotaCompleta.Substring(PosBarra + 1)

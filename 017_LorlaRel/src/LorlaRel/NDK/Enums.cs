@@ -349,12 +349,12 @@ namespace LorlaRel.NDK
        gisLayerSubTypeInMemory = 4,
        // The layer's shapes may be edited and saved; a read-only SQL layer clears it.
        gisLayerSubTypeEdit = 128,
-       // Layer kinds the application code compares with. This kernel's SubType holds only the
-       // flags above, never these values, so such a comparison is never true.
+       // Layer kinds that TGIS_LayerAbstract.SubType answers (the flags above stay in FSubType):
+       // a vector layer, or an image (pixel) layer under each name the application code gives it.
        Vector = 8,
        Image = 16,
-       ImageAux = 32,
-       LayerImageAttribute = 64,
+       ImageAux = Image,
+       LayerImageAttribute = Image,
     }
 
     public enum TGIS_LayerWMSImage : byte

@@ -79,7 +79,8 @@ namespace LorlaRel.NDK
 
     public int Transparency { get; set; }
 
-    public TGIS_LayerSubType SubType { get { return FSubType; } }
+    /// <summary>The layer's kind: Vector for a vector layer, Image for a pixel layer.</summary>
+    public TGIS_LayerSubType SubType { get { return this is TGIS_LayerVector ? TGIS_LayerSubType.Vector : TGIS_LayerSubType.Image; } }
 
     public string FileInfo { get { return FFileInfo; } }
 

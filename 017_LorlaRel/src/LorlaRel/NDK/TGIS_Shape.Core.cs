@@ -299,6 +299,9 @@ namespace LorlaRel.NDK
         FPoints.WriteDouble(index * PointSize + 24, _ptg.M);
       }
       boundsCached = false;
+      // As a point shape's AddPoint does, an unlocked shape widens its layer's extent.
+      if (FLockLevel == TGIS_Lock.gisLockNone && FLayer != null)
+        FLayer.Extent = Units.GisDefs.GisMaxExtent(FLayer.Extent, Units.GisDefs.GisExtent(_ptg.X, _ptg.Y, _ptg.X, _ptg.Y));
     }
 
     /// <summary>Widens the stored extent by a point.</summary>

@@ -86,6 +86,16 @@ Public Class PrincipalLayersTests
         Return lista
     End Function
 
+    ''' <summary>An item of Ferramentas SIG > Projeto SIG (Arquivo has items of the same names).</summary>
+    Private Function ProjetoSig(texto As String) As ToolStripItem
+        Return tsmnuAcqProj.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = texto)
+    End Function
+
+    ''' <summary>Raises a menu's DropDownOpened as opening it does.</summary>
+    Private Sub Abre(menu As ToolStripDropDownItem)
+        GetType(ToolStripDropDownItem).GetMethod("OnDropDownOpened", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(menu, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>A layer's shapes written as a shapefile, as Layers > Exportar writes it.</summary>
     Private Function Shapefile(camada As TGIS_LayerVector, arquivo As String) As String
         Dim shp As New TGIS_LayerSHP With {.Path = arquivo, .Name = "LayTemp"}
@@ -125,19 +135,19 @@ Public Class PrincipalLayersTests
         Try
             Mapa.Delete("Pontos")
             Mapa.Add(New TGIS_LayerSHP With {.Path = arquivo, .Name = "Pontos"})
-            P.Item("Ajustar à Janela").PerformClick()
-            Dim vista = Mapa.VisibleExtent
+            Assert.Contains("Projeto SIG salvo com sucesso.", Responde(Sub() ProjetoSig("Salvar...").PerformClick(), {projeto}))
 
-            Dim salva = Responde(Sub() P.Item("Salvar...").PerformClick(), {projeto})
-            Assert.True(File.Exists(projeto), String.Join(" | ", salva))
-
+            ' The layers read from files come back (Quadras, made in memory, has none), the map
+            ' showing all of them.
             Mapa.Delete("Pontos")
             P.Item("Mais Zoom").PerformClick()
-            Responde(Sub() P.Item("Abrir...").PerformClick(), {projeto})
+            Assert.Empty(Responde(Sub() ProjetoSig("Abrir...").PerformClick(), {projeto}))
 
             Assert.Equal(Pontos(marcos), Pontos(Assert.IsType(Of TGIS_LayerSHP)(Mapa.Get("Pontos"))))
-            Assert.Equal(vista.XMin, Mapa.VisibleExtent.XMin, 3)
-            Assert.Equal(vista.XMax, Mapa.VisibleExtent.XMax, 3)
+            Assert.Equal(1, Mapa.Items.Count)
+            Assert.Equal(504500.0, Mapa.Center.X, 3)
+            Assert.Equal(7402500.0, Mapa.Center.Y, 3)
+            Assert.True(Mapa.VisibleExtent.XMin <= 503500 AndAlso Mapa.VisibleExtent.XMax >= 505500)
         Finally
             Mapa.Delete("Pontos")
             If Mapa.Get("Quadras") Is Nothing Then Mapa.Add(quadras)
@@ -149,14 +159,12 @@ Public Class PrincipalLayersTests
     Public Sub LayerClicadoNaLegendaESelecionadoNoMenuEDeselecionado()
         Dim layers = CType(P.Item("Layers"), ToolStripMenuItem)
         Seleciona("Quadras")
-        layers.ShowDropDown()
-        layers.HideDropDown()
+        Abre(layers)
         Assert.Equal("Quadras", tsmnuAcqLaySelec_mnu.Text)
         Assert.True(tsmnuAcqLaySelec_mnu.Enabled)
 
         P.Item("Deselecionar os layers").PerformClick()
-        layers.ShowDropDown()
-        layers.HideDropDown()
+        Abre(layers)
         Assert.Null(P.Janela.ttkclLeg.GIS_Layer)
         Assert.False(tsmnuAcqLaySelec_mnu.Enabled)
         Assert.NotNull(Mapa.Get("Quadras"))
@@ -247,22 +255,30 @@ Public Class PrincipalLayersTests
     <Fact>
     Public Sub RetanguloDoMiniMapaArrastadoCentraOMapa()
         Dim mini = P.Janela.ttkvwGisMini
-        P.Item("Ajustar à Janela").PerformClick()
-        P.Item("Mais Zoom").PerformClick()
-        P.Item("Mais Zoom").PerformClick()
-        Dim ext = Mapa.Extent
-        Dim alvo = TGIS_Utils.GisPoint(ext.XMin + (ext.XMax - ext.XMin) * 0.4, ext.YMin + (ext.YMax - ext.YMin) * 0.6)
-        Dim tela = mini.MapToScreen(alvo)
-        Dim ponto = mini.ScreenToMap(tela)
+        ' The mini map's area is that of its layers, the network's (which can't open here): one in their place.
+        Dim rede As New TGIS_LayerVector With {.Name = AcqNomeLayer(5)}
+        mini.Add(rede)
+        Dim trecho = rede.CreateShape(TGIS_ShapeType.Arc)
+        trecho.AddPoint(TGIS_Utils.GisPoint(500000, 7400000))
+        trecho.AddPoint(TGIS_Utils.GisPoint(502000, 7401000))
+        mini.RecalcExtent()
+        Try
+            P.Item("Ajustar à Janela").PerformClick()
+            P.Item("Mais Zoom").PerformClick()
+            P.Item("Mais Zoom").PerformClick()
+            Dim tela = mini.MapToScreen(TGIS_Utils.GisPoint(500800, 7400600))
+            Dim alvo = mini.ScreenToMap(tela)
 
-        P.Mouse(mini, "OnMouseDown", MouseButtons.Left, tela.X + 20, tela.Y + 20)
-        P.Mouse(mini, "OnMouseMove", MouseButtons.Left, tela.X + 10, tela.Y + 10)
-        P.Mouse(mini, "OnMouseUp", MouseButtons.Left, tela.X, tela.Y)
+            P.Mouse(mini, "OnMouseDown", MouseButtons.Left, tela.X + 20, tela.Y + 20)
+            P.Mouse(mini, "OnMouseMove", MouseButtons.Left, tela.X + 10, tela.Y + 10)
+            P.Mouse(mini, "OnMouseUp", MouseButtons.Left, tela.X, tela.Y)
 
-        Dim centro = Mapa.Center
-        Assert.Equal(ponto.X, centro.X, 3)
-        Assert.Equal(ponto.Y, centro.Y, 3)
-        P.Item("Ajustar à Janela").PerformClick()
+            Assert.Equal(alvo.X, Mapa.Center.X, 3)
+            Assert.Equal(alvo.Y, Mapa.Center.Y, 3)
+        Finally
+            mini.Delete(AcqNomeLayer(5))
+            P.Item("Ajustar à Janela").PerformClick()
+        End Try
     End Sub
 
     <Fact>

@@ -372,7 +372,7 @@ namespace LorlaRel.NDK
         /// </param>
         public void SetLayer([In] Object _layer)
         {
-            bool isBase = ClassNameIs(ClassType() as TGIS_Ini.IniFactory, ClassName(TGIS_Ini.IniFactory.Instance));
+            bool isBase = TObjectHelper.ClassNameIs(ClassType(), ClassName(TGIS_Ini.IniFactory.Instance));
             if (isBase)
             {
                 layerNo = FindSectionIndex(null);

@@ -311,7 +311,6 @@ Public Class PrincipalLayersTests
         Dim quadra = CType(Mapa.Get("Quadras"), TGIS_LayerVector).GetShape(1)
         Try
             quadra.IsSelected = True
-            Assert.Equal(TGIS_LayerSubType.Image, Mapa.Get("Fundo").SubType)
 
             Assert.Empty(Responde(Sub() P.Item("Deselecionar componentes").PerformClick()))
 

@@ -111,10 +111,10 @@ Public Class AlocacaoTests
         ' compacted copy with the results, and the temporary file is gone.
         VerificaAlocacao(Projeto)
         Assert.False(File.Exists(AcqDirPrj & "LixoCompact.mdb"))
-        ' The reload of the layers stops in the GIS kernel (no viewers, and its units stop at the
-        ' missing hidden-string decoder), which ends the call as a failure after the results are saved.
+        ' The reload of the network layers stops at AcqLeDoWorkBco (ADO is COM: class not
+        ' registered), which ends the call as a failure after the results are saved.
         Assert.False(ok)
-        Assert.Contains(mensagens, Function(m) m.Contains("TGIS_LayerSqlAdo"))
+        Assert.Contains(mensagens, Function(m) m.Contains(" AcqLeDoWorkBco.") AndAlso m.Contains("Class not registered"))
         Assert.Contains(mensagens, Function(m) m.Contains(" AcqCalculaOOKAlgVbNET."))
     End Sub
 

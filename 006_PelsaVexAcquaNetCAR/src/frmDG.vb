@@ -287,7 +287,8 @@ Public Class frmDG
 
         Try
 
-            If ClicouBotOk Then
+            ' Under Mono the OK button's DialogResult closes the form before its Click sets ClicouBotOk.
+            If ClicouBotOk Or DialogResult = DialogResult.OK Then
 
                 ' The flag is cleared before validating. Otherwise, after a rejected OK, a later
                 ' close with the window's close box would validate and save.

@@ -347,7 +347,8 @@ Public Class frmDG
         Try
 
             ' OK with nothing changed closes without writing anything.
-            If ClicouBotOk And Mudou Then
+            ' Under Mono the OK button's DialogResult closes the form before its Click sets ClicouBotOk.
+            If (ClicouBotOk Or DialogResult = DialogResult.OK) And Mudou Then
 
                 ' Reset at once, so that after a rejected value only another OK click can save.
                 ClicouBotOk = False

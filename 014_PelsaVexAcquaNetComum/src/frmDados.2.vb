@@ -45,7 +45,8 @@ Partial Public Class frmDados
 
         Try
 
-            If ClicouBotOk And Mudou Then
+            ' Under Mono the OK button's DialogResult closes the form before its Click sets ClicouBotOk.
+            If (ClicouBotOk Or DialogResult = DialogResult.OK) And Mudou Then
 
                 ' Cleared before validating, so a close cancelled below needs another OK click
                 ' before this block runs again.

@@ -135,7 +135,8 @@ Public Class frmDefAnaComp
         Try
             ' The flag is reset first so that, if this close is cancelled, a later close by X or
             ' Cancel is not treated as OK.
-            If ClicouBotOk = True Then
+            ' Under Mono the OK button's DialogResult closes the form before its Click sets ClicouBotOk.
+            If ClicouBotOk = True Or DialogResult = DialogResult.OK Then
                 ClicouBotOk = False
                 If lstEsc.Items.Count = 0 Then
                     MessageBox.Show(TxtIdioma(2), "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -51,7 +51,8 @@ Partial Public Module modRotinasAcquaNetComum
         Dim PosBarra As Integer
         Dim Resp As String
 
-        PosBarra = RotaCompleta.LastIndexOf("\")
+        ' Mono's file dialogs give the path with slashes.
+        PosBarra = RotaCompleta.LastIndexOfAny({"\"c, "/"c})
         If Quem.ToUpper = "NOME" Then
             If PosBarra > 0 Then
                 Resp = RotaCompleta.Substring(PosBarra + 1)

@@ -91,7 +91,8 @@ Public Class frmDG
     Private Sub frmDG_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' se apertou o botão ok e se mudou algum valor
-            If ClicouBotOk And Mudou Then
+            ' Under Mono the OK button's DialogResult closes the form before its Click sets ClicouBotOk.
+            If (ClicouBotOk Or DialogResult = DialogResult.OK) And Mudou Then
                 ' On failure the form stays open with the flag cleared, so the user must press Ok
                 ' again to retry the save.
                 ClicouBotOk = False

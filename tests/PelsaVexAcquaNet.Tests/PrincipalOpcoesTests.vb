@@ -38,18 +38,23 @@ Public Class PrincipalOpcoesTests
     End Function
 
     Private Shared Function Rede() As List(Of String)
-        Dim qual = ", Qual_ConcColi, Qual_ConcDBO, Qual_ConcOD, Qual_ConcTemp, Qual_QnatConcColi, Qual_QnatConcDBO, Qual_QnatConcOD, Qual_QnatConcTemp) VALUES (0, "
-        Dim lnk = "INSERT INTO Tk_Lnk_FEA (UID, Nome, NoIni, NoFim, ComprGeo, ComprCalc, Cmin, Cost, Coef, Qual_Base, Qual_Decliv, Qual_Manning, Qual_Classe, Qual_Altitude, Qual_T1, Qual_T2, Qual_Veloc, Marcado) VALUES ("
+        Dim nomes = {"Coli", "Fosf", "DBO", "OD", "TDS", "Algas", "Nitro", "Amonia", "Nitri", "Nitra", "Temp"}
+        Dim conc = String.Join(", ", nomes.Select(Function(n) "Qual_Conc" & n))
+        Dim qnat = String.Join(", ", nomes.Select(Function(n) "Qual_QnatConc" & n))
+        Const valores As String = "100, 0.01, 2, 8, 50, 0, 0, 0, 0, 0, 20"
+        Dim res = "INSERT INTO Tk_Res_FEA (Marcado, UID, Nome, NumPonto, Tipo, VolMax, VolMin, VolIni, Subsist, CAR_Subsist, " & conc & ", " & qnat & ") VALUES (0, "
+        Dim trat = ", Marcado, Qual_TratColi, Qual_TratFosf, Qual_TratDBO, Qual_TratNitro, " & qnat & ") VALUES ("
+        Dim lnk = "INSERT INTO Tk_Lnk_FEA (UID, Nome, NoIni, NoFim, ComprGeo, ComprCalc, Cmin, Cost, Coef, Qual_Base, Qual_Decliv, Qual_Manning, Qual_Classe, Qual_Altitude, Qual_T1, Qual_T2, Qual_Veloc, Marcado, K, X, Amort) VALUES ("
         Dim sql As New List(Of String) From {
             "UPDATE Tk_Gerais SET Intervalo = 0, Duracao = 1, Horizonte = 1, TipoSimul = 0, OptCalc = 0, NumEH = 1, AlgOti = 0, DataHoraIni = '2001-01-01', LastNumPto = 4, " &
             "CAR_Horizonte = 1, CAR_AnoIni = 2001, CAR_Reserva = 30, CAR_Qmin = 2, CAR_Qmax = 6, CAR_Qpasso = 4, CAR_NoDem = 4, CAR_VminHoriz = 10, Qual_CalcColi = 1, Qual_CalcDBO = 1, Qual_CalcOD = 1, Qual_CalcVeloc = 1",
-            "INSERT INTO Tk_Res_FEA (Marcado, UID, Nome, NumPonto, Tipo, VolMax, VolMin, VolIni, Subsist, CAR_Subsist" & qual & "1, 'R1', 1, 2, 500, 0, 400, 0, 1, 100, 2, 8, 20, 100, 2, 8, 20)",
-            "INSERT INTO Tk_Res_FEA (Marcado, UID, Nome, NumPonto, Tipo, VolMax, VolMin, VolIni, Subsist, CAR_Subsist" & qual & "2, 'R2', 2, 2, 300, 0, 200, 0, 1, 100, 2, 8, 20, 100, 2, 8, 20)",
-            "INSERT INTO Tk_Pas_FEA (UID, Nome, NumPonto, Tipo, Qual_TratColi, Qual_TratFosf, Qual_TratDBO, Qual_TratNitro, Qual_QnatConcColi, Qual_QnatConcDBO, Qual_QnatConcOD, Qual_QnatConcTemp, Marcado) VALUES (1, 'P3', 3, 1, 0, 0, 0, 0, 100, 2, 8, 20, 0)",
-            "INSERT INTO Tk_Dem_FEA (UID, Nome, NumPonto, Tipo, Qual_TratColi, Qual_TratFosf, Qual_TratDBO, Qual_TratNitro, Qual_QnatConcTemp, Marcado) VALUES (1, 'D4', 4, 3, 0, 0, 0, 0, 20, 0)",
-            lnk & "1, 'L1', 1, 3, 10, 10, 0, 0, 0, 10, 0.001, 0.03, 2, 100, 1, 1, 0.5, 0)",
-            lnk & "2, 'L2', 2, 3, 10, 10, 0, 0, 0, 10, 0.001, 0.03, 2, 100, 1, 1, 0.5, 0)",
-            lnk & "3, 'L3', 3, 4, 10, 10, 0, 0, 0, 10, 0.001, 0.03, 2, 100, 1, 1, 0.5, 0)",
+            res & "1, 'R1', 1, 2, 500, 0, 400, 0, 1, " & valores & ", " & valores & ")",
+            res & "2, 'R2', 2, 2, 300, 0, 200, 0, 1, " & valores & ", " & valores & ")",
+            "INSERT INTO Tk_Pas_FEA (UID, Nome, NumPonto, Tipo" & trat & "1, 'P3', 3, 1, 0, 0, 0, 0, 0, " & valores & ")",
+            "INSERT INTO Tk_Dem_FEA (UID, Nome, NumPonto, Tipo" & trat & "1, 'D4', 4, 3, 0, 0, 0, 0, 0, " & valores & ")",
+            lnk & "1, 'L1', 1, 3, 10, 10, 0, 0, 0, 10, 0.001, 0.03, 2, 100, 1, 1, 0.5, 0, 0, 0, 0)",
+            lnk & "2, 'L2', 2, 3, 10, 10, 0, 0, 0, 10, 0.001, 0.03, 2, 100, 1, 1, 0.5, 0, 0, 0, 0)",
+            lnk & "3, 'L3', 3, 4, 10, 10, 0, 0, 0, 10, 0.001, 0.03, 2, 100, 1, 1, 0.5, 0, 0, 0, 0)",
             "INSERT INTO AcqDemPrior (NumPto, EstHidr, Valor) VALUES (4, 1, 1)"}
         For i = 1 To 4
             sql.Insert(1, "INSERT INTO AcqPto01 (NumPto) VALUES (" & i & ")")
@@ -140,6 +145,183 @@ Public Class PrincipalOpcoesTests
                                           End Select
                                       End Sub)
         Assert.Equal(Enumerable.Repeat(6.0, 12), vazoes)
+    End Sub
+
+    <Fact>
+    Public Sub DefinicoesGeraisEscolhePcxEOCalcularAlocaComPcxExe()
+        Assert.Empty(Abre(P.Item("Definições Gerais..."), Sub(f)
+                                                              Dim dg = CType(f, PelsaVex.AcquaNetAloca.frmDG)
+                                                              dg.rbotPCX.Checked = True
+                                                              dg.botOk.PerformClick()
+                                                          End Sub))
+        Assert.Equal(1, AcqTkG.AcqAlgOti)
+        Assert.Equal(1, Gerais(Trab, "AlgOti"))
+        ' The changed network must be saved before it is calculated.
+        Assert.StartsWith("Para efetuar os cálculos é obrigatório salvar a rede", Assert.Single(Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())))
+        Assert.Equal({"Arquivo Rede.mdb gravado com sucesso."}, Responde(Sub() P.Item("Salvar").PerformClick()))
+
+        Dim mensagens = Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())
+        Recarga(mensagens)
+        Assert.Equal("Cálculo concluído com sucesso.", mensagens.Last())
+        VerificaAlocacao()
+    End Sub
+
+    <Fact>
+    Public Sub VerificarAlgoritmoAlocaComNetFlowV5Exe()
+        Dim mensagens = Responde(Sub() P.Item("Verificar algoritmo").PerformClick())
+        Recarga(mensagens)
+        Assert.Equal("Cálculo concluído com sucesso.", mensagens.Last())
+        VerificaAlocacao()
+        Assert.True(P.Item("Resultados...").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub DadosGlobaisAbreCadaDadoDeCadaAbaParaOsElementosEscolhidos()
+        Dim escolhas = {("Res", 6), ("Dem", 4), ("Pas", 2), ("Lnk", 2)}
+        Dim abertos As New List(Of String)
+        Dim mensagens = Abre(P.Item("Dados Globais..."),
+                             Sub(f)
+                                 If TypeOf f Is PelsaVex.AcquaNetAloca.frmDefDados Then
+                                     Dim d = CType(f, PelsaVex.AcquaNetAloca.frmDefDados)
+                                     For aba = 0 To 3
+                                         d.tabDados.SelectedIndex = aba
+                                         Dim lista = CType(d.Controls.Find("lstDef" & escolhas(aba).Item1, True)(0), ListBox)
+                                         For i = 0 To lista.Items.Count - 1
+                                             lista.SetSelected(i, True)
+                                         Next
+                                         For k = 0 To escolhas(aba).Item2 - 1
+                                             CType(d.Controls.Find("rbot" & escolhas(aba).Item1 & k, True)(0), RadioButton).Checked = True
+                                             CType(d.Controls.Find("botDados" & escolhas(aba).Item1, True)(0), Button).PerformClick()
+                                         Next
+                                     Next
+                                 Else
+                                     Dim planilha = CType(f, PelsaVex.AcquaNetComum.frmDados).sprDados.Sheets(0)
+                                     abertos.Add(CType(AcqDados, Integer) & ": " & planilha.RowCount & "x" & planilha.ColumnCount & " " & Convert.ToString(planilha.Cells(0, 0).Value))
+                                 End If
+                             End Sub)
+        Assert.Empty(mensagens)
+        ' Reservoirs: volumes (R1 first), elevation-area-volume table, target priority, target
+        ' volume, natural flow (5 m³/s), evaporation; demands: demand (6 m³/s), priority, release,
+        ' natural flow; passages: natural flow, release; links: characteristics (from R1), maximum capacity.
+        Assert.Equal({"0: 2x3 500", "1: 40x3 0", "2: 2x1 99", "3: 12x2 1", "4: 12x2 5", "5: 12x2 0",
+                      "6: 12x1 6", "7: 1x1 1", "8: 3x2 ", "9: 12x1 0",
+                      "10: 12x1 0", "13: 12x1 0",
+                      "11: 3x10 R1", "12: 12x3 1000"}, abertos)
+    End Sub
+
+    <Fact>
+    Public Sub OrdemDePrioridadesEResumoDaRede()
+        Dim vistas As New List(Of String)
+        Assert.Empty(Abre(P.Item("Ordem de Prioridades..."), Sub(f) vistas.Add(Planilha(f))))
+        Assert.Empty(Abre(P.Item("Resumo da rede do AcquaNet..."), Sub(f) vistas.Add(Planilha(f))))
+        ' D4 has priority 1, the reservoirs' targets the default 99; the network has 4 points:
+        ' 2 reservoirs, 1 demand, 1 passage, and 3 links.
+        Assert.Equal({"frmEsqPrior|D4;1|R1;99|R2;99", "frmResumRede|4|2|1|1|3"}, vistas)
+    End Sub
+
+    Private Shared Function Planilha(f As Form) As String
+        Dim g = Celulas(f)
+        Dim linhas As New List(Of String) From {f.GetType().Name}
+        For r = 0 To g.RowCount - 1
+            linhas.Add(String.Join(";", Enumerable.Range(0, g.ColumnCount).Select(Function(c) Convert.ToString(g(c, r).Value))))
+        Next
+        Return String.Join("|", linhas)
+    End Function
+
+    <Fact>
+    Public Sub AnaliseComparacaoDeDuasRedesCalculadas()
+        Recarga(Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick()))
+        Dim pasta = Path.GetDirectoryName(Projeto)
+        File.Copy(Projeto, Path.Combine(pasta, "Rede2.mdb"))
+        Dim escolhidas As New List(Of String)
+        Dim resumo = ""
+        Dim mensagens = Abre(P.Item("Análise/Comparação..."),
+                             Sub(f)
+                                 If TypeOf f Is PelsaVex.AcquaNetComum.frmDefAnaComp Then
+                                     Dim d = CType(f, PelsaVex.AcquaNetComum.frmDefAnaComp)
+                                     d.dirlstExist.Path = pasta
+                                     For Each nome In {"Rede.mdb", "Rede2.mdb"}
+                                         d.flelstExist.FileName = nome
+                                         d.botInclui.PerformClick()
+                                     Next
+                                     escolhidas.AddRange(d.lstEsc.Items.Cast(Of Object)().Select(Function(i) Path.GetFileName(i.ToString().Replace("\", "/"))))
+                                     d.botOk.PerformClick()
+                                 Else
+                                     Dim c = CType(f, PelsaVex.AcquaNetAloca.frmDefAnaCompSC)
+                                     Dim g = Celulas(c.sprResumRedes)
+                                     For r = 0 To g.RowCount - 1
+                                         resumo &= String.Join(";", Enumerable.Range(0, g.ColumnCount).Select(Function(k) Convert.ToString(g(k, r).Value))) & "|"
+                                     Next
+                                 End If
+                             End Sub)
+        ' The run's reload messages, then none from the comparison: both networks taken, and the
+        ' summary sheet shows them side by side (points, reservoirs, demands, passages, links ...).
+        Assert.Empty(mensagens.Where(Function(m) Not m.Contains(" AcqLeDoWorkBco.")))
+        Assert.Equal({"Rede.mdb", "Rede2.mdb"}, escolhidas)
+        Assert.StartsWith("Rede.mdb;Rede2.mdb|4;4|2;2|1;1|1;1|3;3|mensal;mensal|Simulação Contínua;Simulação Contínua|", resumo)
+    End Sub
+
+    <Fact>
+    Public Sub ModuloCurvasDeAversaoARiscoCalculaAsCurvas()
+        Modulo("Curvas de Aversão a Risco")
+        Assert.Equal(AcqMod.AcqModCAR, AcqModelo)
+        Dim formas As New List(Of String)
+        Assert.Empty(Abre(P.Item("Definições Gerais..."), Sub(f) formas.Add(f.GetType().FullName)))
+        Dim mensagens = Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())
+        Recarga(mensagens)
+        Assert.Equal("Cálculo concluído com sucesso.", mensagens.Last())
+        ' Two withdrawals (2 and 6 m³/s at D4), twelve months each.
+        Assert.Equal(24, CInt(Consulta(Trab, "SELECT COUNT(*) FROM AcqResulCAR")(0)(0)))
+        Assert.Equal(1, Gerais(Trab, "CAR_TemResul"))
+        Assert.Empty(Abre(P.Item("Resultados..."), Sub(f) formas.Add(f.GetType().FullName)))
+        Assert.Equal({"PelsaVex.AcquaNetCAR.frmDG", "PelsaVex.AcquaNetCAR.frmResul"}, formas)
+    End Sub
+
+    <Fact>
+    Public Sub ModuloQualidadeDaAguaCalculaSobreAAlocacao()
+        Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())
+        Modulo("Qualidade da Água")
+        Assert.Equal(AcqMod.AcqModQual, AcqModelo)
+        Assert.False(P.Item("Ordem de Prioridades...").Visible)
+        Dim formas As New List(Of String)
+        Assert.Empty(Abre(P.Item("Definições Gerais..."), Sub(f) formas.Add(f.GetType().FullName)))
+        Assert.Empty(Abre(P.Item("Dados Globais..."), Sub(f) formas.Add(f.GetType().FullName)))
+        Dim mensagens = Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())
+        Recarga(mensagens)
+        Assert.Equal("Cálculo concluído com sucesso.", mensagens.Last())
+        ' The three links, twelve months each.
+        Assert.Equal(36, CInt(Consulta(Trab, "SELECT COUNT(*) FROM AcqQualResulLnkSC")(0)(0)))
+        Assert.Equal(1, Gerais(Trab, "TemResulQual"))
+        Assert.Empty(Abre(P.Item("Resultados..."), Sub(f) formas.Add(f.GetType().FullName)))
+        Assert.Equal({"PelsaVex.AcquaNetQual.frmDG", "PelsaVex.AcquaNetQual.frmDefDados", "PelsaVex.AcquaNetQual.frmDefResulSC"}, formas)
+    End Sub
+
+    <Fact>
+    Public Sub ModuloIrrigacaoCalculaEMostraOsResultados()
+        Modulo("Irrigação")
+        Assert.Equal(AcqMod.AcqModIrriga, AcqModelo)
+        Assert.False(P.Item("Dados Globais...").Visible)
+        Dim mensagens = Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())
+        Recarga(mensagens)
+        Assert.Equal("Cálculo concluído com sucesso.", mensagens.Last())
+        Assert.Equal(1, Gerais(Trab, "TemResulIrriga"))
+        Dim formas As New List(Of String)
+        Assert.Empty(Abre(P.Item("Resultados..."), Sub(f) formas.Add(f.GetType().FullName)))
+        Assert.Equal({"PelsaVex.AcquaNetIrriga.frmDefResulSC"}, formas)
+        Assert.Equal({"Ordem de prioridades do modelo de irrigação em montagem !"}, Responde(Sub() P.Item("Ordem de Prioridades...").PerformClick()))
+    End Sub
+
+    <Fact>
+    Public Sub BarraDeFerramentasAbreOsMesmosFormulariosDoMenu()
+        Dim formas As New List(Of String)
+        Dim mensagens As New List(Of String)
+        For Each dica In {"Definições Gerais", "Dados Globais", "Ordem de Prioridades", "Calcular", "Resultados"}
+            mensagens.AddRange(Abre(Botao(dica), Sub(f) formas.Add(dica & ": " & f.GetType().Name)))
+        Next
+        Recarga(mensagens)
+        Assert.Equal("Cálculo concluído com sucesso.", mensagens.Last())
+        VerificaAlocacao()
+        Assert.Equal({"Definições Gerais: frmDG", "Dados Globais: frmDefDados", "Ordem de Prioridades: frmEsqPrior", "Resultados: frmDefResulSC"}, formas)
     End Sub
 
 End Class

@@ -11,6 +11,7 @@ Imports Xunit
 ''' </summary>
 <Collection("Principal")>
 Public Class PrincipalOpcoesTests
+    Implements IDisposable
 
     Private Shared ReadOnly Programa As String = CopiaPrograma()
     Private ReadOnly P As JanelaPrincipal
@@ -26,6 +27,11 @@ Public Class PrincipalOpcoesTests
                      P.Item("Abrir...").PerformClick()
                      Modulo("Alocação de Água")
                  End Sub, {Projeto})
+    End Sub
+
+    ''' <summary>The window is left in the allocation module.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Responde(Sub() Modulo("Alocação de Água"))
     End Sub
 
     Private Shared Function CopiaPrograma() As String
@@ -195,11 +201,18 @@ Public Class PrincipalOpcoesTests
                                          Next
                                      Next
                                  Else
-                                     Dim planilha = CType(f, PelsaVex.AcquaNetComum.frmDados).sprDados.Sheets(0)
+                                     Dim dados = CType(f, PelsaVex.AcquaNetComum.frmDados)
+                                     Dim planilha = dados.sprDados.Sheets(0)
                                      abertos.Add(CType(AcqDados, Integer) & ": " & planilha.RowCount & "x" & planilha.ColumnCount & " " & Convert.ToString(planilha.Cells(0, 0).Value))
+                                     If AcqDados = AcqDad.AcqQNat Then
+                                         ' The user types 7 over R1's January and presses OK.
+                                         Celulas(dados.sprDados)(0, 0).Value = "7"
+                                         dados.botOk.PerformClick()
+                                     End If
                                  End If
                              End Sub)
         Assert.Empty(mensagens)
+        Assert.Equal({7.0, 5.0}, Consulta(Trab, "SELECT Valor FROM AcqVazNat WHERE NumPto = 1 ORDER BY Data").Take(2).Select(Function(r) CDbl(r(0))))
         ' Reservoirs: volumes (R1 first), elevation-area-volume table, target priority, target
         ' volume, natural flow (5 m³/s), evaporation; demands: demand (6 m³/s), priority, release,
         ' natural flow; passages: natural flow, release; links: characteristics (from R1), maximum capacity.
@@ -266,12 +279,20 @@ Public Class PrincipalOpcoesTests
         Modulo("Curvas de Aversão a Risco")
         Assert.Equal(AcqMod.AcqModCAR, AcqModelo)
         Dim formas As New List(Of String)
-        Assert.Empty(Abre(P.Item("Definições Gerais..."), Sub(f) formas.Add(f.GetType().FullName)))
+        ' Withdrawals at D4 from 2 to 6 m³/s in steps of 2 (the network had steps of 4).
+        Assert.Empty(Abre(P.Item("Definições Gerais..."), Sub(f)
+                                                              formas.Add(f.GetType().FullName)
+                                                              Dim dg = CType(f, PelsaVex.AcquaNetCAR.frmDG)
+                                                              dg.txtVazPasso.Text = "2"
+                                                              dg.botOk.PerformClick()
+                                                          End Sub))
+        Assert.Equal(2.0, CDbl(Consulta(Trab, "SELECT CAR_Qpasso FROM Tk_Gerais")(0)(0)))
+        Assert.Equal({"Arquivo Rede.mdb gravado com sucesso."}, Responde(Sub() P.Item("Salvar").PerformClick()))
         Dim mensagens = Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())
         Recarga(mensagens)
         Assert.Equal("Cálculo concluído com sucesso.", mensagens.Last())
-        ' Two withdrawals (2 and 6 m³/s at D4), twelve months each.
-        Assert.Equal(24, CInt(Consulta(Trab, "SELECT COUNT(*) FROM AcqResulCAR")(0)(0)))
+        ' Three withdrawals (2, 4 and 6 m³/s), twelve months each.
+        Assert.Equal(36, CInt(Consulta(Trab, "SELECT COUNT(*) FROM AcqResulCAR")(0)(0)))
         Assert.Equal(1, Gerais(Trab, "CAR_TemResul"))
         Assert.Empty(Abre(P.Item("Resultados..."), Sub(f) formas.Add(f.GetType().FullName)))
         Assert.Equal({"PelsaVex.AcquaNetCAR.frmDG", "PelsaVex.AcquaNetCAR.frmResul"}, formas)
@@ -279,12 +300,23 @@ Public Class PrincipalOpcoesTests
 
     <Fact>
     Public Sub ModuloQualidadeDaAguaCalculaSobreAAlocacao()
-        Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())
         Modulo("Qualidade da Água")
         Assert.Equal(AcqMod.AcqModQual, AcqModelo)
         Assert.False(P.Item("Ordem de Prioridades...").Visible)
         Dim formas As New List(Of String)
-        Assert.Empty(Abre(P.Item("Definições Gerais..."), Sub(f) formas.Add(f.GetType().FullName)))
+        ' Phosphorus is simulated too.
+        Assert.Empty(Abre(P.Item("Definições Gerais..."), Sub(f)
+                                                              formas.Add(f.GetType().FullName)
+                                                              Dim dg = CType(f, PelsaVex.AcquaNetQual.frmDG)
+                                                              dg.chkFosf.Checked = True
+                                                              dg.botOk.PerformClick()
+                                                          End Sub))
+        Assert.Equal(1, Gerais(Trab, "Qual_CalcFosf"))
+        Assert.Equal({"Arquivo Rede.mdb gravado com sucesso."}, Responde(Sub() P.Item("Salvar").PerformClick()))
+        ' The quality runs on the allocation's flows.
+        Modulo("Alocação de Água")
+        Recarga(Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick()))
+        Modulo("Qualidade da Água")
         Assert.Empty(Abre(P.Item("Dados Globais..."), Sub(f) formas.Add(f.GetType().FullName)))
         Dim mensagens = Responde(Sub() P.Item("Calcular - AlgVbNET").PerformClick())
         Recarga(mensagens)

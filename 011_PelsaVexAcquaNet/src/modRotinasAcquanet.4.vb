@@ -27,9 +27,10 @@ Partial Public Module modRotinasAcquanet
             AcqTssLblGIS = AcqTssLblGISTmp
 
             ' Defaults apply only when no install folder was set beforehand. The trailing
-            ' backslash is required because file names are appended to AcqDirInst directly.
+            ' separator is required because file names are appended to AcqDirInst directly (a
+            ' backslash would not start NetFlowV5.exe or pcx.exe under Mono).
             If AcqDirInst = "" Then
-                AcqDirInst = Application.StartupPath & "\"
+                AcqDirInst = Application.StartupPath & Path.DirectorySeparatorChar
                 AcqDirPrj = AcqDirInst
                 AcqQualIdioma = AcqIdioma.PORTUGUES
                 Call AcqMontaIdioma(False)

@@ -175,6 +175,8 @@ Public Class PrincipalOpcoesTests
     <Fact>
     Public Sub VerificarAlgoritmoAlocaComNetFlowV5Exe()
         Dim mensagens = Responde(Sub() P.Item("Verificar algoritmo").PerformClick())
+        ' The question is closed without a No, so the results are read and saved.
+        Assert.Contains("Algoritmo verificado. Deseja ler e salvar os resultados?", mensagens)
         Recarga(mensagens)
         Assert.Equal("Cálculo concluído com sucesso.", mensagens.Last())
         VerificaAlocacao()

@@ -25,8 +25,9 @@ Public Class frmSimbolos
 
     Private Sub frmSimbolos_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Settings are written only when OK closed the form and something was edited; Cancel or
-        ' the close box discards them.
-        If ClicouBotOk And Mudou Then
+        ' the close box discards them. Under Mono the OK button's DialogResult closes the form
+        ' before its Click runs, so the OK result counts as the click.
+        If (ClicouBotOk Or DialogResult = DialogResult.OK) And Mudou Then
             ClicouBotOk = False
             AcqTkG.AcqIconSize = CInt(NumUpDown.Value)
             AcqTkG.AcqComLabel = rbotCom.Checked

@@ -51,7 +51,7 @@ Partial Public Module modRotinasAcquaNetComum
         Dim PosBarra As Integer
         Dim Resp As String
 
-        PosBarra = RotaCompleta.LastIndexOf("\")
+        PosBarra = RotaCompleta.LastIndexOfAny({"\"c, "/"c})
         If Quem.ToUpper = "NOME" Then
             If PosBarra > 0 Then
                 Resp = RotaCompleta.Substring(PosBarra + 1)

@@ -31,7 +31,7 @@ Partial Public Module modRotinasAcquanet
             If AcqDirInst = "" Then
                 AcqDirInst = Application.StartupPath & "\"
                 AcqDirPrj = AcqDirInst
-                AcqQualIdioma = AcqIdioma.PORTUGUES
+                AcqQualIdioma = My.MySettings.Default.Idioma
                 Call AcqMontaIdioma(False)
                 Call AcqAcertaMnuIdioma()
                 AcqDirBcoDemResum = AcqDirInst

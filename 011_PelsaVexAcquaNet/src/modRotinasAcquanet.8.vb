@@ -301,6 +301,7 @@ Partial Public Module modRotinasAcquanet
             AcqQualIdioma = AcqIdioma.Espanhol
         End If
         ' The settings are saved before the texts and language menu are rebuilt.
+        My.MySettings.Default.Idioma = AcqQualIdioma
         My.MySettings.Default.Save()
         AcqMontaIdioma(False)
         AcqAcertaMnuIdioma()

@@ -43,8 +43,9 @@ Partial Public Module modRotinasAcquaNetComum
 
     ''' <summary>
     ''' Returns the file name when Quem is "NOME" in any letter case. Any other Quem returns the
-    ''' folder with its trailing backslash, so folder &amp; name rebuilds the path. For example,
-    ''' "C:\a\b.mdb" gives "b.mdb" or "C:\a\". A backslash only at position 0 counts as no folder.
+    ''' folder with its trailing backslash (or slash), so folder &amp; name rebuilds the path. For
+    ''' example, "C:\a\b.mdb" gives "b.mdb" or "C:\a\". A separator only at position 0 counts as no
+    ''' folder.
     ''' </summary>
     Public Function AcqNomeArq_Rota(ByVal RotaCompleta As String, ByVal Quem As String) As String
 

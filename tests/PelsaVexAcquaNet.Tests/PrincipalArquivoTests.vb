@@ -239,6 +239,7 @@ Public Class PrincipalArquivoTests
             Assert.Equal("Starts a new project", Botao("Starts a new project").ToolTipText)
             Assert.True(CType(P.Item("English"), ToolStripMenuItem).Checked)
             Assert.Equal(AcqIdioma.AcqEng, AcqQualIdioma)
+            Assert.Equal(AcqIdioma.AcqEng, CType(PelsaVex.AcquaNet.My.MySettings.Default.Idioma, AcqIdioma))
 
             Responde(Sub() P.Item("Español").PerformClick())
             Assert.Equal("Archivo", tsmnuAcqArquivo.Text)
@@ -249,6 +250,7 @@ Public Class PrincipalArquivoTests
         End Try
         Assert.Equal("Arquivo", tsmnuAcqArquivo.Text)
         Assert.Equal("Iniciar projeto novo", Botao("Iniciar projeto novo").ToolTipText)
+        Assert.Equal(AcqIdioma.AcqPrt, CType(PelsaVex.AcquaNet.My.MySettings.Default.Idioma, AcqIdioma))
     End Sub
 
     <Fact>

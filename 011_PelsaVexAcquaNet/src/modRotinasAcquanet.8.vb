@@ -228,9 +228,11 @@ Partial Public Module modRotinasAcquanet
     End Sub
     Private Sub tsmnuAcqEncerrar_Click(sender As Object, e As EventArgs) Handles tsmnuAcqEncerrar.Click
         ' Standalone, closing quits the whole application. Otherwise the network is closed and the
-        ' toolstrip hidden, and the host program keeps running.
+        ' toolstrip hidden, and the host program keeps running. The map's form is closed rather
+        ' than Application.Exit called: under Mono, Application.Exit holds its lock on the open
+        ' forms while their FormClosing runs, and the main form's End there then never returns.
         If modVariaveisAcquaNet.AcqIsol = True Then
-            Application.Exit()
+            AcqTtkVWGis.FindForm().Close()
         Else
             AcqEncerra()
             modVariaveisAcquaNet.tsAcqAcquaNet.Visible = False

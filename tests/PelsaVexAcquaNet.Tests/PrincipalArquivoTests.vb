@@ -21,6 +21,7 @@ Public Class PrincipalArquivoTests
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "AcqArquivo" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
     Private ReadOnly Projetos As String = Pasta & "Projetos" & Path.DirectorySeparatorChar
     Private ReadOnly Trab As String = Pasta & "AcqBcoTrab.mdb"
+    Private ReadOnly Pastas() As String = {AcqDirInst, AcqDirPrj, AcqDirBcoDemResum}
 
     Public Sub New(principal As JanelaPrincipal)
         P = principal
@@ -37,9 +38,10 @@ Public Class PrincipalArquivoTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The window goes back to a new network in the folders it had.
         AcqMudouRede = False
+        AcqDirInst = Pastas(0) : AcqDirPrj = Pastas(1) : AcqDirBcoDemResum = Pastas(2)
         Responde(Sub() Botao("Iniciar projeto novo").PerformClick())
-        AcqDirInst = Path.GetTempPath()
         Directory.Delete(Pasta, True)
     End Sub
 

@@ -295,21 +295,22 @@ Public Class PrincipalArquivoTests
     <Fact>
     Public Sub Tracado_CadaFerramentaParaNaMensagemDaRotinaSemAsCamadasDaRede()
         Abre(Rede("Rede.mdb"))
-        Dim mapa = P.Janela.ttkvwGis
         P.Item("Ajustar à Janela").PerformClick()
 
-        For Each ferramenta In {"Criar Nó de passagem", "Criar Reservatório", "Criar Demanda", "Criar Reservatório do solo", "Criar Link",
-                                "Mover elementos", "Marcar/Desmarcar elementos", "Ajustar link ao rio"}
-            Responde(Sub() Botao(ferramenta).PerformClick())
-            Assert.Equal(ferramenta, P.Janela.tsslblGeralGIS.Text)
-            Dim mensagens = Responde(Sub() P.Clica(MouseButtons.Left, 100, 100))
-            Assert.True(mensagens.Count > 0 AndAlso mensagens(0).StartsWith("Erro na rotina"), ferramenta & ": " & String.Join(" | ", mensagens))
-        Next
+        Try
+            For Each ferramenta In {"Criar Nó de passagem", "Criar Reservatório", "Criar Demanda", "Criar Reservatório do solo", "Criar Link",
+                                    "Mover elementos", "Marcar/Desmarcar elementos", "Ajustar link ao rio"}
+                Responde(Sub() Botao(ferramenta).PerformClick())
+                Assert.Equal(ferramenta, P.Janela.tsslblGeralGIS.Text)
+                Dim mensagens = Responde(Sub() P.Clica(MouseButtons.Left, 100, 100))
+                Assert.True(mensagens.Count > 0 AndAlso mensagens(0).StartsWith("Erro na rotina", StringComparison.OrdinalIgnoreCase), ferramenta & ": " & String.Join(" | ", mensagens))
+            Next
 
-        ' Erasing asks first; closing the question leaves the tool as it was.
-        Assert.Single(Responde(Sub() Botao("Apagar elementos").PerformClick()))
-
-        Responde(Sub() Botao("Encerrar traçado e entrada/edição de dados").PerformClick())
+            ' Erasing asks first; closing the question leaves the tool as it was.
+            Assert.Single(Responde(Sub() Botao("Apagar elementos").PerformClick()))
+        Finally
+            Responde(Sub() Botao("Encerrar traçado e entrada/edição de dados").PerformClick())
+        End Try
         Assert.Equal(AcqFlag.AcqNaoDesenha, AcqFlagDesenha)
         Assert.Empty(Responde(Sub() P.Clica(MouseButtons.Left, 100, 100)))
         Assert.True(P.Janela.Visible)

@@ -34,7 +34,7 @@ Public Class PrincipalArquivoTests
         AcqModelo = AcqMod.AcqModAloca
         AcqMudouRede = False
         AcqFlagDesenha = AcqFlag.AcqNaoDesenha
-        SoCamadas(Responde(Sub() Botao("Iniciar projeto novo").PerformClick()))
+        Responde(Sub() Botao("Iniciar projeto novo").PerformClick())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

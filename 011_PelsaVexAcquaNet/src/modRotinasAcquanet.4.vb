@@ -32,7 +32,7 @@ Partial Public Module modRotinasAcquanet
             If AcqDirInst = "" Then
                 AcqDirInst = Application.StartupPath & Path.DirectorySeparatorChar
                 AcqDirPrj = AcqDirInst
-                AcqQualIdioma = AcqIdioma.PORTUGUES
+                AcqQualIdioma = My.MySettings.Default.Idioma
                 Call AcqMontaIdioma(False)
                 Call AcqAcertaMnuIdioma()
                 AcqDirBcoDemResum = AcqDirInst

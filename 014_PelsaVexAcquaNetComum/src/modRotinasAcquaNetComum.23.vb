@@ -43,16 +43,16 @@ Partial Public Module modRotinasAcquaNetComum
 
     ''' <summary>
     ''' Returns the file name when Quem is "NOME" in any letter case. Any other Quem returns the
-    ''' folder with its trailing backslash, so folder &amp; name rebuilds the path. For example,
-    ''' "C:\a\b.mdb" gives "b.mdb" or "C:\a\". A backslash only at position 0 counts as no folder.
+    ''' folder with its trailing backslash (or slash), so folder &amp; name rebuilds the path. For
+    ''' example, "C:\a\b.mdb" gives "b.mdb" or "C:\a\". A separator only at position 0 counts as no
+    ''' folder.
     ''' </summary>
     Public Function AcqNomeArq_Rota(ByVal RotaCompleta As String, ByVal Quem As String) As String
 
         Dim PosBarra As Integer
         Dim Resp As String
 
-        ' The file dialogs give the folders of this system's paths ("/" outside Windows).
-        PosBarra = RotaCompleta.LastIndexOfAny({"\"c, IO.Path.DirectorySeparatorChar})
+        PosBarra = RotaCompleta.LastIndexOfAny({"\"c, "/"c})
         If Quem.ToUpper = "NOME" Then
             If PosBarra > 0 Then
                 Resp = RotaCompleta.Substring(PosBarra + 1)

@@ -268,8 +268,10 @@ Partial Public Class frmPrincipal
 
         Me.Text = "PelsaVex-AcquaNet"
 
-        ' GisPath must exist before it is handed to AcqFuncoesGis.
-        If Not Directory.Exists(GisPath) Then Directory.CreateDirectory(GisPath)
+        ' GisPath must exist before it is handed to AcqFuncoesGis, under the name by which the
+        ' kernel opens its files there (the system's separator in place of "\").
+        Dim PastaGis As String = GisPath.Replace("\"c, Path.DirectorySeparatorChar)
+        If Not Directory.Exists(PastaGis) Then Directory.CreateDirectory(PastaGis)
 
         '
         'Estabelece rotinas GIS

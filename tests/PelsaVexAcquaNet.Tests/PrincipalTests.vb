@@ -128,7 +128,7 @@ Public Class PrincipalTests
                                      P.Clica(MouseButtons.Left, 40, 60)
                                      P.Clica(MouseButtons.Left, 240, 160)
                                  End Sub)
-        P.Clica(MouseButtons.Right, 10, 10)
+        Assert.Empty(Responde(Sub() P.Clica(MouseButtons.Right, 10, 10)))
 
         Dim d = Math.Sqrt((b.X - a.X) ^ 2 + (b.Y - a.Y) ^ 2)
         Assert.Equal("Distância = " & If(d > 1000, (d / 1000).ToString("#0.00") & " km", d.ToString("#0.00") & " m"), Assert.Single(mensagens))
@@ -136,36 +136,64 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
-    Public Sub AreaLimiteDesenhadaGravadaELidaDeVoltaEOMesmoPoligono()
+    Public Sub AreaLimiteDesenhadaEGravadaEmShapefileComOsPontosClicados()
         P.Item("Ajustar à Janela").PerformClick()
         Dim cliques = {New Point(50, 50), New Point(250, 50), New Point(250, 200), New Point(50, 200)}
         Dim pontos = cliques.Select(Function(c) Mapa.ScreenToMap(c)).ToList()
 
-        P.Item("mnuAreaLimDesenha").PerformClick()
-        For Each c In cliques
-            P.Clica(MouseButtons.Left, c.X, c.Y)
-        Next
-        P.Clica(MouseButtons.Right, 10, 10)
+        Assert.Empty(Responde(Sub()
+                                  P.Item("mnuAreaLimDesenha").PerformClick()
+                                  For Each c In cliques
+                                      P.Clica(MouseButtons.Left, c.X, c.Y)
+                                  Next
+                                  P.Clica(MouseButtons.Right, 10, 10)
+                              End Sub))
+        Dim limite = CType(Mapa.Get("Area_Limite"), TGIS_LayerVector)
+        Dim area = limite.GetShape(limite.GetLastUid())
+        Assert.Equal((pontos(1).X - pontos(0).X) * (pontos(0).Y - pontos(2).Y) / 1000000, CDbl(area.GetField("Area_Km2")), 2)
 
+        ' The shapefile is written; its copy in AcqBcoGis.mdb goes through ADO (COM, absent here),
+        ' which stops there: "Tenta de novo?" is answered No.
         Dim arquivo = Path.Combine(AcqDirInst, "limite.shp")
-        Assert.Empty(Responde(Sub() P.Item("mnuAreaLimSalva").PerformClick(), {arquivo}))
-        Assert.Empty(Responde(Sub() P.Item("mnuAreaLimLe").PerformClick(),
-                              outro:=Sub(f)
-                                         Dim lista = CType(f, frmViewLayer)
-                                         lista.lstSelec.SelectedItem = "limite"
-                                         lista.DialogResult = DialogResult.OK
-                                     End Sub))
+        Dim mensagens = RespondeNao("Tenta de novo?", Sub() P.Item("mnuAreaLimSalva").PerformClick(), {arquivo, arquivo, arquivo})
+        Assert.Contains("Class not registered", mensagens(0))
 
-        Dim lido = CType(Mapa.Get("limite"), TGIS_LayerVector).GetShape(1)
+        Dim lido = CType(TGIS_Utils.GisCreateLayer("limite", arquivo), TGIS_LayerVector)
+        lido.Open()
+        Dim shp = lido.GetShape(lido.GetLastUid())
         For i = 0 To pontos.Count - 1
-            Assert.Equal(pontos(i).X, lido.GetPoint(0, i).X, 3)
-            Assert.Equal(pontos(i).Y, lido.GetPoint(0, i).Y, 3)
+            Assert.Equal(pontos(i).X, shp.GetPoint(0, i).X, 3)
+            Assert.Equal(pontos(i).Y, shp.GetPoint(0, i).Y, 3)
         Next
+        Responde(Sub() P.Item("mnuAreaLimApaga").PerformClick())
         Assert.Null(Mapa.Get("Area_Limite"))
     End Sub
 
+    ''' <summary>
+    ''' Responde, with a message box whose text holds texto answered No (a box that Responde closes
+    ''' answers neither Yes nor No, so the caller asks again with the next file name).
+    ''' </summary>
+    Friend Shared Function RespondeNao(texto As String, acao As Action, arquivos() As String) As List(Of String)
+        Dim relogio As New Timer With {.Interval = 10}
+        AddHandler relogio.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                    If CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)).Contains(texto) Then
+                        Controles(f).OfType(Of Button)().First(Function(b) b.Text = "No").PerformClick()
+                    End If
+                Next
+            End Sub
+        relogio.Start()
+        Try
+            Return Responde(acao, arquivos)
+        Finally
+            relogio.Dispose()
+        End Try
+    End Function
+
     <Fact>
     Public Sub LerAreaLimiteSemNenhumaEscolhidaAvisa()
+        Responde(Sub() P.Item("mnuAreaLimApaga").PerformClick())
         Dim mensagens = Responde(Sub() P.Item("mnuAreaLimLe").PerformClick(), outro:=Sub(f) f.DialogResult = DialogResult.OK)
         Assert.Single(mensagens)
     End Sub
@@ -176,7 +204,7 @@ Public Class PrincipalTests
         lotes.Name = "Lotes"
         Mapa.Add(lotes)
         ' Kept in AcqBcoGis.mdb, so it leaves the map with no question.
-        Assert.Equal("Lotes", AcqGravaFeicao(lotes))
+        Executa(AcqDirInst & "AcqBcoGis.mdb", "INSERT INTO Nome_Layer (Nome_Table, Nome_Feicao) VALUES ('Lotes', 'Lotes')")
         P.Janela.ttkclLeg.GIS_Layer = lotes
 
         Assert.Empty(Responde(Sub()

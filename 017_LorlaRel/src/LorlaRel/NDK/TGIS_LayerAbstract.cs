@@ -57,7 +57,12 @@ namespace LorlaRel.NDK
 
     public string Caption { get { return string.IsNullOrEmpty(FCaption) ? FName : FCaption; } set { FCaption = value; } }
 
-    public string Path { get; set; }
+    /// <summary>
+    ///   The layer's file. The program gives Windows paths; under another system its "\" is
+    ///   taken as that system's separator, as GisDefs.GetPathAbsolute does.
+    /// </summary>
+    public string Path { get { return FPath; } set { FPath = value == null ? null : value.Replace('\\', System.IO.Path.DirectorySeparatorChar); } }
+    private string FPath;
 
     public bool Active { get; set; }
 

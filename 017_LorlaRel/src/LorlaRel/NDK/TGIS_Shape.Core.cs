@@ -206,10 +206,12 @@ namespace LorlaRel.NDK
 
     public virtual void Lock(TGIS_Lock _level) { FLockLevel = _level; }
 
+    /// <summary>Ends a lock; the layer's extent then takes in the shape, as it does a point added unlocked.</summary>
     public virtual void Unlock()
     {
       FLockLevel = TGIS_Lock.gisLockNone;
       boundsCached = false;
+      if (FLayer != null && !IsEmpty) FLayer.Extent = Units.GisDefs.GisMaxExtent(FLayer.Extent, Extent);
     }
 
     /// <summary>Removes the geometry; the shape keeps its type, uid and fields.</summary>
@@ -258,6 +260,7 @@ namespace LorlaRel.NDK
       if (GetNumParts() == 0) AddPart();
       TGIS_Point ptg = ((byte)FLockLevel < 2 && FLayer != null) ? FLayer.Unproject(_ptg) : _ptg;
       setPoint(GetNumParts() - 1, -1, ptg);
+      if (FLockLevel == TGIS_Lock.gisLockNone && FLayer != null) FLayer.Extent = Units.GisDefs.GisMaxExtent(FLayer.Extent, Units.GisDefs.GisExtent(ptg.X, ptg.Y, ptg.X, ptg.Y));
     }
 
     public virtual void AddPoint3D(TGIS_Point3D _ptg)

@@ -128,6 +128,42 @@ Public Class PrincipalMapaTests
     End Sub
 
     <Fact>
+    Public Sub AreaLimiteCapturadaEditadaEUsadaParaSelecionarOQueEstaDentro()
+        P.Item("Ajustar à Janela").PerformClick()
+        Responde(Sub() P.Janela.cmnuAreaLimApaga.PerformClick())
+
+        ' Captura: the polygons clicked are joined into the area on a right click.
+        Assert.Empty(Responde(Sub()
+                                  P.Janela.cmnuAreaLimCaptura.PerformClick()
+                                  Clica(Tela(500500, 7400500))
+                                  Clica(Tela(501500, 7400500))
+                                  Clica(Tela(500500, 7400500), MouseButtons.Right)
+                              End Sub))
+        Dim limite = CType(Mapa.Get("Area_Limite"), TGIS_LayerVector)
+        Dim area = limite.GetShape(limite.GetLastUid())
+        Assert.Equal(2.0, CDbl(area.GetField("Area_Km2")), 3)
+
+        ' Edita puts the viewer in Edit mode; a right click ends it.
+        P.Janela.cmnuAreaLimEdita.PerformClick()
+        Assert.Equal(TGIS_ViewerMode.Edit, Mapa.Mode)
+        Assert.Empty(Responde(Sub() Clica(New Point(5, 5), MouseButtons.Right)))
+        Assert.Equal(TGIS_ViewerMode.Select, Mapa.Mode)
+
+        ' Dentro/Fora: the squares of the layer chosen that lie within the area are selected.
+        Assert.Empty(Responde(Sub() P.Janela.cmnuAreaLimDentro.PerformClick(),
+                              outro:=Sub(f)
+                                         Dim escolha = CType(f, frmAreaLimSel)
+                                         escolha.cboxLayers.SelectedIndex = escolha.cboxLayers.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString().Contains("Quadras"))
+                                         escolha.rbotDentro.Checked = True
+                                         escolha.DialogResult = DialogResult.OK
+                                     End Sub))
+        Dim quadras = CType(Mapa.Get("Quadras"), TGIS_LayerVector)
+        Assert.True(quadras.GetShape(1).IsSelected AndAlso quadras.GetShape(2).IsSelected)
+        P.Janela.tsmnuAcqCompDeselec_cmnu.PerformClick()
+        Responde(Sub() P.Janela.cmnuAreaLimApaga.PerformClick())
+    End Sub
+
+    <Fact>
     Public Sub LocalizarAbreSuaJanela()
         Dim aberta As String = Nothing
         Assert.Empty(Responde(Sub() P.Item("Localizar...").PerformClick(), outro:=Sub(f)

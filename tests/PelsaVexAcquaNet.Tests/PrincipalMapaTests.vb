@@ -26,13 +26,16 @@ Public Class PrincipalMapaTests
 
     <Fact>
     Public Sub AreaComprimentoEDistanciaAcumuladaMedemOQueFoiClicado()
-        ' A 1.5 km line above the two 1 km squares.
-        Dim rio As New TGIS_LayerVector With {.Name = "Rio"}
-        Mapa.Add(rio)
-        Dim linha = rio.CreateShape(TGIS_ShapeType.Arc)
+        ' A 1.5 km line above the two 1 km squares, in a shapefile (its shapes stay in the file).
+        Dim desenho As New TGIS_LayerVector
+        Dim linha = desenho.CreateShape(TGIS_ShapeType.Arc)
         linha.AddPart()
         linha.AddPoint(TGIS_Utils.GisPoint(500000, 7401500))
         linha.AddPoint(TGIS_Utils.GisPoint(501500, 7401500))
+        desenho.RecalcExtent()
+        Dim rio = CType(TGIS_Utils.GisCreateLayer("Rio", IO.Path.Combine(AcqDirInst, "rio.shp")), TGIS_LayerVector)
+        rio.ImportLayer(desenho, desenho.Extent, TGIS_ShapeType.Arc, "", False)
+        Mapa.Add(rio)
         Mapa.RecalcExtent()
         Try
             P.Item("Ajustar à Janela").PerformClick()

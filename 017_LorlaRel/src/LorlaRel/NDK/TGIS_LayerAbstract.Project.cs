@@ -69,7 +69,8 @@ namespace LorlaRel.NDK
       _dist = double.MaxValue;
       _part = -1;
       TGIS_Extent ext = Units.GisDefs.GisExtent(_ptg.X - _prec, _ptg.Y - _prec, _ptg.X + _prec, _ptg.Y + _prec);
-      foreach (TGIS_Shape shp in Items)
+      // Through the layer's cursor, as Locate: a file layer (SHP ...) keeps its shapes in its file, not in Items.
+      for (TGIS_Shape shp = FindFirst(ext); shp != null; shp = FindNext())
       {
         if (shp.IsDeleted || (_visible && shp.IsHidden) || (_uid != -1 && shp.Uid != _uid)) continue;
         if (!Units.GisDefs.GisIsCommonExtent(shp.Extent, ext)) continue;

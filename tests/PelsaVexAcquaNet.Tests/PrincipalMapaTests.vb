@@ -64,6 +64,14 @@ Public Class PrincipalMapaTests
                                        End Sub)
             Assert.Equal({"Comprimento = 1.50 km"}, comprimento)
 
+            ' Componentes/Seleciona picks the line of the shapefile (lines are looked for before areas).
+            Assert.Empty(Responde(Sub()
+                                      P.Janela.tsmnuAcqCompSelec_cmnu.PerformClick()
+                                      Clica(Tela(500700, 7401500))
+                                  End Sub))
+            Assert.True(rio.GetShape(1).IsSelected)
+            P.Janela.tsmnuAcqCompDeselec_cmnu.PerformClick()
+
             Dim pts = {New Point(30, 40), New Point(230, 40), New Point(230, 190)}
             Dim m = pts.Select(Function(q) Mapa.ScreenToMap(q)).ToList()
             Dim soma = Math.Sqrt((m(1).X - m(0).X) ^ 2 + (m(1).Y - m(0).Y) ^ 2) + Math.Sqrt((m(2).X - m(1).X) ^ 2 + (m(2).Y - m(1).Y) ^ 2)

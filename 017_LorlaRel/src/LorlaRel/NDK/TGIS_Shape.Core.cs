@@ -430,7 +430,12 @@ namespace LorlaRel.NDK
     public double Distance(TGIS_Point _ptg, double _prec)
     {
       TGIS_Point proj = new TGIS_Point();
-      return Distance2Part(_ptg, _prec, -1, ref proj);
+      // The polygon's Distance2Part takes all its parts at once (a point in a hole is outside);
+      // the arc's and the point's take one part, so they are measured part by part.
+      if (this is TGIS_ShapePolygon) return Distance2Part(_ptg, _prec, -1, ref proj);
+      double best = 1.7E+308;
+      for (int part = 0; part < GetNumParts(); part++) best = Math.Min(best, Distance2Part(_ptg, _prec, part, ref proj));
+      return best;
     }
 
     public virtual bool IsInsideCircle(TGIS_Point _center, double _range, TGIS_InsideType _itype)

@@ -260,7 +260,6 @@ namespace LorlaRel.NDK
       if (GetNumParts() == 0) AddPart();
       TGIS_Point ptg = ((byte)FLockLevel < 2 && FLayer != null) ? FLayer.Unproject(_ptg) : _ptg;
       setPoint(GetNumParts() - 1, -1, ptg);
-      if (FLockLevel == TGIS_Lock.gisLockNone && FLayer != null) FLayer.Extent = Units.GisDefs.GisMaxExtent(FLayer.Extent, Units.GisDefs.GisExtent(ptg.X, ptg.Y, ptg.X, ptg.Y));
     }
 
     public virtual void AddPoint3D(TGIS_Point3D _ptg)

@@ -78,18 +78,7 @@ Public Class PrincipalArquivoTests
 
     ''' <summary>The item of the AcquaNet toolbar (or of its drop-downs) with that text, else the button with that tooltip.</summary>
     Private Shared Function Botao(nome As String) As ToolStripItem
-        Return If(Itens(tsAcqAcquaNet.Items).FirstOrDefault(Function(i) i.Text = nome), Itens(tsAcqAcquaNet.Items).First(Function(i) i.ToolTipText = nome))
-    End Function
-
-    Private Shared Iterator Function Itens(colecao As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
-        For Each i As ToolStripItem In colecao
-            Yield i
-            If TypeOf i Is ToolStripDropDownItem Then
-                For Each j In Itens(CType(i, ToolStripDropDownItem).DropDownItems)
-                    Yield j
-                Next
-            End If
-        Next
+        Return If(JanelaPrincipal.Itens(tsAcqAcquaNet.Items).FirstOrDefault(Function(i) i.Text = nome), JanelaPrincipal.Itens(tsAcqAcquaNet.Items).First(Function(i) i.ToolTipText = nome))
     End Function
 
     ''' <summary>The messages left once those of the network layers, which can't open here, are set aside.</summary>

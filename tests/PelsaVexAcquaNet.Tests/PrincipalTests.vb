@@ -59,7 +59,8 @@ Public Class JanelaPrincipal
         Return Itens(Janela.mnuGeral.Items).Concat(Itens(tsAcqFerrGIS.Items)).First(Function(i) i.Name = nome OrElse i.Text = nome)
     End Function
 
-    Private Iterator Function Itens(colecao As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+    ''' <summary>The items of a menu or toolbar and of all their drop-downs.</summary>
+    Public Shared Iterator Function Itens(colecao As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
         For Each i As ToolStripItem In colecao
             Yield i
             If TypeOf i Is ToolStripDropDownItem Then

@@ -55,7 +55,8 @@ Public Class frmSubsist
     Private Sub frmSubsist_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             'Se clicou OK e mudou algum valor
-            If ClicouBotOk = True And Mudou = True Then
+            ' Under Mono the OK button's DialogResult closes the form before its Click sets ClicouBotOk.
+            If (ClicouBotOk = True Or DialogResult = DialogResult.OK) And Mudou = True Then
                 ' The flag is reset before validation, so after a rejected boundary the user must
                 ' press OK again to save. Closing with Cancel or the window box then discards the
                 ' edits.

@@ -173,6 +173,24 @@ Public Class PrincipalOpcoesTests
     End Sub
 
     <Fact>
+    Public Sub DefinicoesGeraisSubsistemaGravaOsReservatoriosMarcados()
+        Assert.Empty(Abre(P.Item("Definições Gerais..."), Sub(f)
+                                                              If TypeOf f Is PelsaVex.AcquaNetAloca.frmSubsist Then
+                                                                  ' The user ticks R1 and presses OK.
+                                                                  Dim subsist = CType(f, PelsaVex.AcquaNetAloca.frmSubsist)
+                                                                  Celulas(subsist.sprSubsist)(0, 0).Value = True
+                                                                  subsist.botOk.PerformClick()
+                                                              Else
+                                                                  Dim dg = CType(f, PelsaVex.AcquaNetAloca.frmDG)
+                                                                  dg.rbotEH.Checked = True
+                                                                  dg.txtNumEH.Text = "2"
+                                                                  dg.botSubsist.PerformClick()
+                                                              End If
+                                                          End Sub))
+        Assert.Equal({1, 0}, Consulta(Trab, "SELECT SubSist FROM Tk_Res_FEA ORDER BY NumPonto").Select(Function(r) CInt(r(0))))
+    End Sub
+
+    <Fact>
     Public Sub VerificarAlgoritmoAlocaComNetFlowV5Exe()
         Dim mensagens = Responde(Sub() P.Item("Verificar algoritmo").PerformClick())
         ' The question is closed without a No, so the results are read and saved.

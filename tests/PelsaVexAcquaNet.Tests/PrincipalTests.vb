@@ -153,11 +153,15 @@ Public Class PrincipalTests
         Dim area = limite.GetShape(limite.GetLastUid())
         Assert.Equal((pontos(1).X - pontos(0).X) * (pontos(0).Y - pontos(2).Y) / 1000000, CDbl(area.GetField("Area_Km2")), 2)
 
-        ' The shapefile is written; its copy in AcqBcoGis.mdb goes through ADO (COM, absent here),
-        ' which stops there: "Tenta de novo?" is answered No.
+        ' The working layer's name is refused in any folder and the dialog asked again. The shapefile
+        ' is written; its copy in AcqBcoGis.mdb goes through ADO (COM, absent here), which stops
+        ' there: "Tenta de novo?" is answered No.
+        Dim reservado = Path.Combine(AcqDirInst, "Area_Limite.shp")
         Dim arquivo = Path.Combine(AcqDirInst, "limite.shp")
-        Dim mensagens = RespondeNao("Tenta de novo?", Sub() P.Item("mnuAreaLimSalva").PerformClick(), {arquivo, arquivo, arquivo})
-        Assert.Contains("Class not registered", mensagens(0))
+        Dim mensagens = RespondeNao("Tenta de novo?", Sub() P.Item("mnuAreaLimSalva").PerformClick(), {reservado, arquivo, arquivo})
+        Assert.Contains("reservado", mensagens(0))
+        Assert.False(File.Exists(reservado))
+        Assert.Contains("Class not registered", mensagens(1))
 
         Dim lido = CType(TGIS_Utils.GisCreateLayer("limite", arquivo), TGIS_LayerVector)
         lido.Open()

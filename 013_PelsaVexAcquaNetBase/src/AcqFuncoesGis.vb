@@ -298,12 +298,12 @@ Public Class AcqFuncoesGis
                 Else
                     ' The working boundary is kept as Area_Limite.shp in GisPath, so that name
                     ' cannot be used as the target.
-                    If AcqNomeArq_Rota(.FileName, "NOME").ToLower = (NomeArea & ".shp").ToLower Then
+                    If NomeArq_Rota(.FileName, True).ToLower = (NomeArea & ".shp").ToLower Then
                         MessageBox.Show("O nome '" & NomeArea & "' é reservado para o Sistema. Por favor, escolha um outro.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Else
                         If .FileName <> "" Then
                             With LayGrava
-                                .Name = AcqNomeArq_Rota(SalvaArqDialog.FileName, "NOME")
+                                .Name = NomeArq_Rota(SalvaArqDialog.FileName, True)
                                 ' The extension is dropped from the layer name. DefaultExt gives
                                 ' the dialog's name an extension.
                                 .Name = .Name.Substring(0, .Name.LastIndexOf("."))

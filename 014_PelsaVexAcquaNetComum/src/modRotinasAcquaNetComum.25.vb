@@ -311,11 +311,12 @@ Partial Public Module modRotinasAcquaNetComum
 
 #Region "Rotinas Diversas"
   ''' <summary>
-  ''' Splits only at the last backslash. "C:\dados\mapa.ttkls" gives "mapa.ttkls", or "C:\dados\"
-  ''' when SohNome is False. A backslash at index 0 counts as no folder.
+  ''' Splits at the last backslash or slash. "C:\dados\mapa.ttkls" gives "mapa.ttkls", or "C:\dados\"
+  ''' when SohNome is False. A separator at index 0 counts as no folder.
   ''' </summary>
   Public Function NomeArq_Rota(ByVal RotaCompleta As String, ByVal SohNome As Boolean) As String
-    Dim Cont As Integer = RotaCompleta.LastIndexOf("\")
+    ' Mono's file dialogs and paths give "/" as the separator.
+    Dim Cont As Integer = RotaCompleta.LastIndexOfAny({"\"c, "/"c})
 
     If SohNome Then
       If Cont > 0 Then

@@ -89,7 +89,7 @@ Friend Module Dialogos
                         End If
                         Select Case f.GetType().Name
                             Case "MessageBoxForm"
-                                mensagens.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                mensagens.Add(TextoDaCaixa(f))
                                 f.Close()
                             Case "DialogForm"
                                 If fila.Count = 0 Then Throw New InvalidOperationException("File dialog '" & f.Text & "' opened with no file name left to give it.")
@@ -115,6 +115,32 @@ Friend Module Dialogos
             Throw New InvalidOperationException(falha.Message & If(mensagens.Count > 0, " Messages: " & String.Join(" | ", mensagens), ""), falha)
         End If
         Return mensagens
+    End Function
+
+    ''' <summary>
+    ''' acao, with each message box whose text holds one of textos answered, as a user would, by
+    ''' its button of that text (Yes, No): a box that Responde closes answers neither.
+    ''' </summary>
+    Function Aperta(botao As String, acao As Action, ParamArray textos() As String) As Action
+        Return Sub()
+                   Dim responde As EventHandler =
+                       Sub()
+                           For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                               Dim texto = TextoDaCaixa(f)
+                               If textos.Any(Function(t) texto.Contains(t)) Then Controles(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = botao).PerformClick()
+                           Next
+                       End Sub
+                   AddHandler Application.Idle, responde
+                   Try
+                       acao()
+                   Finally
+                       RemoveHandler Application.Idle, responde
+                   End Try
+               End Sub
+    End Function
+
+    Private Function TextoDaCaixa(caixa As Form) As String
+        Return CStr(caixa.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(caixa))
     End Function
 
     ''' <summary>

@@ -55,25 +55,6 @@ Public Class PrincipalLayersTests
         Throw New Xunit.Sdk.XunitException(nome & " is not in the legend")
     End Function
 
-    ''' <summary>Runs acao answering Yes, as a user would, to the message boxes whose text is one of textos.</summary>
-    Private Function ComSim(acao As Action, ParamArray textos() As String) As Action
-        Return Sub()
-                   Dim responde As EventHandler =
-                       Sub()
-                           For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
-                               Dim texto = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                               If textos.Contains(texto) Then Controles(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
-                           Next
-                       End Sub
-                   AddHandler Application.Idle, responde
-                   Try
-                       acao()
-                   Finally
-                       RemoveHandler Application.Idle, responde
-                   End Try
-               End Sub
-    End Function
-
     Private Function Pontos(camada As TGIS_LayerVector) As List(Of String)
         Dim lista As New List(Of String)
         Dim shp = camada.FindFirst(TGIS_Utils.GisExtent(0, 0, 10000000.0, 10000000.0))
@@ -177,7 +158,7 @@ Public Class PrincipalLayersTests
         NovaCamada("Lotes2", TGIS_ShapeType.Polygon, 506000)
         Seleciona("Lotes2")
 
-        Assert.Empty(Responde(ComSim(Sub() P.Item("Retirar do Banco de Dados").PerformClick(),
+        Assert.Empty(Responde(Aperta("Yes", Sub() P.Item("Retirar do Banco de Dados").PerformClick(),
                                      "Isto retira definitivamente o layer selecionado do banco de dados. Continua?")))
 
         Assert.Null(Mapa.Get("Lotes2"))
@@ -191,7 +172,7 @@ Public Class PrincipalLayersTests
 
         ' Confirmed, and not kept in the database (the second question is answered No).
         Assert.Equal({"Inclui este layer no banco de dados?"},
-                     Responde(ComSim(Sub() P.Item("Retirar do Mapa").PerformClick(),
+                     Responde(Aperta("Yes", Sub() P.Item("Retirar do Mapa").PerformClick(),
                                      "O layer selecionado não está no banco de dados. Deseja retirar o layer da legenda?")))
         Assert.Null(Mapa.Get("Rascunho"))
     End Sub

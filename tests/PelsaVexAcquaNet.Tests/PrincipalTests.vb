@@ -158,7 +158,7 @@ Public Class PrincipalTests
         ' there: "Tenta de novo?" is answered No.
         Dim reservado = Path.Combine(AcqDirInst, "Area_Limite.shp")
         Dim arquivo = Path.Combine(AcqDirInst, "limite.shp")
-        Dim mensagens = RespondeNao("Tenta de novo?", Sub() P.Item("mnuAreaLimSalva").PerformClick(), {reservado, arquivo, arquivo})
+        Dim mensagens = Responde(Aperta("No", Sub() P.Item("mnuAreaLimSalva").PerformClick(), "Tenta de novo?"), {reservado, arquivo, arquivo})
         Assert.Contains("reservado", mensagens(0))
         Assert.False(File.Exists(reservado))
         Assert.Contains("Class not registered", mensagens(1))
@@ -173,28 +173,6 @@ Public Class PrincipalTests
         Responde(Sub() P.Item("mnuAreaLimApaga").PerformClick())
         Assert.Null(Mapa.Get("Area_Limite"))
     End Sub
-
-    ''' <summary>
-    ''' Responde, with a message box whose text holds texto answered No (a box that Responde closes
-    ''' answers neither Yes nor No, so the caller asks again with the next file name).
-    ''' </summary>
-    Friend Shared Function RespondeNao(texto As String, acao As Action, arquivos() As String) As List(Of String)
-        Dim relogio As New Timer With {.Interval = 10}
-        AddHandler relogio.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
-                    If CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)).Contains(texto) Then
-                        Controles(f).OfType(Of Button)().First(Function(b) b.Text = "No").PerformClick()
-                    End If
-                Next
-            End Sub
-        relogio.Start()
-        Try
-            Return Responde(acao, arquivos)
-        Finally
-            relogio.Dispose()
-        End Try
-    End Function
 
     <Fact>
     Public Sub LerAreaLimiteSemNenhumaEscolhidaAvisa()

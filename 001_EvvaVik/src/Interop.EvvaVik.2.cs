@@ -298,7 +298,7 @@ namespace EvvaVik
         /// order does not follow DispId order here.
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall)]
-        [DispId(334)]
+        [DispId(-552)]
         void AboutBox();
     }
 }

@@ -178,6 +178,14 @@ namespace EvvaVik {
     [TypeLibType(TypeLibTypeFlags.FDispatchable | TypeLibTypeFlags.FDual)]
     public interface IXGIS_Units : IXBaseObject {
 
+        [DispId(100000301)]
+        int DelphiObj {
+            [MethodImpl(MethodImplOptions.InternalCall)]
+            [DispId(100000301)]
+            [TypeLibFunc(TypeLibFuncFlags.FHidden)]
+            get;
+        }
+
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(100000302)]
         [TypeLibFunc(TypeLibFuncFlags.FHidden)]

@@ -1845,12 +1845,40 @@ namespace EvvaVik
         }
 
         /// <summary>
-        /// Runs the finalization cleanup now, then tells the garbage collector not to call the
-        /// finalizer for this object again.
+        /// Unadvises every helper and releases the connection point, leaving the state the next
+        /// add checks for.
+        /// </summary>
+        private void ReleaseConnections()
+        {
+            Monitor.Enter(this);
+            try
+            {
+                if (this.m_ConnectionPoint != null)
+                {
+                    int count = this.m_aEventSinkHelpers.Count;
+                    for (int i = 0; i < count; i++)
+                    {
+                        IXGIS_ViewerWndEvents_SinkHelper sinkHelper = (IXGIS_ViewerWndEvents_SinkHelper)this.m_aEventSinkHelpers[i];
+                        this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally
+            {
+                Monitor.Exit(this);
+            }
+        }
+
+        /// <summary>
+        /// Unadvises every helper and releases the connection point now, then tells the garbage
+        /// collector not to call the finalizer for this object again.
         /// </summary>
         public void Dispose()
         {
-            this.Finalize();
+            this.ReleaseConnections();
             // Must come after the cleanup call. If that call throws, finalization stays registered
             // and can still run later.
             GC.SuppressFinalize(this);

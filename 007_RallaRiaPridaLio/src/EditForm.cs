@@ -337,7 +337,7 @@ namespace RallaRia.PridaLio
         /// </summary>
         private void _unitsComboBox_SelectedIndexChanged(object sender, EventArgs e)
         {
-            if (this._unitsComboBox.Text != "(Select)")
+            if (this._unitsComboBox.SelectedItem is UnitOfMeasure)
             {
                 // Every item except the "(Select)" string is a UnitOfMeasure added by
                 // PopulateUnits.
@@ -383,7 +383,7 @@ namespace RallaRia.PridaLio
 
             if (this._sender is MainForm)
             {
-                this._rxColumnNameComboBox.SelectedIndex = this._rxColumnNameComboBox.FindString(this._templateRow.Cells["chRxColumn"].Value.ToString());
+                this._rxColumnNameComboBox.SelectedIndex = this._rxColumnNameComboBox.FindStringExact(this._templateRow.Cells["chRxColumn"].Value.ToString());
             }
             else
             {

@@ -417,9 +417,10 @@ namespace RallaRia.PridaLio
 			{
 				Type rateType = prescriptionTable.Columns[dbasefieldColumn.FieldName].DataType;
 				object rate = spatialRow[0];
-				// Only float and double rate columns are wrapped as VariableNumber. A null rate
+				// Only numeric rate columns are wrapped as VariableNumber. A null rate
 				// stays null in the returned list.
-				if (rateType == typeof(double) || rateType == typeof(float))
+				TypeCode rateTypeCode = Type.GetTypeCode(rateType);
+				if (rateTypeCode >= TypeCode.SByte && rateTypeCode <= TypeCode.Decimal)
 				{
 					if (spatialRow[0] != null)
 					{
@@ -430,8 +431,8 @@ namespace RallaRia.PridaLio
 						}
 						else
 						{
-							// The float is widened to double before wrapping.
-							dblRate = (float)rate;
+							// Other numeric values are converted to double before wrapping.
+							dblRate = Convert.ToDouble(rate);
 						}
 
 						// Every rate takes the program-wide representation and unit of measure,

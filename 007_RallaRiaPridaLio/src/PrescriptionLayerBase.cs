@@ -53,8 +53,8 @@ namespace RallaRia.PridaLio
         private double _storedPrescriptionYMin;
 
         /// <summary>
-        /// The spatial value is the one field CopyTo leaves out. A clone made through CopyTo keeps
-        /// whatever spatial value it had before the copy.
+        /// CopyTo copies the spatial value by reference, so a clone made through CopyTo shares
+        /// the same spatial value instance.
         /// </summary>
         private SpatialValue _spatialValue;
         #endregion
@@ -85,7 +85,7 @@ namespace RallaRia.PridaLio
 
         /// <summary>
         /// This is a field-by-field copy into an existing instance rather than a new object.
-        /// Strings and Guids are immutable, so the clone shares no mutable state with this
+        /// Strings and Guids are immutable; the spatial value is shared by reference with this
         /// instance. A null target throws on the first assignment.
         /// </summary>
         public void CopyTo(PrescriptionLayerBase clonedValue)
@@ -113,6 +113,8 @@ namespace RallaRia.PridaLio
             clonedValue._storedPrescriptionXMin = _storedPrescriptionXMin;
             clonedValue._storedPrescriptionYMax = _storedPrescriptionYMax;
             clonedValue._storedPrescriptionYMin = _storedPrescriptionYMin;
+
+            clonedValue._spatialValue = _spatialValue;
         }
         #endregion
 

@@ -24,10 +24,10 @@ namespace RallaRia.PridaLio
         private ArrayList _rateColors;
         private bool _isLegacyTarget;
         /// <summary>
-        /// Starts as LegacyOff to match IsLegacyTarget's default of false only after the setter
-        /// runs; until IsLegacyTarget is set, out-of-field cells report LegacyOff.
+        /// Starts as Off to match IsLegacyTarget's default of false; the setter keeps it in step
+        /// afterwards.
         /// </summary>
-        private GridIndex _outOfField = GridIndex.LegacyOff;
+        private GridIndex _outOfField = GridIndex.Off;
         /// <summary>
         /// Grid extent height and width in decimeters, filled by LoadLayer; both stay zero until
         /// then, which makes each block count one.

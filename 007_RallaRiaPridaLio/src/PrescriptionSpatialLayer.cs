@@ -288,7 +288,7 @@ namespace RallaRia.PridaLio
         {
             if (!LayerOpened)
             {
-                InitializeMoniker();
+                LoadLayer();
                 ConstructLayerName();
             }
 
@@ -561,9 +561,8 @@ namespace RallaRia.PridaLio
                 switch (type)
                 {
                     case SpatialValueType.Area:
-                        // Area sums the column named after the enum value, so the data table needs
-                        // a column with that name. CreateLayer only adds one called JDRxArea.
-                        expression = string.Format("Sum({0})", type);
+                        // Area sums the per-row JDRxArea column that CreateLayer adds.
+                        expression = string.Format("Sum({0})", "JDRxArea");
 
                         // Compute receives the filter list, which may be null for unfiltered
                         // totals.

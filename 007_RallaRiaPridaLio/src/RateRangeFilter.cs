@@ -106,9 +106,8 @@ namespace RallaRia.PridaLio
                 }
                 else if (value is float || value is double || value is int)
                 {
-                    // Unboxing a boxed float or int straight to double throws
-                    // InvalidCastException, so in practice only a boxed double passes this cast.
-                    _minimumValue = (double) value;
+                    // Convert accepts a boxed float, double or int alike.
+                    _minimumValue = Convert.ToDouble(value);
                 }
             }
         }
@@ -137,9 +136,8 @@ namespace RallaRia.PridaLio
                 }
                 else if (value is float || value is double || value is int)
                 {
-                    // Same unboxing rule as the minimum: only a boxed double converts here, and a
-                    // boxed float or int throws.
-                    _maximumValue = (double)value;
+                    // Same conversion as the minimum: a boxed float, double or int converts here.
+                    _maximumValue = Convert.ToDouble(value);
                 }
             }
         }

@@ -40,8 +40,11 @@ namespace  RallaRia.RaldaLin.GIS.Spatial.Geometry
         public BitMapAccess( string filePath )
         {
             // The bitmap is created from a stream that is closed straight away.
-            Stream stream = File.Open( filePath, FileMode.Open );
-            _inputBitMap = new Bitmap( stream );
+            Stream stream = File.Open( filePath, FileMode.Open, FileAccess.Read, FileShare.Read );
+            using( Bitmap sourceBitMap = new Bitmap( stream ) )
+            {
+                _inputBitMap = new Bitmap( sourceBitMap );
+            }
             stream.Close();
             _width = _inputBitMap.Width;
             _height = _inputBitMap.Height;

@@ -675,7 +675,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.Geometry
             // Both edges are sampled at 20 steps so that curved projected edges still bound the
             // result. The x loop sets only Y limits and the y loop only X limits. A zero-width
             // side never enters its loop and is handled by the checks below. If the span is NaN or
-            // negative, the loops do not run and the extent keeps its seeded values.
+            // negative, the loops do not run and only the samples at the far edges set the extent.
             double xIncrement = (currentExtent.XMax - currentExtent.XMin) / 20.0;
             double yIncrement = (currentExtent.YMax - currentExtent.YMin) / 20.0;
             GisExtent newExtent = new GisExtent();
@@ -692,6 +692,10 @@ namespace RallaRia.RaldaLin.GIS.Spatial.Geometry
                 Coordinate max = conversion(new Coordinate(x, currentExtent.YMax));
                 newExtent.YMax = Math.Max(newExtent.YMax, max.Y);
             }
+            Coordinate minEnd = conversion(new Coordinate(currentExtent.XMax, currentExtent.YMin));
+            newExtent.YMin = Math.Min(newExtent.YMin, minEnd.Y);
+            Coordinate maxEnd = conversion(new Coordinate(currentExtent.XMax, currentExtent.YMax));
+            newExtent.YMax = Math.Max(newExtent.YMax, maxEnd.Y);
 
             for (double y = currentExtent.YMin;
                 y < currentExtent.YMax;
@@ -703,6 +707,9 @@ namespace RallaRia.RaldaLin.GIS.Spatial.Geometry
                 Coordinate max = conversion(new Coordinate(currentExtent.XMax, y));
                 newExtent.XMax = Math.Max(newExtent.XMax, max.X);
             }
+            Coordinate minTop = conversion(new Coordinate(currentExtent.XMin, currentExtent.YMax));
+            newExtent.XMin = Math.Min(newExtent.XMin, minTop.X);
+            newExtent.XMax = Math.Max(newExtent.XMax, maxEnd.X);
             if (xIncrement == 0)
             {
                 Coordinate min1 = conversion(new Coordinate(currentExtent.XMin, currentExtent.YMin));                

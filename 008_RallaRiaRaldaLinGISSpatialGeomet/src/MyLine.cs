@@ -186,9 +186,9 @@ namespace RallaRia.RaldaLin.GIS.Spatial.Geometry
             double x2 = point.X - this._point2.X;
             double y2 = point.Y - this._point2.Y;
             // Cross product of the vectors from each end point to the point; for the line
-            // (0,0)-(1,0) and the point (0,1) it is -1, which is reported as left.
+            // (0,0)-(1,0) and the point (0,1) it is 1, which is reported as left.
             double phi = x1 * y2 - x2 * y1;
-            int result = phi < -tolerance ? 1 : phi <= tolerance ? 0 : -1;
+            int result = phi > tolerance ? 1 : phi >= -tolerance ? 0 : -1;
             return result;
         }
         /// <summary>

@@ -43,9 +43,10 @@ namespace RallaRia.RaldaLin.GIS.Spatial.Geometry
             // control points.
             if( _sourceVertices != null && _sourceVertices.Count > 3 ) //there is something to smooth
             {
-                // Steps of four vertices mean each curve uses vertices first-1 to first+2 with no
-                // shared end; with 9 vertices, curves start at indices 0 and 4.
-                for( int first = 1; first < _sourceVertices.Count - 2; first += 4 )
+                // Steps of three vertices mean each curve uses vertices first-1 to first+2 and
+                // shares its end with the next curve's start; with 10 vertices, curves start at
+                // indices 0, 3 and 6.
+                for( int first = 1; first < _sourceVertices.Count - 2; first += 3 )
                 {
                     _smoothedVertices.Add( _sourceVertices[ first - 1 ] );
                     // Fills in smoothness-2 points between u=1/s and (s-2)/s; a curve's own end
@@ -71,7 +72,8 @@ namespace RallaRia.RaldaLin.GIS.Spatial.Geometry
                 }
                 // The last source vertex always ends the result, so the open end of the line is
                 // kept.
-                _smoothedVertices.Add( _sourceVertices[ _sourceVertices.Count - 1 ] );
+                for( int rest = ( ( _sourceVertices.Count - 1 ) / 3 ) * 3; rest < _sourceVertices.Count; rest++ )
+                    _smoothedVertices.Add( _sourceVertices[ rest ] );
                 // SmoothedVertices returns the source field, which is why the result is written
                 // back into it.
                 _sourceVertices = _smoothedVertices;

@@ -100,7 +100,7 @@ namespace  RallaRia.RaldaLin.GIS.Spatial.Geometry
         {
             // The backup sits next to the original with "_bak" before the extension, for example
             // a.tfw becomes a_bak.tfw.
-            string pathToBackup = Path.GetDirectoryName(_worldFilePath) + @"\" + Path.GetFileNameWithoutExtension(_worldFilePath)
+            string pathToBackup = Path.Combine(Path.GetDirectoryName(_worldFilePath), Path.GetFileNameWithoutExtension(_worldFilePath))
                 + "_bak" + Path.GetExtension(_worldFilePath);
 
             if(!File.Exists(pathToBackup))
@@ -122,7 +122,7 @@ namespace  RallaRia.RaldaLin.GIS.Spatial.Geometry
             if(makeBackup)
             {
                 //make backup
-                backUp = Path.GetDirectoryName(_worldFilePath) + @"\" + Path.GetFileNameWithoutExtension(_worldFilePath)
+                backUp = Path.Combine(Path.GetDirectoryName(_worldFilePath), Path.GetFileNameWithoutExtension(_worldFilePath))
                     + "_bak" + Path.GetExtension(_worldFilePath);
 
                 // An existing backup is never overwritten, so it keeps the first version that was

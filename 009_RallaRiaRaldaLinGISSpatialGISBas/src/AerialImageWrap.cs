@@ -59,8 +59,8 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             {
                 FileStream fileData = File.Open(filePath, FileMode.Open);
                 Image imageData = Image.FromStream(fileData);
-                fileData.Close();
                 _inputBitMap = new Bitmap(imageData);
+                fileData.Close();
             }
             catch (OutOfMemoryException)
             {
@@ -74,7 +74,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             {
                 throw new Exception(Strings.NoWorldFile);
             }
-            _extent.XMin = _worldFile.Easting - _worldFile.XScale;
+            _extent.XMin = _worldFile.Easting;
             _extent.XMax = _worldFile.Easting + _inputBitMap.Width * _worldFile.XScale;
             _extent.YMax = _worldFile.Northing;
             _extent.YMin = _worldFile.Northing + _inputBitMap.Height * _worldFile.YScale;
@@ -116,7 +116,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             {
                 TGIS_Coordinate sc = new TGIS_Coordinate();
                 sc.X = _extent.XMin; sc.Y = _extent.YMin;
-                if (!wgsWarped) { sc = _srcProjection.Unprojected(sc); }
+                if (!wgsWarped) { sc = _srcProjection.Unprojected(sc); sc.X = sc.X / DegreeRadianFactor; sc.Y = sc.Y / DegreeRadianFactor; }
                 projectionParameters = new GisProjection();
                 projectionParameters.Initialize("UTM", new RallaRia.GISGeneral.Coordinate(sc.X, sc.Y));
 

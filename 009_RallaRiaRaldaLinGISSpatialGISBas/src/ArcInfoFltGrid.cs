@@ -1,6 +1,7 @@
 using System;
 using System.Collections;
 using System.Collections.Generic;
+using System.Globalization;
 using System.IO;
 using RallaRia.RaldaLin.GIS.Spatial.Geometry;
 using RallaRia.GISGeneral;
@@ -54,21 +55,21 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
 				{
 					s = sr.ReadLine();
 					// The value is the last space-separated token, so extra spaces between key and
-					// value are tolerated. Numbers are parsed with the current culture.
+					// value are tolerated. Numbers are parsed with the invariant culture.
 					string[] parts = s.Split(' ');
 					if (s.StartsWith("NCOLS", StringComparison.OrdinalIgnoreCase)) //NCOLS 437
-						_numberOfCols = Convert.ToInt32(parts[parts.Length - 1]);
+						_numberOfCols = Convert.ToInt32(parts[parts.Length - 1], CultureInfo.InvariantCulture);
 					if (s.StartsWith("NROWS", StringComparison.OrdinalIgnoreCase)) //NROWS 464
-						_numberOfRows = Convert.ToInt32(parts[parts.Length - 1]);
+						_numberOfRows = Convert.ToInt32(parts[parts.Length - 1], CultureInfo.InvariantCulture);
 					if (s.StartsWith("XLLCORNER", StringComparison.OrdinalIgnoreCase)) //XLLCORNER 1318267.43244
-						_xllCorner = Convert.ToDouble(parts[parts.Length - 1]);
+						_xllCorner = Convert.ToDouble(parts[parts.Length - 1], CultureInfo.InvariantCulture);
 					if (s.StartsWith("YLLCORNER", StringComparison.OrdinalIgnoreCase)) //YLLCORNER 322576.877157
-						_yllCorner = Convert.ToDouble(parts[parts.Length - 1]);
+						_yllCorner = Convert.ToDouble(parts[parts.Length - 1], CultureInfo.InvariantCulture);
 					if (s.StartsWith("CELLSIZE", StringComparison.OrdinalIgnoreCase)) //CELLSIZE 3
-						_cellSize = Convert.ToDouble(parts[parts.Length - 1]);
+						_cellSize = Convert.ToDouble(parts[parts.Length - 1], CultureInfo.InvariantCulture);
 					// Any key missing from the header leaves its field at zero.
 					if (s.StartsWith("NODATA_VALUE", StringComparison.OrdinalIgnoreCase)) //NODATA_VALUE -32767
-						_noDataValue = Convert.ToSingle(parts[parts.Length - 1]);
+						_noDataValue = Convert.ToSingle(parts[parts.Length - 1], CultureInfo.InvariantCulture);
 				}
 			}
 			finally 

@@ -132,10 +132,12 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 string s;
                 
                 // Dispatch is on the type name string, so every type GetFieldType can return needs
-                // a case here. A byte[] column has no case, so its bytes are never consumed and
-                // every later column in the row reads from the wrong offset.
+                // a case here.
                 switch (_dbaseColumns[j].FieldType.ToString())
                 {
+                    case "System.Byte[]":
+                        dataRow[_dbaseColumns[j].FieldName] = _dbaseBinaryReader.ReadBytes(_dbaseColumns[j].Length);
+                        break;
                     case "System.String":
                         b = _dbaseBinaryReader.ReadBytes(_dbaseColumns[j].Length);
                         // Only character columns use the code page taken from the header's
@@ -150,10 +152,9 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                         b = _dbaseBinaryReader.ReadBytes(_dbaseColumns[j].Length);
                         dataColValue = Encoding.UTF7.GetString(b).Replace("\0", "").Trim();
                         double doubleValue;
-                        // Parsing uses the current culture, so on a machine whose decimal
-                        // separator is a comma a value such as "12.5" in the file may not parse
-                        // and is left as null.
-                        if (double.TryParse(dataColValue, NumberStyles.Float, CultureInfo.CurrentCulture.NumberFormat, out doubleValue))
+                        // Parsing uses the invariant culture, since the file stores numbers with
+                        // a period as the decimal separator.
+                        if (double.TryParse(dataColValue, NumberStyles.Float, CultureInfo.InvariantCulture.NumberFormat, out doubleValue))
                         {
                             dataRow[_dbaseColumns[j].FieldName] = doubleValue;
                         }
@@ -345,14 +346,16 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             }
 
             // Year, month and day are single bytes, with the year counted from 1900. Invalid
-            // bytes, such as a zero month, make the DateTime constructor throw and the file fails
-            // to open.
+            // bytes, such as a zero month, leave the last update date at its default value.
             int nYear = _dbaseBinaryReader.ReadByte() + 1900;
             // These two bytes come from the stream directly, not through the reader. Both share
             // one position, so the order still holds.
             int nMonth = _dbaseFileStream.ReadByte();
             int nDay = _dbaseFileStream.ReadByte();
-            _fileLastUpdateDate = new DateTime(nYear, nMonth, nDay);
+            if (nMonth >= 1 && nMonth <= 12 && nDay >= 1 && nDay <= DateTime.DaysInMonth(nYear, nMonth))
+            {
+                _fileLastUpdateDate = new DateTime(nYear, nMonth, nDay);
+            }
             _recordCount = _dbaseBinaryReader.ReadInt32();
 
             _headerLength = _dbaseBinaryReader.ReadInt16();
@@ -479,11 +482,11 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 case (byte)0x7E: return Encoding.GetEncoding(1256);
                 case (byte)0x79: return Encoding.GetEncoding(949); //Korean
                 case (byte)0x78: return Encoding.GetEncoding(950); //Traditional Chinese
-                case (byte)0x00: return Encoding.UTF7;
+                case (byte)0x00: return Encoding.GetEncoding(28591);
 
-                // Files with no language ID or an unknown one fall back to UTF-7, which decodes
-                // plain ASCII the same way.
-                default: return Encoding.UTF7;
+                // Files with no language ID or an unknown one fall back to Latin-1, which maps
+                // each byte to the character of the same value.
+                default: return Encoding.GetEncoding(28591);
             }
         }
 
@@ -501,7 +504,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 case 'D': return typeof(DateTime);
                 case 'N': return typeof(double);
                 case 'F': return typeof(float);
-                // Columns of this type have no case in GetDataRow.
+                // Columns of this type are returned as raw bytes by GetDataRow.
                 case 'B': return typeof(byte[]);
                 default:
                     // Any other type letter, including M for memo, makes the constructor throw, so

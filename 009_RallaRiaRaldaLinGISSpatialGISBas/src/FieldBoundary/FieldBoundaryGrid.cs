@@ -413,6 +413,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase.FieldBoundary
 			while (shapes.Count > numOfLayerParts)
 			{
 				ArrayList tmp = new ArrayList();
+				int prevCount = shapes.Count;
 				int i;
 				for (i = 0; i < shapes.Count / 2; i++)
 				{
@@ -452,6 +453,10 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase.FieldBoundary
 				}
 				shapes.Clear();
 				shapes = tmp;
+				if (shapes.Count >= prevCount)
+				{
+					break;
+				}
 			}
 
 			TGIS_Shape shpFixedUnion = topology.UnionOnList(shapes, false) as TGIS_ShapePolygon;
@@ -710,7 +715,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase.FieldBoundary
 				{
 					if (polygon == null)
 					{
-						int numPoints = shp.GetNumPoints();
+						int numPoints = shp.GetPartSize(0);
 						ArrayList list = new ArrayList(numPoints);
 						for (int i = 0; i < numPoints; i++)
 						{
@@ -868,7 +873,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase.FieldBoundary
 		private bool ExtendTouchedCells()
 		{
 			bool cellsAdded = false;
-			for (int i = 1; i < _numberOfRows - 1; i++)
+			for (int i = 1; i < _numberOfRows; i++)
 			{
 				for (int j = 1; j < _numberOfColumns; j++)
 				{

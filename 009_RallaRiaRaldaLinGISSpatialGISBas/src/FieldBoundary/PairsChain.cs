@@ -217,8 +217,8 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase.FieldBoundary
 		/// </summary>
 		public override void Remove(object obj)
 		{
-			// Removing shifts every later item down, but the stored indexes of those pairs are not
-			// renumbered.
+			// Removing shifts every later item down, so the stored indexes of those pairs are
+			// renumbered afterwards.
 			base.Remove(obj);
 
 			IntPair pair = obj as IntPair;
@@ -227,6 +227,19 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase.FieldBoundary
             if (pair != null)
 			{
 				_pair2Index.Remove(pair);
+			}
+			RebuildIndex();
+		}
+
+		/// <summary>
+		/// Rebuilds the look-up table from the current order of the pairs
+		/// </summary>
+		private void RebuildIndex()
+		{
+			_pair2Index.Clear();
+			for (int i=0; i<Count; i++)
+			{
+				_pair2Index[base[i]] = i;
 			}
 		}
 
@@ -286,13 +299,14 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase.FieldBoundary
 					else
 					{
 						// Surviving points are compacted towards the front in order, and the tail
-						// that is left over is cut off; the look-up table is not rebuilt after
+						// that is left over is cut off; the look-up table is rebuilt after
 						// this.
 						this[i - cntSubtract].First = this[i].First;
 						this[i - cntSubtract].Second = this[i].Second;
 					}
 				}
 				RemoveRange(Count - eliminated, eliminated);
+				RebuildIndex();
 			}
 		}
 

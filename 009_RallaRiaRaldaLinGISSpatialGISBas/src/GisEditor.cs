@@ -22,6 +22,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
         private GisShape _currentShape;
         private IGisLayerStyle _style;
         private TGIS_Topology _topology;
+        private bool _createdShape;
 
         /// <summary>
         /// Constructor
@@ -96,10 +97,9 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 }
                 bool fixCreated = false;
                 // Fixing the shape splits a self-crossing polygon into separate parts, so more
-                // than one part in the fixed copy means a bowtie. A shape already made of several
-                // parts also yields more than one part here.
+                // parts in the fixed copy than in the shape itself means a bowtie.
                 TGIS_Shape hasBowties = _topology.FixShapeEx(_currentShape.Shape, true, ref fixCreated);
-                return hasBowties.GetNumParts() > 1;
+                return hasBowties.GetNumParts() > _currentShape.Shape.GetNumParts();
             }
         }
 
@@ -141,6 +141,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 _mapControl.PointSelected += new PointSelectedEventHandler(_mapControl_PointSelected);
                 _status = EditStatus.Started;
                 _currentShape = shape as GisShape;
+                _createdShape = false;
                 if (_style == null)
                 {
                     this.MakeDefaultStyle();
@@ -181,8 +182,9 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             {
                 // Cancelling removes the whole logical layer that owns the shape, which suits the
                 // temporary "Editing Layer" created for a new shape; for an existing shape its
-                // layer is removed as well.
-                _mapControl.RemoveLogicalLayer(_currentShape.Parent.Parent);
+                // layer is kept.
+                if (_createdShape)
+                    _mapControl.RemoveLogicalLayer(_currentShape.Parent.Parent);
                 _currentShape = null;
             }
         }
@@ -359,6 +361,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                         // The engine's current shape is made editable and wrapped so later calls
                         // work on the same shape the engine edits.
                         _currentShape = new GisShape(((TGIS_Shape)this.Editor.CurrentShape).MakeEditable(), layer);
+                        _createdShape = true;
                     }
                     Editor.ShowTracking = true;
                     Editor.EditShape(_currentShape.Shape, 0);

@@ -371,9 +371,9 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
         {
             get
             {
-                if (this._layer is GIS.TGIS_LayerJPG)
+                if (this._layer is GIS.TGIS_LayerPixel)
                 {
-                    return ((GIS.TGIS_LayerPixel)(GIS.TGIS_LayerJPG)this._layer).CellHeight;
+                    return ((GIS.TGIS_LayerPixel)this._layer).CellHeight;
                 }
 
                 return -1;
@@ -658,7 +658,10 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 try
                 {
                     this.OpenFileLayer(moniker.FilePath);
-                    this._layer.Open();
+                    if (this._layer != null)
+                    {
+                        this._layer.Open();
+                    }
                 }
                 catch (GIS.EGIS_Exception)
                 {
@@ -1755,6 +1758,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             if (filepath != null)
             {
                 filepath = filepath.ToLower();
+                this._layer = null;
 
                 // create the correct layer for a vector file
                 if (filepath.EndsWith(".shp"))
@@ -1823,6 +1827,11 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 }
 
                 #endregion
+
+                if (this._layer == null)
+                {
+                    return;
+                }
 
                 this._layer.Path = filepath;
                 this._layer.Active = false; // vector layers require special pens/brushes to be set.  by deactivating

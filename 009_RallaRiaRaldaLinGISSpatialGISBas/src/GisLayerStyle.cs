@@ -207,8 +207,8 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                     style = TGIS_BrushStyle.DiagCross;
                     break;
                 case LayerPattern.Slash:
-                    // Slash maps to Clear, so this pattern draws no fill brush.
-                    style = TGIS_BrushStyle.Clear;
+                    // Slash maps to a diagonal hatch running upward from left to right.
+                    style = TGIS_BrushStyle.BDiagonal;
                     break;
             }
             return style;

@@ -553,10 +553,10 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
       bool ret = false;
       if (_currentLayerBase < this.Layers.Length)
       {
-       // When the current layer runs out, the cursor advances exactly one layer. If that next
-       // layer has no shapes, false is returned even if later layers still hold shapes.
+       // When the current layer runs out, the cursor advances through the following layers until
+       // one yields a shape or no layers remain.
        ret = Layers[_currentLayerBase].MoveToNextShape();
-        if (!ret && _currentLayerBase < this.Layers.Length)
+        while (!ret && _currentLayerBase < this.Layers.Length)
         {
           _currentLayerBase++;
           if (_currentLayerBase < this.Layers.Length)
@@ -611,13 +611,13 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
     {
       get
       {
-        // This is the count of the layer under the cursor, not the total across all layers; it is
-        // 0 once the cursor has passed the end.
-        if (_currentLayerBase < Layers.Length)
+        // This is the total across all layers, whatever the cursor position.
+        long count = 0;
+        for (int n = 0; n < Layers.Length; n++)
         {
-          return Layers[_currentLayerBase].ShapeCount;
+          count += Layers[n].ShapeCount;
         }
-        return 0;
+        return count;
       }
     }
     #endregion
@@ -1201,7 +1201,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
           switch (attribute.Type)
           {
             case AttributeType.AttrTypeBool:
-              lv.AddField(attribute.Name, LorlaRel.NDK.TGIS_FieldType.Float, 0, 0);
+              lv.AddField(attribute.Name, LorlaRel.NDK.TGIS_FieldType.Boolean, 0, 0);
               break;
             case AttributeType.AttrTypeDouble:
               lv.AddField(attribute.Name, LorlaRel.NDK.TGIS_FieldType.Boolean, 0, 0);

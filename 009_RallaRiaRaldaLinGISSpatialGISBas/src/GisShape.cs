@@ -774,7 +774,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
 		public void SetShapeColor(Color color)
 		{
 			if (!_shape.IsEditable) {
-				_shape.MakeEditable();
+				_shape = _shape.MakeEditable();
 			}
 			_shape.Params.Area.Color = color;
 		}
@@ -816,7 +816,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
 				var last = new Coordinate(_shape.GetPoint(part, nPoints - 1).X, _shape.GetPoint(part, nPoints - 1).Y);
 				// Appends the part's last vertex unless it is already the final sample. With
 				// exactly one sample the last vertex is always appended.
-				if (pts.Count != 1) {
+				if (pts.Count > 1) {
 					if (pts[pts.Count - 1].X != last.X || pts[pts.Count - 1].Y != last.Y) {
 						pts.Add(last);
 					}

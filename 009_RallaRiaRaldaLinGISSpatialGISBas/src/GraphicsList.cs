@@ -144,17 +144,16 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
         {
             get
             {
-                // The getter starts at -1 and adds one for each unselected figure before the first
-                // selected one. With figures [unselected, unselected, selected] it returns 1. With
-                // no selection it returns Count - 1.
+                // The getter returns the index of the first selected figure, or -1 with no
+                // selection.
                 _selectedFigureIndex = -1;
-                foreach (JDFigure figure in _graphicsList)
+                for (int i = 0; i < _graphicsList.Count; i++)
                 {
-                    if (figure.Selected)
+                    if (_graphicsList[i].Selected)
                     {
+                        _selectedFigureIndex = i;
                         break;
                     }
-                    _selectedFigureIndex++;
                 }
                 return _selectedFigureIndex;
             }
@@ -393,15 +392,14 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 }
                 // This check runs on every loop step and not just once at the end, so pairs
                 // collected earlier are re-examined against the shrinking list. A pair is dropped
-                // from _usedProperties only when no remaining figure has the same rate; color is
-                // not compared at this step.
+                // from _usedProperties only when no remaining figure has the same rate and color.
                 foreach (RateColorItem item in tempUsedProps)
                 {
                     bool found = false;
                     for (int j = _graphicsList.Count - 1; j >= 0; j--)
                     {
                         if(_graphicsList[j].GetAttributeValue(AttributeName)!=null)
-                        if (Convert.ToDouble(_graphicsList[j].GetAttributeValue(AttributeName), CultureInfo.CurrentCulture.NumberFormat) == item.Rate)
+                        if (Convert.ToDouble(_graphicsList[j].GetAttributeValue(AttributeName), CultureInfo.CurrentCulture.NumberFormat) == item.Rate && _graphicsList[j].GetAttributeValue(FillColor) != null && (System.Drawing.Color)_graphicsList[j].GetAttributeValue(FillColor) == item.Color)
                         {
                             found = true;
                             break;
@@ -873,9 +871,8 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             }
             for (int i = indices.Count - 1; i >= 0; i--)
             {
-                // This condition skips the last entry of _usedProperties, so a stale final pair is
-                // never removed here.
-                if(indices[i]<_usedProperties.Count-1)
+                // This condition keeps the removal within the bounds of _usedProperties.
+                if(indices[i]<_usedProperties.Count)
                     _usedProperties.RemoveAt(indices[i]);
             }
         }
@@ -951,9 +948,6 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             {
                 item.Add(t);
             }
-            // This assignment replaces the copy built just above. Both lists end up sharing the
-            // same _usedProperties instance.
-            item = _usedProperties;
             list._usedProperties = item;
             list.AttributeName = AttributeName;
             return list;

@@ -26,6 +26,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 if(_points.Count == 0 || this.ScreenPointsChanged)
                 {
                     _points.Clear();
+                    ScreenPoints.Clear();
                     GetActualPoints();
                 }                
                 return _points;
@@ -108,8 +109,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             {
                 number = Convert.ToInt32(NumberOfPoints.Maximum, CultureInfo.InvariantCulture);
             }
-            // With zero width, rx is 0 and x1 / rx is NaN. The later Convert.ToInt32 then throws
-            // OverflowException.
+            // With zero width, rx is 0, so y1 is taken as ry rather than dividing x1 by rx.
             double hstep = rx / number;
             double x1 = -rx;
             double y1 = 0;
@@ -126,7 +126,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             for (int i = 1; i < number; i++)
             {
                 x1 = x1 + hstep;
-                y1 = ry * Math.Sqrt(1 - x1 / rx * (x1 / rx));
+                y1 = rx == 0 ? ry : ry * Math.Sqrt(1 - x1 / rx * (x1 / rx));
                 p1[i] = new DoublePoint(x1, y1);
                 // p4 and p3 are filled from the end so the -y half keeps the same direction of
                 // travel as the rest of the ring.
@@ -142,7 +142,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             for (int i = 1; i < number; i++)
             {
                 x1 = x1 + hstep;
-                y1 = ry * Math.Sqrt(1 - x1 / rx * (x1 / rx));
+                y1 = rx == 0 ? ry : ry * Math.Sqrt(1 - x1 / rx * (x1 / rx));
                 p2[i] = new DoublePoint(x1, y1);
                 p3[number - i] = new DoublePoint(x1, -y1);
                 

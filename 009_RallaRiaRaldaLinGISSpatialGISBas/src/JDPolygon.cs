@@ -317,7 +317,8 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
 
                 if (dpt1 == null || dpt2 == null)
                 {
-                    composite.ScreenPoints.RemoveAt(composite.ScreenPoints.Count - 1);
+                    if (figure is JDPolygon)
+                        composite.ScreenPoints.RemoveAt(composite.ScreenPoints.Count - 1);
                     fivePolygons.Add(composite);
                     return fivePolygons;
                 }
@@ -517,10 +518,11 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
         {
             if (e.Button == MouseButtons.Right)
             {
-                // A right click drops the polygon in progress and clears its screen points. The
-                // double points are left as they are.
+                // A right click drops the polygon in progress and clears its screen points and
+                // double points.
                 _drawingInProcess = false;
                 ScreenPoints.Clear();
+                _doublePoints.Clear();
                 return;
             }
 

@@ -246,7 +246,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 // While DoublePoints is shorter, moved points are appended until the counts match,
                 // and are overwritten after that. For example, an empty DoublePoints with 3 screen
                 // points ends up holding the 3 moved points.
-                if (DoublePoints.Count != ScreenPoints.Count)
+                if (DoublePoints.Count <= i)
                 {
                     DoublePoints.Add(new DoublePoint(movedPoint.X, movedPoint.Y));
                 }
@@ -417,6 +417,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             {
                 _drawingInProcess = false;
                 ScreenPoints.Clear();
+                _doublePoints.Clear();
                 return;
             }
             Point point = canvas.BackTrackMouse(new Point(e.X, e.Y));

@@ -889,10 +889,9 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                                 }
                             }
 
-                            // Indices 1, 2 and 3 of the ring are TR, BR and BL. Width is taken
-                            // from BR minus TR, which is zero for an axis-aligned ring, and the
-                            // origin is TR rather than TL. Exactly five bounding points are
-                            // needed.
+                            // The stored ring runs BL, TL, TR, BR, BL (GisLayerBase builds it
+                            // from the shape's extent), so indices 1, 2 and 3 are TL, TR and BR.
+                            // Exactly five bounding points are needed.
                             int width = boundingRectangleScreenPoints[2].X - boundingRectangleScreenPoints[1].X;
                             int height = boundingRectangleScreenPoints[3].Y - boundingRectangleScreenPoints[2].Y;
 
@@ -1527,11 +1526,10 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 if (this._undoList.Count > 0)
                 {
                     GraphicsList graphicsList = new GraphicsList();
-                    GraphicsList elementList = this._undoList.Peek();
-                    // Copying in reverse index order means the restored list is built from the
-                    // snapshot's figures back to front, so item 0 of the snapshot ends up last in
-                    // the new list. The figure objects themselves are added to the new list as
-                    // they are, and nothing in this loop copies them.
+                    GraphicsList elementList = this._undoList.Peek().Duplicate();
+                    // The restored list is built from a duplicate of the snapshot, so later edits
+                    // do not change the stored history. Add inserts at index 0, so copying back to
+                    // front keeps the snapshot's order.
                     for (int i = elementList.Count - 1; i >= 0; i--)
                     {
                         graphicsList.Add(elementList[i]);
@@ -1550,23 +1548,22 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
         {
             if (this.GraphicsList != null && this._redoList != null && this._redoList.Count > 0)
             {
-                // Two lists come from one popped snapshot. The popped list becomes the live list,
-                // and the reversed copy is pushed onto undo, so the top of the undo stack stays
-                // ordered opposite to the live list, the same way Undo rebuilds it.
+                // The popped snapshot goes back onto undo, and the live list is built from a
+                // duplicate of it, the same way Undo rebuilds it.
                 GraphicsList graphicsList = new GraphicsList();
                 GraphicsList elementList = this._redoList.Pop();
-                for (int i = elementList.Count - 1; i >= 0; i--)
+                GraphicsList duplicateList = elementList.Duplicate();
+                for (int i = duplicateList.Count - 1; i >= 0; i--)
                 {
-                    graphicsList.Add(elementList[i]);
+                    graphicsList.Add(duplicateList[i]);
                 }
 
-                this.GraphicsList = elementList;
-                // These two assignments copy the properties of a list onto itself, because
-                // GraphicsList was set to elementList on the line above.
-                this.GraphicsList.AttributeName = elementList.AttributeName;
-                this.GraphicsList.UsedProperties = elementList.UsedProperties;
+                this.GraphicsList = graphicsList;
+                // These two assignments copy the snapshot's properties onto the live list.
+                this.GraphicsList.AttributeName = duplicateList.AttributeName;
+                this.GraphicsList.UsedProperties = duplicateList.UsedProperties;
 
-                this._undoList.Push(graphicsList);
+                this._undoList.Push(elementList);
 
                 this.Refresh();
             }

@@ -475,23 +475,23 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             }
 
             double longitudeOfPoint1 = 0, latitudeOfPoint1 = 0;
-            if( this.Parameters.ContainsKey( "Longitude_Of_Origin" ))
+            if( this.Parameters.ContainsKey( "LONGITUDE_OF_POINT_1" ))
             {
-                longitudeOfPoint1 = Convert.ToDouble(this.Parameters["Longitude_Of_Origin"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                longitudeOfPoint1 = Convert.ToDouble(this.Parameters["LONGITUDE_OF_POINT_1"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
             }
-            if( this.Parameters.ContainsKey( "Longitude_Of_Origin" ))
+            if( this.Parameters.ContainsKey( "LATITUDE_OF_POINT_1" ))
             {
-                latitudeOfPoint1 = Convert.ToDouble(this.Parameters["Longitude_Of_Origin"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                latitudeOfPoint1 = Convert.ToDouble(this.Parameters["LATITUDE_OF_POINT_1"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
             }
             Coordinate point1 = new Coordinate(longitudeOfPoint1,latitudeOfPoint1);
             double longitudeOfPoint2 = 0, latitudeOfPoint2 = 0;
-            if( this.Parameters.ContainsKey( "LONGITUDE_OF_POINT_1" ))
-            {
-                longitudeOfPoint2 = Convert.ToDouble(this.Parameters["LONGITUDE_OF_POINT_1"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
-            }
             if( this.Parameters.ContainsKey( "LONGITUDE_OF_POINT_2" ))
             {
-                latitudeOfPoint2 = Convert.ToDouble(this.Parameters["LONGITUDE_OF_POINT_2"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                longitudeOfPoint2 = Convert.ToDouble(this.Parameters["LONGITUDE_OF_POINT_2"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+            }
+            if( this.Parameters.ContainsKey( "LATITUDE_OF_POINT_2" ))
+            {
+                latitudeOfPoint2 = Convert.ToDouble(this.Parameters["LATITUDE_OF_POINT_2"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
             }
             Coordinate point2 = new Coordinate(longitudeOfPoint2,latitudeOfPoint2);
 

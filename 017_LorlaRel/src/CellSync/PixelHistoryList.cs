@@ -243,6 +243,7 @@ namespace CellSync
 				entry.Index = key.Id;
 				entry.Origin.X = key.Point.X;
 				entry.Origin.Y = key.Point.Y;
+				((TStream)entry.Stream).Size = 0L;
 				list.PixelStore.cellBitmap.SaveToStream((TStream)entry.Stream);
 			}
 		}

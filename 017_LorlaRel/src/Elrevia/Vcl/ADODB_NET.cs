@@ -1027,6 +1027,7 @@ namespace Elrevia.Vcl
 
         }
 
+        TypeCode = new byte[1];
         Stream.ReadBuffer(TypeCode, 1);
         // A nonzero null flag replaces any value just loaded with Null.
         if ((TypeCode[0] != 0))

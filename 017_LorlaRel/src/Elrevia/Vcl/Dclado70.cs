@@ -843,7 +843,7 @@ namespace Elrevia.Vcl {
 		/// Source has both an object setter and a string setter, each in its own slot, so the order
 		/// of the two must be kept.
 		/// </summary>
-		void set_Source([System.Runtime.InteropServices.InAttribute()]object pvSource);
+		void set_Source([System.Runtime.InteropServices.InAttribute()][System.Runtime.InteropServices.MarshalAsAttribute(System.Runtime.InteropServices.UnmanagedType.IDispatch)]object pvSource);
 
 		void _set_Source([System.Runtime.InteropServices.InAttribute()]string pvSource);
 

@@ -166,6 +166,11 @@ namespace Elrevia.Vcl
             if (!this.Disposed_)
             {
                 this.CloseKey();
+                if (this.OwnsRootKey)
+                {
+                    GraphicsNative.Api.ZDsbIAAH3(this.RootKeyHandle);
+                    this.OwnsRootKey = false;
+                }
                 global::System.GC.SuppressFinalize(this.KeyHandle);
                 this.Disposed_ = true;
             }

@@ -143,7 +143,7 @@ namespace Elrevia.Vcl
 			byte[] Result = default(byte[]);
 			{
 				byte[] oldBuffer;
-				byte[] previous = Result;
+				byte[] previous = Memory;
 				var capacity = NewCapacity;
 				oldBuffer = previous;
 				var length = capacity;

@@ -1715,7 +1715,7 @@ namespace Elrevia.Vcl {
       Byte t1 = (Byte)checked( b - 48 - ( c - 48 + Carry ) );
       String LResult;
       if( t1 > 9 ) {
-        LResult = RtlSystem.CharToString( (char)checked( (byte)checked( 10u + t1 ) + 48u ) );
+        LResult = RtlSystem.CharToString( (char)( (byte)( 10u + t1 ) + 48u ) );
         Carry = 1;
       } else {
         LResult = RtlSystem.CharToString( (char)(byte)checked( t1 + 48u ) );
@@ -2786,7 +2786,7 @@ namespace Elrevia.Vcl {
       [In] TBcd Right
     ) {
       int LResult;
-      Int64 LQuotient = ToInt64( Left / Right, false );
+      Int64 LQuotient = ToInt64( Left / Right, true );
       if( unchecked( (ulong)( LQuotient + 2147483648L ) ) > 4294967295ul )
         throw RtlSystem.CreateRangeError();
       LResult = (int)LQuotient;
@@ -2897,7 +2897,7 @@ namespace Elrevia.Vcl {
       TBcd LBcd = default( TBcd );
       LBcd.__Initialize__();
       // Goes through the text form, so the precision is the digit count of that text.
-      LBcd = Parse( AValue.ToString() );
+      LBcd = Parse( AValue.ToString( "0." + new string( '#', 64 ) ) );
       LBcd.CloneDigits();
       return LBcd;
     }

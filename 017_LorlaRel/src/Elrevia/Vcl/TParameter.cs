@@ -498,7 +498,7 @@ public  void LoadFromStream(TStream Stream, TFieldType DataType)
 
       Elrevia.Delphi.AnsiString value = new Elrevia.Delphi.AnsiString();
       value.Data = Elrevia.Delphi.Units.System.bee(Data);
-      Value = Elrevia.Delphi.Units.System.BytesOf( value);
+      Value = (string)value;
       break;
     }
     case TFieldType.ftWideString:

@@ -833,6 +833,7 @@ namespace Elrevia.Vcl.Units
 			else
 				return expanded;
 
+			int firstPassCount = matchCount;
 			entries = SysUtils.GetFileSystemNames( dirPath, pattern );
 			for (int i = 0; i < entries.Length; i++)
 			{
@@ -850,7 +851,7 @@ namespace Elrevia.Vcl.Units
 			{
 				// If the first pass already found a single match, its name is kept and not
 				// replaced by one from the second listing.
-				if (MatchFound != TFilenameCaseMatch.mkSingleMatch)
+				if (firstPassCount == 0)
 					expanded = string.Concat( dirPath, entries[firstMatch] );
 
 				if (matchCount > 1)

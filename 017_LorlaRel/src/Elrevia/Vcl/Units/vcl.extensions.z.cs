@@ -566,7 +566,7 @@ namespace Elrevia.Vcl.Units
 					// subfield before it ends at a known position.
 					if (foundPos > (result?.Length ?? 0))
 					{
-						result += Elrevia.Delphi.Units.System.bdz(EditMask[maskOffset - 1]);
+						result += Elrevia.Delphi.Units.System.bdz(MaskIntlLiteralToChar(EditMask[maskOffset - 1]));
 					}
 					// The text before each literal is padded or cut to the width the mask gives
 					// it, and the next search starts after this literal's text position.

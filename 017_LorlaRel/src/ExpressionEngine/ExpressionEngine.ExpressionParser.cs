@@ -798,7 +798,12 @@ namespace ExpressionEngine
                     }
                     // ParClose is not pushed, because its ParOpen was consumed above.
                     if ((op != ItemTypes.ItemRecord.ParClose) && (op != ItemTypes.ItemRecord.ParOpen))
+                    {
                         stack.Push(op);
+                        // This marker on the value stack tells ApplyInList where the list items begin.
+                        if (op == ItemTypes.ItemRecord.In)
+                            Values.PushMarker(op);
+                    }
                     // This is reached with End only when a ParOpen stopped the unwinding, which
                     // means a parenthesis was left unclosed. The stack still holds items, so
                     // evaluation aborts.
@@ -881,7 +886,14 @@ namespace ExpressionEngine
                         else if (ch == '(' || ch == ')')
                             ReadParenthesis();
                         else if (ch == ',')
+                        {
+                            // A comma closes the list item before it and opens the next, so the
+                            // operators of an item, such as the sign of -1, apply to that item alone.
                             ReadChar();
+                            Output.AddEntry(ItemTypes.ItemRecord.ParClose);
+                            Output.AddEntry(ItemTypes.ItemRecord.ParOpen);
+                            ExpectingOperand = true;
+                        }
                         else
                             Elrevia.Vcl.Units.SysUtils.Abort();
                     }

@@ -1919,6 +1919,8 @@ namespace Imaging.Jpeg
 				while (col != 0);
 				srcY0 += 8;
 				srcY1 += 8;
+				srcCb += 8;
+				srcCr += 8;
 				dest = rowStart + (4 * State.RestartInterval);
 				rows--;
 			}
@@ -3195,7 +3197,7 @@ namespace Imaging.Jpeg
 			switch (State.HorizontalSampling)
 			{
 				case 2: 
-					rowIncrement = ((State.Predictor << 1) << 1);
+					rowIncrement = (State.Predictor << 1);
 					break;
 				
 				case 1: 
@@ -3361,6 +3363,12 @@ namespace Imaging.Jpeg
 						;
 					streamPosition = ((int)RestartOffsets[decodedRow]);
 					InputStream.Position = streamPosition;
+					State.Checksum = SavedBitBuffers[decodedRow];
+					State.Error = SavedBitCounts[decodedRow];
+					State.Lengths[0] = SavedPredictors[decodedRow][0];
+					State.Lengths[1] = SavedPredictors[decodedRow][1];
+					State.Lengths[2] = SavedPredictors[decodedRow][2];
+					State.BitCount = State.BitBuffer;
 				}
 			}
 			else
@@ -4074,7 +4082,6 @@ namespace Imaging.Jpeg
 						RowState[index] = 0;
 					}
 				}
-				InputStream.Position = 0;
 				if (readHeaders)
 				{
 					result = ProcessMarkers(true);

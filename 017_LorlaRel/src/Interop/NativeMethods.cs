@@ -956,7 +956,7 @@ namespace Interop {
         /// </summary>
         [System.Runtime.InteropServices.DllImport("gdi32.dll", EntryPoint = "GetTextExtentExPoint", CharSet = System.Runtime.InteropServices.CharSet.Auto, SetLastError = true)]
         [System.Security.SuppressUnmanagedCodeSecurity]
-        internal static extern Elrevia.Delphi.LongBool GetTextExtentExPoint([Elrevia.Vcl.THandle] nint dc, string text, int count, int maxExtent, nint fit, out int dx, out Elrevia.Vcl.TSize size);
+        internal static extern Elrevia.Delphi.LongBool GetTextExtentExPoint([Elrevia.Vcl.THandle] nint dc, string text, int count, int maxExtent, nint fit, [System.Runtime.InteropServices.Out] int[] dx, out Elrevia.Vcl.TSize size);
         /// <summary>
         /// count is in characters. The size is in logical units of the DC's current font.
         /// </summary>

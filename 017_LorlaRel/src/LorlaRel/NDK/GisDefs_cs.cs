@@ -99,10 +99,29 @@ namespace LorlaRel.NDK
                 level = Math.Max(8, value);
                 count = Math.Pow(2.0, level);
                 this.BucketCount = (int)Elrevia.Delphi.Units.System.baj(count);
-                // Existing buckets keep their indexes and new ones start empty.
+                TGIS_HashStr[] oldBuckets = Buckets;
+                // Existing entries are redistributed under the new mask.
                 Array.Resize(ref Buckets, BucketCount);
                 // BucketCount - 1 serves as the mask that turns a hash into a bucket index.
                 this.HashMask = (uint)(BucketCount - 1);
+                Rehash(oldBuckets);
+            }
+        }
+
+        private void Rehash(TGIS_HashStr[] oldBuckets)
+        {
+            if (oldBuckets == null)
+            {
+                return;
+            }
+            Buckets = new TGIS_HashStr[BucketCount];
+            for (int i = 0; i < oldBuckets.Length; i++)
+            {
+                for (int j = 0; j < oldBuckets[i].Count; j++)
+                {
+                    string key = oldBuckets[i].Items[j].Item;
+                    AddItem(HashFor(key), key, oldBuckets[i].Items[j].Data);
+                }
             }
         }
 
@@ -401,7 +420,11 @@ namespace LorlaRel.NDK
                 bool Result = CaseSensitiveMode;
                 return Result;
             }
-            set => CaseSensitiveMode = value;
+            set
+            {
+                CaseSensitiveMode = value;
+                Rehash(Buckets);
+            }
         }
 
         public void Free()

@@ -556,7 +556,7 @@ public class TGIS_ShapeMultiPoint : TGIS_Shape {
                         parMarker.Symbol.Draw( xp, yp );
 
                         if ( IsSelected ) {
-                            GetPointEx( 0, 0, ref ptX, ref ptY );
+                            shpL.GetPointEx( 0, ite, ref ptX, ref ptY );
                             xp = (int)( (long)( (  ptX + startX ) * viewerZoom ) + viewOffsetX );
                             yp = (int)( (long)( ( -ptY + startY ) * viewerZoom ) + viewOffsetY );
 

@@ -227,11 +227,11 @@ namespace LorlaRel.NDK
 				inPoint.Y = 0;
 				r.setErrorMessage(GisResource.GIS_RS_ERR_LATITUDE_FIXED);
 			}
-			// A point within 1e-10 of a pole returns X 0, Y 0 directly.
+			// A point within 1e-10 of a pole returns the false shift directly.
 			if (System.Math.Abs(System.Math.Abs(inPoint.Y) - System.Math.PI / 2) < 1e-10)
 			{
-				tmpPoint.X = 0;
-				tmpPoint.Y = 0;
+				tmpPoint.X = r.FFalseShift.X;
+				tmpPoint.Y = r.FFalseShift.Y;
 			}
 			else
 			{
@@ -262,7 +262,7 @@ namespace LorlaRel.NDK
 				tmpPoint.X = c * System.Math.Sin(b) + r.FFalseShift.X;
 				if (r.SouthHemisphereFlag != 0)
 				{
-					tmpPoint.X = -tmpPoint.X;
+					tmpPoint.X = 2 * r.FFalseShift.X - tmpPoint.X;
 					tmpPoint.Y = c * System.Math.Cos(b) + r.FFalseShift.Y;
 				}
 				else

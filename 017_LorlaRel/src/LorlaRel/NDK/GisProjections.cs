@@ -711,13 +711,13 @@ namespace LorlaRel.NDK
                 // short of the antimeridian.
                 edge.X = FOrigin.X - Math.PI - 0.017453292519943295;
                 edge = this.Projected(edge);
-                EastingUpperBound.X = edge.X;
+                EastingUpperBound.X = edge.X - FFalseShift.X;
                 edge.Y = Math.PI / 2;
                 // The offset is exactly -π here and is not wrapped, so it gives the full western
                 // extent.
                 edge.X = FOrigin.X - Math.PI;
                 edge = this.Projected(edge);
-                this.EastingLowerBound.X = edge.X;
+                this.EastingLowerBound.X = edge.X - FFalseShift.X;
             }
             else
                 if (FOrigin.X < 0)
@@ -727,23 +727,23 @@ namespace LorlaRel.NDK
                     // extent.
                     edge.X = FOrigin.X + Math.PI;
                     edge = this.Projected(edge);
-                    this.EastingUpperBound.X = edge.X;
+                    this.EastingUpperBound.X = edge.X - FFalseShift.X;
                     edge.Y = Math.PI / 2;
                     // The offset of π + 1° wraps to -π + 1°, so the lower bound stops one degree
                     // short of the antimeridian.
                     edge.X = FOrigin.X + Math.PI + 0.017453292519943295;
                     edge = this.Projected(edge);
-                    this.EastingLowerBound.X = edge.X;
+                    this.EastingLowerBound.X = edge.X - FFalseShift.X;
                 }
                 else
                 {
                     edge.Y = Math.PI / 2;
-                    // With a zero origin, the range is symmetric: ±XScale·π plus the false
-                    // easting.
+                    // With a zero origin, the range is symmetric: ±XScale·π, offset by the false
+                    // easting in Unprojected.
                     edge.X = Math.PI;
                     edge = this.Projected(edge);
-                    this.EastingUpperBound.X = edge.X;
-                    this.EastingLowerBound.X = -edge.X;
+                    this.EastingUpperBound.X = edge.X - FFalseShift.X;
+                    this.EastingLowerBound.X = -(edge.X - FFalseShift.X);
                 }
         }
 

@@ -115,6 +115,7 @@ public partial class TGIS_Topology : System.IDisposable
 										snapLists[endIndex].Add(info);
 										if (distance <= Tolerance)
 										{
+											segment.End = other.GetPoint(otherPartIndex, segmentIndex + 1);
 											continue;
 										}
 									}

@@ -139,19 +139,14 @@ namespace LorlaRel.NDK
 		{
 			base.datumChanged();
 
-			double           major2, minor2;
-
 			double           e4, e6, e6term, e4x3;
 
 			double           y, s2, s4, s6;
 
 			double           root, n, n2, n3, n4;
 
-			major2 = opEcntrMajor * opEcntrMajor;
-			minor2 = opEcntrMinor * opEcntrMinor;
-			// e² = (a² − b²)/a² from the two ellipsoid axes. With a = 2 and b = 1, e² = 0.75. A
-			// sphere (a = b) gives 0.
-			EccentricitySquared = (major2 - minor2) / major2;
+			// e² is taken directly from the datum's first eccentricity squared. A sphere gives 0.
+			EccentricitySquared = opEcntrMajor;
 
 			e4 = EccentricitySquared * EccentricitySquared;
 			e6 = e4 * EccentricitySquared;

@@ -60,10 +60,10 @@ namespace LorlaRel.NDK
             IsReleased          = false ;
         }
 
-        public TGIS_ControlPrintPreviewSimple(System.ComponentModel.Component AOwner)
+        public TGIS_ControlPrintPreviewSimple(System.ComponentModel.Component AOwner) : this()
         {
-            // All owner setup is delegated to TComponentHelper.Create. The field defaults from the
-            // parameterless constructor are not assigned in this body.
+            // All owner setup is delegated to TComponentHelper.Create. The field defaults are
+            // assigned by the parameterless constructor, which runs first.
             Elrevia.Vcl.TComponentHelper.Create( this, AOwner );
         }
         #endregion
@@ -210,8 +210,9 @@ namespace LorlaRel.NDK
 
         public void PrinterSetup()
         {
-            PrintPreviewDialog _rP = new PrintPreviewDialog( ) ;
+            PrintDialog _rP = new PrintDialog( ) ;
             try {
+                _rP.Document = Document ;
                 // The dialog is shown modally and freed in finally, whatever ShowDialog returns or
                 // throws.
                 _rP.ShowDialog();
@@ -219,7 +220,7 @@ namespace LorlaRel.NDK
             finally {
                 object _obj = _rP ;
                LorlaRel.NDK.Units.GisDefs.FreeObject( ref _obj ) ;
-                _rP = _obj as PrintPreviewDialog ;
+                _rP = _obj as PrintDialog ;
             }
         }
         #endregion
@@ -470,6 +471,8 @@ namespace LorlaRel.NDK
                                                      Elrevia.Vcl.TOperation Operation)
         {
             Elrevia.Vcl.TComponentHelper.Notification( this, AComponent, Operation );
+            if ( Operation == Elrevia.Vcl.TOperation.opRemove && object.ReferenceEquals( AComponent, Viewer ) )
+                Viewer = null ;
         }
 
         void Elrevia.Vcl.IDesignableComponent.  Notification(System.ComponentModel.Component AComponent, Elrevia.Vcl.TOperation Operation) => this.Notification(AComponent, Operation);
@@ -729,8 +732,8 @@ namespace LorlaRel.NDK
             }
 
             /// <summary>
-            /// The two CreateInstance overloads mirror the two public constructors. Only the
-            /// parameterless one sets the field defaults shown above.
+            /// The two CreateInstance overloads mirror the two public constructors. Both set the
+            /// field defaults shown above.
             /// </summary>
             public virtual object CreateInstance() => new LorlaRel.NDK.TGIS_ControlPrintPreviewSimple();
 

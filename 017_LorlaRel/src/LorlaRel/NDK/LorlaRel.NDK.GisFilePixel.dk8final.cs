@@ -141,16 +141,16 @@
                     cs.akt("IQB0AGEAYgBsAGUADQAKACEAdgBlAHIAcwBpAG8AbgAgADMAMAAwAA0ACgAhAGMAaABhAHIAcwBlAHQAIABXAGkAbgBkAG8AdwBzAEwAYQB0AGkAbgAxAA0ACgANAAoARABlAGYAaQBuAGkAdABpAG8AbgAgAFQAYQBiAGwAZQANAAoAIAAgAEYAaQBsAGUAIAAiACUAcwAiAA0ACgAgACAAVAB5AHAAZQAgACIAUgBBAFMAVABFAFIAIgANAAoAIAAgACgAJQBzACwAJQBzACkAIAAoACUAZAAsACUAZAApACAATABhAGIAZQBsACAAIgBQAHQAMQAiACwADQAKACAAIAAoACUAcwAsACUAcwApACAAKAAlAGQALAAlAGQAKQAgAEwAYQBiAGUAbAAgACIAUAB0ADIAIgAsAA0ACgAgACAAKAAlAHMALAAlAHMAKQAgACgAJQBkACwAJQBkACkAIABMAGEAYgBlAGwAIAAiAFAAdAAzACIADQAKACAAIABDAG8AbwByAGQAUwB5AHMAIABFAGEAcgB0AGgAIABQAHIAbwBqAGUAYwB0AGkAbwBuACAAMAAsACAAMAA="),
                     new object[] {
                         LorlaRel.NDK.Units.GisDefs.GetFileName(Path),
-                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(Extent.XMin + 0.5 * xsize),
-                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(Extent.YMax - 0.5 * ysize),
+                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(_extent.XMin + 0.5 * xsize),
+                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(_extent.YMax - 0.5 * ysize),
                         0,
                         0,
-                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(Extent.XMax - 0.5 * xsize),
-                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(Extent.YMax - 0.5 * ysize),
+                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(_extent.XMax - 0.5 * xsize),
+                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(_extent.YMax - 0.5 * ysize),
                         Width,
                         0,
-                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(Extent.XMax - 0.5 * xsize),
-                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(Extent.YMin - 0.5 * ysize),
+                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(_extent.XMax - 0.5 * xsize),
+                        LorlaRel.NDK.Units.GisDefs.DotFloatToStr(_extent.YMin - 0.5 * ysize),
                         Width,
                         Height
                     });

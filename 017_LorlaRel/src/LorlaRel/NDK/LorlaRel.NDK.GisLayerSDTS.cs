@@ -304,7 +304,7 @@ namespace LorlaRel.NDK
                 {
                     case 2://
                         dataRow = rasterFile.get_RasterData(0, 0);
-                        _ar[0] = (uint)(dataRow[_pt.Y * line_length + _pt.X * bytesPerSample] +
+                        _ar[0] = (short)(dataRow[_pt.Y * line_length + _pt.X * bytesPerSample] +
                                             (dataRow[_pt.Y * line_length + _pt.X * bytesPerSample + 1] << 8));
                         break;
                     default://

@@ -89,6 +89,8 @@ using System;
 					lists.Codes = new TStringList();
 					lists.Places = new TStringList();
 					lists.Names = new TStringList();
+					lists.Places.Sorted = true;
+					lists.Names.Sorted = true;
 					try
 					{
 						Tiger.Records.TigerRecord oEdge = new Tiger.Records.TigerRecord();
@@ -153,7 +155,7 @@ using System;
 							oStream.Close();
 							oEdge.ReleaseInstance();
 						}
-						// Sorting here lets the later passes look places up with Find.
+						// The list is kept sorted so the later passes can look places up with Find.
 						lists.Places.Sorted = true;
 						TigerLayerData.TigerLayer oFeaR = new TigerLayerData.TigerLayer();
 						fn = (string)(GisDefs.GetPathNoExt(this.Path) + TextHelpers.DecodeBase64Unicode("LgByAHQAegA="));

@@ -202,7 +202,7 @@ namespace LorlaRel.NDK
             }
             else
             {
-                this.CenterOffset = this.ParamA / this.ParamB * Elrevia.Delphi.Units.System.ArcTan((double )(Elrevia.Delphi.Units.System.Sqrt((double )(this.ParamD * this.ParamD - 1.0d)) / this.CosAzimuth));
+                this.CenterOffset = -this.ParamA / this.ParamB * Elrevia.Delphi.Units.System.ArcTan((double )(Elrevia.Delphi.Units.System.Sqrt((double )(this.ParamD * this.ParamD - 1.0d)) / this.CosAzimuth));
             }
         }
         

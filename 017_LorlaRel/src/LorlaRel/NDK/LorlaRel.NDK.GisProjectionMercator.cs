@@ -132,7 +132,7 @@ public class TGIS_ProjectionMercator :
             _tmp.Y = 1.5664330036649108;
             _tmp.Z = 0;
             _tmp = Projected(_tmp );
-            FDelta.X = _tmp.X;
+            FDelta.X = _tmp.X - FalseShift.X;
             FDelta.Y = _tmp.Y;
             // Only the magnitude of the easting is kept, because the far longitude can land on
             // either side.
@@ -140,11 +140,11 @@ public class TGIS_ProjectionMercator :
             {
                 FDelta.X = -Delta.X;
             }
-            // Adds a 1% margin and then removes the false shift, which Projected had included.
+            // Adds a 1% margin. The false easting, which Projected had included, was removed
+            // above; the false northing is removed after the margin.
             // Example: with a false easting of 0 and a scale of 1, Delta.X = 1.01·a·π, where a is
             // opSemiMajor.
             FDelta.X = Delta.X * 1.01 ;
-            FDelta.X = Delta.X - FalseShift.X ;
             FDelta.Y = Delta.Y * 1.01 ;
             FDelta.Y = Delta.Y - FalseShift.Y ;
         } // datumChanged

@@ -400,12 +400,22 @@ public class TGIS_ProjectionTransverseMercator : TGIS_ProjectionAbstract
                 fs = this.Origin.X;
             }
 
-            if (hi < (fs - ((Math.PI) / 2)))
+            hi -= fs;
+            if (hi > Math.PI)
+            {
+                hi -= 2 * Math.PI;
+            }
+            else if (hi < -Math.PI)
+            {
+                hi += 2 * Math.PI;
+            }
+
+            if (hi < -((Math.PI) / 2))
             {
                 hr.X = this.Origin.X - ((Math.PI) / 2);
                 this.setErrorMessage(LorlaRel.NDK.Units.GisResource.GIS_RS_ERR_LONGITUDE_FIXED);
             }
-            else if (hi > (fs + ((Math.PI) / 2)))
+            else if (hi > ((Math.PI) / 2))
             {
                 hr.X = this.Origin.X + ((Math.PI) / 2);
                 this.setErrorMessage(LorlaRel.NDK.Units.GisResource.GIS_RS_ERR_LONGITUDE_FIXED);
@@ -592,15 +602,16 @@ public class TGIS_ProjectionTransverseMercator : TGIS_ProjectionAbstract
         cc = (61 + (662 * c_1) + (1320 * v) + (720 * Math.Pow(s, 6))) / (5040 * Math.Pow(p, 7) * r * Math.Pow(this.ScaleFactor, 7));
         lonOffset = (z * cx) - (Math.Pow(z, 3) * ch) + (Math.Pow(z, 5) * cb) - (Math.Pow(z, 7) * cc);
         i.X = this.Origin.X + lonOffset;
-        // Results are clamped to [-pi, pi] and [-pi/2, pi/2] without a correction message.
+        // Longitude is wrapped into [-pi, pi] and latitude clamped to [-pi/2, pi/2] without a
+        // correction message.
         if (i.X > Math.PI)
         {
-            i.X = Math.PI;
+            i.X -= 2 * Math.PI;
         }
 
         if (i.X < -Math.PI)
         {
-            i.X = -Math.PI;
+            i.X += 2 * Math.PI;
         }
 
         if (i.Y > ((Math.PI) / 2))

@@ -64,14 +64,17 @@ namespace LorlaRel.NDK
 
 		/// <summary>
 		/// Returns q = (1 − opEcntrMajor)·(sinφ/denominator − ln((1 − e·sinφ)/(1 +
-		/// e·sinφ))/TwiceEccentricity). Callers pass denominator = 1 − (e·sinφ)². Assumes
-		/// TwiceEccentricity is non-zero.
+		/// e·sinφ))/TwiceEccentricity). Callers pass denominator = 1 − (e·sinφ)². For a
+		/// near-spherical datum it returns the spherical limit 2·sinφ.
 		/// </summary>
 		internal double AuthalicFunction( double sinPhi, double denominator, double eSinPhi )
 		{
 			double f = 0;
 
-			f = (1 - opEcntrMajor) * ((sinPhi/denominator) - (1/TwiceEccentricity)*System.Math.Log((1 - eSinPhi)/(1 + eSinPhi)));
+			if (opEcntrMajorSqrt < 1e-10)
+				f = 2 * sinPhi;
+			else
+				f = (1 - opEcntrMajor) * ((sinPhi/denominator) - (1/TwiceEccentricity)*System.Math.Log((1 - eSinPhi)/(1 + eSinPhi)));
 
 			return f;
 		}

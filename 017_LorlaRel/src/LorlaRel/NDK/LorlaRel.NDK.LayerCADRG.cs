@@ -149,7 +149,7 @@ namespace LorlaRel.NDK
                         String scale_value = Elrevia.Delphi.Units.System.bej(Decoder.BoundaryRectangleRecords[i].ScaleOrResolution, 0, 12).PadRight(12).Substring(0, 12).Trim();
                         // A record without a numeric scale is skipped only when there is more than
                         // one record, so a single-sheet file still yields one sub-layer.
-                        if ((scale_value[0] < '0') || (scale_value[0] > '9'))
+                        if ((scale_value.Length == 0) || (scale_value[0] < '0') || (scale_value[0] > '9'))
                             if (stop > 0)
                                 continue;
                     }

@@ -1648,10 +1648,10 @@ namespace LorlaRel.NDK {
 			/// <summary>
 			/// Create a class instance.
 			/// </summary>
-			new public virtual System.Object CreatePrinter([In] System.Drawing.Printing.PrintDocument _printer)
+			public override System.Object CreatePrinter([In] System.Drawing.Printing.PrintDocument _printer)
 			{
-				// This CreatePrinter is declared with new, not override, so a call through a
-				// PrinterMetaclass reference still builds a TGIS_Printer.
+				// This CreatePrinter overrides the base one, so a call through a
+				// PrinterMetaclass reference builds a TGIS_PrinterPreview.
 				object b = new TGIS_PrinterPreview(_printer);
 				return b;
 			}

@@ -95,8 +95,8 @@ namespace LorlaRel.NDK
 			x = FPTNT[_idx].saSADR.X * FScaleX;
 			y = FPTNT[_idx].saSADR.Y * FScaleY;
 			TGIS_FileSDTS_Point_TVP result;
-		    result.Ptg = GisDefs.GisPoint( BitConverter.ToInt32( BitConverter.GetBytes( x ),0), 
-		                                   BitConverter.ToInt32( BitConverter.GetBytes( y ),0) );
+		    result.Ptg = GisDefs.GisPoint( x, 
+		                                   y );
 		    result.Attr = lookupAtprFor( FPTNT[_idx].erATID.sMODN, FPTNT[_idx].erATID.iRCID );
 			return result;
 		} /* Points */
@@ -113,8 +113,8 @@ namespace LorlaRel.NDK
 			double x, y;
 			x = FLINE[_idx].saSADR[_offset].X * FScaleX;
 			y = FLINE[_idx].saSADR[_offset].Y * FScaleY;
-		    TGIS_Point result = GisDefs.GisPoint( BitConverter.ToInt32(BitConverter.GetBytes(x),0),
-		                                          BitConverter.ToInt32(BitConverter.GetBytes(y),0));
+		    TGIS_Point result = GisDefs.GisPoint( x,
+		                                          y );
 		    return result;
 		} /* LinePoints */
 

@@ -564,6 +564,9 @@ public abstract class TGIS_FileTAB_MAPInternal : TGIS_BufferedFileStream {
         // read pen definition
         this.ReadPenDef();
         // read brush definition
+        this.TabPenDef = null;
+        this.TabBrushDef = null;
+        this.TabSymbolDef = null;
         this.ReadBrushDef();
     }
 

@@ -117,9 +117,9 @@ namespace LorlaRel.NDK
 			long startPosition;
 			if (_count >= 4096)
 			{
-				startPosition = underlyingFile.Position;
+				startPosition = Position;
 				underlyingFile.Position = Position;
-				totalRead = underlyingFile.Read(ref _buffer, _count);
+				totalRead = underlyingFile.Read(ref _buffer, _offset, _count);
 				Position = underlyingFile.Position;
 				// The buffer is dropped so that the next small read refills it from the new file
 				// position.
@@ -160,10 +160,12 @@ namespace LorlaRel.NDK
 		public override int Write([global::System.Runtime.InteropServices.In] byte[] _buffer, int _offset, int _count)
 		{
 			// A write makes the read buffer stale, so it is discarded.
+			bool hadBuffer = bufferLength != 0;
+			filePosition = getPosition();
 			bufferIndex = 0;
 			bufferLength = 0;
 			// The seek is skipped only while the file is still at the end of the previous write.
-			if (filePosition != lastSyncPosition)
+			if (hadBuffer || filePosition != lastSyncPosition)
 			{
 				underlyingFile.Position = filePosition;
 			}
@@ -179,7 +181,7 @@ namespace LorlaRel.NDK
 			}
 			else
 			{
-				written = underlyingFile.Write(_buffer, _count);
+				written = underlyingFile.Write(_buffer, _offset, _count);
 			}
 			// Writing past the end grows the tracked size. Eof and soEnd seeks use fileSize and
 			// never query the file.

@@ -61,7 +61,7 @@ namespace LorlaRel.NDK
         line.Pattern = (LorlaRel.NDK.TGIS_BrushStyle)((byte)PatternComboBox.SelectedIndex);
         line.Symbol = LorlaRel.NDK.Units.GisSymbol.SymbolList.Prepare((SymbolButton.Tag as string));
         line.SymbolGap = ((int)(long)(System.Math.Round(SymbolGapSpinEdit.Value)));
-        line.SymbolRotate = SymbolRotateSpinEdit.Value;
+        line.SymbolRotate = SymbolRotateSpinEdit.Value / 57.29577951308232;
 
         line.OutlineStyle = (LorlaRel.NDK.TGIS_PenStyle)((byte)OutlineStyleComboBox.SelectedIndex);
 

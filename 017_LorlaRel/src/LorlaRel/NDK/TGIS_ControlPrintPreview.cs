@@ -251,11 +251,12 @@ namespace LorlaRel.NDK
                         stream.Position = 0L;
                         previewPicture.Image = System.Drawing.Image.FromStream((Elrevia.Vcl.TStream)stream);
                     }
-                    finally
+                    catch
                     {
                         object t = stream;
                         LorlaRel.NDK.Units.GisDefs.FreeObject(ref t);
                         stream = t as Elrevia.Vcl.TMemoryStream;
+                        throw;
                     }
                 }
                 finally

@@ -498,7 +498,7 @@ public class TGIS_DataTable : DataTable, IDisposable
                             if ((Object)DataType == (Object)typeof(DateTime))
                             {
                                 TDateTime vald;
-                                vald = (TDateTime)val;
+                                vald = (TDateTime)(DateTime)val;
                                 currShape.SetField(ColumnName, VariantHelper.op_Implicit(SysUtils.TimeStampToDateTime(SysUtils.MSecsToTimeStamp(TDateTime.op_Trunc(vald)))));
                                 currShape.SetField(ColumnName, VariantHelper.op_Implicit(vald));
                             }

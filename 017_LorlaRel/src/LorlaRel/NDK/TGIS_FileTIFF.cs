@@ -149,7 +149,7 @@ namespace LorlaRel.NDK
 			try
 			{
 				this.fileStream = new Elrevia.Vcl.TFileStream(_path, (ushort)65535);
-				this.fileStream.Write(LorlaRel.NDK.Units.GisFileTIFF.Header, sizeof(nint));
+				this.fileStream.Write(LorlaRel.NDK.Units.GisFileTIFF.Header, 8);
 				// Resolution rationals take 8 bytes, more than a directory entry holds, so they
 				// are stored here and the tags later point to these offsets.
 				this.XResolutionOffset = (uint)this.fileStream.Position;
@@ -211,7 +211,7 @@ namespace LorlaRel.NDK
 					{
 						// Sized once, from the first call's count, and reused for every later
 						// line.
-						this.Lzw.outBuff = new byte[System.Math.Max(0, 15 * _count)];
+						this.Lzw.outBuff = new byte[System.Math.Max(0, 15 * _count) + 254];
 					}
 					this.Lzw.currAccum = 0u;
 					this.Lzw.currBits = 0;
@@ -453,7 +453,12 @@ namespace LorlaRel.NDK
 							case Elrevia.Vcl.TPixelFormat.pf24bit:
 							{
 								tag = FindTag(258);
+								LorlaRel.NDK.Units.GisFileTIFF.Tags[tag].Count = 3u;
 								LorlaRel.NDK.Units.GisFileTIFF.Tags[tag].Value = this.BitsPerSampleOffset;
+								tag = FindTag(262);
+								LorlaRel.NDK.Units.GisFileTIFF.Tags[tag].Value = 2u;
+								tag = FindTag(277);
+								LorlaRel.NDK.Units.GisFileTIFF.Tags[tag].Value = 3u;
 								break;
 							}
 						}
@@ -801,8 +806,8 @@ namespace LorlaRel.NDK
 			for (int line = 0; line < rows; line++)
 			{
 				row.Handle = this.TileBitmap[line];
-				// Three bytes per pixel covers the widest format.
-				row.Data = new byte[System.Math.Max(0, row.Offset * 3)];
+				// One row of pixel bytes in the current pixel format.
+				row.Data = new byte[System.Math.Max(0, this.byteRTileWidth)];
 				System.Runtime.InteropServices.Marshal.Copy(row.Handle, row.Data, 0, row.Data.Length);
 				// Marks the last row so writeLine closes the tile.
 				if (line == rows - 1 && this.Lzw != null)

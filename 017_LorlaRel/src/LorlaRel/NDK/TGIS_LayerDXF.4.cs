@@ -133,6 +133,7 @@ namespace LorlaRel.NDK
       }
       while (ch != 0 || iCnt <= 1 && iS <= 1);
       s1 = Elrevia.Delphi.Units.System.bed(Elrevia.Delphi.Units.System.bdm(Elrevia.Delphi.Units.System.bek(sA, 0, 255), 1, iS));
+      counter.Value = iS;
       // In ReadMode 1 an empty string is skipped by reading the next one. Each skipped string
       // still advances RecordIndex, and a run of empty strings recurses once per string.
       if (layer.ReadMode == 
@@ -141,7 +142,6 @@ namespace LorlaRel.NDK
       {
         s1 = ReadNullTerminatedString(ref counter, layer);
       }
-      counter.Value = iS;
       layer.RecordIndex++;
       layer.EndOfFile = layer.FileReader.Position >= layer.FileReader.Size;
       return s1;
@@ -177,7 +177,7 @@ namespace LorlaRel.NDK
       }
       
       Result = 
-    Elrevia.Vcl.VariantHelper.op_Implicit(System.Convert.ToString(b1[1] + b1[0]));
+    Elrevia.Vcl.VariantHelper.op_Implicit(System.Convert.ToString(b1[1] * 256 + b1[0]));
       layer.RecordIndex = layer.RecordIndex + 1;
       layer.EndOfFile = 
     layer.FileReader.Position >= layer.FileReader.Size;

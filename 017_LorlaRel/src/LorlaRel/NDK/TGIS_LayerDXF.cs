@@ -432,7 +432,7 @@ namespace LorlaRel.NDK
                 else
                 if ( IsTokenCode( 30, "") ) {
                   ip.Z = GisDefs.DotStrToFloat( currentValue ) ;
-                  if( (ip.X == insertPoint.X) || (ip.Y == insertPoint.Y) || (ip.Z == insertPoint.Z) )
+                  if( (ip.X != 0) || (ip.Y != 0) || (ip.Z != 0) )
                   {
                     Array.Copy( MatrixIdentity(), prev_mtrx, 16 ) ;
                     Array.Copy( MatrixTranslate( ip ), prev_mtrx, 16 );
@@ -448,7 +448,7 @@ namespace LorlaRel.NDK
                 if ( IsTokenCode( 0, "" ) ) {
                   // A base point that has no code 30 before the next code 0 is taken with Z = 0.
                   ip.Z = 0;
-                  if ( (ip.X == insertPoint.X) || (ip.Y == insertPoint.Y) || (ip.Z == insertPoint.Z) )
+                  if ( (ip.X != 0) || (ip.Y != 0) || (ip.Z != 0) )
                   {
                     Array.Copy( MatrixIdentity(), prev_mtrx, 16 ) ;
                     Array.Copy( MatrixTranslate( ip ), prev_mtrx, 16 );

@@ -87,7 +87,7 @@ namespace LorlaRel.NDK
 			e = (double)( opSemiMajor * ( 1d - opEcntrMajor / (double)6d - (double)17d * b / 360d - (double)67d * c / 3024d ) );
 			// BaseScale derives from e, and ProjectionRadius is pi times BaseScale. With
 			// opEcntrMajor 0 the series leaves e equal to opSemiMajor.
-			this.BaseScale = (double)( e / Elrevia.Delphi.Units.System.Sqrt( 5.141592653589793 ) );
+			this.BaseScale = (double)( e );
 			this.ProjectionRadius = (double)( 3.141592653589793 * this.BaseScale );
 		}
 

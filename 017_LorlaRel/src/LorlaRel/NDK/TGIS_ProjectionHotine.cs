@@ -319,10 +319,15 @@ namespace LorlaRel.NDK
                 else
                 {
                     vl = ParamA * Math.Atan((Q * CosGamma0 + vs * SinGamma0) / cosBdu) / ParamB;
-                    // Atan covers only ±π/2, and adding π·A/B moves the result to the opposite
-                    // half-turn.
+                    // Atan covers only ±π/2, and adding or subtracting π·A/B, by the sign of the
+                    // numerator, moves the result to the opposite half-turn.
                     if (cosBdu < 0.0)
-                        vl += Math.PI * ParamA / ParamB;
+                    {
+                        if (Q * CosGamma0 + vs * SinGamma0 < 0.0)
+                            vl -= Math.PI * ParamA / ParamB;
+                        else
+                            vl += Math.PI * ParamA / ParamB;
+                    }
                 }
             }
             else

@@ -108,17 +108,19 @@ namespace LorlaRel.NDK {
 			TGIS_Coordinate xy = new TGIS_Coordinate();
 
 			base.datumChanged();
-			// FDelta.X is the easting reached at longitude PI for the current central meridian.
+			// FDelta.X is the easting, less the false easting, reached at longitude PI for the
+			// current central meridian.
 			xy.X = System.Math.PI;
 			xy.Y = 0;
 			xy   = Projected( xy );
-			FDelta.X = xy.X;
+			FDelta.X = xy.X - FFalseShift.X;
 			xy.X = 0;
-			// FDelta.Y is the northing at the pole, which Projected clamps to its latitude limit.
+			// FDelta.Y is the northing, less the false northing, at the pole, which Projected
+			// clamps to its latitude limit.
 			// Unprojected uses both FDelta values as clamp limits.
 			xy.Y = System.Math.PI/2;
 			xy   = Projected( xy );
-			FDelta.Y = xy.Y;
+			FDelta.Y = xy.Y - FFalseShift.Y;
 		}
 
 		/// <inheritdoc/>

@@ -244,7 +244,7 @@ namespace LorlaRel.NDK
                     limit ++;
                     do
                     {
-                        offset = LorlaRel.NDK.Units.GisDefs.GisPointsDelta(record.Points[index], segment.Start);
+                        offset = LorlaRel.NDK.Units.GisDefs.GisPointsDelta(segment.Start, record.Points[index]);
                         projection = DotProduct(offset, direction);
                         // A non-positive projection is treated as lying before the start, so the
                         // distance is measured to the start point, not to the infinite line.
@@ -319,7 +319,7 @@ namespace LorlaRel.NDK
                     limit ++;
                     do
                     {
-                        offset = LorlaRel.NDK.Units.GisDefs.GisPointsDelta3D(record.Points3D[index], segment.A);
+                        offset = LorlaRel.NDK.Units.GisDefs.GisPointsDelta3D(segment.A, record.Points3D[index]);
                         projection = Dot3D(offset, direction);
                         if ((projection <= 0))
                         {
@@ -409,6 +409,7 @@ namespace LorlaRel.NDK
                     record.Parts = newParts;
                 }
                 // The first point of a part is always kept.
+                global::System.Array.Clear(record.Parts, 0, partSize);
                 record.Points[0] = shape.GetPoint(part, 0);
                 count = 1;
                 lastKept = 0;
@@ -517,6 +518,7 @@ namespace LorlaRel.NDK
                     }
                     record.Parts = newParts;
                 }
+                global::System.Array.Clear(record.Parts, 0, partSize);
                 record.Points3D[0] = shape.GetPoint3D(part, 0);
                 count = 1;
                 lastKept = 0;

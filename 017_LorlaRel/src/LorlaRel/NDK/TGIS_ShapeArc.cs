@@ -121,7 +121,7 @@ namespace LorlaRel.NDK {
               if (size > 0) {
                 // Points is resized per part, and clipping restarts at Total = 0. The previous
                 // part's points were already flushed by AddClippedPoints.
-                Array.Resize(ref clip.Points, (2 * size) + 2);
+                Array.Resize(ref clip.Points, (3 * size) + 2);
                 clip.Total = 0;
                 // Target and Origin both start at the first vertex, so the first call sees a
                 // zero-length segment. After that, Target trails Origin by one vertex.
@@ -914,10 +914,10 @@ namespace LorlaRel.NDK {
                 bestLocation = segLocation;
                 bestSide = segSide;
                 bestAlong = passed + segAlong;
-                if (pt == 0) {
+                if (pt == 0 && segLocation != 1) {
                   position = -1;
                 }
-                else if (pt == size - 2) {
+                else if (pt == size - 2 && segLocation != -1) {
                   position = 1;
                 }
                 else {

@@ -1886,7 +1886,7 @@ namespace LorlaRel.NDK
 				int whole = ReadInt16( _symbol, ref _buffer );
 				try
 				{
-					result = whole * ( ReadUInt16( _symbol, ref _buffer ) / 4.294967295e+09 );
+					result = whole + ( ReadUInt16( _symbol, ref _buffer ) / 4.294967295e+09 );
 				}
 				catch( System.Exception ex )
 				{
@@ -1908,7 +1908,7 @@ namespace LorlaRel.NDK
 				int whole = ReadInt32( _symbol, ref _buffer );
 				try
 				{
-					result = whole * ( ReadUInt32( _symbol, ref _buffer ) / 4.294967295e+09 );
+					result = whole + ( ReadUInt32( _symbol, ref _buffer ) / 4.294967295e+09 );
 				}
 				catch( System.Exception ex )
 				{

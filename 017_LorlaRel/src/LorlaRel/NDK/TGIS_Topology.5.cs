@@ -897,7 +897,14 @@ namespace LorlaRel.NDK
                   }
                   // An arc always keeps its final point.
                   if ( _shp.ShapeType == TGIS_ShapeType.gisShapeTypeArc )
+                  {
+                     if ( _new == 0)
+                     {
+                        _w.AddPart();
+                        _w.AddPoint(_np);
+                     }
                      _w.AddPoint(_last);
+                  }
               }
           }
 

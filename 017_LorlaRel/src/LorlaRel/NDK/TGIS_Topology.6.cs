@@ -509,7 +509,7 @@ namespace LorlaRel.NDK
         /// </summary>
         static private void FreeListItems (TList list)
         {
-            int count = list.Count - (list.Count & 1) ;
+            int count = list.Count ;
             for (int i = count - 1; i >= 0; i--)
             {
                 object obj = list[i] ;

@@ -449,7 +449,7 @@ namespace LorlaRel.NDK
 								b.ClipGraph=new Gis.Topology.PolygonTopology(((TGIS_Shape)c.Simplified),b,false,false,Gis.Topology.PolygonTopology.ClosedCreateMode.Default);
 								c.Simplified.Free() ;
 								if (c.IsClosed) {
-									b.CachedNode=b.FirstGraph;
+									b.CachedNode=b.ClipGraph;
 									((Gis.Topology.PolygonTopology)b.ClipGraph).Tracking=c.IsClosed;
 								}
 							}
@@ -595,7 +595,7 @@ namespace LorlaRel.NDK
 								b.ClipGraph=new Gis.Topology.PolygonTopology(((TGIS_Shape)c.PolygonCopy),b,false,false,Gis.Topology.PolygonTopology.ClosedCreateMode.Default);
 								c.PolygonCopy.Free() ;
 								if (c.IsTracked) {
-									b.CachedNode=b.FirstGraph;
+									b.CachedNode=b.ClipGraph;
 									((Gis.Topology.PolygonTopology)b.ClipGraph).Tracking=c.IsTracked;
 								}
 							}

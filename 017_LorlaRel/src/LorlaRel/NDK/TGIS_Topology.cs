@@ -239,7 +239,7 @@ namespace LorlaRel.NDK
                     }
                     else if (length > 2)
                     {
-                        Elrevia.Delphi.Units.System.bds(ref mask, 2, '*');
+                        Elrevia.Delphi.Units.System.bds(ref mask, 1, '*');
                         if (mask[2] != '*' && mask[2] != 'F' && mask[2] != 'f')
                         {
                             result = false;

@@ -2341,11 +2341,10 @@ namespace LorlaRel.NDK
 		public event System.EventHandler EditorChange
 		{
 			[ MethodImpl( MethodImplOptions.Synchronized ) ]
-			add { set_EditorChange(value); }
+			add { set_EditorChange( ( System.EventHandler ) Delegate.Combine( get_EditorChange(), value ) ); }
 			[ MethodImpl( MethodImplOptions.Synchronized ) ]
 			remove {
-				if (get_EditorChange() == value)
-					set_EditorChange(null);
+				set_EditorChange( ( System.EventHandler ) Delegate.Remove( get_EditorChange(), value ) );
 			}
 		} 
 

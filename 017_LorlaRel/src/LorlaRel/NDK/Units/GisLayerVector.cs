@@ -861,7 +861,7 @@ namespace LorlaRel.NDK.Units
       switch (state.Flags)
       {
         case 1 :
-          state.Shape = new TGIS_ShapePoint(null, null, false, 0, null);
+          state.Shape = new TGIS_ShapePoint(_source, _ptr, _mapped, _uid, _layer);
           state.Shape.Lock(TGIS_Lock.gisLockInternal);
           ReadWkbPointShape(ref state);
           state.Shape.Unlock();

@@ -388,7 +388,7 @@ namespace LorlaRel.NDK.Units {
                         _text = new string( upperText );
                     }
                 }
-                if ( state.Remaining > 0 ) {
+                if ( ( state.Remaining > 0 ) && ( ( _text == null ? 0 : _text.Length ) > 0 ) ) {
                     do {
                         // In whole-word mode, every candidate after the first jumps to the next
                         // word start. The offset _start itself is tried where it is. If no further
@@ -416,7 +416,7 @@ namespace LorlaRel.NDK.Units {
                                 if ( ( ( (int) ( _options ) & (int) ( Elrevia.Vcl.TStringSearchOptions.soWholeWord ) ) ==
                                      0
                                    ) ||
-                                     ( state.Remaining == 0 ) ||
+                                     ( result + matched >= _length ) ||
                                      IsDelimiter( state.Buffer[result + matched] )
                                    ) {
                                     return result;

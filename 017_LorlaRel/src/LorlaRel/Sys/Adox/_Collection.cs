@@ -26,6 +26,7 @@ namespace LorlaRel.Sys.Adox
        /// <summary>
        /// Returns the COM enumerator as a plain object; callers cast it themselves.
        /// </summary>
+       [return: MarshalAs(UnmanagedType.IUnknown)]
        object _NewEnum();
        void Refresh();
     }

@@ -273,6 +273,11 @@ namespace SerialIO
         }
       }
       GdiInterop.GdiNative.UXfbUgw9lq(PortHandle, 15u);
+      if(Elrevia.Vcl.THandleHelper.op_Inequality(PortHandle, -1))
+      {
+        GdiInterop.GdiNative.inM1fTc2I(PortHandle);
+        PortHandle = Elrevia.Vcl.THandleHelper.op_Implicit(-1);
+      }
       GdiInterop.GdiNative.inM1fTc2I(overlapped.hEvent);
       GdiInterop.GdiNative.inM1fTc2I(AbortEvent);
     }
@@ -346,6 +351,10 @@ namespace SerialIO
         else
         {
           started = Elrevia.Delphi.Units.System.GetLastError() == 997;
+          if(started)
+          {
+            GdiInterop.GdiNative.Q8Pbnl8VkH( PortHandle, ref overlapped, out written, (LongBool)(-1) );
+          }
         }
         if(!(started))
         {

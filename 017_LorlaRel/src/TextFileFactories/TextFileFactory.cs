@@ -85,7 +85,7 @@ namespace TextFileFactories
             if (Text.Reader != null)
                ((StreamReader)(object) Text.Reader).BaseStream.Close();
             if (Text.Writer != null)
-               ((StreamWriter)(object) Text.Writer).BaseStream.Close();
+               ((StreamWriter)(object) Text.Writer).Close();
             Text.Reader = null;
             Text.Writer = null;
             // Mode is reset to 55216 whether or not anything was open.

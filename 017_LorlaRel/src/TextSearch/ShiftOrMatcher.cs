@@ -45,7 +45,6 @@ namespace TextSearch
       while((index) != 65536);
       uint anyCharMask = uint.MaxValue;
       WildcardMask = uint.MaxValue;
-      CharMasks[(int)(95)] &= PositionMask(0);
       int position = 1;
       index = 0;
       while(index < (((pattern != null ? pattern.Length : 0))))

@@ -256,11 +256,11 @@ ObjectRegistry
 							instanceClass = proxies[slot].GetClassRef( );
 							if ( Elrevia.Delphi.TObjectHelper.InheritsFrom( instanceClass , classRef ) && object.Equals( FindEntry( instanceClass ) , registry ) )
 							{
-								other.ClassInstances.Remove( Elrevia.Delphi.TObjectHelper.ClassName( classRef ) );
+								other.ClassInstances.Remove( Elrevia.Delphi.TObjectHelper.ClassName( instanceClass ) );
 
 								// ClassInstances is keyed by class name, so this overwrites any
 								// instance already stored under that name.
-								registry.ClassInstances[Elrevia.Delphi.TObjectHelper.ClassName( classRef )] = proxies[slot];
+								registry.ClassInstances[Elrevia.Delphi.TObjectHelper.ClassName( instanceClass )] = proxies[slot];
 							}
 						}
 					}

@@ -906,12 +906,27 @@ namespace EvvaVik
         }
 
         /// <summary>
-        /// Runs the class's Finalize cleanup directly, then stops the garbage collector from
-        /// running it a second time for this instance.
+        /// Unadvises every helper and releases the connection point, then stops the garbage
+        /// collector from running a finalizer for this instance.
         /// </summary>
         public void Dispose()
         {
-            Finalize();
+            Monitor.Enter(this);
+            try
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (IXGIS_LayerSqlEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            finally
+            {
+                Monitor.Exit(this);
+            }
             GC.SuppressFinalize(this);
         }
     }

@@ -1382,12 +1382,27 @@ namespace EvvaVik
         }
 
         /// <summary>
-        /// Calls Finalize directly, then suppresses finalization so the same cleanup does not run a
-        /// second time when the object is collected.
+        /// Unadvises every helper and releases the connection point, then suppresses finalization
+        /// so the same cleanup does not run a second time when the object is collected.
         /// </summary>
         public void Dispose()
         {
-            Finalize();
+            System.Threading.Monitor.Enter(this);
+            try
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (IXGIS_ControlLegendEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+                        m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
+            finally
+            {
+                System.Threading.Monitor.Exit(this);
+            }
             System.GC.SuppressFinalize(this);
         }
     }

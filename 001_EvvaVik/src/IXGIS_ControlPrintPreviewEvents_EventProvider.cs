@@ -30,9 +30,19 @@ namespace EvvaVik
 
 		public void Dispose()
 		{
-			// Runs the finalizer's teardown now, then suppresses the later finalizer run so it
-			// does not repeat.
-			Finalize();
+			// Unadvises every helper and releases the connection point now, then suppresses the
+			// later finalizer run.
+			lock (this)
+			{
+				if (m_ConnectionPoint != null)
+				{
+					foreach (IXGIS_ControlPrintPreviewEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+						m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+					Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			System.GC.SuppressFinalize(this);
 		}
 	}

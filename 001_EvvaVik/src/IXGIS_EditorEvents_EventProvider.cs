@@ -112,7 +112,22 @@ internal sealed partial class IXGIS_EditorEvents_EventProvider : System.IDisposa
 
     public void Dispose() 
     {
-        Finalize();
+        System.Threading.Monitor.Enter(this);
+        try
+        {
+            if (m_ConnectionPoint != null)
+            {
+                foreach (IXGIS_EditorEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+                    m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                Marshal.ReleaseComObject(m_ConnectionPoint);
+                m_ConnectionPoint = null;
+                m_aEventSinkHelpers = null;
+            }
+        }
+        finally
+        {
+            System.Threading.Monitor.Exit(this);
+        }
         System.GC.SuppressFinalize(this);
     }
                 

@@ -1033,7 +1033,17 @@ namespace EvvaVik
 		{
 			// Cleanup runs here first. SuppressFinalize then stops the finalizer from running the
 			// same cleanup a second time.
-			Finalize () ;
+			lock( this )
+			{
+				if (m_ConnectionPoint != null)
+				{
+					foreach (IXGIS_ViewerEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+						m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+					m_ConnectionPoint = null;
+					m_aEventSinkHelpers = null;
+				}
+			}
 			GC.SuppressFinalize ( this ) ;
 		} // Dispose
 		

@@ -1179,8 +1179,23 @@ namespace EvvaVik
 
         public void Dispose()
         {
-            // Runs the finalizer's body directly.
-            this.Finalize();
+            // Unadvises every helper and releases the connection point.
+            System.Threading.Monitor.Enter(this);
+            try
+            {
+                if (this.m_ConnectionPoint != null)
+                {
+                    foreach (IXGIS_ControlScaleEvents_SinkHelper sinkHelper in this.m_aEventSinkHelpers)
+                        this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
+            finally
+            {
+                System.Threading.Monitor.Exit(this);
+            }
             // Stops the garbage collector from running the finalizer a second time after Dispose.
             System.GC.SuppressFinalize(this);
         }

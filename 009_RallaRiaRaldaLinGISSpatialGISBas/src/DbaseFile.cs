@@ -198,7 +198,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                         // NUL-padded float fields may fail to parse and stay null.
                         dataColValue = Encoding.UTF8.GetString(b);
                         Single singleValue;
-                        if (Single.TryParse(dataColValue, NumberStyles.Float, CultureInfo.CurrentCulture.NumberFormat, out singleValue))
+                        if (Single.TryParse(dataColValue, NumberStyles.Float, CultureInfo.InvariantCulture.NumberFormat, out singleValue))
                         {
                             dataRow[_dbaseColumns[j].FieldName] = singleValue;
                         }

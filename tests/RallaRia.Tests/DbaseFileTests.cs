@@ -34,29 +34,29 @@ namespace RallaRia.Tests
         };
 
         /// <summary>
-        /// Writes a dBase III table in code page 1252 (language driver 0x03); each record is its
-        /// deletion flag followed by the fields at their fixed widths.
+        /// Writes a dBase III table with the given last update date (YY MM DD) and language driver;
+        /// each record is its deletion flag followed by the fields at their fixed widths.
         /// </summary>
-        private string WriteTable(params string[] records)
+        private string WriteTable(object[][] fields, byte[] date, byte language, params string[] records)
         {
             Encoding latin = Encoding.GetEncoding(1252);
-            short headerLength = (short)(32 + 32 * Fields.Length + 1);
+            short headerLength = (short)(32 + 32 * fields.Length + 1);
             short recordLength = 1;
-            foreach (object[] field in Fields)
+            foreach (object[] field in fields)
                 recordLength += (short)(int)field[2];
 
             string path = Path.Combine(_folder, "fields.dbf");
             using (BinaryWriter writer = new BinaryWriter(File.Create(path)))
             {
                 writer.Write((byte)0x03);
-                writer.Write(new byte[] { 124, 5, 17 });
+                writer.Write(date);
                 writer.Write(records.Length);
                 writer.Write(headerLength);
                 writer.Write(recordLength);
                 writer.Write(new byte[17]);
-                writer.Write((byte)0x03);
+                writer.Write(language);
                 writer.Write(new byte[2]);
-                foreach (object[] field in Fields)
+                foreach (object[] field in fields)
                 {
                     byte[] name = new byte[11];
                     Encoding.ASCII.GetBytes((string)field[0]).CopyTo(name, 0);
@@ -89,7 +89,8 @@ namespace RallaRia.Tests
             Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture;
             try
             {
-                string path = WriteTable(
+                // Code page 1252 is language driver 0x03.
+                string path = WriteTable(Fields, new byte[] { 124, 5, 17 }, 0x03,
                     Record(' ', "São Bento", "12", "105.50", "T", "20240301"),
                     Record('*', "Old", "3", "1.00", "F", "20230101"),
                     Record(' ', "Vale", "7", ".25", "?", ""));
@@ -132,9 +133,48 @@ namespace RallaRia.Tests
         }
 
         [Fact]
+        public void TableWithoutDateOrLanguageIsReadUnderACommaCulture()
+        {
+            CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("pt-BR");
+            try
+            {
+                // The writer left the date bytes and the language driver at zero. MEMO is a
+                // binary column holding a memo block number.
+                string path = WriteTable(new[]
+                    {
+                        new object[] { "NAME", 'C', 10, 0 },
+                        new object[] { "MEMO", 'B', 10, 0 },
+                        new object[] { "AREA", 'N', 8, 2 },
+                        new object[] { "RATE", 'F', 8, 3 },
+                    }, new byte[3], 0x00,
+                    " " + "Lote 1+2".PadRight(10) + "1".PadLeft(10) + "105.50".PadLeft(8) + "2.125".PadLeft(8));
+
+                DbaseFile table = new DbaseFile(path);
+                try
+                {
+                    Assert.Equal(default(DateTime), table.FileLastUpdated);
+                    Dictionary<string, object> row = table.GetDataRow(0);
+                    Assert.Equal("Lote 1+2", row["NAME"]);
+                    Assert.Equal(Encoding.ASCII.GetBytes("1".PadLeft(10)), row["MEMO"]);
+                    Assert.Equal(105.5, row["AREA"]);
+                    Assert.Equal(2.125f, row["RATE"]);
+                }
+                finally
+                {
+                    table.Close();
+                }
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+            }
+        }
+
+        [Fact]
         public void TruncatedTableFailsToOpen()
         {
-            string path = WriteTable(Record(' ', "São Bento", "12", "105.50", "T", "20240301"));
+            string path = WriteTable(Fields, new byte[] { 124, 5, 17 }, 0x03, Record(' ', "São Bento", "12", "105.50", "T", "20240301"));
             // The file ends inside the third field descriptor.
             using (FileStream file = File.OpenWrite(path))
                 file.SetLength(32 + 32 * 2 + 16);

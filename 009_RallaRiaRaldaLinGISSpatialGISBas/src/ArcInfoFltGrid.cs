@@ -101,10 +101,10 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
 
 			sw.WriteLine("NCOLS {0}", numberOfCols);
 			sw.WriteLine("NROWS {0}", numberOfRows);
-			sw.WriteLine("XLLCORNER {0}", xmin.ToString("f5"));
-			sw.WriteLine("YLLCORNER {0}", ymin.ToString("f5"));
-			sw.WriteLine("CELLSIZE {0}", cellSize.ToString("f5"));
-            sw.WriteLine("NODATA_VALUE {0}", noDataValue.ToString("f5"));
+			sw.WriteLine("XLLCORNER {0}", xmin.ToString("f5", CultureInfo.InvariantCulture));
+			sw.WriteLine("YLLCORNER {0}", ymin.ToString("f5", CultureInfo.InvariantCulture));
+			sw.WriteLine("CELLSIZE {0}", cellSize.ToString("f5", CultureInfo.InvariantCulture));
+            sw.WriteLine("NODATA_VALUE {0}", noDataValue.ToString("f5", CultureInfo.InvariantCulture));
 			// BinaryWriter always writes little-endian, which matches the byte order declared
 			// here.
 			sw.WriteLine("BYTEORDER {0}", "LSBFIRST");

@@ -131,9 +131,9 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                 var point = ScreenPoints[i];
                 Point sPoint = new Point(point.X + deltaX, ScreenPoints[i].Y + deltaY);
                 ScreenPoints[i] = sPoint;
-                // Rebuilds DoublePoints when the two lists have drifted apart. This only works if
-                // DoublePoints is shorter and every entry before i is already aligned.
-                if (DoublePoints.Count != ScreenPoints.Count)
+                // While DoublePoints is shorter, moved points are appended until the counts match,
+                // and are overwritten after that.
+                if (DoublePoints.Count <= i)
                 {
                     DoublePoints.Add(new DoublePoint(sPoint.X, sPoint.Y));
                 }

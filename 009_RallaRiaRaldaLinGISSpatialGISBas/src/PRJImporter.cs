@@ -81,18 +81,16 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                                         {
                                             this._projectedSystem.GeographicCS.Datum.Spheroid = new Spheroid();
                                             this._projectedSystem.GeographicCS.Datum.Spheroid.name = sphereoid.Attributes[0].ToString();
-                                            // The axis values are parsed with the current
-                                            // culture's number format. The decimal separator in
-                                            // the file must match it for the value to be read as
-                                            // written.
-                                            this._projectedSystem.GeographicCS.Datum.Spheroid.a = Convert.ToDouble( sphereoid.Attributes[1].ToString(), CultureInfo.CurrentCulture.NumberFormat );
-                                            this._projectedSystem.GeographicCS.Datum.Spheroid.b = Convert.ToDouble( sphereoid.Attributes[2].ToString(), CultureInfo.CurrentCulture.NumberFormat );
+                                            // The axis values are parsed with the invariant
+                                            // culture, as the file writes numbers with a period.
+                                            this._projectedSystem.GeographicCS.Datum.Spheroid.a = Convert.ToDouble( sphereoid.Attributes[1].ToString(), CultureInfo.InvariantCulture.NumberFormat );
+                                            this._projectedSystem.GeographicCS.Datum.Spheroid.b = Convert.ToDouble( sphereoid.Attributes[2].ToString(), CultureInfo.InvariantCulture.NumberFormat );
                                         }
                                         break;
                                     case "PRIMEM":
                                         this._projectedSystem.GeographicCS.PrimeMeridian = new PrimeM();
                                         this._projectedSystem.GeographicCS.PrimeMeridian.name = geogcsChild.Attributes[0].ToString();
-                                        this._projectedSystem.GeographicCS.PrimeMeridian.DegreeOffsetFromGreenwich = Convert.ToDouble( geogcsChild.Attributes[1].ToString(), CultureInfo.CurrentCulture.NumberFormat );
+                                        this._projectedSystem.GeographicCS.PrimeMeridian.DegreeOffsetFromGreenwich = Convert.ToDouble( geogcsChild.Attributes[1].ToString(), CultureInfo.InvariantCulture.NumberFormat );
                                         break;
                                     case "UNIT":
                                         this._projectedSystem.GeographicCS.Unit = new Unit();
@@ -148,14 +146,14 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                             {
                                 this._geographicCoordinates.Datum.Spheroid = new Spheroid();
                                 this._geographicCoordinates.Datum.Spheroid.name = sphereoid.Attributes[0].ToString();
-                                this._geographicCoordinates.Datum.Spheroid.a = Convert.ToDouble( sphereoid.Attributes[1].ToString(), CultureInfo.CurrentCulture.NumberFormat );
-                                this._geographicCoordinates.Datum.Spheroid.b = Convert.ToDouble( sphereoid.Attributes[2].ToString(), CultureInfo.CurrentCulture.NumberFormat );
+                                this._geographicCoordinates.Datum.Spheroid.a = Convert.ToDouble( sphereoid.Attributes[1].ToString(), CultureInfo.InvariantCulture.NumberFormat );
+                                this._geographicCoordinates.Datum.Spheroid.b = Convert.ToDouble( sphereoid.Attributes[2].ToString(), CultureInfo.InvariantCulture.NumberFormat );
                             }
                             break;
                         case "PRIMEM":
                             this._geographicCoordinates.PrimeMeridian = new PrimeM();
                             this._geographicCoordinates.PrimeMeridian.name = element.Attributes[0].ToString();
-                            this._geographicCoordinates.PrimeMeridian.DegreeOffsetFromGreenwich = Convert.ToDouble( element.Attributes[1].ToString(), CultureInfo.CurrentCulture.NumberFormat );
+                            this._geographicCoordinates.PrimeMeridian.DegreeOffsetFromGreenwich = Convert.ToDouble( element.Attributes[1].ToString(), CultureInfo.InvariantCulture.NumberFormat );
                             break;
                         case "UNIT":
                             this._geographicCoordinates.Unit = new Unit();
@@ -416,28 +414,28 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             double scaleFactor = 0;
             if( this.Parameters.ContainsKey( "Scale_Factor" ))
             {
-                scaleFactor = Convert.ToDouble(this.Parameters["Scale_Factor"].ToString( CultureInfo.CurrentCulture.NumberFormat ), CultureInfo.CurrentCulture.NumberFormat );
+                scaleFactor = Convert.ToDouble(this.Parameters["Scale_Factor"].ToString( CultureInfo.InvariantCulture.NumberFormat ), CultureInfo.InvariantCulture.NumberFormat );
             }
 
             double Xoffset = 0, Yoffset = 0;
             if( this.Parameters.ContainsKey( "False_Easting" ))
             {
-                Xoffset = Convert.ToDouble(this.Parameters["False_Easting"].ToString( CultureInfo.CurrentCulture.NumberFormat), CultureInfo.CurrentCulture.NumberFormat);
+                Xoffset = Convert.ToDouble(this.Parameters["False_Easting"].ToString( CultureInfo.InvariantCulture.NumberFormat), CultureInfo.InvariantCulture.NumberFormat);
             }
             if( this.Parameters.ContainsKey( "False_Northing" ))
             {
-                Yoffset = Convert.ToDouble(this.Parameters["False_Northing"].ToString( CultureInfo.CurrentCulture.NumberFormat), CultureInfo.CurrentCulture.NumberFormat);
+                Yoffset = Convert.ToDouble(this.Parameters["False_Northing"].ToString( CultureInfo.InvariantCulture.NumberFormat), CultureInfo.InvariantCulture.NumberFormat);
             }
             Coordinate falseOrigin = new Coordinate(Xoffset, Yoffset);
 
             double parallelX = 0, parallelY = 0;
             if( this.Parameters.ContainsKey( "Standard_Parallel_1" ))
             {
-                parallelX = Convert.ToDouble(this.Parameters["Standard_Parallel_1"].ToString( CultureInfo.CurrentCulture.NumberFormat), CultureInfo.CurrentCulture.NumberFormat);
+                parallelX = Convert.ToDouble(this.Parameters["Standard_Parallel_1"].ToString( CultureInfo.InvariantCulture.NumberFormat), CultureInfo.InvariantCulture.NumberFormat);
             }
             if( this.Parameters.ContainsKey( "Standard_Parallel_2" ))
             {
-                parallelY = Convert.ToDouble(this.Parameters["Standard_Parallel_2"].ToString( CultureInfo.CurrentCulture.NumberFormat), CultureInfo.CurrentCulture.NumberFormat);
+                parallelY = Convert.ToDouble(this.Parameters["Standard_Parallel_2"].ToString( CultureInfo.InvariantCulture.NumberFormat), CultureInfo.InvariantCulture.NumberFormat);
             }
 
             Coordinate stndParallelCoords = new Coordinate( parallelX, parallelY );
@@ -445,24 +443,24 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             double azimuthalAngle = 0;
             if( this.Parameters.ContainsKey( "Azimuth" ) )
             {
-                azimuthalAngle = Convert.ToDouble( this.Parameters["Azimuth"].ToString(CultureInfo.CurrentCulture.NumberFormat), CultureInfo.CurrentCulture.NumberFormat );
+                azimuthalAngle = Convert.ToDouble( this.Parameters["Azimuth"].ToString(CultureInfo.InvariantCulture.NumberFormat), CultureInfo.InvariantCulture.NumberFormat );
             }
 
             // The zone is derived only from Central_Meridian and stays 0 without it.
             int zone = 0;
             if( this.Parameters.ContainsKey( "Central_Meridian" ) )
             {
-                zone = GisProjection.GetZone( Convert.ToDouble( this.Parameters["Central_Meridian"].ToString(), CultureInfo.CurrentCulture.NumberFormat ) );
+                zone = GisProjection.GetZone( Convert.ToDouble( this.Parameters["Central_Meridian"].ToString(), CultureInfo.InvariantCulture.NumberFormat ) );
             }
 
             double originX = 0 , originY = 0;
             if( this.Parameters.ContainsKey( "Longitude_Of_Origin" ))
             {
-                originX = Convert.ToDouble(this.Parameters["Longitude_Of_Origin"].ToString( CultureInfo.CurrentCulture.NumberFormat ), (CultureInfo.CurrentCulture.NumberFormat ) );
+                originX = Convert.ToDouble(this.Parameters["Longitude_Of_Origin"].ToString( CultureInfo.InvariantCulture.NumberFormat ), (CultureInfo.InvariantCulture.NumberFormat ) );
             }
             if( this.Parameters.ContainsKey( "Latitude_Of_Origin" ))
             {
-                originY = Convert.ToDouble(this.Parameters["Latitude_Of_Origin"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                originY = Convert.ToDouble(this.Parameters["Latitude_Of_Origin"].ToString(), CultureInfo.InvariantCulture.NumberFormat);
             }
             Coordinate originCoords = new Coordinate( originX , originY );
             string obdatecCode =  this.GetProjectionCSObdatecCode();
@@ -477,32 +475,32 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             double longitudeOfPoint1 = 0, latitudeOfPoint1 = 0;
             if( this.Parameters.ContainsKey( "LONGITUDE_OF_POINT_1" ))
             {
-                longitudeOfPoint1 = Convert.ToDouble(this.Parameters["LONGITUDE_OF_POINT_1"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                longitudeOfPoint1 = Convert.ToDouble(this.Parameters["LONGITUDE_OF_POINT_1"].ToString(), CultureInfo.InvariantCulture.NumberFormat);
             }
             if( this.Parameters.ContainsKey( "LATITUDE_OF_POINT_1" ))
             {
-                latitudeOfPoint1 = Convert.ToDouble(this.Parameters["LATITUDE_OF_POINT_1"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                latitudeOfPoint1 = Convert.ToDouble(this.Parameters["LATITUDE_OF_POINT_1"].ToString(), CultureInfo.InvariantCulture.NumberFormat);
             }
             Coordinate point1 = new Coordinate(longitudeOfPoint1,latitudeOfPoint1);
             double longitudeOfPoint2 = 0, latitudeOfPoint2 = 0;
             if( this.Parameters.ContainsKey( "LONGITUDE_OF_POINT_2" ))
             {
-                longitudeOfPoint2 = Convert.ToDouble(this.Parameters["LONGITUDE_OF_POINT_2"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                longitudeOfPoint2 = Convert.ToDouble(this.Parameters["LONGITUDE_OF_POINT_2"].ToString(), CultureInfo.InvariantCulture.NumberFormat);
             }
             if( this.Parameters.ContainsKey( "LATITUDE_OF_POINT_2" ))
             {
-                latitudeOfPoint2 = Convert.ToDouble(this.Parameters["LATITUDE_OF_POINT_2"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                latitudeOfPoint2 = Convert.ToDouble(this.Parameters["LATITUDE_OF_POINT_2"].ToString(), CultureInfo.InvariantCulture.NumberFormat);
             }
             Coordinate point2 = new Coordinate(longitudeOfPoint2,latitudeOfPoint2);
 
             double longitudeOfCenter = 0, latitudeOfCenter = 0;
             if( this.Parameters.ContainsKey( "LONGITUDE_OF_CENTER" ))
             {
-                longitudeOfCenter = Convert.ToDouble(this.Parameters["LONGITUDE_OF_CENTER"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                longitudeOfCenter = Convert.ToDouble(this.Parameters["LONGITUDE_OF_CENTER"].ToString(), CultureInfo.InvariantCulture.NumberFormat);
             }
             if( this.Parameters.ContainsKey( "LATITUDE_OF_CENTER" ))
             {
-                latitudeOfCenter = Convert.ToDouble(this.Parameters["LATITUDE_OF_CENTER"].ToString(), CultureInfo.CurrentCulture.NumberFormat);
+                latitudeOfCenter = Convert.ToDouble(this.Parameters["LATITUDE_OF_CENTER"].ToString(), CultureInfo.InvariantCulture.NumberFormat);
             }
             Coordinate centerPoint = new Coordinate(longitudeOfCenter,latitudeOfCenter);
 
@@ -510,7 +508,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
             // returns null and ToString throws.
             if( string.Compare( obdatecCode, "TMR", true, CultureInfo.InvariantCulture ) == 0 )
             {
-                double centerMeridian = Convert.ToDouble(this.Parameters["Central_Meridian"].ToString( CultureInfo.CurrentCulture.NumberFormat ), CultureInfo.CurrentCulture.NumberFormat);
+                double centerMeridian = Convert.ToDouble(this.Parameters["Central_Meridian"].ToString( CultureInfo.InvariantCulture.NumberFormat ), CultureInfo.InvariantCulture.NumberFormat);
                 // The projection is switched to UTM only for a UTM-style central meridian, a zero
                 // origin longitude, and a scale of exactly 0.9996. For example, -75 gives (-75 +
                 // 3) % 6 = -72 % 6 = 0, which qualifies, while -74 gives -71 % 6 = -5, which does

@@ -1973,8 +1973,8 @@ namespace Imaging.Jpeg
 				OutputBuffer[dest] = (byte)Samples[srcCr];
 				srcY0 += 28;
 				srcY1 += 28;
-				srcCb += 10;
-				srcCr += 10;
+				srcCb += 26;
+				srcCr += 26;
 				dest = rowStart + (8 * State.RestartInterval);
 				rows--;
 			}

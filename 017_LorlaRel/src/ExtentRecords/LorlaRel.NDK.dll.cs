@@ -433,14 +433,15 @@ namespace PixelStoreCache
 			}
 		}
 		/// <summary>
-		/// Copies the key onto the tile, then serializes the grid or the bitmap into its stream,
-		/// depending on which the store currently holds.
+		/// Copies the key onto the tile, then serializes the grid or the bitmap into its emptied
+		/// stream, depending on which the store currently holds.
 		/// </summary>
 		private static void StoreTile([In] PixelTileCache cache, [In] ref aa.OrdinalPoint key, [In] App.Streams.StreamBuffer tile)
 		{
 			tile.Version = key.Ordinal;
 			tile.Origin.X = key.Point.X;
 			tile.Origin.Y = key.Point.Y;
+			tile.Data.Size = 0L;
 			if (cache.PixelStore.FIsGrid)
 			{
 				cache.PixelStore.GridBuffer.SaveToStream(tile.Data);

@@ -123,13 +123,13 @@ namespace LorlaRel.NDK
 				r.PolarRadiusScale = System.Math.Sqrt(System.Math.Pow(b, b) * System.Math.Pow(c, c));
 			}
 			// Unprojected's clamp half-width is the projected Y of the equator on the central
-			// meridian, plus 0.01. It must run last, because Projected reads the factors set
-			// above.
+			// meridian, less the false northing, plus 0.01. It must run last, because Projected
+			// reads the factors set above.
 			i = default(TGIS_Coordinate);
 			i.Y = 0;
 			i.X = r.FOrigin.X;
 			i = r.Projected(i);
-			r.FDelta.Y = System.Math.Abs(i.Y) + 0.01;
+			r.FDelta.Y = System.Math.Abs(i.Y - r.FFalseShift.Y) + 0.01;
 			r.FDelta.X = r.FDelta.Y;
 		}
 

@@ -190,11 +190,11 @@ namespace LorlaRel.NDK
 				// dlam becomes exactly −π in Projected, so it is not wrapped.
 				p1.X = FOrigin.X - 3.14159265358979320;
 				p1 = Projected(p1);
-				MaxBounds.Y = p1.Y;
+				MaxBounds.Y = p1.Y - FFalseShift.Y;
 				p1.Y = -0.54105206811824210;
 				p1.X = FOrigin.X - 3.14159265358979320;
 				p1 = Projected(p1);
-				MinBounds.Y = p1.Y;
+				MinBounds.Y = p1.Y - FFalseShift.Y;
 				MaxBounds.X = 1.99261889e+07;
 				MinBounds.X = -2.00375084e+07;
 			} else if (FOrigin.X < 0) {
@@ -202,22 +202,22 @@ namespace LorlaRel.NDK
 				p1.Y = 0.54105206811824210;
 				p1.X = 3.14159265358979320 + FOrigin.X;
 				p1 = Projected(p1);
-				MaxBounds.Y = p1.Y;
+				MaxBounds.Y = p1.Y - FFalseShift.Y;
 				p1.Y = -0.54105206811824210;
 				p1.X = FOrigin.X + 3.14159265358979320;
 				p1 = Projected(p1);
-				MinBounds.Y = p1.Y;
+				MinBounds.Y = p1.Y - FFalseShift.Y;
 				MaxBounds.X = 2.00375084e+07;
 				MinBounds.X = -1.99261889e+07;
 			} else {
 				p1.Y = 0.54105206811824210;
 				p1.X = 3.14159265358979320;
 				p1 = Projected(p1);
-				MaxBounds.Y = p1.Y;
+				MaxBounds.Y = p1.Y - FFalseShift.Y;
 				p1.Y = -0.54105206811824210;
 				p1.X = 3.14159265358979320;
 				p1 = Projected(p1);
-				MinBounds.Y = p1.Y;
+				MinBounds.Y = p1.Y - FFalseShift.Y;
 				MaxBounds.X = 2.00375084e+07;
 				MinBounds.X = -2.00375084e+07;
 			}
@@ -786,43 +786,43 @@ namespace LorlaRel.NDK
 				// the next one, at dlam = −π exactly, gives the western.
 				p1.X = FOrigin.X - Math.PI - 0.017453292519943295;
 				p1 = Projected(p1);
-				MaxBounds.X = p1.X;
+				MaxBounds.X = p1.X - FFalseShift.X;
 				p1.Y = Math.PI / 2;
 				p1.X = FOrigin.X - Math.PI;
 				p1 = Projected(p1);
-				MinBounds.X = p1.X;
+				MinBounds.X = p1.X - FFalseShift.X;
 				p1.Y = Math.PI / 2;
 				p1.X = Math.PI;
 				p1 = Projected(p1);
-				// FDelta.Y is the projected Y of the pole and includes the false northing.
-				// Unprojected uses its absolute value as the northing slack.
-				FDelta.Y = p1.Y;
+				// FDelta.Y is the projected Y of the pole less the false northing. Unprojected
+				// uses its absolute value as the northing slack.
+				FDelta.Y = p1.Y - FFalseShift.Y;
 			}
 			else if (FOrigin.X < 0)
 			{                // right exterior
 				p1.Y = Math.PI / 2;
 				p1.X = FOrigin.X + Math.PI;
 				p1 = Projected(p1);
-				MaxBounds.X = p1.X;
+				MaxBounds.X = p1.X - FFalseShift.X;
 				p1.Y = Math.PI / 2;
 				// Mirror of the left case. Exactly +π stays as dlam = π for the eastern bound,
 				// while the extra offset wraps dlam to just above −π for the western.
 				p1.X = FOrigin.X + Math.PI + 0.017453292519943295;
 				p1 = Projected(p1);
-				MinBounds.X = p1.X;
+				MinBounds.X = p1.X - FFalseShift.X;
 				p1.Y = Math.PI / 2;
 				p1.X = Math.PI;
 				p1 = Projected(p1);
-				FDelta.Y = p1.Y;
+				FDelta.Y = p1.Y - FFalseShift.Y;
 			}
 			else
 			{                      // both interior
 				p1.Y = Math.PI / 2;
 				p1.X = Math.PI ; // interior cylinder (-180,180)
 				p1 = Projected(p1);
-				MaxBounds.X = p1.X;
-				MinBounds.X = -p1.X;
-				FDelta.Y = p1.Y;
+				MaxBounds.X = p1.X - FFalseShift.X;
+				MinBounds.X = -(p1.X - FFalseShift.X);
+				FDelta.Y = p1.Y - FFalseShift.Y;
 			}
 		}
 		#endregion DatumChanged

@@ -391,7 +391,7 @@ namespace LorlaRel.NDK
 			temp = (SquaredConstant - s * s / opSemiMajorSq) / ConeConstant;
 			// ql is q at the pole. When |q| matches it within 1e-6, the point is taken as a pole
 			// and the iteration is skipped.
-			ql = 1.0 - (1.0 - opEcntrMajor) / TwiceEccentricity * System.Math.Log((1.0 - opEcntrMajorSqrt) / (1.0 + opEcntrMajorSqrt));
+			ql = this.AuthalicFunction( 1.0, OneMinusEcc, opEcntrMajorSqrt );
 
 			if (System.Math.Abs(System.Math.Abs(ql) - System.Math.Abs(temp)) > 1e-06) 
 			{

@@ -738,7 +738,10 @@ namespace LorlaRel.NDK
 		internal double ComputeAuthalicQ(double sinphi, double esphi)
 		{
 			// Authalic q, with opEcntrMajor in the place of e² and opEcntrMajorSqrt in the place
-			// of e. esphi is e·sinφ. Swapping these two fields changes every result.
+			// of e. esphi is e·sinφ. Swapping these two fields changes every result. A sphere
+			// gives the limit 2·sinφ.
+			if (opEcntrMajorSqrt < 1e-10)
+				return 2.0 * sinphi;
 			double result = (1.0 - opEcntrMajor) * (sinphi /
 											(1.0 - esphi * esphi) -
 											1.0 / (2.0 * opEcntrMajorSqrt) *

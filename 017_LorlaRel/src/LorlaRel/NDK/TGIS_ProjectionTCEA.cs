@@ -128,10 +128,13 @@ namespace LorlaRel.NDK
 
         /// <summary>
         /// The q function of the authalic latitude. Callers pass sin φ and opEcntrMajorSqrt·sin φ.
-        /// The logarithm needs the second argument strictly inside (−1, 1).
+        /// The logarithm needs the second argument strictly inside (−1, 1). A sphere gives the
+        /// limit 2·sin φ.
         /// </summary>
         internal double ComputeQ([System.Runtime.InteropServices.In] double es, [System.Runtime.InteropServices.In] double sinphi)
         {
+            if (opEcntrMajorSqrt < 1e-10)
+                return 2 * es;
             double Result = (1-opEcntrMajor)*( es / (1 - opEcntrMajor*es*es) - 1/(2*opEcntrMajorSqrt) * Elrevia.Delphi.Units.System.Ln((1-sinphi)/(1+sinphi)) );
         return Result;
         }

@@ -333,7 +333,7 @@ namespace LorlaRel.NDK
             state.NextArc.Free();
             if ( state.IsClosed )
             {
-              topology.CachedNode = topology.FirstGraph;
+              topology.CachedNode = topology.ClipGraph;
               (topology.ClipGraph as PolygonTopology).Tracking = state.IsClosed;
             } // eof if
           } // eof if

@@ -1,0 +1,46 @@
+using LorlaRel.NDK;
+using Xunit;
+
+namespace LorlaRel.Tests
+{
+  /// <summary>The kernel's line geometry: TGIS_Topology's cleaning and a link clipped to an extent.</summary>
+  public class TopologyTests
+  {
+    private const double X0 = 300000, Y0 = 7000000;
+
+    private static TGIS_ShapeArc link(params double[] _xy)
+    {
+      TGIS_ShapeArc arc = new TGIS_ShapeArc(null, null, false, -1, null);
+      arc.AddPart();
+      for (int i = 0; i < _xy.Length; i += 2)
+        arc.AddPoint(TGIS_Utils.GisPoint(X0 + _xy[i], Y0 + _xy[i + 1]));
+      return arc;
+    }
+
+    [Fact]
+    public void ClearShapeKeepsAStraightLinkAsOnePartFromItsStartToItsEnd()
+    {
+      TGIS_Topology topo = new TGIS_Topology();
+      TGIS_Shape clean = topo.ClearShape(link(0, 0, 100, 0), true);
+
+      Assert.Equal(1, clean.GetNumParts());
+      Assert.Equal(2, clean.GetPartSize(0));
+      Assert.Equal(X0, clean.GetPoint(0, 0).X);
+      Assert.Equal(X0 + 100, clean.GetPoint(0, 1).X);
+    }
+
+    [Fact]
+    public void ZigzagLinkClippedToAnExtentKeepsItsPiecesInside()
+    {
+      // Each leg runs from below-left of the 0..50 square to above-right of it and back.
+      TGIS_ShapeArc arc = link(-10, -20, 60, 70, -10, -20, 60, 70, -10, -20, 60, 70, -10, -20, 60, 70);
+
+      TGIS_Shape clip = arc.GetIntersect(TGIS_Utils.GisExtent(X0, Y0, X0 + 50, Y0 + 50));
+
+      Assert.NotNull(clip);
+      for (int part = 0; part < clip.GetNumParts(); part++)
+        for (int pt = 0; pt < clip.GetPartSize(part); pt++)
+          Assert.InRange(clip.GetPoint(part, pt).X, X0, X0 + 50);
+    }
+  }
+}

@@ -523,6 +523,8 @@ namespace LorlaRel.NDK
 						}
 						else
 						{
+							tag = FindTag(259);
+							LorlaRel.NDK.Units.GisFileTIFF.Tags[tag].Value = 1u;
 							tag = FindTag(278);
 							AddTag(ref tags, tag);
 							LorlaRel.NDK.Units.GisFileTIFF.Tags[tag].Value = (uint)this.Height;

@@ -1,0 +1,55 @@
+using System;
+using System.IO;
+using LorlaRel.NDK;
+using Xunit;
+
+namespace LorlaRel.Tests
+{
+  /// <summary>The buffered file stream under the kernel's file layers (DBF, TAB, DXF, GDF).</summary>
+  public class KernelFileTests : IDisposable
+  {
+    private readonly string path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + Guid.NewGuid().ToString("N") + ".dat");
+
+    public void Dispose() { File.Delete(path); }
+
+    [Fact]
+    public void WritesTakeTheBytesFromTheGivenOffsetAndLandAtTheReadPosition()
+    {
+      using (TGIS_BufferedFileStream file = new TGIS_BufferedFileStream(path, true, null, null))
+      {
+        file.Write(new byte[] { 9, 9, 1, 2, 3 }, 2, 3);
+        file.Write(new byte[] { 4, 5, 6, 7 }, 0, 4);
+        // Two bytes read back from the start, then one written over the third.
+        file.Position = 0;
+        byte[] read = new byte[2];
+        file.Read(ref read, 0, 2);
+        file.Write(new byte[] { 8 }, 0, 1);
+      }
+      Assert.Equal(new byte[] { 1, 2, 8, 4, 5, 6, 7 }, File.ReadAllBytes(path));
+    }
+
+    [Fact]
+    public void ALargeReadFillsTheBufferFromTheGivenOffsetAndTellsWhereItStarted()
+    {
+      byte[] data = new byte[5000];
+      for (int i = 0; i < data.Length; i++) data[i] = (byte)(i % 251);
+      File.WriteAllBytes(path, data);
+
+      int hookPosition = -1;
+      using (TGIS_BufferedFileStream file = new TGIS_BufferedFileStream(path, false, (_s, _e) => hookPosition = _e.Position, null))
+      {
+        byte[] head = new byte[10];
+        file.Read(ref head, 0, 10);
+        // 4100 bytes bypass the 4096-byte buffer; the first three bytes of the target are the caller's.
+        byte[] target = new byte[3 + 4100];
+        byte[] expected = new byte[3 + 4100];
+        target[0] = expected[0] = 0xEE;
+        Array.Copy(data, 10, expected, 3, 4100);
+        Assert.Equal(4100, file.Read(ref target, 3, 4100));
+        Assert.Equal(expected, target);
+        Assert.Equal(10, hookPosition);
+        Assert.Equal(4110, file.Position);
+      }
+    }
+  }
+}

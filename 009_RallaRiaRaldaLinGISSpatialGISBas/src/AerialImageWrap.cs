@@ -57,7 +57,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
         {
             try
             {
-                FileStream fileData = File.Open(filePath, FileMode.Open);
+                FileStream fileData = File.Open(filePath, FileMode.Open, FileAccess.Read, FileShare.Read);
                 Image imageData = Image.FromStream(fileData);
                 _inputBitMap = new Bitmap(imageData);
                 fileData.Close();

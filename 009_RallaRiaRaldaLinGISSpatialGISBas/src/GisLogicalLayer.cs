@@ -1692,7 +1692,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
     #region Private Methods
     private static void CreateProjectionFile(string filePath)
     {
-      StreamWriter sw = File.CreateText(Path.GetDirectoryName(filePath)+"\\" + Path.GetFileNameWithoutExtension(filePath) + ".prj");
+      StreamWriter sw = File.CreateText(Path.Combine(Path.GetDirectoryName(filePath), Path.GetFileNameWithoutExtension(filePath)) + ".prj");
       sw.WriteLine("GEOGCS[\"GCS_WGS_1984\",DATUM[\"D_WGS_1984\",SPHEROID[\"WGS_1984\",6378137.0,298.257223563]],PRIMEM[\"Greenwich\",0.0],UNIT[\"Degree\",0.0174532925199433]]");
       sw.Close();
     }

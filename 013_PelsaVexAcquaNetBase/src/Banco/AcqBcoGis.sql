@@ -1,9 +1,9 @@
--- AcqBcoGis.mdb (AcqDirInst; never copied; must be installed — 13/frmPrincipal.2:394
+-- AcqBcoGis.mdb (AcqDirInst; never copied; must be installed — 13/frmPrincipal.Eventos:394
 -- checks File.Exists and ends the program if missing)
 
 -- [PRE] Registry of user GIS layers saved into AcqBcoGis.mdb.
--- Files: 13/frmPrincipal.2 (SELECT Nome_Feicao), 13/modRotinasAcquaNetBase (SELECT; INSERT ?,?),
---        14/modRotinasAcquaNetComum.25 (SELECT ... WHERE Nome_Table = @A OR Nome_Feicao = @A)
+-- Files: 13/frmPrincipal.Eventos (SELECT Nome_Feicao), 13/modRotinasAcquaNetBase (SELECT; INSERT ?,?),
+--        14/modRotinasAcquaNetComum.MiniMapaTabelaLayer (SELECT ... WHERE Nome_Table = @A OR Nome_Feicao = @A)
 CREATE TABLE Nome_Layer (
     Nome_Table  TEXT(30) NOT NULL,   -- derived table name (AcqAcertaNome); GetString; length?
     Nome_Feicao TEXT(30) NOT NULL,   -- display name, cut to 30 chars when typed by user; GetString

@@ -1,5 +1,5 @@
 // NativeMethods.Api and UnsafeNativeMethods of the SysUtils unit: the kernel32/mpr/version/user32
-// calls that SysUtils.3.cs and DelphiVclUnits.cs make under these names, written from those callers.
+// calls that SysUtils.FilesPathsFormatFloat.cs and DelphiVclUnits.cs make under these names, written from those callers.
 // On Windows each forwards to the DllImport of Interop.NativeMethods. Elsewhere it is a STAND-IN: the
 // time conversions are done in managed code, disk space comes from DriveInfo, a short path is the
 // path itself, a beep is the console bell; what has no counterpart (setting a file time through a

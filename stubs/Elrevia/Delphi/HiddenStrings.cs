@@ -32,7 +32,7 @@ namespace LorlaRel.NDK.Units
         public static string a78 { get { throw Elrevia.Delphi.cs.Missing("GisLayerSqlSdeString.a78"); } }
     }
 
-    /// <summary>The hidden strings of the Gm layer, read through the alias 'cs' in LorlaRel.NDK.GisLayerSqlGm.2.cs.</summary>
+    /// <summary>The hidden strings of the Gm layer, read through the alias 'cs' in LorlaRel.NDK.GisLayerSqlGm.PublicMembers.cs.</summary>
     public sealed partial class GisLayerSqlGm
     {
         public static string akt(string encoded) { return encoded; }

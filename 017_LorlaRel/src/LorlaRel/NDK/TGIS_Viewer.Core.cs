@@ -28,7 +28,7 @@ namespace LorlaRel.NDK
   }
 
   // The viewer's state (layers, zoom window, viewport, devices, options) and the members its
-  // callers use beside the ones in TGIS_Viewer.cs, TGIS_Viewer.2.cs and GisViewer.2.cs.
+  // callers use beside the ones in TGIS_Viewer.cs, TGIS_Viewer.PaintAndExtentHelpers.cs and TGIS_Viewer.PropertiesAndViewport.cs.
   public partial class TGIS_Viewer
   {
     #region state

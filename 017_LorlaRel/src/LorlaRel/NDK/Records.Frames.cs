@@ -11,7 +11,7 @@ namespace PhGYqrLIeS6tf1whVyv
 
 namespace R0U9eoLyxVMA9P8Bc8J
 {
-	internal struct Eo4y7ULs2oKQRsiXXOv
+	internal struct StepDecimals
 	{
 		public int dfu;
 	}
@@ -19,7 +19,7 @@ namespace R0U9eoLyxVMA9P8Bc8J
 
 namespace utVkay6FVvOly14n3vR
 {
-	internal struct B7nC6q6Z6S2VX9b2RJo
+	internal struct StorageParams
 	{
 		public string fda;
 	}

@@ -3,7 +3,7 @@
 // is reported drawn (an arc without duplicates then lets each part try, and registers none).
 namespace LorlaRel.NDK.Units
 {
-  internal static class DQuC6XdJ0MEnK0yfdGX
+  internal static class GisArcLabelEngine
   {
     /// <summary>One arc label: the arc, its visible (truncated) copy, the part and the text.</summary>
     internal sealed class EtelamdoqVcNdpsRIQM

@@ -31,10 +31,10 @@ namespace LorlaRel.NDK.Units
     public static bool GisDrawArcLabel([System.Runtime.InteropServices.In]object _original, [System.Runtime.InteropServices.In]object _truncated, [System.Runtime.InteropServices.In]int _part, [System.Runtime.InteropServices.In]string _label)
     {
       bool result = false;
-      DQuC6XdJ0MEnK0yfdGX.EtelamdoqVcNdpsRIQM le = default(DQuC6XdJ0MEnK0yfdGX.EtelamdoqVcNdpsRIQM);
+      GisArcLabelEngine.EtelamdoqVcNdpsRIQM le = default(GisArcLabelEngine.EtelamdoqVcNdpsRIQM);
       if (Elrevia.Delphi.Units.System.bdb(_label, "") != 0)
       {
-        le = new DQuC6XdJ0MEnK0yfdGX.EtelamdoqVcNdpsRIQM(_original as LorlaRel.NDK.TGIS_ShapeArc, _truncated as LorlaRel.NDK.TGIS_ShapeArc, _part, _label);
+        le = new GisArcLabelEngine.EtelamdoqVcNdpsRIQM(_original as LorlaRel.NDK.TGIS_ShapeArc, _truncated as LorlaRel.NDK.TGIS_ShapeArc, _part, _label);
         try
         {
           // The result only reflects a label that was actually drawn; an exception here leaves

@@ -2,7 +2,7 @@
 // shares, passed to it by reference. It shares one: the map request's URL (dhs).
 namespace sjA0N8LdY4CeFVsVHAl
 {
-  internal struct Tcf6CLLmOBbdy9AJD8L
+  internal struct MapRequest
   {
     /// <summary>URL of the GetMap request ("" when the visible part is too small to ask for).</summary>
     public string dhs;
@@ -18,7 +18,7 @@ namespace LorlaRel.NDK
     ///   one and sent. Nothing in these sources tells of a change it makes: the request stays as
     ///   Draw built it.
     /// </summary>
-    private static void mst30Jega(ref sjA0N8LdY4CeFVsVHAl.Tcf6CLLmOBbdy9AJD8L _frame)
+    private static void mst30Jega(ref sjA0N8LdY4CeFVsVHAl.MapRequest _frame)
     {
     }
   }

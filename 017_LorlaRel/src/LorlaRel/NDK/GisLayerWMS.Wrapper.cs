@@ -193,7 +193,7 @@ namespace LorlaRel.NDK
 
     public override bool Draw()
     {
-      sjA0N8LdY4CeFVsVHAl.Tcf6CLLmOBbdy9AJD8L request = new sjA0N8LdY4CeFVsVHAl.Tcf6CLLmOBbdy9AJD8L();
+      sjA0N8LdY4CeFVsVHAl.MapRequest request = new sjA0N8LdY4CeFVsVHAl.MapRequest();
       int width, height;
       bool drawn = false;
       global::LorlaRel.NDK.TGIS_Extent common, visible;

@@ -3,7 +3,7 @@ namespace LorlaRel.NDK
 	/// <summary>What Prerecognize shares with its section readers (readFilePath, readType, readControlPoints, readFieldList).</summary>
 	internal static class UkOhINtaGIindsGxIcS
 	{
-		internal struct rd74lXtCiOC56H9Mlqe
+		internal struct PrerecognizeState
 		{
 			/// <summary>Tokenizer the readers split a line with.</summary>
 			public TGIS_Tokenizer fcu;
@@ -15,9 +15,9 @@ namespace LorlaRel.NDK
 	}
 
 	/// <summary>A field line of the TAB file's field list, as ReadFieldsStructure splits it.</summary>
-	internal static class qq17TotF0LcCpwrjNCs
+	internal static class TabFieldList
 	{
-		internal struct hplyUEtZMtbyEG5Z6vD
+		internal struct FieldDef
 		{
 			/// <summary>Type name.</summary>
 			public string dfs;

@@ -32,7 +32,7 @@ namespace LorlaRel.NDK
 		public int Prerecognize()
 		{
 			FTabType = 1;
-			UkOhINtaGIindsGxIcS.rd74lXtCiOC56H9Mlqe state = default;
+			UkOhINtaGIindsGxIcS.PrerecognizeState state = default;
 			state.fcu = new TGIS_Tokenizer();
 			int lastIndex;
 			int result;
@@ -238,7 +238,7 @@ catch (System.Exception ex) {
 		}
 		public void ReadFieldsStructure([In] TGIS_LayerVector _layer)
 		{
-			qq17TotF0LcCpwrjNCs.hplyUEtZMtbyEG5Z6vD fieldDef;
+			TabFieldList.FieldDef fieldDef;
 			TGIS_Tokenizer tokenizer = new TGIS_Tokenizer();
 try {
 				int lineNo = FSectionLine;
@@ -510,7 +510,7 @@ catch (System.Exception ex) {
 		{
 			TObjectHelper.Dispatch(this, ref Message);
 		}
-		private static void readFilePath([In] TGIS_FileTAB tab,[In] ref UkOhINtaGIindsGxIcS.rd74lXtCiOC56H9Mlqe state,[In] string line)
+		private static void readFilePath([In] TGIS_FileTAB tab,[In] ref UkOhINtaGIindsGxIcS.PrerecognizeState state,[In] string line)
 		{
 			state.fcu.Execute(line, new char[] {' '}, true);
 			if ( (state.fcu.Result.Count) < (2) ) 
@@ -522,7 +522,7 @@ catch (System.Exception ex) {
 				tab.FFilePath = state.fcu.Result.get_Strings(1);
 			}
 		}
-		private static void readType([In] ref UkOhINtaGIindsGxIcS.rd74lXtCiOC56H9Mlqe state,[In] TGIS_FileTAB tab,[In] string line)
+		private static void readType([In] ref UkOhINtaGIindsGxIcS.PrerecognizeState state,[In] TGIS_FileTAB tab,[In] string line)
 		{
 			tab.FTabType = 0;
 			string upperLine;
@@ -588,7 +588,7 @@ catch (System.Exception ex) {
 		{
 			tab.FInfo = line;
 		}
-		private static void readControlPoints([In] ref UkOhINtaGIindsGxIcS.rd74lXtCiOC56H9Mlqe state,[In] TGIS_FileTAB tab)
+		private static void readControlPoints([In] ref UkOhINtaGIindsGxIcS.PrerecognizeState state,[In] TGIS_FileTAB tab)
 		{
 			tab.FSection.Clear();
 			tab.FSectionLine = state.UinnsNh0Z;
@@ -603,7 +603,7 @@ catch (System.Exception ex) {
 				tab.FSection.Add(state.qKtPQjW3t);
 			}
 		}
-		private static void readFieldList([In] ref UkOhINtaGIindsGxIcS.rd74lXtCiOC56H9Mlqe state,[In] TGIS_FileTAB tab)
+		private static void readFieldList([In] ref UkOhINtaGIindsGxIcS.PrerecognizeState state,[In] TGIS_FileTAB tab)
 		{
 			int count = 0;
 			tab.FSection.Clear();
@@ -645,12 +645,12 @@ catch (System.Exception ex) {
 				tab.FSection.Add(state.qKtPQjW3t);
 			}
 		}
-		private static bool isFieldType([In] ref qq17TotF0LcCpwrjNCs.hplyUEtZMtbyEG5Z6vD fieldDef,[In] string typeName)
+		private static bool isFieldType([In] ref TabFieldList.FieldDef fieldDef,[In] string typeName)
 		{
 			bool result = Elrevia.Vcl.Units.SysUtils.CompareText(fieldDef.dfs, typeName) == 0;
 			return result;
 		}
-		private static int fieldWidth([In] ref qq17TotF0LcCpwrjNCs.hplyUEtZMtbyEG5Z6vD fieldDef)
+		private static int fieldWidth([In] ref TabFieldList.FieldDef fieldDef)
 		{
 			int result;
 try {
@@ -671,7 +671,7 @@ catch (System.Exception ex) {
 			}
 			return result;
 		}
-		private static int fieldDecimals([In] ref qq17TotF0LcCpwrjNCs.hplyUEtZMtbyEG5Z6vD fieldDef)
+		private static int fieldDecimals([In] ref TabFieldList.FieldDef fieldDef)
 		{
 			int result;
 try {

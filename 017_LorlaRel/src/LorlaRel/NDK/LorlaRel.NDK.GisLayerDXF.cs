@@ -115,7 +115,7 @@ namespace LorlaRel.NDK
     }
     internal void readPolyline()
     {
-      wyQOQuXxeGolxS6QxSI.ajh frame = default( wyQOQuXxeGolxS6QxSI.ajh );
+      PolylineEntity.ajh frame = default( PolylineEntity.ajh );
       frame.fet = LorlaRel.NDK.Units.GisDefs.GisPoint3D( 0, 0, 1, 0 );
       currentShape = null;
       frame.UinnsNh0Z = 0;
@@ -375,7 +375,7 @@ namespace LorlaRel.NDK
     }
     internal void readLwPolyline()
     {
-      vZCnajXKvAXC2C6fvvE.xEl6AlXHi9NaWXoiqvj frame = default( vZCnajXKvAXC2C6fvvE.xEl6AlXHi9NaWXoiqvj );
+      LwPolylineEntity.Values frame = default( LwPolylineEntity.Values );
       int i;
       bool skip;
       TGIS_Point3D ptNormal = LorlaRel.NDK.Units.GisDefs.GisPoint3D( 0, 0, 1, 0 );
@@ -468,7 +468,7 @@ namespace LorlaRel.NDK
     }
     internal void readFlatPolyline()
     {
-      tUja9XXeXe9bpemIQYn.sy1f7CXUVCYOACnNDaM frame = default( tUja9XXeXe9bpemIQYn.sy1f7CXUVCYOACnNDaM );
+      MPolygonEntity.Values frame = default( MPolygonEntity.Values );
       int i;
       bool skip;
       int pointCount;

@@ -4,7 +4,7 @@ using LorlaRel.NDK.Units;
 namespace LorlaRel.NDK
 {
   /// <summary>What readPolyline gathers of a POLYLINE entity before its shape is made.</summary>
-  internal static class wyQOQuXxeGolxS6QxSI
+  internal static class PolylineEntity
   {
     internal struct ajh
     {
@@ -28,9 +28,9 @@ namespace LorlaRel.NDK
   }
 
   /// <summary>What readLwPolyline gathers of an LWPOLYLINE entity.</summary>
-  internal static class vZCnajXKvAXC2C6fvvE
+  internal static class LwPolylineEntity
   {
-    internal struct xEl6AlXHi9NaWXoiqvj
+    internal struct Values
     {
       /// <summary>Flags (code 70): 1 a closed polyline.</summary>
       public int fdx;
@@ -47,9 +47,9 @@ namespace LorlaRel.NDK
   }
 
   /// <summary>What readFlatPolyline gathers of an MPOLYGON entity.</summary>
-  internal static class tUja9XXeXe9bpemIQYn
+  internal static class MPolygonEntity
   {
-    internal struct sy1f7CXUVCYOACnNDaM
+    internal struct Values
     {
       /// <summary>Handle (code 5).</summary>
       public string fbx;
@@ -97,7 +97,7 @@ namespace LorlaRel.NDK
     }
 
     /// <summary>POLYLINE: a polyface mesh is a polygon, anything else an arc; parts are added by the caller.</summary>
-    internal static void pI2fcgoq2( ref wyQOQuXxeGolxS6QxSI.ajh _frame, TGIS_LayerDXF _layer )
+    internal static void pI2fcgoq2( ref PolylineEntity.ajh _frame, TGIS_LayerDXF _layer )
     {
       if ( _layer.currentShape != null ) return;
       _layer.startEntityShape(
@@ -109,7 +109,7 @@ namespace LorlaRel.NDK
     }
 
     /// <summary>LWPOLYLINE: an arc with its one part.</summary>
-    internal static void RHs9NUDHS( ref vZCnajXKvAXC2C6fvvE.xEl6AlXHi9NaWXoiqvj _frame, TGIS_LayerDXF _layer )
+    internal static void RHs9NUDHS( ref LwPolylineEntity.Values _frame, TGIS_LayerDXF _layer )
     {
       if ( _layer.currentShape != null ) return;
       _layer.startEntityShape( TGIS_ShapeType.gisShapeTypeArc,
@@ -120,7 +120,7 @@ namespace LorlaRel.NDK
     }
 
     /// <summary>MPOLYGON: a polygon with its one part.</summary>
-    internal static void kaZCheWLr( ref tUja9XXeXe9bpemIQYn.sy1f7CXUVCYOACnNDaM _frame, TGIS_LayerDXF _layer )
+    internal static void kaZCheWLr( ref MPolygonEntity.Values _frame, TGIS_LayerDXF _layer )
     {
       _layer.startEntityShape( TGIS_ShapeType.gisShapeTypePolygon,
         TextHelpers.DecodeBase64Unicode( "TQBQAE8ATABZAEcATwBOAA==" ),

@@ -1,4 +1,4 @@
-// bhVQOAIhQyFc0W8Tq9L.dq: the kernel32/user32 calls of the Windows unit that SysUtils, the bitmap
+// WindowsUnitCalls.dq: the kernel32/user32 calls of the Windows unit that SysUtils, the bitmap
 // image, the TAB reader and the INI unit reach under this class name (FormatMessage, DeleteObject,
 // MessageBox, CharNext, GetLocaleInfo, GetACP, GetSystemMetrics, IsValidLocale), written from those
 // callers. On Windows each forwards to the DllImport of Interop.NativeMethods; elsewhere it is a
@@ -11,7 +11,7 @@ using Elrevia.Delphi;
 using Elrevia.Vcl;
 using Native = Interop.NativeMethods;
 
-internal static class bhVQOAIhQyFc0W8Tq9L
+internal static class WindowsUnitCalls
 {
     internal static class dq
     {

@@ -158,7 +158,7 @@ namespace Elrevia.Vcl.Units
         /// <summary>The system's text for a message id (FORMAT_MESSAGE_FROM_SYSTEM | IGNORE_INSERTS).</summary>
         internal static uint FormatMessageW(uint Id, uint LangId, StringBuilder Buffer, int Size)
         {
-            return bhVQOAIhQyFc0W8Tq9L.dq.xAmcwbCfc(0x1200, IntPtr.Zero, Id, LangId, Buffer, (uint)Size, IntPtr.Zero);
+            return WindowsUnitCalls.dq.xAmcwbCfc(0x1200, IntPtr.Zero, Id, LangId, Buffer, (uint)Size, IntPtr.Zero);
         }
 
         internal static uint SetErrorMode(uint Mode) { return W ? Win.SetErrorMode(Mode) : 0u; }

@@ -33,13 +33,13 @@ namespace Elrevia.Vcl
             if ((FDIBHandle != IntPtr.Zero) && (FDIBHandle != FHandle))
             {
                 Units.Graphics.VFdAbqAVu(FDIBHandle);
-                bhVQOAIhQyFc0W8Tq9L.dq.xF2nCrSGtF(FDIBHandle);
+                WindowsUnitCalls.dq.xF2nCrSGtF(FDIBHandle);
                 FDIBHandle = IntPtr.Zero;
             }
             if (FHandle != IntPtr.Zero)
             {
                 Units.Graphics.VFdAbqAVu(FHandle);
-                bhVQOAIhQyFc0W8Tq9L.dq.xF2nCrSGtF(FHandle);
+                WindowsUnitCalls.dq.xF2nCrSGtF(FHandle);
                 if (FHandle == FDIBHandle)
                 {
                     FDIBHandle = IntPtr.Zero;
@@ -49,12 +49,12 @@ namespace Elrevia.Vcl
             if (FMaskHandle != IntPtr.Zero)
             {
                 Units.Graphics.VFdAbqAVu(FMaskHandle);
-                bhVQOAIhQyFc0W8Tq9L.dq.xF2nCrSGtF(FMaskHandle);
+                WindowsUnitCalls.dq.xF2nCrSGtF(FMaskHandle);
                 FMaskHandle = IntPtr.Zero;
             }
             if (FPalette != IntPtr.Zero)
             {
-                bhVQOAIhQyFc0W8Tq9L.dq.xF2nCrSGtF(FPalette);
+                WindowsUnitCalls.dq.xF2nCrSGtF(FPalette);
                 FPalette = IntPtr.Zero;
             }
         }

@@ -23,7 +23,7 @@ namespace LorlaRel.NDK
 			FLines = new TStringList();
 			FSection = new TStringList();
 			FPath = _path;
-			FCodePage = (int)bhVQOAIhQyFc0W8Tq9L.dq.bOGd8kWBV();
+			FCodePage = (int)WindowsUnitCalls.dq.bOGd8kWBV();
 		}
 		static TGIS_FileTAB()
 		{

@@ -92,7 +92,7 @@ namespace Elrevia.Vcl.Units
     {
       int Len;
       StringBuilder Buffer = new StringBuilder(256);
-      Len = (int)bhVQOAIhQyFc0W8Tq9L.dq.xAmcwbCfc(0x3200, System.IntPtr.Zero, (uint)ErrorCode, 0, Buffer, 256, System.IntPtr.Zero);
+      Len = (int)WindowsUnitCalls.dq.xAmcwbCfc(0x3200, System.IntPtr.Zero, (uint)ErrorCode, 0, Buffer, 256, System.IntPtr.Zero);
       while (Len > 0)
       {
         char ch;
@@ -173,7 +173,7 @@ namespace Elrevia.Vcl.Units
         Elrevia.Delphi.Units.System.bbg();
       }
       else
-        bhVQOAIhQyFc0W8Tq9L.dq.yW75CC5WAv(System.IntPtr.Zero, LMessage, Elrevia.Delphi.Units.System.bah(typeof(SysConst), cs.akt("")), 0x2010);
+        WindowsUnitCalls.dq.yW75CC5WAv(System.IntPtr.Zero, LMessage, Elrevia.Delphi.Units.System.bah(typeof(SysConst), cs.akt("")), 0x2010);
     }
 
     internal static TMbcsByteType ByteTypeTest([In] Elrevia.Delphi.AnsiString S, int Index)
@@ -358,7 +358,7 @@ namespace Elrevia.Vcl.Units
       try
       {
         PNext = new System.IntPtr(P.ToInt64() + Index - 1L);
-        Result = (int)(((System.IntPtr)bhVQOAIhQyFc0W8Tq9L.dq.apa(PNext)).ToInt64() - PNext.ToInt64());
+        Result = (int)(((System.IntPtr)WindowsUnitCalls.dq.apa(PNext)).ToInt64() - PNext.ToInt64());
       }
       finally
       {
@@ -399,8 +399,8 @@ namespace Elrevia.Vcl.Units
     {
       int Result;
       StringBuilder LastName = new StringBuilder(7);
-      bhVQOAIhQyFc0W8Tq9L.dq.oWCzrEFZa(ALcid, 0x1004, LastName, LastName.Capacity);
-      Result = StrToIntDef(LastName.ToString(), (int)bhVQOAIhQyFc0W8Tq9L.dq.bOGd8kWBV());
+      WindowsUnitCalls.dq.oWCzrEFZa(ALcid, 0x1004, LastName, LastName.Capacity);
+      Result = StrToIntDef(LastName.ToString(), (int)WindowsUnitCalls.dq.bOGd8kWBV());
       return Result;
     }
 
@@ -429,8 +429,8 @@ namespace Elrevia.Vcl.Units
       }
       else
       {
-        SysLocale.MiddleEast = (bhVQOAIhQyFc0W8Tq9L.dq.apf(74) != 0);
-        SysLocale.FarEast = (bhVQOAIhQyFc0W8Tq9L.dq.apf(42) != 0);
+        SysLocale.MiddleEast = (WindowsUnitCalls.dq.apf(74) != 0);
+        SysLocale.FarEast = (WindowsUnitCalls.dq.apf(42) != 0);
       }
     }
 
@@ -480,7 +480,7 @@ namespace Elrevia.Vcl.Units
       int I;
       System.Globalization.CultureInfo Info;
       int LElLCID;
-      if ((int)bhVQOAIhQyFc0W8Tq9L.dq.Gy2bjhZE5i((uint)LCID, 1u) != 0)
+      if ((int)WindowsUnitCalls.dq.Gy2bjhZE5i((uint)LCID, 1u) != 0)
         LElLCID = LCID;
       else
         LElLCID = System.Threading.Thread.CurrentThread.CurrentCulture.LCID;

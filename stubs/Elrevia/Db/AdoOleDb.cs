@@ -116,9 +116,9 @@ namespace Elrevia.Vcl
   }
 
   /// <summary>SetFieldData's arguments, handed to BufferToVariant.</summary>
-  public static class UI42XTbu8HQyg0OoneP
+  public static class SetFieldDataHolder
   {
-    public struct PR3rjQb16Bt6GRvNYw7
+    public struct SetFieldDataArgs
     {
       public bool N8mP82pP2;     // NativeFormat
       public IntPtr o7yn25EnX;   // Buffer
@@ -127,7 +127,7 @@ namespace Elrevia.Vcl
   }
 
   /// <summary>ADO dynamic column property names.</summary>
-  public static class jom3SkbDQN5E3OtIjVQ
+  public static class AdoColumnProperties
   {
     public static class wg
     {

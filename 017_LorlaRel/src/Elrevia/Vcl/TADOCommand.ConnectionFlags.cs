@@ -5,16 +5,16 @@ namespace Elrevia.Vcl
     /// dataset open (1), an execute (2), an index-schema read (3), a parameter refresh (4), a
     /// batch update (5).
     /// </summary>
-    public sealed class asJKgfnVYHKWKPy1uBf
+    public sealed class ConnectionFlagsHolder
     {
         [System.Flags]
-        public enum DvBuRInAjnQ5itoIuUo : byte
+        public enum ConnectionFlagMask : byte
         {
         }
     }
 
     /// <summary>Frame of TADOCommand.AssignCommandText handed to its nested ParseCommandParameters.</summary>
-    public sealed class fMpxW3by5NoOXYJAQL5
+    public sealed class AssignCommandTextHolder
     {
         public struct vu
         {
@@ -30,7 +30,7 @@ namespace Elrevia.Vcl
         /// <summary>Sets or clears one operation flag; returns whether it was set before.</summary>
         protected internal bool SetConnectionFlag(int Flag, bool Value)
         {
-            asJKgfnVYHKWKPy1uBf.DvBuRInAjnQ5itoIuUo Bit = (asJKgfnVYHKWKPy1uBf.DvBuRInAjnQ5itoIuUo)(1 << Flag);
+            ConnectionFlagsHolder.ConnectionFlagMask Bit = (ConnectionFlagsHolder.ConnectionFlagMask)(1 << Flag);
             bool Result = (FConnectionFlags & Bit) != 0;
             if (Value)
                 FConnectionFlags |= Bit;

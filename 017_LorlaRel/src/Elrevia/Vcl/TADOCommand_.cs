@@ -36,7 +36,7 @@ namespace Elrevia.Vcl
         internal System.ComponentModel.Component FComponentRef;
         internal TExecuteOptions FExecuteOptions;
         internal TParameters FParameters;
-        internal asJKgfnVYHKWKPy1uBf.DvBuRInAjnQ5itoIuUo FConnectionFlags;
+        internal ConnectionFlagsHolder.ConnectionFlagMask FConnectionFlags;
         internal bool FParamCheck;
         protected internal bool Disposed_;
         #endregion Fields
@@ -184,7 +184,7 @@ namespace Elrevia.Vcl
 
 
         protected internal void AssignCommandText([System.Runtime.InteropServices.In] System.String Value, [System.Runtime.InteropServices.DefaultParameterValue( false )] System.Boolean Loading) {
-            fMpxW3by5NoOXYJAQL5.vu frame;
+            AssignCommandTextHolder.vu frame;
             frame.o7yn25EnX = Loading;
             frame.i2ObgHMb2 = Value;
             if (CommandType == TCommandType.cmdText && Elrevia.Delphi.Units.System.bdb( frame.i2ObgHMb2, "" ) != 0 && ParamCheck)
@@ -265,7 +265,7 @@ namespace Elrevia.Vcl
             AssignCommandText(Value, ComponentLoading());
         }
 
-        private static void ParseCommandParameters([System.Runtime.InteropServices.In] ref fMpxW3by5NoOXYJAQL5.vu frame, [System.Runtime.InteropServices.In] TADOCommand ACommand) {
+        private static void ParseCommandParameters([System.Runtime.InteropServices.In] ref AssignCommandTextHolder.vu frame, [System.Runtime.InteropServices.In] TADOCommand ACommand) {
             TParameters parsedParams = new TParameters(ACommand, TParameter.ParameterFactory.Instance);
             try {
 				System.Int32 st;

@@ -1669,7 +1669,7 @@ namespace Elrevia.Vcl
 
 			if ( count > 0)
 			{
-				holder.Enabled = Units.ADODB.Xf9ckG8Iw(Recordset.Fields[0].Properties, jom3SkbDQN5E3OtIjVQ.wg.i2ObgHMb2);
+				holder.Enabled = Units.ADODB.Xf9ckG8Iw(Recordset.Fields[0].Properties, AdoColumnProperties.wg.i2ObgHMb2);
 			}
 
 			for (int i = 0; i < count; i++)
@@ -2258,7 +2258,7 @@ namespace Elrevia.Vcl
 		{
 			TOleVarData data = default(TOleVarData);
 			IntPtr recordBuffer = IntPtr.Zero;
-			UI42XTbu8HQyg0OoneP.PR3rjQb16Bt6GRvNYw7 args = default(UI42XTbu8HQyg0OoneP.PR3rjQb16Bt6GRvNYw7);
+			SetFieldDataHolder.SetFieldDataArgs args = default(SetFieldDataHolder.SetFieldDataArgs);
 
 			args.N8mP82pP2 = NativeFormat;
 			args.o7yn25EnX = Buffer;
@@ -4593,7 +4593,7 @@ namespace Elrevia.Vcl
 						break;
 
 					case TFieldType.ftInteger:
-						if ( autoIncInfo.Enabled && OleVariantHelper.op_Equality(field.Properties[jom3SkbDQN5E3OtIjVQ.wg.i2ObgHMb2].Value, OleVariantHelper.op_Implicit(true)))
+						if ( autoIncInfo.Enabled && OleVariantHelper.op_Equality(field.Properties[AdoColumnProperties.wg.i2ObgHMb2].Value, OleVariantHelper.op_Implicit(true)))
 						{
 							fieldType = TFieldType.ftAutoInc;
 						}
@@ -4927,7 +4927,7 @@ namespace Elrevia.Vcl
 			dataSet.Resync(default(TResyncMode));
 		}
 
-		private static unsafe void BufferToVariant( TCustomADODataSet dataSet, ref UI42XTbu8HQyg0OoneP.PR3rjQb16Bt6GRvNYw7 args, ref TOleVarData data)
+		private static unsafe void BufferToVariant( TCustomADODataSet dataSet, ref SetFieldDataHolder.SetFieldDataArgs args, ref TOleVarData data)
 		{
 			IntPtr temp;
 			byte[] bytes;

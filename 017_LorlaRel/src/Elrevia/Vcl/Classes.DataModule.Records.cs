@@ -2,7 +2,7 @@
 // module being compared) and TObjectField's (the filer the properties are defined on).
 namespace U4Up4obLRrPlvRXNusi
 {
-	internal struct d0Q0NFbXsqj264ruAaZ
+	internal struct DataModuleAncestorFrame
 	{
 		public Elrevia.Vcl.TDataModule i2ObgHMb2;
 	}

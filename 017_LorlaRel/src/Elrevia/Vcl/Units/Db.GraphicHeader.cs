@@ -3,10 +3,10 @@ using System;
 namespace Elrevia.Vcl
 {
   /// <summary>Holds the header that a graphic blob field writes before the picture.</summary>
-  internal static class lj4PUnPNLr1QWTXW0lW
+  internal static class GraphicHeaderHolder
   {
     /// <summary>The graphic header: count (1), header type (0x0100) and the size of the picture that follows.</summary>
-    internal struct JQIwT8PG49W4k6GuHvL
+    internal struct TGraphicHeader
     {
       public ushort Iv3bqC826;
       public ushort rUgnOKKEh;
@@ -20,7 +20,7 @@ namespace Elrevia.Vcl.Units
   public sealed partial class Db
   {
     /// <summary>The graphic header as the 8 bytes stored in the blob (little-endian).</summary>
-    internal static byte[] afqISustZ( lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL header )
+    internal static byte[] afqISustZ( GraphicHeaderHolder.TGraphicHeader header )
     {
       byte[] result = new byte[8];
       BitConverter.GetBytes( header.Iv3bqC826 ).CopyTo( result, 0 );
@@ -30,9 +30,9 @@ namespace Elrevia.Vcl.Units
     }
 
     /// <summary>The graphic header read back from the first 8 bytes of a blob.</summary>
-    internal static lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL jCHCqdU7H( byte[] buffer )
+    internal static GraphicHeaderHolder.TGraphicHeader jCHCqdU7H( byte[] buffer )
     {
-      lj4PUnPNLr1QWTXW0lW.JQIwT8PG49W4k6GuHvL header;
+      GraphicHeaderHolder.TGraphicHeader header;
       header.Iv3bqC826 = BitConverter.ToUInt16( buffer, 0 );
       header.rUgnOKKEh = BitConverter.ToUInt16( buffer, 2 );
       header.fXePKNgqs = BitConverter.ToInt32( buffer, 4 );

@@ -7,9 +7,9 @@ using Elrevia.Delphi;
 namespace Elrevia.Vcl.Units
 {
   /// <summary>The text that TryStrToBool compares with the strings of TrueBoolStrs and FalseBoolStrs.</summary>
-  internal static class n2WrqAnjquansJvZggK
+  internal static class TryStrToBoolHolder
   {
-    internal struct f4X39QnT9VYbDslQqoV
+    internal struct TryStrToBoolFrame
     {
       internal string i2ObgHMb2;
     }

@@ -188,7 +188,7 @@ namespace Elrevia.Vcl.Units {
     }
 
 
-    internal static bool MatchesAny([In] ref n2WrqAnjquansJvZggK.f4X39QnT9VYbDslQqoV ctx,
+    internal static bool MatchesAny([In] ref TryStrToBoolHolder.TryStrToBoolFrame ctx,
        [In] params string[] values) {
 
       int last;
@@ -223,7 +223,7 @@ namespace Elrevia.Vcl.Units {
     public static bool TryStrToBool([In] string S, out bool Value,
       [DefaultParameterValue(false)] bool StrOnlyTest) {
 
-      n2WrqAnjquansJvZggK.f4X39QnT9VYbDslQqoV ctx;
+      TryStrToBoolHolder.TryStrToBoolFrame ctx;
       bool result;
       ctx.i2ObgHMb2 = S;
       Value = false;

@@ -69,7 +69,7 @@ namespace ExpressionEngine
         internal Queries.ParamValue CreateFunctionToken(string name)
         {
             Queries.ParamValue token = new Queries.ParamValue();
-            token.Kind = gjv7keVzujO8KC2L3V9.TokenKind.Pattern;
+            token.Kind = TokenKindHolder.TokenKind.Pattern;
             token.Value = Functions.AddItem(name);
             return token;
         }
@@ -81,7 +81,7 @@ namespace ExpressionEngine
         internal Queries.ParamValue CreateVariableToken(string name)
         {
             Queries.ParamValue token = new Queries.ParamValue();
-            token.Kind = gjv7keVzujO8KC2L3V9.TokenKind.Variable;
+            token.Kind = TokenKindHolder.TokenKind.Variable;
             token.Value = Variables.IndexOfOrAdd(name, bindFunction);
             return token;
         }
@@ -89,7 +89,7 @@ namespace ExpressionEngine
         internal Queries.ParamValue CreateValueToken(object value)
         {
             Queries.ParamValue token = new Queries.ParamValue();
-            token.Kind = gjv7keVzujO8KC2L3V9.TokenKind.Value;
+            token.Kind = TokenKindHolder.TokenKind.Value;
             token.Value = value;
             return token;
         }
@@ -257,7 +257,7 @@ namespace ExpressionEngine
                         if (!Output.IsEmpty())
                         {
                             token = Output.GetLast();
-                            if (token.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Operator)
+                            if (token.Kind == TokenKindHolder.TokenKind.Operator)
                             {
                                 // A preceding UnaryPlus is removed and replaced by the UnaryMinus
                                 // added below.
@@ -341,7 +341,7 @@ namespace ExpressionEngine
                 token = null;
             else
                 token = stack.PeekToken();
-            if ((token != null) && ((token.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Value) || (token.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Variable)))
+            if ((token != null) && ((token.Kind == TokenKindHolder.TokenKind.Value) || (token.Kind == TokenKindHolder.TokenKind.Variable)))
                 left = ResolveValue(stack.PopToken());
             else
                 left = (sbyte)0;
@@ -638,7 +638,7 @@ namespace ExpressionEngine
 
             token = stack.PopToken();
             value = ResolveValue(stack.PopToken());
-            if (token.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Pattern)
+            if (token.Kind == TokenKindHolder.TokenKind.Pattern)
                 matcher = Functions[Convert.ToInt32(token.Value)];
             else
             {
@@ -671,7 +671,7 @@ namespace ExpressionEngine
             while (!stack.IsEmpty())
             {
                 token = stack.PopToken();
-                if (token.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Operator)
+                if (token.Kind == TokenKindHolder.TokenKind.Operator)
                     break;
                 Arguments.PushToken(token);
             }
@@ -713,7 +713,7 @@ namespace ExpressionEngine
         {
             object result;
 
-            if (token.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Variable)
+            if (token.Kind == TokenKindHolder.TokenKind.Variable)
                 result = Variables[Convert.ToInt32(token.Value)].Value;
             else
                 result = token.Value;
@@ -983,7 +983,7 @@ namespace ExpressionEngine
             for (i = 0; i <= Output.Count - 1; ++i)
             {
                 token = Output[i];
-                if (token.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Operator)
+                if (token.Kind == TokenKindHolder.TokenKind.Operator)
                 {
                     // at top level a boolean operand may already decide the result
                     if (Operators.Count == 1)
@@ -995,7 +995,7 @@ namespace ExpressionEngine
                         {
                             top = Values.PeekToken();
                             // 11 is the boolean variant type
-                            if ((top != null) && (top.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Value) &&
+                            if ((top != null) && (top.Kind == TokenKindHolder.TokenKind.Value) &&
                                 (Elrevia.Vcl.Units.Variants.VarType(top.Value) == 11) &&
                                 Elrevia.Vcl.VariantHelper.op_Equality(top.Value, false))
                                 return false;
@@ -1005,7 +1005,7 @@ namespace ExpressionEngine
                             // In the same way, an OR that follows a boolean true returns true
                             // without evaluating the right side.
                             top = Values.PeekToken();
-                            if ((top != null) && (top.Kind == gjv7keVzujO8KC2L3V9.TokenKind.Value) &&
+                            if ((top != null) && (top.Kind == TokenKindHolder.TokenKind.Value) &&
                                 (Elrevia.Vcl.Units.Variants.VarType(top.Value) == 11) &&
                                 Elrevia.Vcl.VariantHelper.op_Equality(top.Value, true))
                                 return true;

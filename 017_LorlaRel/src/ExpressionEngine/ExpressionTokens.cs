@@ -39,7 +39,7 @@ namespace ItemTypes
 }
 
 /// <summary>The kinds of the parser's tokens.</summary>
-public static class gjv7keVzujO8KC2L3V9
+public static class TokenKindHolder
 {
   public enum TokenKind : byte
   {
@@ -58,7 +58,7 @@ namespace Queries
   /// </summary>
   public class ParamValue
   {
-    public gjv7keVzujO8KC2L3V9.TokenKind Kind;
+    public TokenKindHolder.TokenKind Kind;
     public object Value;
     public int Position;
 
@@ -73,7 +73,7 @@ namespace Queries
 
     public ParamValue(ItemTypes.ItemRecord _operator)
     {
-      Kind = gjv7keVzujO8KC2L3V9.TokenKind.Operator;
+      Kind = TokenKindHolder.TokenKind.Operator;
       Value = (int)_operator;
     }
 

@@ -16,7 +16,7 @@ namespace ax
     public void PushValue(object _value)
     {
       Queries.ParamValue token = new Queries.ParamValue();
-      token.Kind = gjv7keVzujO8KC2L3V9.TokenKind.Value;
+      token.Kind = TokenKindHolder.TokenKind.Value;
       token.Value = _value;
       items.Add(token);
     }

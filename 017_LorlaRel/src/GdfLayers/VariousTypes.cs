@@ -502,7 +502,7 @@ namespace ListExtensions
 }
 namespace Internals
 {
-	using JpegHuffmanCode = Imaging.Jpeg.guqTF7r3pHVe9NWFdXA.JpegHuffmanCode;
+	using JpegHuffmanCode = Imaging.Jpeg.SampleWriterHolder.JpegHuffmanCode;
 	internal class JpegDecoderState
 	{
 		public int Width;

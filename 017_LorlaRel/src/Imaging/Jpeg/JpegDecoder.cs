@@ -61,7 +61,7 @@ namespace Imaging.Jpeg
 		
 		protected internal LorlaRel.NDK.TGIS_LayerDormantMode DormantMode;
 		
-		protected internal VIwiNorpZuJVFl52Qpm.BlockTransform Transformer;
+		protected internal BlockTransformHolder.BlockTransform Transformer;
 		
 		protected internal bool IsDisposed = false;
 
@@ -130,7 +130,7 @@ namespace Imaging.Jpeg
 						System.Array.Copy((System.Array)oldTable, (System.Array)QuantTables[3], count);
 				}
 			}
-			Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctFull);
+			Transformer = new BlockTransformHolder.BlockTransform(InverseDctFull);
 			CurrentBlockRow = -1;
 		}
 		
@@ -145,7 +145,7 @@ namespace Imaging.Jpeg
 			if (IsProgressive && (RowState[0] == 0))
 			{
 				ScaleValue = 1;
-				Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctFull);
+				Transformer = new BlockTransformHolder.BlockTransform(InverseDctFull);
 				State.HuffmanCode = State.HuffmanTables[0];
 			}
 			else
@@ -164,18 +164,18 @@ namespace Imaging.Jpeg
 					case 4: 
 						ScaleValue = 4;
 						if (State.HorizontalSampling == 3)
-							Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctQuarter);
+							Transformer = new BlockTransformHolder.BlockTransform(InverseDctQuarter);
 						else
-							Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctHalf);
+							Transformer = new BlockTransformHolder.BlockTransform(InverseDctHalf);
 						State.HuffmanCode = State.HuffmanTables[2];
 						break;
 					
 					case 2: 
 						ScaleValue = 2;
 						if (State.HorizontalSampling == 3)
-							Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctHalf);
+							Transformer = new BlockTransformHolder.BlockTransform(InverseDctHalf);
 						else
-							Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctFull);
+							Transformer = new BlockTransformHolder.BlockTransform(InverseDctFull);
 						State.HuffmanCode = State.HuffmanTables[1];
 						break;
 					
@@ -184,15 +184,15 @@ namespace Imaging.Jpeg
 						{
 							ScaleValue = 8;
 							if (State.HorizontalSampling == 3)
-								Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctEighth);
+								Transformer = new BlockTransformHolder.BlockTransform(InverseDctEighth);
 							else
-								Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctQuarter);
+								Transformer = new BlockTransformHolder.BlockTransform(InverseDctQuarter);
 							State.HuffmanCode = State.HuffmanTables[3];
 						}
 						else
 						{
 							ScaleValue = 1;
-							Transformer = new VIwiNorpZuJVFl52Qpm.BlockTransform(InverseDctFull);
+							Transformer = new BlockTransformHolder.BlockTransform(InverseDctFull);
 							State.HuffmanCode = State.HuffmanTables[0];
 						}
 						break;
@@ -593,11 +593,11 @@ namespace Imaging.Jpeg
 									{
 										State.HorizontalSampling = 0;
 										State.McuHeight = 64;
-										State.HuffmanCode = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteHalfWidthRows);
-										State.HuffmanTables[0] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteHalfWidthRows);
-										State.HuffmanTables[1] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteQuarterRowsA);
-										State.HuffmanTables[2] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteQuarterRowsB);
-										State.HuffmanTables[3] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteSingleSample);
+										State.HuffmanCode = new SampleWriterHolder.JpegHuffmanCode(WriteHalfWidthRows);
+										State.HuffmanTables[0] = new SampleWriterHolder.JpegHuffmanCode(WriteHalfWidthRows);
+										State.HuffmanTables[1] = new SampleWriterHolder.JpegHuffmanCode(WriteQuarterRowsA);
+										State.HuffmanTables[2] = new SampleWriterHolder.JpegHuffmanCode(WriteQuarterRowsB);
+										State.HuffmanTables[3] = new SampleWriterHolder.JpegHuffmanCode(WriteSingleSample);
 										ComponentCount = 2;
 									}
 									else
@@ -613,11 +613,11 @@ namespace Imaging.Jpeg
 										{
 											State.HorizontalSampling = 3;
 											State.McuHeight = 192;
-											State.HuffmanCode = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteTripleRows);
-											State.HuffmanTables[0] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteTripleRows);
-											State.HuffmanTables[1] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteTripleRowsWide);
-											State.HuffmanTables[2] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteTripleRowsNarrow);
-											State.HuffmanTables[3] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteThreeSamples);
+											State.HuffmanCode = new SampleWriterHolder.JpegHuffmanCode(WriteTripleRows);
+											State.HuffmanTables[0] = new SampleWriterHolder.JpegHuffmanCode(WriteTripleRows);
+											State.HuffmanTables[1] = new SampleWriterHolder.JpegHuffmanCode(WriteTripleRowsWide);
+											State.HuffmanTables[2] = new SampleWriterHolder.JpegHuffmanCode(WriteTripleRowsNarrow);
+											State.HuffmanTables[3] = new SampleWriterHolder.JpegHuffmanCode(WriteThreeSamples);
 											ComponentCount = 3;
 										}
 										else
@@ -632,11 +632,11 @@ namespace Imaging.Jpeg
 												{
 													State.HorizontalSampling = 2;
 													State.McuHeight = 256;
-													State.HuffmanCode = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteInterleavedQuad);
-													State.HuffmanTables[0] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteInterleavedQuad);
-													State.HuffmanTables[1] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteInterleavedPairs);
-													State.HuffmanTables[2] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteInterleavedEdge);
-													State.HuffmanTables[3] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteEdgeSamples);
+													State.HuffmanCode = new SampleWriterHolder.JpegHuffmanCode(WriteInterleavedQuad);
+													State.HuffmanTables[0] = new SampleWriterHolder.JpegHuffmanCode(WriteInterleavedQuad);
+													State.HuffmanTables[1] = new SampleWriterHolder.JpegHuffmanCode(WriteInterleavedPairs);
+													State.HuffmanTables[2] = new SampleWriterHolder.JpegHuffmanCode(WriteInterleavedEdge);
+													State.HuffmanTables[3] = new SampleWriterHolder.JpegHuffmanCode(WriteEdgeSamples);
 													ComponentCount = 2;
 													State.Predictor = 4 * (State.RestartInterval - 2 * mcuCols);
 												}
@@ -644,11 +644,11 @@ namespace Imaging.Jpeg
 												{
 													State.HorizontalSampling = 1;
 													State.McuHeight = 384;
-													State.HuffmanCode = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteFullBlockGrid);
-													State.HuffmanTables[0] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteFullBlockGrid);
-													State.HuffmanTables[1] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteGridRowsA);
-													State.HuffmanTables[2] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteGridRowsB);
-													State.HuffmanTables[3] = new guqTF7r3pHVe9NWFdXA.JpegHuffmanCode(WriteGridEdge);
+													State.HuffmanCode = new SampleWriterHolder.JpegHuffmanCode(WriteFullBlockGrid);
+													State.HuffmanTables[0] = new SampleWriterHolder.JpegHuffmanCode(WriteFullBlockGrid);
+													State.HuffmanTables[1] = new SampleWriterHolder.JpegHuffmanCode(WriteGridRowsA);
+													State.HuffmanTables[2] = new SampleWriterHolder.JpegHuffmanCode(WriteGridRowsB);
+													State.HuffmanTables[3] = new SampleWriterHolder.JpegHuffmanCode(WriteGridEdge);
 													ComponentCount = 2;
 													mcuRows = ((height + 15) >> 4);
 													State.Predictor = 8 * (State.RestartInterval - mcuCols);
@@ -3066,15 +3066,15 @@ namespace Imaging.Jpeg
 			int frameType = State.Height;
 			tableIndex = State.TableIndex;
 			int samplesPerMcu, height, width, blockRows, blockCols, mcuCols, sampling;
-			duEJAMrycLjmY4noNXV.BlockDecoder decoder;
+			BlockDecoderHolder.BlockDecoder decoder;
 			if (frameType != 194)
-				decoder = new duEJAMrycLjmY4noNXV.BlockDecoder(DecodeBaselineBlock);
+				decoder = new BlockDecoderHolder.BlockDecoder(DecodeBaselineBlock);
 			else
 			{
 				if (tableIndex == 0)
-					decoder = new duEJAMrycLjmY4noNXV.BlockDecoder(DecodeAcFirstRun);
+					decoder = new BlockDecoderHolder.BlockDecoder(DecodeAcFirstRun);
 				else
-					decoder = new duEJAMrycLjmY4noNXV.BlockDecoder(DecodeAcRefine);
+					decoder = new BlockDecoderHolder.BlockDecoder(DecodeAcRefine);
 				State.Alignment = 0;
 			}
 			firstComponent = State.DcPredictors[0];
@@ -3175,13 +3175,13 @@ namespace Imaging.Jpeg
 			int frameType = State.Height;
 			tableIndex = State.TableIndex;
 			int outputOffset, samplesPerMcu, mcuCols, mcuRows, lastRow, lastCol;
-			duEJAMrycLjmY4noNXV.BlockDecoder decoder;
+			BlockDecoderHolder.BlockDecoder decoder;
 			if (frameType != 194)
-				decoder = new duEJAMrycLjmY4noNXV.BlockDecoder(DecodeBaselineBlock);
+				decoder = new BlockDecoderHolder.BlockDecoder(DecodeBaselineBlock);
 			else if (tableIndex == 0)
-				decoder = new duEJAMrycLjmY4noNXV.BlockDecoder(DecodeDcFirst);
+				decoder = new BlockDecoderHolder.BlockDecoder(DecodeDcFirst);
 			else
-				decoder = new duEJAMrycLjmY4noNXV.BlockDecoder(DecodeDcRefine);
+				decoder = new BlockDecoderHolder.BlockDecoder(DecodeDcRefine);
 			mcuCols = State.VerticalSampling;
 			mcuRows = State.McuWidth;
 			samplesPerMcu = State.McuHeight;

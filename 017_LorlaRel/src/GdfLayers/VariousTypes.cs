@@ -502,7 +502,7 @@ namespace ListExtensions
 }
 namespace Internals
 {
-	using JpegHuffmanCode = Imaging.Jpeg.SampleWriterHolder.JpegHuffmanCode;
+	using SampleWriterProc = Imaging.Jpeg.SampleWriterHolder.SampleWriterProc;
 	internal class JpegDecoderState
 	{
 		public int Width;
@@ -519,7 +519,7 @@ namespace Internals
 		public int Predictor;
 		public int SpectralStart;
 		public int SpectralEnd;
-		public JpegHuffmanCode HuffmanCode;
+		public SampleWriterProc SampleWriter;
 		public int Successive;
 		public byte Marker;
 		public byte SpectralSelectionEnd;
@@ -548,7 +548,7 @@ namespace Internals
 		public int[] DcTables = new int[4];
 		public int[] AcTables = new int[4];
 		public byte[] ComponentOrder = new byte[4];
-		public JpegHuffmanCode[] HuffmanTables = new JpegHuffmanCode[4];
+		public SampleWriterProc[] SampleWriters = new SampleWriterProc[4];
 		public int[] DcPredictors = new int[4];
 		public byte[] DcSelectors = new byte[4];
 		public byte[] Markers = new byte[4];

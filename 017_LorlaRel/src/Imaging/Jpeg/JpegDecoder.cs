@@ -146,7 +146,7 @@ namespace Imaging.Jpeg
 			{
 				ScaleValue = 1;
 				Transformer = new BlockTransformHolder.BlockTransform(InverseDctFull);
-				State.HuffmanCode = State.HuffmanTables[0];
+				State.SampleWriter = State.SampleWriters[0];
 			}
 			else
 			{
@@ -167,7 +167,7 @@ namespace Imaging.Jpeg
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctQuarter);
 						else
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctHalf);
-						State.HuffmanCode = State.HuffmanTables[2];
+						State.SampleWriter = State.SampleWriters[2];
 						break;
 					
 					case 2: 
@@ -176,7 +176,7 @@ namespace Imaging.Jpeg
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctHalf);
 						else
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctFull);
-						State.HuffmanCode = State.HuffmanTables[1];
+						State.SampleWriter = State.SampleWriters[1];
 						break;
 					
 					default: 
@@ -187,13 +187,13 @@ namespace Imaging.Jpeg
 								Transformer = new BlockTransformHolder.BlockTransform(InverseDctEighth);
 							else
 								Transformer = new BlockTransformHolder.BlockTransform(InverseDctQuarter);
-							State.HuffmanCode = State.HuffmanTables[3];
+							State.SampleWriter = State.SampleWriters[3];
 						}
 						else
 						{
 							ScaleValue = 1;
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctFull);
-							State.HuffmanCode = State.HuffmanTables[0];
+							State.SampleWriter = State.SampleWriters[0];
 						}
 						break;
 				}
@@ -593,11 +593,11 @@ namespace Imaging.Jpeg
 									{
 										State.HorizontalSampling = 0;
 										State.McuHeight = 64;
-										State.HuffmanCode = new SampleWriterHolder.JpegHuffmanCode(WriteHalfWidthRows);
-										State.HuffmanTables[0] = new SampleWriterHolder.JpegHuffmanCode(WriteHalfWidthRows);
-										State.HuffmanTables[1] = new SampleWriterHolder.JpegHuffmanCode(WriteQuarterRowsA);
-										State.HuffmanTables[2] = new SampleWriterHolder.JpegHuffmanCode(WriteQuarterRowsB);
-										State.HuffmanTables[3] = new SampleWriterHolder.JpegHuffmanCode(WriteSingleSample);
+										State.SampleWriter = new SampleWriterHolder.SampleWriterProc(WriteHalfWidthRows);
+										State.SampleWriters[0] = new SampleWriterHolder.SampleWriterProc(WriteHalfWidthRows);
+										State.SampleWriters[1] = new SampleWriterHolder.SampleWriterProc(WriteQuarterRowsA);
+										State.SampleWriters[2] = new SampleWriterHolder.SampleWriterProc(WriteQuarterRowsB);
+										State.SampleWriters[3] = new SampleWriterHolder.SampleWriterProc(WriteSingleSample);
 										ComponentCount = 2;
 									}
 									else
@@ -613,11 +613,11 @@ namespace Imaging.Jpeg
 										{
 											State.HorizontalSampling = 3;
 											State.McuHeight = 192;
-											State.HuffmanCode = new SampleWriterHolder.JpegHuffmanCode(WriteTripleRows);
-											State.HuffmanTables[0] = new SampleWriterHolder.JpegHuffmanCode(WriteTripleRows);
-											State.HuffmanTables[1] = new SampleWriterHolder.JpegHuffmanCode(WriteTripleRowsWide);
-											State.HuffmanTables[2] = new SampleWriterHolder.JpegHuffmanCode(WriteTripleRowsNarrow);
-											State.HuffmanTables[3] = new SampleWriterHolder.JpegHuffmanCode(WriteThreeSamples);
+											State.SampleWriter = new SampleWriterHolder.SampleWriterProc(WriteTripleRows);
+											State.SampleWriters[0] = new SampleWriterHolder.SampleWriterProc(WriteTripleRows);
+											State.SampleWriters[1] = new SampleWriterHolder.SampleWriterProc(WriteTripleRowsWide);
+											State.SampleWriters[2] = new SampleWriterHolder.SampleWriterProc(WriteTripleRowsNarrow);
+											State.SampleWriters[3] = new SampleWriterHolder.SampleWriterProc(WriteThreeSamples);
 											ComponentCount = 3;
 										}
 										else
@@ -632,11 +632,11 @@ namespace Imaging.Jpeg
 												{
 													State.HorizontalSampling = 2;
 													State.McuHeight = 256;
-													State.HuffmanCode = new SampleWriterHolder.JpegHuffmanCode(WriteInterleavedQuad);
-													State.HuffmanTables[0] = new SampleWriterHolder.JpegHuffmanCode(WriteInterleavedQuad);
-													State.HuffmanTables[1] = new SampleWriterHolder.JpegHuffmanCode(WriteInterleavedPairs);
-													State.HuffmanTables[2] = new SampleWriterHolder.JpegHuffmanCode(WriteInterleavedEdge);
-													State.HuffmanTables[3] = new SampleWriterHolder.JpegHuffmanCode(WriteEdgeSamples);
+													State.SampleWriter = new SampleWriterHolder.SampleWriterProc(WriteInterleavedQuad);
+													State.SampleWriters[0] = new SampleWriterHolder.SampleWriterProc(WriteInterleavedQuad);
+													State.SampleWriters[1] = new SampleWriterHolder.SampleWriterProc(WriteInterleavedPairs);
+													State.SampleWriters[2] = new SampleWriterHolder.SampleWriterProc(WriteInterleavedEdge);
+													State.SampleWriters[3] = new SampleWriterHolder.SampleWriterProc(WriteEdgeSamples);
 													ComponentCount = 2;
 													State.Predictor = 4 * (State.RestartInterval - 2 * mcuCols);
 												}
@@ -644,11 +644,11 @@ namespace Imaging.Jpeg
 												{
 													State.HorizontalSampling = 1;
 													State.McuHeight = 384;
-													State.HuffmanCode = new SampleWriterHolder.JpegHuffmanCode(WriteFullBlockGrid);
-													State.HuffmanTables[0] = new SampleWriterHolder.JpegHuffmanCode(WriteFullBlockGrid);
-													State.HuffmanTables[1] = new SampleWriterHolder.JpegHuffmanCode(WriteGridRowsA);
-													State.HuffmanTables[2] = new SampleWriterHolder.JpegHuffmanCode(WriteGridRowsB);
-													State.HuffmanTables[3] = new SampleWriterHolder.JpegHuffmanCode(WriteGridEdge);
+													State.SampleWriter = new SampleWriterHolder.SampleWriterProc(WriteFullBlockGrid);
+													State.SampleWriters[0] = new SampleWriterHolder.SampleWriterProc(WriteFullBlockGrid);
+													State.SampleWriters[1] = new SampleWriterHolder.SampleWriterProc(WriteGridRowsA);
+													State.SampleWriters[2] = new SampleWriterHolder.SampleWriterProc(WriteGridRowsB);
+													State.SampleWriters[3] = new SampleWriterHolder.SampleWriterProc(WriteGridEdge);
 													ComponentCount = 2;
 													mcuRows = ((height + 15) >> 4);
 													State.Predictor = 8 * (State.RestartInterval - mcuCols);
@@ -3283,7 +3283,7 @@ namespace Imaging.Jpeg
 						}
 					}
 					sampleOffset = 0;
-					State.HuffmanCode.Invoke(outputOffset);
+					State.SampleWriter.Invoke(outputOffset);
 					State.BitCount--;
 					restartInterval = State.BitBuffer;
 					if (lastRow <= 0 || lastCol <= 0)
@@ -3563,7 +3563,7 @@ namespace Imaging.Jpeg
 					if (decodedRow >= CurrentRow)
 					{
 						sampleOffset = 0;
-						State.HuffmanCode.Invoke(outputOffset);
+						State.SampleWriter.Invoke(outputOffset);
 					}
 					State.BitCount--;
 					restartInterval = State.BitBuffer;

@@ -3,7 +3,7 @@ namespace Imaging.Jpeg
   /// <summary>Holds the decoder's row writer: it writes the decoded samples at the given output offset.</summary>
   internal static class SampleWriterHolder
   {
-    internal delegate void JpegHuffmanCode( int offset );
+    internal delegate void SampleWriterProc( int offset );
   }
 
   /// <summary>Holds the decoder's inverse DCT: it transforms the block at the given offset in place.</summary>

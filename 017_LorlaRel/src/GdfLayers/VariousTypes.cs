@@ -505,12 +505,12 @@ namespace Internals
 	using SampleWriterProc = Imaging.Jpeg.SampleWriterHolder.SampleWriterProc;
 	internal class JpegDecoderState
 	{
-		public int Width;
-		public int Height;
-		public int ComponentCount;
-		public int Precision;
+		public int MarkerCode;
+		public int FrameType;
+		public int ImageHeight;
+		public int ImageWidth;
 		public int RestartInterval;
-		public int ScanCount;
+		public int FrameComponentCount;
 		public int HorizontalSampling;
 		public int VerticalSampling;
 		public int McuWidth;
@@ -545,9 +545,9 @@ namespace Internals
 		/// These per-slot arrays hold four entries each, so valid indices are 0 to 3.
 		/// </summary>
 		public byte[] ComponentIds = new byte[4];
-		public int[] DcTables = new int[4];
-		public int[] AcTables = new int[4];
-		public byte[] ComponentOrder = new byte[4];
+		public int[] HSamplingFactors = new int[4];
+		public int[] VSamplingFactors = new int[4];
+		public byte[] QuantSelectors = new byte[4];
 		public SampleWriterProc[] SampleWriters = new SampleWriterProc[4];
 		public int[] DcPredictors = new int[4];
 		public byte[] DcSelectors = new byte[4];

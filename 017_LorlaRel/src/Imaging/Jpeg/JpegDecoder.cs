@@ -224,7 +224,7 @@ namespace Imaging.Jpeg
 					result = status;
 					break;
 				}
-				switch (State.Width)
+				switch (State.MarkerCode)
 				{
 					case 192: 
 					case 193: 
@@ -480,7 +480,7 @@ namespace Imaging.Jpeg
 					}
 					while (code == 255);
 				}
-				State.Width = (byte)code;
+				State.MarkerCode = (byte)code;
 				result = 0;
 			}
 			return result;
@@ -507,8 +507,8 @@ namespace Imaging.Jpeg
 			else
 			{
 				State.FrameRead = true;
-				int markerType = State.Width;
-				State.Height = markerType;
+				int markerType = State.MarkerCode;
+				State.FrameType = markerType;
 				if (markerType != 192)
 					IsProgressive = true;
 				else
@@ -530,19 +530,19 @@ namespace Imaging.Jpeg
 				else
 				{
 					int height = ReadUInt16();
-					State.ComponentCount = height;
+					State.ImageHeight = height;
 					if (height == 0)
 						result = 4;
 					else
 					{
-						State.Precision = ReadUInt16();
-						if (State.Precision == 0)
+						State.ImageWidth = ReadUInt16();
+						if (State.ImageWidth == 0)
 							result = 6;
 						else
 						{
-							State.RestartInterval = ((State.Precision + 7) >> 3) << 3;
+							State.RestartInterval = ((State.ImageWidth + 7) >> 3) << 3;
 							int components = ReadByte();
-							State.ScanCount = components;
+							State.FrameComponentCount = components;
 							switch (components)
 							{
 								case 1: 
@@ -569,19 +569,19 @@ namespace Imaging.Jpeg
 									State.ComponentIds[index] = ReadByte();
 									samplingByte = ReadByte();
 									hSampling = (byte)((int)((uint)samplingByte >> 4));
-									State.DcTables[index] = hSampling;
+									State.HSamplingFactors[index] = hSampling;
 									if (hSampling == 0 || hSampling >= 5)
 										return 11;
 									vSampling = (samplingByte & 0x0F);
-									State.AcTables[index] = vSampling;
+									State.VSamplingFactors[index] = vSampling;
 									if (vSampling == 0 || vSampling >= 5)
 										return 12;
 									quantIndex = ReadByte();
-									State.ComponentOrder[index] = quantIndex;
+									State.QuantSelectors[index] = quantIndex;
 									if (quantIndex >= 4)
 										return 13;
 								}
-								mcuCols = ((State.Precision + 7) >> 3);
+								mcuCols = ((State.ImageWidth + 7) >> 3);
 								mcuRows = ((height + 7) >> 3);
 								State.SpectralStart = 8;
 								State.SpectralEnd = 8;
@@ -589,7 +589,7 @@ namespace Imaging.Jpeg
 								State.Predictor = 4 * (State.RestartInterval - mcuCols);
 								if (components == 1)
 								{
-									if (State.DcTables[0] == 1 && State.AcTables[0] == 1)
+									if (State.HSamplingFactors[0] == 1 && State.VSamplingFactors[0] == 1)
 									{
 										State.HorizontalSampling = 0;
 										State.McuHeight = 64;
@@ -607,9 +607,9 @@ namespace Imaging.Jpeg
 								}
 								else
 								{
-									if (State.DcTables[1] == 1 && State.AcTables[1] == 1 && State.DcTables[2] == 1 && State.AcTables[2] == 1)
+									if (State.HSamplingFactors[1] == 1 && State.VSamplingFactors[1] == 1 && State.HSamplingFactors[2] == 1 && State.VSamplingFactors[2] == 1)
 									{
-										if (State.DcTables[0] == 1 && State.AcTables[0] == 1)
+										if (State.HSamplingFactors[0] == 1 && State.VSamplingFactors[0] == 1)
 										{
 											State.HorizontalSampling = 3;
 											State.McuHeight = 192;
@@ -622,13 +622,13 @@ namespace Imaging.Jpeg
 										}
 										else
 										{
-											if (State.DcTables[0] == 2)
+											if (State.HSamplingFactors[0] == 2)
 											{
-												mcuCols = ((State.Precision + 15) >> 4);
+												mcuCols = ((State.ImageWidth + 15) >> 4);
 												State.McuCount = 8;
 												State.SpectralEnd = 16;
-												State.RestartInterval = (((State.Precision + 15) >> 4) << 4);
-												if (State.AcTables[0] == 1)
+												State.RestartInterval = (((State.ImageWidth + 15) >> 4) << 4);
+												if (State.VSamplingFactors[0] == 1)
 												{
 													State.HorizontalSampling = 2;
 													State.McuHeight = 256;
@@ -640,7 +640,7 @@ namespace Imaging.Jpeg
 													ComponentCount = 2;
 													State.Predictor = 4 * (State.RestartInterval - 2 * mcuCols);
 												}
-												else if (State.AcTables[0] == 2)
+												else if (State.VSamplingFactors[0] == 2)
 												{
 													State.HorizontalSampling = 1;
 													State.McuHeight = 384;
@@ -950,8 +950,8 @@ namespace Imaging.Jpeg
 				int scanIndex, scanComponents, length;
 				byte spectralStart, spectralEnd, approxHigh, approxLow, dcTable, acTable, quantIndex, selectorByte;
 				int status;
-				int frameType = State.Height;
-				frameComponents = State.ScanCount;
+				int frameType = State.FrameType;
+				frameComponents = State.FrameComponentCount;
 				length = ReadUInt16();
 				scanComponents = (int)((int)ReadByte() & 0xFF);
 				State.Successive = scanComponents;
@@ -982,7 +982,7 @@ namespace Imaging.Jpeg
 						State.Markers[scanIndex] = acTable;
 						if ((frameType == 192 && acTable >= 2) || acTable >= 4)
 							return 61;
-						quantIndex = State.ComponentOrder[componentIndex];
+						quantIndex = State.QuantSelectors[componentIndex];
 						if (State.Blocks[quantIndex] == null)
 							return 86;
 					}
@@ -3063,7 +3063,7 @@ namespace Imaging.Jpeg
 		{
 			int storeOffset, sampleOffset, blockOffset, status, row, col, firstComponent;
 			byte tableIndex;
-			int frameType = State.Height;
+			int frameType = State.FrameType;
 			tableIndex = State.TableIndex;
 			int samplesPerMcu, height, width, blockRows, blockCols, mcuCols, sampling;
 			BlockDecoderHolder.BlockDecoder decoder;
@@ -3085,8 +3085,8 @@ namespace Imaging.Jpeg
 				blockOffset = samplesPerMcu - 128;
 			else
 				blockOffset = samplesPerMcu - 64;
-			height = State.ComponentCount;
-			width = State.Precision;
+			height = State.ImageHeight;
+			width = State.ImageWidth;
 			blockRows = ((height + 7) >> 3);
 			blockCols = ((width + 7) >> 3);
 			sampling = State.HorizontalSampling;
@@ -3172,7 +3172,7 @@ namespace Imaging.Jpeg
 			int rowIncrement;
 			int sampleOffset, blockBound, storeOffset, status, mcuRow, mcuCol, component, vIndex, hIndex, componentTotal;
 			byte tableIndex;
-			int frameType = State.Height;
+			int frameType = State.FrameType;
 			tableIndex = State.TableIndex;
 			int outputOffset, samplesPerMcu, mcuCols, mcuRows, lastRow, lastCol;
 			BlockDecoderHolder.BlockDecoder decoder;
@@ -3185,7 +3185,7 @@ namespace Imaging.Jpeg
 			mcuCols = State.VerticalSampling;
 			mcuRows = State.McuWidth;
 			samplesPerMcu = State.McuHeight;
-			componentTotal = State.ScanCount;
+			componentTotal = State.FrameComponentCount;
 			storeOffset = 0;
 			sampleOffset = 0;
 			State.Remaining = 0;
@@ -3255,9 +3255,9 @@ namespace Imaging.Jpeg
 					}
 					for (component = 0; component <= componentTotal - 1; component++)
 					{
-						vBlocks = State.AcTables[component];
-						hBlocks = State.DcTables[component];
-						quantIndex = State.ComponentOrder[component];
+						vBlocks = State.VSamplingFactors[component];
+						hBlocks = State.HSamplingFactors[component];
+						quantIndex = State.QuantSelectors[component];
 						for (vIndex = 0; vIndex <= vBlocks - 1; vIndex++)
 						{
 							blockBound = (hBlocks - 1);
@@ -3323,7 +3323,7 @@ namespace Imaging.Jpeg
 			int mcuCols = State.VerticalSampling;
 			int mcuRows = State.McuWidth;
 			samplesPerMcu = State.McuHeight;
-			componentTotal = State.ScanCount;
+			componentTotal = State.FrameComponentCount;
 			sampleOffset = 0;
 			State.Remaining = 0;
 			outputOffset = 0;
@@ -3462,9 +3462,9 @@ namespace Imaging.Jpeg
 					componentBound = (componentTotal - 1);
 					for (component = 0; component <= componentBound; component++)
 					{
-						vSampling = State.AcTables[component];
-						hSampling = State.DcTables[component];
-						quantIndex = State.ComponentOrder[component];
+						vSampling = State.VSamplingFactors[component];
+						hSampling = State.HSamplingFactors[component];
+						quantIndex = State.QuantSelectors[component];
 						dcTableId = State.DcSelectors[component];
 						acTableId = State.Markers[component];
 						dcTable = State.HuffmanLookup[0, dcTableId];
@@ -3787,7 +3787,7 @@ namespace Imaging.Jpeg
 							red = (luma + 1436 * chromaR) / 1024;
 							green = (luma - 352 * chromaB - 731 * chromaR) / 1024;
 							blue = (luma + 1815 * chromaB) / 1024;
-							if (State.ScanCount == 4)
+							if (State.FrameComponentCount == 4)
 							{
 								minimum = System.Math.Min(red, green);
 								minimum = System.Math.Min(minimum, blue);

@@ -57,13 +57,13 @@ namespace LorlaRel.NDK
 		/// <summary>Image height from the frame header.</summary>
 		public int Height()
 		{
-			return State.ComponentCount;
+			return State.ImageHeight;
 		}
 
 		/// <summary>Image width from the frame header.</summary>
 		public int Width()
 		{
-			return State.Precision;
+			return State.ImageWidth;
 		}
 
 		public int DecodeLine(byte[] _buffer, int _line, int _start, int _count)

@@ -163,7 +163,7 @@ namespace Imaging.Jpeg
 				{
 					case 4: 
 						ScaleValue = 4;
-						if (State.HorizontalSampling == 3)
+						if (State.SamplingMode == 3)
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctQuarter);
 						else
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctHalf);
@@ -172,7 +172,7 @@ namespace Imaging.Jpeg
 					
 					case 2: 
 						ScaleValue = 2;
-						if (State.HorizontalSampling == 3)
+						if (State.SamplingMode == 3)
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctHalf);
 						else
 							Transformer = new BlockTransformHolder.BlockTransform(InverseDctFull);
@@ -183,7 +183,7 @@ namespace Imaging.Jpeg
 						if (step == 8)
 						{
 							ScaleValue = 8;
-							if (State.HorizontalSampling == 3)
+							if (State.SamplingMode == 3)
 								Transformer = new BlockTransformHolder.BlockTransform(InverseDctEighth);
 							else
 								Transformer = new BlockTransformHolder.BlockTransform(InverseDctQuarter);
@@ -540,7 +540,7 @@ namespace Imaging.Jpeg
 							result = 6;
 						else
 						{
-							State.RestartInterval = ((State.ImageWidth + 7) >> 3) << 3;
+							State.PaddedWidth = ((State.ImageWidth + 7) >> 3) << 3;
 							int components = ReadByte();
 							State.FrameComponentCount = components;
 							switch (components)
@@ -583,16 +583,16 @@ namespace Imaging.Jpeg
 								}
 								mcuCols = ((State.ImageWidth + 7) >> 3);
 								mcuRows = ((height + 7) >> 3);
-								State.SpectralStart = 8;
-								State.SpectralEnd = 8;
+								State.McuPixelHeight = 8;
+								State.McuPixelWidth = 8;
 								State.McuCount = 4;
-								State.Predictor = 4 * (State.RestartInterval - mcuCols);
+								State.Predictor = 4 * (State.PaddedWidth - mcuCols);
 								if (components == 1)
 								{
 									if (State.HSamplingFactors[0] == 1 && State.VSamplingFactors[0] == 1)
 									{
-										State.HorizontalSampling = 0;
-										State.McuHeight = 64;
+										State.SamplingMode = 0;
+										State.SamplesPerMcu = 64;
 										State.SampleWriter = new SampleWriterHolder.SampleWriterProc(WriteHalfWidthRows);
 										State.SampleWriters[0] = new SampleWriterHolder.SampleWriterProc(WriteHalfWidthRows);
 										State.SampleWriters[1] = new SampleWriterHolder.SampleWriterProc(WriteQuarterRowsA);
@@ -611,8 +611,8 @@ namespace Imaging.Jpeg
 									{
 										if (State.HSamplingFactors[0] == 1 && State.VSamplingFactors[0] == 1)
 										{
-											State.HorizontalSampling = 3;
-											State.McuHeight = 192;
+											State.SamplingMode = 3;
+											State.SamplesPerMcu = 192;
 											State.SampleWriter = new SampleWriterHolder.SampleWriterProc(WriteTripleRows);
 											State.SampleWriters[0] = new SampleWriterHolder.SampleWriterProc(WriteTripleRows);
 											State.SampleWriters[1] = new SampleWriterHolder.SampleWriterProc(WriteTripleRowsWide);
@@ -626,24 +626,24 @@ namespace Imaging.Jpeg
 											{
 												mcuCols = ((State.ImageWidth + 15) >> 4);
 												State.McuCount = 8;
-												State.SpectralEnd = 16;
-												State.RestartInterval = (((State.ImageWidth + 15) >> 4) << 4);
+												State.McuPixelWidth = 16;
+												State.PaddedWidth = (((State.ImageWidth + 15) >> 4) << 4);
 												if (State.VSamplingFactors[0] == 1)
 												{
-													State.HorizontalSampling = 2;
-													State.McuHeight = 256;
+													State.SamplingMode = 2;
+													State.SamplesPerMcu = 256;
 													State.SampleWriter = new SampleWriterHolder.SampleWriterProc(WriteInterleavedQuad);
 													State.SampleWriters[0] = new SampleWriterHolder.SampleWriterProc(WriteInterleavedQuad);
 													State.SampleWriters[1] = new SampleWriterHolder.SampleWriterProc(WriteInterleavedPairs);
 													State.SampleWriters[2] = new SampleWriterHolder.SampleWriterProc(WriteInterleavedEdge);
 													State.SampleWriters[3] = new SampleWriterHolder.SampleWriterProc(WriteEdgeSamples);
 													ComponentCount = 2;
-													State.Predictor = 4 * (State.RestartInterval - 2 * mcuCols);
+													State.Predictor = 4 * (State.PaddedWidth - 2 * mcuCols);
 												}
 												else if (State.VSamplingFactors[0] == 2)
 												{
-													State.HorizontalSampling = 1;
-													State.McuHeight = 384;
+													State.SamplingMode = 1;
+													State.SamplesPerMcu = 384;
 													State.SampleWriter = new SampleWriterHolder.SampleWriterProc(WriteFullBlockGrid);
 													State.SampleWriters[0] = new SampleWriterHolder.SampleWriterProc(WriteFullBlockGrid);
 													State.SampleWriters[1] = new SampleWriterHolder.SampleWriterProc(WriteGridRowsA);
@@ -651,8 +651,8 @@ namespace Imaging.Jpeg
 													State.SampleWriters[3] = new SampleWriterHolder.SampleWriterProc(WriteGridEdge);
 													ComponentCount = 2;
 													mcuRows = ((height + 15) >> 4);
-													State.Predictor = 8 * (State.RestartInterval - mcuCols);
-													State.SpectralStart = 16;
+													State.Predictor = 8 * (State.PaddedWidth - mcuCols);
+													State.McuPixelHeight = 16;
 												}
 											}
 											else
@@ -666,11 +666,11 @@ namespace Imaging.Jpeg
 										return 14;
 									}
 								}
-								State.VerticalSampling = mcuCols;
-								State.McuWidth = mcuRows;
+								State.McuColumns = mcuCols;
+								State.McuRows = mcuRows;
 								if (!IsProgressive)
 								{
-									BlockWidth = State.SpectralStart;
+									BlockWidth = State.McuPixelHeight;
 									BlockCount = ((BlockWidth + height - 1) / BlockWidth);
 								}
 								else
@@ -683,10 +683,10 @@ namespace Imaging.Jpeg
 									BufferCount = 1;
 								else
 									BufferCount = BlockCount;
-								RowBytes = (State.RestartInterval * ComponentCount);
-								long rowStride = ((long)(((BlockWidth + State.SpectralStart - 1) / State.SpectralStart) * State.SpectralStart)) * (((RowBytes + State.SpectralEnd - 1) / State.SpectralEnd) * State.SpectralEnd);
+								RowBytes = (State.PaddedWidth * ComponentCount);
+								long rowStride = ((long)(((BlockWidth + State.McuPixelHeight - 1) / State.McuPixelHeight) * State.McuPixelHeight)) * (((RowBytes + State.McuPixelWidth - 1) / State.McuPixelWidth) * State.McuPixelWidth);
 								long bufferSize = TotalBlocks * rowStride;
-								long storeSize = IsProgressive ? (long)State.McuWidth * State.VerticalSampling * State.McuHeight : 0;
+								long storeSize = IsProgressive ? (long)State.McuRows * State.McuColumns * State.SamplesPerMcu : 0;
 								if (bufferSize > int.MaxValue || storeSize > int.MaxValue)
 									return 6;
 								RowStride = (int)rowStride;
@@ -725,7 +725,7 @@ namespace Imaging.Jpeg
 								State.Remaining = 0;
 								if (IsProgressive)
 								{
-									int newSize = State.McuWidth * State.VerticalSampling * State.McuHeight;
+									int newSize = State.McuRows * State.McuColumns * State.SamplesPerMcu;
 									short[] oldStore = CoefficientStore;
 									CoefficientStore = new short[newSize < 0 ? 0 : newSize];
 									int count;
@@ -1179,7 +1179,7 @@ namespace Imaging.Jpeg
 					col--;
 				}
 				while (col != 0);
-				dest = rowStart + (2 * State.RestartInterval);
+				dest = rowStart + (2 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1221,7 +1221,7 @@ namespace Imaging.Jpeg
 				OutputBuffer[dest] = (byte)128;
 				dest += 2;
 				OutputBuffer[dest] = (byte)128;
-				dest = rowStart + (4 * State.RestartInterval);
+				dest = rowStart + (4 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1246,7 +1246,7 @@ namespace Imaging.Jpeg
 			OutputBuffer[dest] = (byte)128;
 			dest += 2;
 			OutputBuffer[dest] = (byte)128;
-			dest = rowStart + (8 * State.RestartInterval);
+			dest = rowStart + (8 * State.PaddedWidth);
 			OutputBuffer[dest] = (byte)Samples[src];
 			src += 4;
 			dest++;
@@ -1299,7 +1299,7 @@ namespace Imaging.Jpeg
 					col--;
 				}
 				while (col != 0);
-				dest = rowStart + (3 * State.RestartInterval);
+				dest = rowStart + (3 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1351,7 +1351,7 @@ namespace Imaging.Jpeg
 				srcY += 10;
 				srcCb += 10;
 				srcCr += 10;
-				dest = rowStart + (6 * State.RestartInterval);
+				dest = rowStart + (6 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1382,7 +1382,7 @@ namespace Imaging.Jpeg
 			srcY += 28;
 			srcCb += 28;
 			srcCr += 28;
-			dest = rowStart + (12 * State.RestartInterval);
+			dest = rowStart + (12 * State.PaddedWidth);
 			OutputBuffer[dest] = (byte)Samples[srcY];
 			dest++;
 			OutputBuffer[dest] = (byte)Samples[srcCb];
@@ -1463,7 +1463,7 @@ namespace Imaging.Jpeg
 				while (col != 0);
 				srcCb = srcCb - 8;
 				srcCr = srcCr - 8;
-				dest = rowStart + (2 * State.RestartInterval);
+				dest = rowStart + (2 * State.PaddedWidth);
 				rowStart = dest;
 				col = 4;
 				do 
@@ -1501,7 +1501,7 @@ namespace Imaging.Jpeg
 					col--;
 				}
 				while (col != 0);
-				dest = rowStart + (2 * State.RestartInterval);
+				dest = rowStart + (2 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1547,7 +1547,7 @@ namespace Imaging.Jpeg
 				while (col != 0);
 				srcCb = srcCb - 8;
 				srcCr = srcCr - 8;
-				dest = rowStart + (2 * State.RestartInterval);
+				dest = rowStart + (2 * State.PaddedWidth);
 				rowStart = dest;
 				col = 4;
 				do 
@@ -1585,7 +1585,7 @@ namespace Imaging.Jpeg
 					col--;
 				}
 				while (col != 0);
-				dest = rowStart + (2 * State.RestartInterval);
+				dest = rowStart + (2 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1638,7 +1638,7 @@ namespace Imaging.Jpeg
 				while (col != 0);
 				srcY0 += 8;
 				srcY1 += 8;
-				dest = rowStart + (4 * State.RestartInterval);
+				dest = rowStart + (4 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1678,7 +1678,7 @@ namespace Imaging.Jpeg
 				while (col != 0);
 				srcY2 += 8;
 				srcY3 += 8;
-				dest = rowStart + (4 * State.RestartInterval);
+				dest = rowStart + (4 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1734,7 +1734,7 @@ namespace Imaging.Jpeg
 				srcY1 += 28;
 				srcCb += 10;
 				srcCr += 10;
-				dest = rowStart + (8 * State.RestartInterval);
+				dest = rowStart + (8 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1777,7 +1777,7 @@ namespace Imaging.Jpeg
 				srcY3 += 28;
 				srcCb += 10;
 				srcCr += 10;
-				dest = rowStart + (8 * State.RestartInterval);
+				dest = rowStart + (8 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1804,7 +1804,7 @@ namespace Imaging.Jpeg
 			OutputBuffer[dest] = (byte)Samples[srcCr];
 			srcCb += 28;
 			srcCr += 28;
-			dest = rowStart + (16 * State.RestartInterval);
+			dest = rowStart + (16 * State.PaddedWidth);
 			OutputBuffer[dest] = (byte)Samples[128];
 			dest++;
 			OutputBuffer[dest] = (byte)Samples[srcCb];
@@ -1869,7 +1869,7 @@ namespace Imaging.Jpeg
 					col--;
 				}
 				while (col != 0);
-				dest = rowStart + (2 * State.RestartInterval);
+				dest = rowStart + (2 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1921,7 +1921,7 @@ namespace Imaging.Jpeg
 				srcY1 += 8;
 				srcCb += 8;
 				srcCr += 8;
-				dest = rowStart + (4 * State.RestartInterval);
+				dest = rowStart + (4 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -1975,7 +1975,7 @@ namespace Imaging.Jpeg
 				srcY1 += 28;
 				srcCb += 26;
 				srcCr += 26;
-				dest = rowStart + (8 * State.RestartInterval);
+				dest = rowStart + (8 * State.PaddedWidth);
 				rows--;
 			}
 			while (rows != 0);
@@ -3078,7 +3078,7 @@ namespace Imaging.Jpeg
 				State.Alignment = 0;
 			}
 			firstComponent = State.DcPredictors[0];
-			samplesPerMcu = State.McuHeight;
+			samplesPerMcu = State.SamplesPerMcu;
 			if (firstComponent == 0)
 				blockOffset = 0;
 			else if (firstComponent == 1)
@@ -3089,7 +3089,7 @@ namespace Imaging.Jpeg
 			width = State.ImageWidth;
 			blockRows = ((height + 7) >> 3);
 			blockCols = ((width + 7) >> 3);
-			sampling = State.HorizontalSampling;
+			sampling = State.SamplingMode;
 			if (firstComponent != 0)
 			{
 				if (sampling == 1)
@@ -3104,7 +3104,7 @@ namespace Imaging.Jpeg
 			}
 			storeOffset = 0;
 			sampleOffset = 0;
-			mcuCols = State.VerticalSampling;
+			mcuCols = State.McuColumns;
 			for (row = 0; row <= blockRows - 1; row++)
 			{
 				for (col = 0; col <= blockCols - 1; col++)
@@ -3182,9 +3182,9 @@ namespace Imaging.Jpeg
 				decoder = new BlockDecoderHolder.BlockDecoder(DecodeDcFirst);
 			else
 				decoder = new BlockDecoderHolder.BlockDecoder(DecodeDcRefine);
-			mcuCols = State.VerticalSampling;
-			mcuRows = State.McuWidth;
-			samplesPerMcu = State.McuHeight;
+			mcuCols = State.McuColumns;
+			mcuRows = State.McuRows;
+			samplesPerMcu = State.SamplesPerMcu;
 			componentTotal = State.FrameComponentCount;
 			storeOffset = 0;
 			sampleOffset = 0;
@@ -3194,7 +3194,7 @@ namespace Imaging.Jpeg
 			byte quantIndex;
 			int restartInterval;
 			int outputStep = ComponentCount << 3;
-			switch (State.HorizontalSampling)
+			switch (State.SamplingMode)
 			{
 				case 2: 
 					rowIncrement = (State.Predictor << 1);
@@ -3320,9 +3320,9 @@ namespace Imaging.Jpeg
 			uint bitBuffer;
 			byte size;
 			int result, row, col, component, blockIndex, componentTotal, sampleOffset, outputOffset, samplesPerMcu;
-			int mcuCols = State.VerticalSampling;
-			int mcuRows = State.McuWidth;
-			samplesPerMcu = State.McuHeight;
+			int mcuCols = State.McuColumns;
+			int mcuRows = State.McuRows;
+			samplesPerMcu = State.SamplesPerMcu;
 			componentTotal = State.FrameComponentCount;
 			sampleOffset = 0;
 			State.Remaining = 0;
@@ -3391,7 +3391,7 @@ namespace Imaging.Jpeg
 			int defaultLength;
 			if (readLength == 0)
 			{
-				defaultLength = ((componentTotal * State.RestartInterval) << 3);
+				defaultLength = ((componentTotal * State.PaddedWidth) << 3);
 				readLength = defaultLength;
 				if (readLength > streamSize - streamPosition)
 				{
@@ -3771,7 +3771,7 @@ namespace Imaging.Jpeg
 			if (ComponentCount == 3)
 			{
 				scaledColumn = ScaleValue * column;
-				srcIndex = 3 * (rowInBlock * State.RestartInterval + scaledColumn) + BufferOffset;
+				srcIndex = 3 * (rowInBlock * State.PaddedWidth + scaledColumn) + BufferOffset;
 				outIndex = 0;
 				if (ColorMode == 0)
 				{
@@ -3864,7 +3864,7 @@ namespace Imaging.Jpeg
 				{
 					skipFirst = false;
 				}
-				srcIndex = 2 * (rowInBlock * State.RestartInterval + startColumn) + BufferOffset;
+				srcIndex = 2 * (rowInBlock * State.PaddedWidth + startColumn) + BufferOffset;
 				outIndex = 0;
 				written = 0;
 				do 
@@ -3936,7 +3936,7 @@ namespace Imaging.Jpeg
 			else
 			{
 				startColumn = ScaleValue * column;
-				srcIndex = 2 * (rowInBlock * State.RestartInterval + startColumn) + BufferOffset;
+				srcIndex = 2 * (rowInBlock * State.PaddedWidth + startColumn) + BufferOffset;
 				outIndex = 0;
 				written = 0;
 				step = 2 * ScaleValue;
@@ -4167,7 +4167,7 @@ namespace Imaging.Jpeg
 				}
 				if (IsProgressive && (CoefficientStore == null))
 				{
-					int newSize = State.McuWidth * State.VerticalSampling * State.McuHeight;
+					int newSize = State.McuRows * State.McuColumns * State.SamplesPerMcu;
 					short[] oldStore = CoefficientStore;
 					CoefficientStore = new short[newSize < 0 ? 0 : newSize];
 					int count;

@@ -525,14 +525,14 @@ namespace Internals
 		public byte SpectralSelectionEnd;
 		public byte TableIndex;
 		public byte Shift;
-		public int BitBuffer;
-		public int BitCount;
+		public int RestartInterval;
+		public int McusToRestart;
 		public int Position;
 		public int Offset;
 		public int Remaining;
-		public uint Checksum;
-		public int Error;
-		public int Alignment;
+		public uint BitBuffer;
+		public int BitCount;
+		public int EobRun;
 		public bool FrameRead;
 		/// <summary>
 		/// Forces GisFileJPEG's class constructor before decoding state is used.
@@ -549,7 +549,7 @@ namespace Internals
 		public int[] VSamplingFactors = new int[4];
 		public byte[] QuantSelectors = new byte[4];
 		public SampleWriterProc[] SampleWriters = new SampleWriterProc[4];
-		public int[] DcPredictors = new int[4];
+		public int[] ScanComponents = new int[4];
 		public byte[] DcSelectors = new byte[4];
 		public byte[] Markers = new byte[4];
 		public int[][] Blocks = new int[4][];
@@ -557,7 +557,7 @@ namespace Internals
 		/// Two rows of four lookup entries.
 		/// </summary>
 		public App.Imaging.JpegBuffers[,] HuffmanLookup = new App.Imaging.JpegBuffers[2, 4];
-		public int[] Lengths = new int[4];
+		public int[] DcPredictors = new int[4];
 
 		public JpegDecoderState()
 		{

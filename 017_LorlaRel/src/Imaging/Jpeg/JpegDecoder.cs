@@ -972,7 +972,7 @@ namespace Imaging.Jpeg
 							if (componentIndex == frameComponents - 1)
 								return 67;
 						}
-						State.DcPredictors[scanIndex] = componentIndex;
+						State.ScanComponents[scanIndex] = componentIndex;
 						selectorByte = ReadByte();
 						dcTable = (byte)((int)((uint)selectorByte >> 4));
 						State.DcSelectors[scanIndex] = dcTable;
@@ -1011,9 +1011,9 @@ namespace Imaging.Jpeg
 									result = 21;
 								else
 								{
-									State.Lengths[0] = 0;
-									State.Lengths[1] = 0;
-									State.Lengths[2] = 0;
+									State.DcPredictors[0] = 0;
+									State.DcPredictors[1] = 0;
+									State.DcPredictors[2] = 0;
 									State.Position = 0;
 									if (spectralStart > 0 || scanComponents != frameComponents)
 									{
@@ -1100,8 +1100,8 @@ namespace Imaging.Jpeg
 				result = 26;
 			else
 			{
-				State.BitCount = ReadUInt16();
-				State.BitBuffer = State.BitCount;
+				State.McusToRestart = ReadUInt16();
+				State.RestartInterval = State.McusToRestart;
 				result = 0;
 			}
 			return result;
@@ -1118,10 +1118,10 @@ namespace Imaging.Jpeg
 			{
 				State.Position++;
 				State.Position &= 0x07;
-				State.BitCount = State.BitBuffer;
-				State.Lengths[0] = 0;
-				State.Lengths[1] = 0;
-				State.Lengths[2] = 0;
+				State.McusToRestart = State.RestartInterval;
+				State.DcPredictors[0] = 0;
+				State.DcPredictors[1] = 0;
+				State.DcPredictors[2] = 0;
 				result = 0;
 			}
 			return result;
@@ -2013,8 +2013,8 @@ namespace Imaging.Jpeg
 			byte dcTableId = State.DcSelectors[component];
 			byte acTableId = State.Markers[component];
 			JpegBuffers table = State.HuffmanLookup[0, dcTableId];
-			bitBuffer = State.Checksum;
-			bitCount = State.Error;
+			bitBuffer = State.BitBuffer;
+			bitCount = State.BitCount;
 			if (bitCount < 16)
 			{
 				bitBuffer |= (uint)ReadStuffedWord() << (16 - bitCount);
@@ -2040,7 +2040,7 @@ namespace Imaging.Jpeg
 			bitCount = bitCount - size;
 			if (needsExtend)
 				diff += LorlaRel.NDK.Units.GisFileJPEG.ExtendTable[size];
-			State.Lengths[component] = State.Lengths[component] + diff;
+			State.DcPredictors[component] = State.DcPredictors[component] + diff;
 			table = State.HuffmanLookup[1, acTableId];
 			index = 1;
 			do 
@@ -2082,8 +2082,8 @@ namespace Imaging.Jpeg
 				index++;
 			}
 			while (index < 64);
-			State.Checksum = bitBuffer;
-			State.Error = bitCount;
+			State.BitBuffer = bitBuffer;
+			State.BitCount = bitCount;
 		}
 		
 		protected internal int DecodeBaselineBlock([System.Runtime.InteropServices.In] int offset, [System.Runtime.InteropServices.In] int component)
@@ -2098,8 +2098,8 @@ namespace Imaging.Jpeg
 			byte dcTableId = State.DcSelectors[component];
 			byte acTableId = State.Markers[component];
 			JpegBuffers table = State.HuffmanLookup[0, dcTableId];
-			bitBuffer = State.Checksum;
-			bitCount = State.Error;
+			bitBuffer = State.BitBuffer;
+			bitCount = State.BitCount;
 			if (bitCount < 16)
 			{
 				bitBuffer |= (uint)ReadStuffedWord() << (16 - bitCount);
@@ -2125,8 +2125,8 @@ namespace Imaging.Jpeg
 			bitCount = bitCount - size;
 			if (needsExtend)
 				diff += LorlaRel.NDK.Units.GisFileJPEG.ExtendTable[size];
-			Samples[offset] = diff + State.Lengths[component];
-			State.Lengths[component] = Samples[offset];
+			Samples[offset] = diff + State.DcPredictors[component];
+			State.DcPredictors[component] = Samples[offset];
 			table = State.HuffmanLookup[1, acTableId];
 			for (index = offset + 1; index < (offset + 64); index++)
 			{
@@ -2170,8 +2170,8 @@ namespace Imaging.Jpeg
 					index = index + 15;
 				}
 			}
-			State.Checksum = bitBuffer;
-			State.Error = bitCount;
+			State.BitBuffer = bitBuffer;
+			State.BitCount = bitCount;
 			result = 0;
 			return result;
 		}
@@ -2180,8 +2180,8 @@ namespace Imaging.Jpeg
 		{
 			int bitCount;
 			byte size;
-			uint bitBuffer = State.Checksum;
-			bitCount = State.Error;
+			uint bitBuffer = State.BitBuffer;
+			bitCount = State.BitCount;
 			if (bitCount < 16)
 			{
 				bitBuffer |= (uint)ReadStuffedWord() << (16 - bitCount);
@@ -2212,14 +2212,14 @@ namespace Imaging.Jpeg
 			{
 				value += (-1 << size) + 1;
 			}
-			int predictor = State.Lengths[component];
+			int predictor = State.DcPredictors[component];
 			value += predictor;
-			State.Lengths[component] = value;
+			State.DcPredictors[component] = value;
 			byte shift = State.Shift;
 			value = value << shift;
 			Samples[offset] = value;
-			State.Checksum = bitBuffer;
-			State.Error = bitCount;
+			State.BitBuffer = bitBuffer;
+			State.BitCount = bitCount;
 			result = 0;
 			return result;
 		}
@@ -2227,8 +2227,8 @@ namespace Imaging.Jpeg
 		protected internal int DecodeDcRefine([System.Runtime.InteropServices.In] int offset, [System.Runtime.InteropServices.In] int component)
 		{
 			int bitCount;
-			uint bitBuffer = State.Checksum;
-			bitCount = State.Error;
+			uint bitBuffer = State.BitBuffer;
+			bitCount = State.BitCount;
 			if (bitCount == 0)
 			{
 				bitBuffer = (uint)ReadStuffedWord() << 16;
@@ -2237,8 +2237,8 @@ namespace Imaging.Jpeg
 			Samples[offset] |= (int)((bitBuffer >> 31) << State.Shift);
 			bitBuffer = bitBuffer << 1;
 			bitCount = bitCount - 1;
-			State.Checksum = bitBuffer;
-			State.Error = bitCount;
+			State.BitBuffer = bitBuffer;
+			State.BitCount = bitCount;
 			int result = 0;
 			return result;
 		}
@@ -2254,15 +2254,15 @@ namespace Imaging.Jpeg
 			JpegBuffers table;
 			int value;
 			byte start, end, shift;
-			int eobRun = State.Alignment;
+			int eobRun = State.EobRun;
 			if (eobRun > 0)
 				eobRun--;
 			else
 			{
 				acTableId = State.Markers[0];
 				table = State.HuffmanLookup[1, acTableId];
-				bitBuffer = State.Checksum;
-				bitCount = State.Error;
+				bitBuffer = State.BitBuffer;
+				bitCount = State.BitCount;
 				start = State.Marker;
 				end = State.SpectralSelectionEnd;
 				shift = State.Shift;
@@ -2322,10 +2322,10 @@ namespace Imaging.Jpeg
 						}
 					}
 				}
-				State.Checksum = bitBuffer;
-				State.Error = bitCount;
+				State.BitBuffer = bitBuffer;
+				State.BitCount = bitCount;
 			}
-			State.Alignment = eobRun;
+			State.EobRun = eobRun;
 			result = 0;
 			return result;
 		}
@@ -2349,10 +2349,10 @@ namespace Imaging.Jpeg
 			table = State.HuffmanLookup[1, acTableId];
 			start = State.Marker;
 			end = State.SpectralSelectionEnd;
-			eobRun = State.Alignment;
+			eobRun = State.EobRun;
 			index = start;
-			bitBuffer = State.Checksum;
-			bitCount = State.Error;
+			bitBuffer = State.BitBuffer;
+			bitCount = State.BitCount;
 			if (eobRun == 0)
 			{
 				for (; index <= end; index++)
@@ -2474,9 +2474,9 @@ namespace Imaging.Jpeg
 				}
 				eobRun--;
 			}
-			State.Checksum = bitBuffer;
-			State.Error = bitCount;
-			State.Alignment = eobRun;
+			State.BitBuffer = bitBuffer;
+			State.BitCount = bitCount;
+			State.EobRun = eobRun;
 			result = 0;
 			return result;
 		}
@@ -3075,9 +3075,9 @@ namespace Imaging.Jpeg
 					decoder = new BlockDecoderHolder.BlockDecoder(DecodeAcFirstRun);
 				else
 					decoder = new BlockDecoderHolder.BlockDecoder(DecodeAcRefine);
-				State.Alignment = 0;
+				State.EobRun = 0;
 			}
-			firstComponent = State.DcPredictors[0];
+			firstComponent = State.ScanComponents[0];
 			samplesPerMcu = State.SamplesPerMcu;
 			if (firstComponent == 0)
 				blockOffset = 0;
@@ -3224,8 +3224,8 @@ namespace Imaging.Jpeg
 					SavedPredictors[0][0] = 0;
 					SavedPredictors[0][1] = 0;
 					SavedPredictors[0][2] = 0;
-					SavedBitBuffers[0] = State.Checksum;
-					SavedBitCounts[0] = State.Error;
+					SavedBitBuffers[0] = State.BitBuffer;
+					SavedBitCounts[0] = State.BitCount;
 				}
 				for (mcuCol = 1; mcuCol <= mcuCols; mcuCol++)
 				{
@@ -3284,11 +3284,11 @@ namespace Imaging.Jpeg
 					}
 					sampleOffset = 0;
 					State.SampleWriter.Invoke(outputOffset);
-					State.BitCount--;
-					restartInterval = State.BitBuffer;
+					State.McusToRestart--;
+					restartInterval = State.RestartInterval;
 					if (lastRow <= 0 || lastCol <= 0)
 					{
-						if (restartInterval > 0 && State.BitCount == 0)
+						if (restartInterval > 0 && State.McusToRestart == 0)
 						{
 							status = HandleRestart();
 							if (status != 0)
@@ -3352,8 +3352,8 @@ namespace Imaging.Jpeg
 					SavedPredictors[0][0] = 0;
 					SavedPredictors[0][1] = 0;
 					SavedPredictors[0][2] = 0;
-					SavedBitBuffers[0] = State.Checksum;
-					SavedBitCounts[0] = State.Error;
+					SavedBitBuffers[0] = State.BitBuffer;
+					SavedBitCounts[0] = State.BitCount;
 					decodedRow = 0;
 				}
 				else
@@ -3363,12 +3363,12 @@ namespace Imaging.Jpeg
 						;
 					streamPosition = ((int)RestartOffsets[decodedRow]);
 					InputStream.Position = streamPosition;
-					State.Checksum = SavedBitBuffers[decodedRow];
-					State.Error = SavedBitCounts[decodedRow];
-					State.Lengths[0] = SavedPredictors[decodedRow][0];
-					State.Lengths[1] = SavedPredictors[decodedRow][1];
-					State.Lengths[2] = SavedPredictors[decodedRow][2];
-					State.BitCount = State.BitBuffer;
+					State.BitBuffer = SavedBitBuffers[decodedRow];
+					State.BitCount = SavedBitCounts[decodedRow];
+					State.DcPredictors[0] = SavedPredictors[decodedRow][0];
+					State.DcPredictors[1] = SavedPredictors[decodedRow][1];
+					State.DcPredictors[2] = SavedPredictors[decodedRow][2];
+					State.McusToRestart = State.RestartInterval;
 				}
 			}
 			else
@@ -3377,12 +3377,12 @@ namespace Imaging.Jpeg
 				nextRow = decodedRow + 1;
 				streamPosition = ((int)RestartOffsets[CurrentRow]);
 				InputStream.Position = streamPosition;
-				State.Checksum = SavedBitBuffers[CurrentRow];
-				State.Error = SavedBitCounts[CurrentRow];
-				State.Lengths[0] = SavedPredictors[CurrentRow][0];
-				State.Lengths[1] = SavedPredictors[CurrentRow][1];
-				State.Lengths[2] = SavedPredictors[CurrentRow][2];
-				State.BitCount = State.BitBuffer;
+				State.BitBuffer = SavedBitBuffers[CurrentRow];
+				State.BitCount = SavedBitCounts[CurrentRow];
+				State.DcPredictors[0] = SavedPredictors[CurrentRow][0];
+				State.DcPredictors[1] = SavedPredictors[CurrentRow][1];
+				State.DcPredictors[2] = SavedPredictors[CurrentRow][2];
+				State.McusToRestart = State.RestartInterval;
 				if (nextRow == mcuRows)
 					readLength = streamSize - ((int)RestartOffsets[CurrentRow]);
 				else if (RestartOffsets[nextRow] != 0)
@@ -3413,8 +3413,8 @@ namespace Imaging.Jpeg
 				}
 			}
 			InputStream.Read(ref record.Data, readLength);
-			bitBuffer = State.Checksum;
-			bitCount = State.Error;
+			bitBuffer = State.BitBuffer;
+			bitCount = State.BitCount;
 			firstRow = decodedRow;
 			for (row = firstRow; row <= mcuRows; row++)
 			{
@@ -3434,9 +3434,9 @@ namespace Imaging.Jpeg
 				{
 					decodedRow++;
 					RestartOffsets[row] = (uint)(streamPosition + record.Index);
-					SavedPredictors[row][0] = State.Lengths[0];
-					SavedPredictors[row][1] = State.Lengths[1];
-					SavedPredictors[row][2] = State.Lengths[2];
+					SavedPredictors[row][0] = State.DcPredictors[0];
+					SavedPredictors[row][1] = State.DcPredictors[1];
+					SavedPredictors[row][2] = State.DcPredictors[2];
 					SavedBitBuffers[row] = bitBuffer;
 					SavedBitCounts[row] = bitCount;
 				}
@@ -3504,8 +3504,8 @@ namespace Imaging.Jpeg
 							{
 								dcDiff += LorlaRel.NDK.Units.GisFileJPEG.ExtendTable[size];
 							}
-							Samples[sampleOffset] = dcDiff + State.Lengths[component];
-							State.Lengths[component] = Samples[sampleOffset];
+							Samples[sampleOffset] = dcDiff + State.DcPredictors[component];
+							State.DcPredictors[component] = Samples[sampleOffset];
 							for (coeffIndex = sampleOffset + 1; coeffIndex < (sampleOffset + 64); coeffIndex++)
 							{
 								if (bitCount < 16)
@@ -3565,16 +3565,16 @@ namespace Imaging.Jpeg
 						sampleOffset = 0;
 						State.SampleWriter.Invoke(outputOffset);
 					}
-					State.BitCount--;
-					restartInterval = State.BitBuffer;
+					State.McusToRestart--;
+					restartInterval = State.RestartInterval;
 					if (lastRowFlag <= 0 || lastColFlag <= 0)
 					{
-						if (restartInterval > 0 && State.BitCount == 0)
+						if (restartInterval > 0 && State.McusToRestart == 0)
 						{
 							InputStream.Position = streamPosition + record.Index;
 							MarkerBytes = 0;
-							State.Checksum = bitBuffer;
-							State.Error = bitCount;
+							State.BitBuffer = bitBuffer;
+							State.BitCount = bitCount;
 							HandleRestart();
 							if (MarkerBytes != 0)
 							{
@@ -3596,9 +3596,9 @@ namespace Imaging.Jpeg
 					if (decodedRow < BlockCount && RestartOffsets[decodedRow] == 0)
 					{
 						RestartOffsets[decodedRow] = (uint)(streamPosition + record.Index);
-						SavedPredictors[decodedRow][0] = State.Lengths[0];
-						SavedPredictors[decodedRow][1] = State.Lengths[1];
-						SavedPredictors[decodedRow][2] = State.Lengths[2];
+						SavedPredictors[decodedRow][0] = State.DcPredictors[0];
+						SavedPredictors[decodedRow][1] = State.DcPredictors[1];
+						SavedPredictors[decodedRow][2] = State.DcPredictors[2];
 						SavedBitBuffers[decodedRow] = bitBuffer;
 						SavedBitCounts[decodedRow] = bitCount;
 					}
@@ -3617,8 +3617,8 @@ namespace Imaging.Jpeg
 						System.Array.Copy((System.Array)oldData, (System.Array)record.Data, count);
 				}
 			}
-			State.Checksum = bitBuffer;
-			State.Error = bitCount;
+			State.BitBuffer = bitBuffer;
+			State.BitCount = bitCount;
 			InputStream.Position = streamPosition + record.Index;
 			result = 0;
 			return result;
@@ -3627,8 +3627,8 @@ namespace Imaging.Jpeg
 		protected internal void AlignToByte()
 		{
 			int bits;
-			uint buffer = State.Checksum;
-			bits = State.Error;
+			uint buffer = State.BitBuffer;
+			bits = State.BitCount;
 			buffer = buffer << (bits & 0x07);
 			bits &= 248;
 			if (bits != 0)
@@ -3657,8 +3657,8 @@ namespace Imaging.Jpeg
 				}
 				while (bits > 0);
 			}
-			State.Checksum = 0;
-			State.Error = 0;
+			State.BitBuffer = 0;
+			State.BitCount = 0;
 		}
 		
 		protected internal int ReadPixelRows([System.Runtime.InteropServices.In] byte[] buffer, [System.Runtime.InteropServices.In] int row, [System.Runtime.InteropServices.In] int column, [System.Runtime.InteropServices.In] int count)
@@ -3986,10 +3986,10 @@ namespace Imaging.Jpeg
 					{
 						RestartOffsets[0] = (uint)InputStream.Position;
 					}
+					State.RestartInterval = 0;
+					State.McusToRestart = Int32.MaxValue;
 					State.BitBuffer = 0;
-					State.BitCount = Int32.MaxValue;
-					State.Checksum = 0;
-					State.Error = 0;
+					State.BitCount = 0;
 					State.Offset = 0;
 				}
 				status = (ushort)ProcessMarkers(false);
@@ -4069,9 +4069,9 @@ namespace Imaging.Jpeg
 					{
 						RestartOffsets[index] = 0;
 					}
-					State.Lengths[0] = 0;
-					State.Lengths[1] = 0;
-					State.Lengths[2] = 0;
+					State.DcPredictors[0] = 0;
+					State.DcPredictors[1] = 0;
+					State.DcPredictors[2] = 0;
 					State.Position = 0;
 				}
 				if (RowState != null)

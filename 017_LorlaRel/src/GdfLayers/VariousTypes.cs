@@ -520,14 +520,14 @@ namespace Internals
 		public int McuPixelHeight;
 		public int McuPixelWidth;
 		public SampleWriterProc SampleWriter;
-		public int Successive;
-		public byte Marker;
+		public int ScanComponentCount;
+		public byte SpectralStart;
 		public byte SpectralSelectionEnd;
-		public byte TableIndex;
+		public byte ApproxHigh;
 		public byte Shift;
 		public int RestartInterval;
 		public int McusToRestart;
-		public int Position;
+		public int RestartIndex;
 		public int Offset;
 		public int Remaining;
 		public uint BitBuffer;
@@ -551,8 +551,8 @@ namespace Internals
 		public SampleWriterProc[] SampleWriters = new SampleWriterProc[4];
 		public int[] ScanComponents = new int[4];
 		public byte[] DcSelectors = new byte[4];
-		public byte[] Markers = new byte[4];
-		public int[][] Blocks = new int[4][];
+		public byte[] AcSelectors = new byte[4];
+		public int[][] QuantTables = new int[4][];
 		/// <summary>
 		/// Two rows of four lookup entries.
 		/// </summary>

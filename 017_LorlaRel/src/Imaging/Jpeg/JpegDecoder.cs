@@ -954,7 +954,7 @@ namespace Imaging.Jpeg
 				frameComponents = State.FrameComponentCount;
 				length = ReadUInt16();
 				scanComponents = (int)((int)ReadByte() & 0xFF);
-				State.Successive = scanComponents;
+				State.ScanComponentCount = scanComponents;
 				if (scanComponents != 1 && scanComponents != frameComponents)
 					result = 16;
 				else if (length != ((scanComponents * 2) + 6))
@@ -979,15 +979,15 @@ namespace Imaging.Jpeg
 						if ((frameType == 192 && dcTable >= 2) || dcTable >= 4)
 							return 60;
 						acTable = (byte)(selectorByte & 0x0F);
-						State.Markers[scanIndex] = acTable;
+						State.AcSelectors[scanIndex] = acTable;
 						if ((frameType == 192 && acTable >= 2) || acTable >= 4)
 							return 61;
 						quantIndex = State.QuantSelectors[componentIndex];
-						if (State.Blocks[quantIndex] == null)
+						if (State.QuantTables[quantIndex] == null)
 							return 86;
 					}
 					spectralStart = ReadByte();
-					State.Marker = spectralStart;
+					State.SpectralStart = spectralStart;
 					if ((frameType != 194 && spectralStart != 0) || spectralStart >= 64)
 						result = 18;
 					else
@@ -1000,7 +1000,7 @@ namespace Imaging.Jpeg
 						{
 							selectorByte = ReadByte();
 							approxHigh = (byte)((int)((uint)selectorByte >> 4));
-							State.TableIndex = approxHigh;
+							State.ApproxHigh = approxHigh;
 							if ((frameType != 194 && approxHigh != 0) || approxHigh >= 14)
 								result = 20;
 							else
@@ -1014,7 +1014,7 @@ namespace Imaging.Jpeg
 									State.DcPredictors[0] = 0;
 									State.DcPredictors[1] = 0;
 									State.DcPredictors[2] = 0;
-									State.Position = 0;
+									State.RestartIndex = 0;
 									if (spectralStart > 0 || scanComponents != frameComponents)
 									{
 										status = EmitBlocks();
@@ -1069,7 +1069,7 @@ namespace Imaging.Jpeg
 					{
 						return 23;
 					}
-					State.Blocks[tableId] = QuantTables[tableId];
+					State.QuantTables[tableId] = QuantTables[tableId];
 					index = 0;
 					do 
 					{
@@ -1116,8 +1116,8 @@ namespace Imaging.Jpeg
 				result = status;
 			else
 			{
-				State.Position++;
-				State.Position &= 0x07;
+				State.RestartIndex++;
+				State.RestartIndex &= 0x07;
 				State.McusToRestart = State.RestartInterval;
 				State.DcPredictors[0] = 0;
 				State.DcPredictors[1] = 0;
@@ -2011,7 +2011,7 @@ namespace Imaging.Jpeg
 			int index;
 			byte codeLength, run, bits;
 			byte dcTableId = State.DcSelectors[component];
-			byte acTableId = State.Markers[component];
+			byte acTableId = State.AcSelectors[component];
 			JpegBuffers table = State.HuffmanLookup[0, dcTableId];
 			bitBuffer = State.BitBuffer;
 			bitCount = State.BitCount;
@@ -2096,7 +2096,7 @@ namespace Imaging.Jpeg
 			int index;
 			byte codeLength, run;
 			byte dcTableId = State.DcSelectors[component];
-			byte acTableId = State.Markers[component];
+			byte acTableId = State.AcSelectors[component];
 			JpegBuffers table = State.HuffmanLookup[0, dcTableId];
 			bitBuffer = State.BitBuffer;
 			bitCount = State.BitCount;
@@ -2259,11 +2259,11 @@ namespace Imaging.Jpeg
 				eobRun--;
 			else
 			{
-				acTableId = State.Markers[0];
+				acTableId = State.AcSelectors[0];
 				table = State.HuffmanLookup[1, acTableId];
 				bitBuffer = State.BitBuffer;
 				bitCount = State.BitCount;
-				start = State.Marker;
+				start = State.SpectralStart;
 				end = State.SpectralSelectionEnd;
 				shift = State.Shift;
 				for (index = start; index <= end; index++)
@@ -2345,9 +2345,9 @@ namespace Imaging.Jpeg
 			int eobRun;
 			int positiveBit = 1 << State.Shift;
 			int negativeBit = -1 << State.Shift;
-			acTableId = State.Markers[0];
+			acTableId = State.AcSelectors[0];
 			table = State.HuffmanLookup[1, acTableId];
-			start = State.Marker;
+			start = State.SpectralStart;
 			end = State.SpectralSelectionEnd;
 			eobRun = State.EobRun;
 			index = start;
@@ -3064,7 +3064,7 @@ namespace Imaging.Jpeg
 			int storeOffset, sampleOffset, blockOffset, status, row, col, firstComponent;
 			byte tableIndex;
 			int frameType = State.FrameType;
-			tableIndex = State.TableIndex;
+			tableIndex = State.ApproxHigh;
 			int samplesPerMcu, height, width, blockRows, blockCols, mcuCols, sampling;
 			BlockDecoderHolder.BlockDecoder decoder;
 			if (frameType != 194)
@@ -3173,7 +3173,7 @@ namespace Imaging.Jpeg
 			int sampleOffset, blockBound, storeOffset, status, mcuRow, mcuCol, component, vIndex, hIndex, componentTotal;
 			byte tableIndex;
 			int frameType = State.FrameType;
-			tableIndex = State.TableIndex;
+			tableIndex = State.ApproxHigh;
 			int outputOffset, samplesPerMcu, mcuCols, mcuRows, lastRow, lastCol;
 			BlockDecoderHolder.BlockDecoder decoder;
 			if (frameType != 194)
@@ -3275,7 +3275,7 @@ namespace Imaging.Jpeg
 										StoreSamples(sampleOffset, storeOffset, 64);
 									}
 								}
-								DequantizeBlock(sampleOffset, State.Blocks[quantIndex]);
+								DequantizeBlock(sampleOffset, State.QuantTables[quantIndex]);
 								Transformer.Invoke(sampleOffset);
 								sampleOffset += 64;
 								storeOffset += 64;
@@ -3466,7 +3466,7 @@ namespace Imaging.Jpeg
 						hSampling = State.HSamplingFactors[component];
 						quantIndex = State.QuantSelectors[component];
 						dcTableId = State.DcSelectors[component];
-						acTableId = State.Markers[component];
+						acTableId = State.AcSelectors[component];
 						dcTable = State.HuffmanLookup[0, dcTableId];
 						acTable = State.HuffmanLookup[1, acTableId];
 						blockBound = (vSampling * hSampling) - 1;
@@ -3554,7 +3554,7 @@ namespace Imaging.Jpeg
 							}
 							if (decodedRow >= CurrentRow)
 							{
-								DequantizeBlock(sampleOffset, State.Blocks[quantIndex]);
+								DequantizeBlock(sampleOffset, State.QuantTables[quantIndex]);
 								Transformer.Invoke(sampleOffset);
 								sampleOffset += 64;
 							}
@@ -4072,7 +4072,7 @@ namespace Imaging.Jpeg
 					State.DcPredictors[0] = 0;
 					State.DcPredictors[1] = 0;
 					State.DcPredictors[2] = 0;
-					State.Position = 0;
+					State.RestartIndex = 0;
 				}
 				if (RowState != null)
 				{

@@ -92,10 +92,10 @@ namespace LorlaRel.NDK
         protected internal TGIS_Point getItem(int _index)
             /// {@exclude}
         {
-            // Each stored element is expected to be a Q7xuqbAkUVxswojZcZQ wrapper; if it is
+            // Each stored element is expected to be a PointListItem wrapper; if it is
             // anything else, the 'as' cast yields null and reading mhZ1V3lo0 throws
             // NullReferenceException.
-            return (((base[_index]) as Q7xuqbAkUVxswojZcZQ)).mhZ1V3lo0;
+            return (((base[_index]) as PointListItem)).mhZ1V3lo0;
         }
 
         protected internal void setItem(int _index, TGIS_Point _val)
@@ -103,7 +103,7 @@ namespace LorlaRel.NDK
         {
             // The point held by the existing wrapper is updated rather than a new wrapper being
             // stored, so the list element at _index stays the same object.
-            Q7xuqbAkUVxswojZcZQ holder = (base[_index]) as Q7xuqbAkUVxswojZcZQ;
+            PointListItem holder = (base[_index]) as PointListItem;
             // Only X and Y are carried over from _val; nothing else on the stored point is
             // assigned here.
             holder.mhZ1V3lo0.X = _val.X;
@@ -138,7 +138,7 @@ namespace LorlaRel.NDK
         {
             // The point is wrapped in a new holder object because the base list stores objects,
             // and the base Add returns the new element's position.
-            return Add(new Q7xuqbAkUVxswojZcZQ(_val));
+            return Add(new PointListItem(_val));
         }
 
         /// <summary>
@@ -150,7 +150,7 @@ namespace LorlaRel.NDK
         {
             // The point is wrapped the same way as in Add, so getItem and setItem can read every
             // element through the same cast.
-            Insert(_index, new Q7xuqbAkUVxswojZcZQ(_val));
+            Insert(_index, new PointListItem(_val));
         }
 
         /// <summary>

@@ -5,10 +5,10 @@ namespace wTtmKBAOMopqBIOOHBY {
 	/// The object that holds one point of a TGIS_PointList (the list stores objects): Add and
 	/// Insert wrap the point, getItem and setItem read and change mhZ1V3lo0.
 	/// </summary>
-	internal class Q7xuqbAkUVxswojZcZQ {
+	internal class PointListItem {
 		public TGIS_Point mhZ1V3lo0;
 
-		public Q7xuqbAkUVxswojZcZQ( TGIS_Point _point ) {
+		public PointListItem( TGIS_Point _point ) {
 			mhZ1V3lo0 = _point;
 		}
 	}

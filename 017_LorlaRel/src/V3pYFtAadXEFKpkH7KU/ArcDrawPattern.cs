@@ -4,7 +4,7 @@ namespace V3pYFtAadXEFKpkH7KU
 	/// Pattern of an arc being drawn (App.Drawing.ArcDrawState.Pattern); nothing in this build reads
 	/// or sets it, so it holds no member.
 	/// </summary>
-	internal class HdKHETACBQyb3QpEDLE
+	internal class ArcDrawPattern
 	{
 	}
 }

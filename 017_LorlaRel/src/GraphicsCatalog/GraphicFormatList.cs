@@ -1,4 +1,4 @@
-namespace Nlx0FfPaVk8YvkTqgW8 {
+namespace GraphicsCatalog {
     using System;
     using System.Text;
     using Elrevia.Vcl.Units;

@@ -1,8 +1,8 @@
 using System.Runtime.InteropServices;
 using PointRecords;
 using BufferRecords;
-using RZNdtmehSZT6wyT9jT4;
-using sHfpVkKoUnk7hfHDJp5;
+using Names;
+using Texts;
 using Licensing;
 namespace PointRecords;
 

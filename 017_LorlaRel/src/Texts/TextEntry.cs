@@ -1,6 +1,6 @@
 using System.Runtime.InteropServices;
 
-namespace sHfpVkKoUnk7hfHDJp5;
+namespace Texts;
 
 /// <summary>
 /// A default instance holds a null Text, not an empty string.

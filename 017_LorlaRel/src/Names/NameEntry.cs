@@ -1,6 +1,6 @@
 using System.Runtime.InteropServices;
 
-namespace RZNdtmehSZT6wyT9jT4;
+namespace Names;
 
 /// <summary>
 /// A default instance holds a null Name, not an empty string.

@@ -1,6 +1,6 @@
 using System.Runtime.InteropServices;
 
-namespace ovSDflm69t8IjDK4n2g
+namespace Texts
 {
 	[StructLayout(LayoutKind.Auto)]
 	internal struct TextFields

@@ -1,4 +1,4 @@
-namespace bq
+namespace TextRecords
 {
     [global::System.Runtime.InteropServices.StructLayout(global::System.Runtime.InteropServices.LayoutKind.Auto)]
     internal struct TextEntry

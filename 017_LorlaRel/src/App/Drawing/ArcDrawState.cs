@@ -21,7 +21,7 @@ namespace App.Drawing
 		public bool IsHidden ;
 		public LorlaRel.NDK.TGIS_ShapeArc Arc ;
 		public LorlaRel.NDK.TGIS_Point Anchor ;
-		public V3pYFtAadXEFKpkH7KU.ArcDrawPattern Pattern ;
+		public ArcDrawPattern Pattern ;
 		public Elrevia.Vcl.TStrings Lines ;
 		public Gis.Shapes.Lists.PointList Style ;
 		public bool IsSelected ;

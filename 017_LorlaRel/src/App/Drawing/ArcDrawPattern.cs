@@ -1,4 +1,4 @@
-namespace V3pYFtAadXEFKpkH7KU
+namespace App.Drawing
 {
 	/// <summary>
 	/// Pattern of an arc being drawn (App.Drawing.ArcDrawState.Pattern); nothing in this build reads

@@ -4,7 +4,7 @@ using Elrevia.Delphi;
 using Elrevia.Delphi.System;
 using Elrevia.Vcl;
 using LorlaRel.NDK;
-namespace V3pYFtAadXEFKpkH7KU
+namespace PointIndexing
 {
 	internal class PointList : TList
 	{

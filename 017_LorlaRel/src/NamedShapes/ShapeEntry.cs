@@ -1,4 +1,4 @@
-namespace XxDkNj6aW4MtdsN4ajc {
+namespace NamedShapes {
     using System;
 
     [System.Runtime.InteropServices.StructLayout(System.Runtime.InteropServices.LayoutKind.Auto)]

@@ -390,7 +390,7 @@ namespace PixelStoreCache
 		/// </summary>
 		public bool AddOrUpdateTile([In] int version, [In] Elrevia.Vcl.TPoint origin)
 		{
-			aa.OrdinalPoint key = default(aa.OrdinalPoint);
+			PointData.OrdinalPoint key = default(PointData.OrdinalPoint);
 			key.Point = origin;
 			key.Ordinal = version;
 			App.Streams.StreamBuffer tile;
@@ -436,7 +436,7 @@ namespace PixelStoreCache
 		/// Copies the key onto the tile, then serializes the grid or the bitmap into its emptied
 		/// stream, depending on which the store currently holds.
 		/// </summary>
-		private static void StoreTile([In] PixelTileCache cache, [In] ref aa.OrdinalPoint key, [In] App.Streams.StreamBuffer tile)
+		private static void StoreTile([In] PixelTileCache cache, [In] ref PointData.OrdinalPoint key, [In] App.Streams.StreamBuffer tile)
 		{
 			tile.Version = key.Ordinal;
 			tile.Origin.X = key.Point.X;

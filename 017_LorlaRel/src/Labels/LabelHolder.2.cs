@@ -4,8 +4,8 @@ namespace Labels
   using System.Runtime.InteropServices;
   using System.Windows.Forms;
   using Elrevia.Vcl;
-  using ZHDlaTyYwFZXcARsxdI;
-  using br;
+  using PointData;
+  using Ndk.TypeKindSets;
   [StructLayout(LayoutKind.Auto)]
   internal struct LabelHolder
   {

@@ -1,4 +1,4 @@
-namespace ZHDlaTyYwFZXcARsxdI
+namespace PointData
 {
   using System;
   using System.Runtime.CompilerServices;
@@ -6,7 +6,7 @@ namespace ZHDlaTyYwFZXcARsxdI
   using System.Windows.Forms;
   using Elrevia.Vcl;
   using Labels;
-  using br;
+  using Ndk.TypeKindSets;
   /// <summary>
   /// Auto layout lets the runtime reorder fields, so this struct must not be marshalled or pinned
   /// where a fixed field order is expected.

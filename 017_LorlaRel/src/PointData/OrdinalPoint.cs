@@ -1,4 +1,4 @@
-namespace aa
+namespace PointData
 {
   using System.Runtime.InteropServices;
 

@@ -1,11 +1,11 @@
-namespace br
+namespace Ndk.TypeKindSets
 {
   using System;
   using System.Runtime.CompilerServices;
   using System.Windows.Forms;
   using Elrevia.Delphi;
   using Elrevia.Vcl;
-  using ZHDlaTyYwFZXcARsxdI;
+  using PointData;
   using Labels;
   
   /// <summary>

@@ -376,7 +376,7 @@ namespace LorlaRel.NDK
 			{
 				byte skipped = default( byte );
 				ushort header = default( ushort );
-				Zpfmt5w3UGl4JAakusp.TextToken token;
+				TokenModel.TextToken token;
 				sbyte elementClass, elementId;
 				int code = 0;
 				if( IsBinary )
@@ -1734,7 +1734,7 @@ namespace LorlaRel.NDK
 			}
 
 			private static bool SameToken(
-				ref Zpfmt5w3UGl4JAakusp.TextToken _token,
+				ref TokenModel.TextToken _token,
 				string _text
 			)
 			{

@@ -1,4 +1,4 @@
-namespace Zpfmt5w3UGl4JAakusp
+namespace TokenModel
 {
 	/// <summary>
 	/// One keyword of a clear-text CGM file, as TGIS_SymbolCGM.ReadCommandCode reads it and

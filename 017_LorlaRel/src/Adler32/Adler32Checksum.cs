@@ -1,4 +1,4 @@
-namespace lBoJoPs68YgyJlGwHVk
+namespace Adler32
 {
 	internal sealed class Adler32Checksum
 	{

@@ -15,4 +15,3 @@ namespace LorlaRel.NDK.Units.Controls { }
 namespace LorlaRel.NDK.Units.Native { }
 namespace LorlaRel.NDK.Units.Transformation { }
 namespace oK9LwIAIlP7aS8Gimry { }
-namespace wTtmKBAOMopqBIOOHBY { }

@@ -2,7 +2,7 @@
 #region Using directives
 using System;
 using System.Runtime.InteropServices;
-using wTtmKBAOMopqBIOOHBY;
+using PointHolders;
 
 using Elrevia.Delphi;
 using Elrevia.Vcl;

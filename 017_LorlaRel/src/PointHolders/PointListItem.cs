@@ -1,6 +1,6 @@
 using LorlaRel.NDK;
 
-namespace wTtmKBAOMopqBIOOHBY {
+namespace PointHolders {
 	/// <summary>
 	/// The object that holds one point of a TGIS_PointList (the list stores objects): Add and
 	/// Insert wrap the point, getItem and setItem read and change mhZ1V3lo0.

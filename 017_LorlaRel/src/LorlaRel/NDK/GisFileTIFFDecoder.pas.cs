@@ -1159,7 +1159,7 @@ namespace LorlaRel.NDK
 			Elrevia.Delphi.TObjectHelper.Dispatch(this, ref Message);
 		}
 
-		private static int ReadLzwCode([In] ref ak.LzwBitReader reader, [In] TGIS_FileTIFFDecoder decoder)
+		private static int ReadLzwCode([In] ref Imaging.Tiff.LzwBitReader reader, [In] TGIS_FileTIFFDecoder decoder)
 		{
 			int bytePos = (int) ((uint) decoder.lzwDecoder.fNextCode >> 3);
 			int code;

@@ -1,4 +1,4 @@
-namespace ak
+namespace Imaging.Tiff
 {
 	/// <summary>
 	/// Position of the LZW code reader of the TIFF decoder: the byte offset of the last code read.

@@ -111,7 +111,7 @@ public class TGIS_PixelStore
         this.cellBitmap.Canvas.Lock();
         try {
           if (this.recordset.EOF == false) {
-            Elrevia.Vcl.TStream blobStream = new ao.BlobReader( this.recordset, TextHelpers.DecodeBase64Unicode( "" ) );
+            Elrevia.Vcl.TStream blobStream = new BlobStreams.BlobReader( this.recordset, TextHelpers.DecodeBase64Unicode( "" ) );
             try {
               if (blobStream.Size == 0) {
                 this.cellBitmap.Width  = this.CellWidth ;

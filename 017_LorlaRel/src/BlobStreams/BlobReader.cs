@@ -1,6 +1,6 @@
 using Elrevia.Vcl;
 
-namespace ao {
+namespace BlobStreams {
 	/// <summary>
 	/// Reads a blob field of the current record of an ADO recordset into a stream positioned at
 	/// its start (TGIS_PixelStore.LoadCurrentCell reads a cell's image through it); an empty or

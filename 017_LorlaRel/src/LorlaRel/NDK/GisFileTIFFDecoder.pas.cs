@@ -447,7 +447,7 @@ namespace LorlaRel.NDK
 					}
 					else
 					{
-						target[bytePos] = (System.Byte) (target[bytePos] & ~(BitMaskTables2.BitMaskTable.Masks[(int) length] >> (int) bitPos));
+						target[bytePos] = (System.Byte) (target[bytePos] & ~(Imaging.Tiff.BitMaskTable.Masks[(int) length] >> (int) bitPos));
 					}
 					position += runs[index];
 				}
@@ -486,7 +486,7 @@ namespace LorlaRel.NDK
 					}
 					else
 					{
-						target[bytePos] = (System.Byte) (target[bytePos] | (BitMaskTables2.BitMaskTable.Masks[(int) length] >> (int) bitPos));
+						target[bytePos] = (System.Byte) (target[bytePos] | (Imaging.Tiff.BitMaskTable.Masks[(int) length] >> (int) bitPos));
 					}
 					position += runs[index + 1];
 				}

@@ -1,4 +1,4 @@
-namespace BitMaskTables2
+namespace Imaging.Tiff
 {
   using System.Windows.Forms;
   using System.Drawing;

@@ -348,7 +348,7 @@ namespace LorlaRel.NDK
             [In, DefaultParameterValue(0)] int _block
         )
         {
-            BufferRecords2.ByteBuffer buf = default( BufferRecords2.ByteBuffer ) ;
+            BufferRecords.ByteBuffer buf = default( BufferRecords.ByteBuffer ) ;
             int blockSize ;
             int i         ;
             int lti       ;
@@ -2187,7 +2187,7 @@ namespace LorlaRel.NDK
         } /* ReadPayloadInt */
 
         private static int ReadBufferInt(
-            [In] ref BufferRecords2.ByteBuffer _imgRow ,
+            [In] ref BufferRecords.ByteBuffer _imgRow ,
             [In] int _startOffset
         )
         {

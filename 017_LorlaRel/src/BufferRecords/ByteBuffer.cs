@@ -1,4 +1,4 @@
-namespace BufferRecords2
+namespace BufferRecords
 {
     using Elrevia.Delphi;
 

@@ -1,4 +1,4 @@
-namespace ExtentRecords3 {
+namespace ExtentRecords {
     using System;
     using Elrevia.Delphi;
     

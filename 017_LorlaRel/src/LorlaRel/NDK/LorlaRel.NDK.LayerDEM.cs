@@ -1,5 +1,5 @@
 namespace LorlaRel.NDK {
-    using Records2;
+    using Records;
 
     using BufferRecords;
 

@@ -4,7 +4,7 @@ using System.Drawing.Text;
 using System.Drawing.Imaging;
 using Elrevia.Delphi;
 
-namespace Records2
+namespace Records
 {
     using Exception = System.Exception;
 

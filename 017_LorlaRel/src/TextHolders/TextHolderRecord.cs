@@ -1,7 +1,7 @@
 using System.Runtime.InteropServices;
 using Elrevia.Delphi;
 
-namespace TextHolders2 {
+namespace TextHolders {
 	[StructLayout(LayoutKind.Auto)]
 	internal struct TextHolderRecord {
 		public Text Note;

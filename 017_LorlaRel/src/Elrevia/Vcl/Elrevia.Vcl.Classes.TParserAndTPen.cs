@@ -654,7 +654,7 @@ namespace Elrevia.Vcl
 						if (Data.PenHandle == IntPtr.Zero)
 						{
 							tagLOGPEN PenData = default(tagLOGPEN);
-							PenData.lopnStyle = Tables2.IndexTable.Indices[(int)Data.Style];
+							PenData.lopnStyle = PenStyleTables.IndexTable.Indices[(int)Data.Style];
 							// LOGPEN uses only the X member of lopnWidth for the width.
 							PenData.lopnWidth.X = Data.Width;
 							// Colour values are converted with ColorToRGB before they go into the

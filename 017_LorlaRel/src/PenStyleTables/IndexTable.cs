@@ -1,7 +1,7 @@
 using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
-namespace Tables2
+namespace PenStyleTables
 {
     [StructLayout(LayoutKind.Sequential, Pack = 1, Size = 1)]
     internal struct IndexTable

@@ -265,7 +265,7 @@ namespace LorlaRel.NDK.Units
       return tmp_result;
     }
 
-    internal static void SkipWhitespace([System.Runtime.InteropServices.In] ref Queries2.QueryState state)
+    internal static void SkipWhitespace([System.Runtime.InteropServices.In] ref WktParsing.QueryState state)
     {
       if (state.Index < state.Length)
       {
@@ -286,7 +286,7 @@ namespace LorlaRel.NDK.Units
       }
     }
 
-    internal static void ReadKeyword(ref Queries2.QueryState state)
+    internal static void ReadKeyword(ref WktParsing.QueryState state)
     {
       SkipWhitespace(ref state);
       state.Path = "";
@@ -316,7 +316,7 @@ namespace LorlaRel.NDK.Units
       SkipWhitespace(ref state);
     }
 
-    internal static void ExpectOpenParen(ref Queries2.QueryState state)
+    internal static void ExpectOpenParen(ref WktParsing.QueryState state)
     {
 
       if (state.Name[state.Index - 1] != '(')
@@ -327,7 +327,7 @@ namespace LorlaRel.NDK.Units
       SkipWhitespace(ref state);
     }
 
-    internal static double ReadNumber(ref Queries2.QueryState state)
+    internal static double ReadNumber(ref WktParsing.QueryState state)
     {
       char ch;
       double tmp_result = default;
@@ -353,14 +353,14 @@ namespace LorlaRel.NDK.Units
       return tmp_result;
     }
 
-    internal static void ReadCoordinatePair(ref Queries2.QueryState state)
+    internal static void ReadCoordinatePair(ref WktParsing.QueryState state)
     {
       double x = ReadNumber(ref state);
       double y = ReadNumber(ref state);
       state.Shape.AddPoint(GisDefs.GisPoint(x, y));
     }
 
-    internal static void ReadPart(ref Queries2.QueryState state)
+    internal static void ReadPart(ref WktParsing.QueryState state)
     {
       bool first = true;
       ExpectOpenParen(ref state);
@@ -387,7 +387,7 @@ namespace LorlaRel.NDK.Units
       }
     }
 
-    internal static void ReadParts(ref Queries2.QueryState state)
+    internal static void ReadParts(ref WktParsing.QueryState state)
     {
       ExpectOpenParen(ref state);
       if (state.Index < state.Length)
@@ -408,7 +408,7 @@ namespace LorlaRel.NDK.Units
       }
     }
 
-    internal static void ReadPolygons(ref Queries2.QueryState state)
+    internal static void ReadPolygons(ref WktParsing.QueryState state)
     {
       ExpectOpenParen(ref state);
       if (state.Index < state.Length)
@@ -429,7 +429,7 @@ namespace LorlaRel.NDK.Units
       }
     }
 
-    internal static void FixWktTopology(ref Queries2.QueryState state)
+    internal static void FixWktTopology(ref WktParsing.QueryState state)
     {
       if (state.Shape.GetNumParts() > 1)
       {
@@ -445,7 +445,7 @@ namespace LorlaRel.NDK.Units
       }
     }
 
-    internal static void ParseWktShape(ref Queries2.QueryState state)
+    internal static void ParseWktShape(ref WktParsing.QueryState state)
     {
       ReadKeyword(ref state);
       if (Elrevia.Delphi.Units.System.CompareStr(state.Path, TextHelpers.DecodeBase64Unicode("UABPAEkATgBUAA==")) == 0)
@@ -513,7 +513,7 @@ namespace LorlaRel.NDK.Units
     [System.Runtime.InteropServices.In] bool _mapped, [System.Runtime.InteropServices.In] int _uid,
     [System.Runtime.InteropServices.In] TGIS_LayerVector _layer)
     {
-      Queries2.QueryState state = default;
+      WktParsing.QueryState state = default;
       state.Layer = _layer;
       state.Priority = _uid;
       state.IsActive = _mapped;

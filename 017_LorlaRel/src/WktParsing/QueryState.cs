@@ -1,4 +1,4 @@
-namespace Queries2
+namespace WktParsing
 {
   using System;
   using System.Runtime.InteropServices;

@@ -1,4 +1,4 @@
-namespace ObjectRegistry2
+namespace AddressMatching
 {
   using System;
   using System.Windows.Forms;

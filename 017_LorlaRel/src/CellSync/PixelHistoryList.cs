@@ -3,7 +3,7 @@ using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 
 using Elrevia.Vcl;
-using DelphiObjects2;
+using DelphiObjects;
 namespace CellSync
 {
 	/// <summary>

@@ -11,7 +11,7 @@ using Elrevia.Vcl.Units;
 using Elrevia.Vcl.Design;
 using LorlaRel.NDK.Units;
 
-namespace DelphiObjects2 {
+namespace DelphiObjects {
    internal class DelphiObjectBase : System.IDisposable
    {
       [CLSCompliant(false), ComVisible(false)]
@@ -21,14 +21,14 @@ namespace DelphiObjects2 {
             FInstanceTypeHandle = typeof(DelphiObjectBase).TypeHandle;
          }
          static MetaClass() {
-            DelphiObjects2.DelphiObjectBase.MetaClass.Instance = new DelphiObjectBase.MetaClass();
+            DelphiObjects.DelphiObjectBase.MetaClass.Instance = new DelphiObjectBase.MetaClass();
 				System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(DelphiObjectBase).TypeHandle);
          }
          public virtual object Create() {
             object instance = (object)new DelphiObjectBase();
             return instance;
          }
-         public static DelphiObjects2.DelphiObjectBase.MetaClass Instance;
+         public static DelphiObjects.DelphiObjectBase.MetaClass Instance;
       }
 		public DelphiObjectBase() {
 			this.Stream = new TMemoryStream();

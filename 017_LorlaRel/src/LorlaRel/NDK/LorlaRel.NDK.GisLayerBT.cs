@@ -68,7 +68,7 @@ namespace LorlaRel.NDK
 			System.String path ;
 			System.Boolean exists ;
 			System.String ext ;
-			ExtentRecords4.ExtentRecord extentRecord = default(ExtentRecords4.ExtentRecord) ;
+			BtLayerHeaders.ExtentRecord extentRecord = default(BtLayerHeaders.ExtentRecord) ;
 			BtLayerHeaders.BtLayerHeader header ;
 			System.String companionPath = default(System.String);
 			System.Int32 count ;
@@ -659,7 +659,7 @@ namespace LorlaRel.NDK
 		/// <param name="_layer">the source LorlaRel.NDK.TGIS_LayerBT to be filled with info</param>
 		/// <param name="_reader">the definition object to be set</param>
 		private static void ReadGridHeader( [System.Runtime.InteropServices.In] TGIS_LayerBT _layer ,
-		                                    [System.Runtime.InteropServices.In] ref ExtentRecords4.ExtentRecord _reader )
+		                                    [System.Runtime.InteropServices.In] ref BtLayerHeaders.ExtentRecord _reader )
 		{
 			PhGYqrLIeS6tf1whVyv.ParsedLine fmtext ;
 			fmtext.Tokens = new System.String[2 ] ; 
@@ -750,7 +750,7 @@ namespace LorlaRel.NDK
 		/// </summary>
 		/// <param name="_reader">the definition object to be set</param>
 		/// <param name="_fmtext">key and value read from the line</param>
-		private static void ReadHeaderLine( [System.Runtime.InteropServices.In] ref ExtentRecords4.ExtentRecord _reader ,
+		private static void ReadHeaderLine( [System.Runtime.InteropServices.In] ref BtLayerHeaders.ExtentRecord _reader ,
 		                                    [System.Runtime.InteropServices.In] ref PhGYqrLIeS6tf1whVyv.ParsedLine _fmtext )
 		{
 			System.String text ;

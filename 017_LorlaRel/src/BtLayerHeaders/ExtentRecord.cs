@@ -2,7 +2,7 @@ using System.Runtime.InteropServices;
 using Elrevia.Delphi;
 using LorlaRel.NDK;
 
-namespace ExtentRecords4 {
+namespace BtLayerHeaders {
 	[StructLayout(LayoutKind.Auto)]
 	internal struct ExtentRecord {
 		public Text        Title;

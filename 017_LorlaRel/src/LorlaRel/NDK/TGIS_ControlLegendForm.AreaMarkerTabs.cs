@@ -9,7 +9,7 @@ namespace LorlaRel.NDK
 {
     public partial class TGIS_ControlLegendForm : Form
     {
-        internal void ZLHb1edrY0(
+        internal void ApplyAreaParams(
            Object sender,
            System.EventArgs e)
         {
@@ -318,7 +318,7 @@ namespace LorlaRel.NDK
             UpdateSerialState(sender);
         }
 
-        internal void doy(Object sender)
+        internal void SetMarkerCaptions(Object sender)
         {
             U84Sw5tYwP.Text = GisControlLegendWinForm.PrepareLabel(GisResource.GIS_RS_LEGEND_TAB_MARKER);
             mEHSlV4GHl.Text = GisControlLegendWinForm.PrepareLabel(GisResource.GIS_RS_LEGEND_TAB_OUTLINE);
@@ -396,7 +396,7 @@ namespace LorlaRel.NDK
             dmw.Controls.Add(V6YInn1eUA);
         }
 
-        internal void ifEbVmQGiS(
+        internal void LoadMarkerParams(
            Object sender)
         {
             if (Params != null)
@@ -446,7 +446,7 @@ namespace LorlaRel.NDK
                 finally
                 {
                     UnlockUpdates();
-                    doz(this, new System.EventArgs());
+                    ApplyMarkerParams(this, new System.EventArgs());
                 }
             }
         }

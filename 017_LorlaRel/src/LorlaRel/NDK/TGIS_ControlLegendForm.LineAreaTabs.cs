@@ -460,7 +460,7 @@ namespace LorlaRel.NDK
           // Unlocks before applying so the enable refresh runs on the loaded state. Being in
           // finally, it also runs when loading throws, and the exception still propagates.
           UnlockUpdates();
-          ZLHb1edrY0(sender, new System.EventArgs());
+          ApplyAreaParams(sender, new System.EventArgs());
         }
       }
     }

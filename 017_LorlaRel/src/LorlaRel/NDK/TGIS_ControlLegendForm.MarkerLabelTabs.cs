@@ -12,7 +12,7 @@ namespace LorlaRel.NDK
 
 	public partial class TGIS_ControlLegendForm : System.Windows.Forms.Form
 	{
-		internal void doz(object sender, System.EventArgs e)
+		internal void ApplyMarkerParams(object sender, System.EventArgs e)
 		{
 			TGIS_ParamsMarker marker;
 			bool hasOutlineBitmap;
@@ -39,7 +39,7 @@ namespace LorlaRel.NDK
 				if (LNiSphFcqo.Checked)
 				{
 					// When this checkbox is checked, the colour is stored as FromWin32(16382457)
-					// rather than the button's colour. X95beGJnrq sets the matching checkbox by
+					// rather than the button's colour. LoadMarkerParams sets the matching checkbox by
 					// testing equality with this exact colour.
 					marker.Color = System.Drawing.ColorTranslator.FromWin32(16382457);
 				}
@@ -396,7 +396,7 @@ namespace LorlaRel.NDK
 		/// Fills captions from resource strings and rebuilds the combo lists. Each list is cleared
 		/// first, so running this again does not duplicate entries.
 		/// </summary>
-		internal void TKdbXQvkE1(object sender)
+		internal void SetLabelCaptions(object sender)
 		{
 			dnd.Text = LorlaRel.NDK.Units.GisControlLegendWinForm.PrepareLabel(LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_TAB_LABEL);
 			dnh.Text = LorlaRel.NDK.Units.GisControlLegendWinForm.PrepareLabel(LorlaRel.NDK.Units.GisResource.GIS_RS_LEGEND_TAB_POSITION);
@@ -487,7 +487,7 @@ namespace LorlaRel.NDK
 		/// <summary>
 		/// Loads label settings into the controls. It does nothing when Params is null.
 		/// </summary>
-		internal void X95beGJnrq(object sender)
+		internal void LoadLabelParams(object sender)
 		{
 			if (Params != null)
 			{
@@ -509,7 +509,7 @@ namespace LorlaRel.NDK
 					}
 					SetButtonBitmap(dgkIR6oHss, labelParams.RestoreBitmap());
 					LmQI5aJOn1.SelectedIndex = (int)(sbyte)(byte)labelParams.Pattern;
-					ubJbYn0fFy(T2IIaHBTk3, labelParams.Font, labelParams.FontColor);
+					SetButtonFont(T2IIaHBTk3, labelParams.Font, labelParams.FontColor);
 					// The font is rebuilt only to apply layer's GdiCharset, so field names show in
 					// the right character set. Name, size and style are kept.
 					np9IKR1yxo.Font = new System.Drawing.Font(np9IKR1yxo.Font.Name, np9IKR1yxo.Font.Size, np9IKR1yxo.Font.Style, np9IKR1yxo.Font.Unit, layer.GdiCharset, np9IKR1yxo.Font.GdiVerticalFont);
@@ -561,9 +561,9 @@ namespace LorlaRel.NDK
 				finally
 				{
 					UnlockUpdates();
-					// w2obQEye2C is invoked with this form as the sender, so the dependent
+					// ApplyLabelParams is invoked with this form as the sender, so the dependent
 					// controls re-evaluate against the freshly loaded values.
-					w2obQEye2C(this, new System.EventArgs());
+					ApplyLabelParams(this, new System.EventArgs());
 				}
 			}
 		}

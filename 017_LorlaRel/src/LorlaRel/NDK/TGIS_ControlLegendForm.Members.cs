@@ -57,8 +57,8 @@ namespace LorlaRel.NDK
       SetRenderCaptions(this);
       PopulateLineOptions(this);
       LoadLocalizedText(this);
-      doy(this);
-      TKdbXQvkE1(this);
+      SetMarkerCaptions(this);
+      SetLabelCaptions(this);
       RefreshFromLayer(this);
       fillEntryList(this);
       return ShowDialog();
@@ -128,7 +128,7 @@ namespace LorlaRel.NDK
     }
 
     // The label font and its colour are kept on the font button.
-    internal void ubJbYn0fFy(Button _button, Font _font, Color _color)
+    internal void SetButtonFont(Button _button, Font _font, Color _color)
     {
       if (_font != null)
         _button.Font = _font;
@@ -138,9 +138,9 @@ namespace LorlaRel.NDK
 
     /// <summary>
     ///   Writes the label controls into Params.Labels unless updates are locked, then refreshes
-    ///   the preview and the serial state (the label counterpart of doz).
+    ///   the preview and the serial state (the label counterpart of ApplyMarkerParams).
     /// </summary>
-    internal void w2obQEye2C(object sender, EventArgs e)
+    internal void ApplyLabelParams(object sender, EventArgs e)
     {
       if (!IsUpdating())
       {

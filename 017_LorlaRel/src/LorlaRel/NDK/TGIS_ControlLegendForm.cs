@@ -80,8 +80,8 @@ namespace LorlaRel.NDK {
 					LoadRenderParams( this );
 					LoadLineParams( this );
 					LoadFromParams( this );
-					X95beGJnrq( this );
-					ifEbVmQGiS( this );
+					LoadLabelParams( this );
+					LoadMarkerParams( this );
 					getPVars( this );
 					getStats( this );
 					getGeneration( this );

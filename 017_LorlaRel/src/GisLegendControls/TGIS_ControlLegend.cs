@@ -37,7 +37,7 @@ protected internal bool IsDisposed;
 [System.ComponentModel.BrowsableAttribute( false )]
 public LorlaRel.NDK.TGIS_LayerAbstract LegendLayer {
 	get {
-		// Null whenever Layer is no longer among IO9vkS87U.Items. Paint and HitTest then treat the
+		// Null whenever Layer is no longer among FViewer.Items. Paint and HitTest then treat the
 		// item as collapsed and not active.
 		LorlaRel.NDK.TGIS_LayerAbstract result= FindLayerInLegend(  );
 		return result;
@@ -47,14 +47,14 @@ protected internal LorlaRel.NDK.TGIS_LayerAbstract FindLayerInLegend(  ) {
 	int i;
 	LorlaRel.NDK.TGIS_LayerAbstract result= default( LorlaRel.NDK.TGIS_LayerAbstract );
 	result = null;
-	if( ( Layer != null ) && ( ( Legend != null ) && ( Legend.IO9vkS87U != null ) ) ) {
-		int stop = Legend.IO9vkS87U.Items.Count - 1; 
+	if( ( Layer != null ) && ( ( Legend != null ) && ( Legend.FViewer != null ) ) ) {
+		int stop = Legend.FViewer.Items.Count - 1; 
 		i = 0;
 		if( stop >= i ) {
 			stop++;
 			do {
 				// Matched by object.Equals. The first match ends the search.
-				if( object.Equals( Legend.IO9vkS87U.Items[ i ], Layer ) ) {
+				if( object.Equals( Legend.FViewer.Items[ i ], Layer ) ) {
 					result = Layer;
 					break;
 				}
@@ -174,9 +174,9 @@ public bool HitTest( [System.Runtime.InteropServices.InAttribute()]int top, [Sys
 		// active icon below starts at x = 1.
 		if( ( 4 & ( ( byte )(legend.Options) ) ) == 4 ) {
 			hit.UinnsNh0Z.Left = 1;
-			hit.UinnsNh0Z.Right = hit.UinnsNh0Z.Left + legend.HiBH03xg2.ImageSize.Width;
+			hit.UinnsNh0Z.Right = hit.UinnsNh0Z.Left + legend.FImages.ImageSize.Width;
 			hit.UinnsNh0Z.Top = top + 1;
-			hit.UinnsNh0Z.Bottom = hit.UinnsNh0Z.Top + legend.HiBH03xg2.ImageSize.Height;
+			hit.UinnsNh0Z.Bottom = hit.UinnsNh0Z.Top + legend.FImages.ImageSize.Height;
 			expandHit = PointInRect( ref hit );
 		}
 		else {
@@ -188,9 +188,9 @@ public bool HitTest( [System.Runtime.InteropServices.InAttribute()]int top, [Sys
 				// The active icon sits one pixel right of the previous area and is centred in the
 				// header. For example, header 17 and icon 16 give an offset of 0.
 				hit.UinnsNh0Z.Left = hit.UinnsNh0Z.Right + 1;
-				hit.UinnsNh0Z.Right = hit.UinnsNh0Z.Left + legend.HiBH03xg2.ImageSize.Width;
-				hit.UinnsNh0Z.Top = top + ( ( HeaderHeight - legend.HiBH03xg2.ImageSize.Height ) / 2 );
-				hit.UinnsNh0Z.Bottom = hit.UinnsNh0Z.Top + legend.HiBH03xg2.ImageSize.Height;
+				hit.UinnsNh0Z.Right = hit.UinnsNh0Z.Left + legend.FImages.ImageSize.Width;
+				hit.UinnsNh0Z.Top = top + ( ( HeaderHeight - legend.FImages.ImageSize.Height ) / 2 );
+				hit.UinnsNh0Z.Bottom = hit.UinnsNh0Z.Top + legend.FImages.ImageSize.Height;
 				activeHit = PointInRect( ref hit );
 			}
 			else {
@@ -281,28 +281,28 @@ public void Rebuild(  ) {
 	}
 	legend = Legend;
 	// The title font and charset must be set before TextHeight, since the measurement uses them.
-	legend.tH7aDh6ux.Font.Assign( legend.FontTitle );
-	legend.tH7aDh6ux.Font.Color = legend.FontTitleColor;
+	legend.FCanvas.Font.Assign( legend.FontTitle );
+	legend.FCanvas.Font.Color = legend.FontTitleColor;
 	if( LegendLayer != null ) {
-		legend.tH7aDh6ux.Font.GdiCharset = LegendLayer.GdiCharset;
+		legend.FCanvas.Font.GdiCharset = LegendLayer.GdiCharset;
 	}
 	ownCanvas = false;
 	// A temporary canvas is created only when none is assigned. It is detached again in finally so
 	// the legend does not keep it.
-	if( !legend.tH7aDh6ux.AssignedCanvas ) {
-		legend.tH7aDh6ux.Canvas = legend.CreateGraphics(  );
+	if( !legend.FCanvas.AssignedCanvas ) {
+		legend.FCanvas.Canvas = legend.CreateGraphics(  );
 		ownCanvas = true;
 	}
 	try {
-		int imageHeight = legend.HiBH03xg2.ImageSize.Height;
-		int textHeight = legend.tH7aDh6ux.TextHeight( CaptionText );
+		int imageHeight = legend.FImages.ImageSize.Height;
+		int textHeight = legend.FCanvas.TextHeight( CaptionText );
 		// The header fits the taller of icon and caption, plus 1. For example, icon 16 and text 13
 		// give 17.
 		HeaderHeight = Math.Max( imageHeight, textHeight ) + 1;
 	}
 	finally {
 		if( ownCanvas ) {
-			legend.tH7aDh6ux.Canvas = null;
+			legend.FCanvas.Canvas = null;
 		}
 	}
 	ExpandedHeight = HeaderHeight;
@@ -335,15 +335,15 @@ public void Paint( [System.Runtime.InteropServices.InAttribute()]System.Drawing.
 	Rectangle itemRect = default( Rectangle );
 	try {
 		legend = Legend;
-		legend.tH7aDh6ux.SelectClipRgn( System.IntPtr.Zero );
+		legend.FCanvas.SelectClipRgn( System.IntPtr.Zero );
 		// The clip is reset first and then limited to bounds, so drawing cannot spill outside
 		// them.
-		legend.tH7aDh6ux.IntersectClipRect( bounds.Left, bounds.Top, bounds.Right, bounds.Bottom );
+		legend.FCanvas.IntersectClipRect( bounds.Left, bounds.Top, bounds.Right, bounds.Bottom );
 		if( object.Equals( legend.GIS_Layer, Layer ) ) {
-			legend.tH7aDh6ux.Brush.Color = (Elrevia.Vcl.TColor) System.Drawing.ColorTranslator.ToWin32( legend.ColorSelected );
+			legend.FCanvas.Brush.Color = (Elrevia.Vcl.TColor) System.Drawing.ColorTranslator.ToWin32( legend.ColorSelected );
 		}
 		else {
-			legend.tH7aDh6ux.Brush.Color = (Elrevia.Vcl.TColor) System.Drawing.ColorTranslator.ToWin32( legend.BackColor );
+			legend.FCanvas.Brush.Color = (Elrevia.Vcl.TColor) System.Drawing.ColorTranslator.ToWin32( legend.BackColor );
 		}
 		if( ( LegendLayer != null ) && !LegendLayer.Collapsed ) {
 			itemRect = LorlaRel.NDK.Units.GisDefs.ConvertRect( bounds.Left, bounds.Top + offset, bounds.Right, bounds.Top + offset + ExpandedHeight );
@@ -354,14 +354,14 @@ public void Paint( [System.Runtime.InteropServices.InAttribute()]System.Drawing.
 		// The background is filled only when neither transparent nor xuwOKbfuV is set. In those
 		// cases the text is drawn with background mode 1 instead of 2.
 		if( !transparent && !legend.xuwOKbfuV ) {
-			legend.tH7aDh6ux.FillRect( itemRect );
+			legend.FCanvas.FillRect( itemRect );
 		}
-		legend.tH7aDh6ux.SetTextAlign( 0 );
+		legend.FCanvas.SetTextAlign( 0 );
 		if( transparent || legend.xuwOKbfuV ) {
-			legend.tH7aDh6ux.SetBkMode( 1 );
+			legend.FCanvas.SetBkMode( 1 );
 		}
 		else {
-			legend.tH7aDh6ux.SetBkMode( 2 );
+			legend.FCanvas.SetBkMode( 2 );
 		}
 		left = itemRect.Left;
 		firstTop = itemRect.Top + 1;
@@ -369,62 +369,62 @@ public void Paint( [System.Runtime.InteropServices.InAttribute()]System.Drawing.
 		iconCount = 0;
 		if( !legend.xuwOKbfuV ) {
 			if( ( 4 & ( ( byte )(legend.Options) ) ) == 4 ) {
-				legend.tH7aDh6ux.Lock(  );
+				legend.FCanvas.Lock(  );
 				try {
 					if( ( LegendLayer != null ) && !LegendLayer.Collapsed ) {
 						// Image 3 is drawn when expanded and 2 when collapsed. For the active icon
 						// below, image 0 means active and 1 inactive.
-						legend.tH7aDh6ux.Draw( left, top, legend.HiBH03xg2, 3 );
+						legend.FCanvas.Draw( left, top, legend.FImages, 3 );
 					}
 					else {
-						legend.tH7aDh6ux.Draw( left, top, legend.HiBH03xg2, 2 );
+						legend.FCanvas.Draw( left, top, legend.FImages, 2 );
 					}
 				}
 				finally {
-					legend.tH7aDh6ux.Unlock(  );
+					legend.FCanvas.Unlock(  );
 				}
-				left = left + legend.HiBH03xg2.ImageSize.Width;
+				left = left + legend.FImages.ImageSize.Width;
 				iconCount = iconCount + 1;
 			}
 			left = left + 1;
-			top = firstTop + ( ( HeaderHeight - legend.HiBH03xg2.ImageSize.Height ) / 2 );
+			top = firstTop + ( ( HeaderHeight - legend.FImages.ImageSize.Height ) / 2 );
 			if( ( 2 & ( ( byte )(legend.Options) ) ) == 2 ) {
-				legend.tH7aDh6ux.Lock(  );
+				legend.FCanvas.Lock(  );
 				try {
 					if( ( LegendLayer != null ) && LegendLayer.Active ) {
-						legend.tH7aDh6ux.Draw( left, top, legend.HiBH03xg2, 0 );
+						legend.FCanvas.Draw( left, top, legend.FImages, 0 );
 					}
 					else {
-						legend.tH7aDh6ux.Draw( left, top, legend.HiBH03xg2, 1 );
+						legend.FCanvas.Draw( left, top, legend.FImages, 1 );
 					}
 				}
 				finally {
-					legend.tH7aDh6ux.Unlock(  );
+					legend.FCanvas.Unlock(  );
 				}
-				left = left + legend.HiBH03xg2.ImageSize.Width;
+				left = left + legend.FImages.ImageSize.Width;
 				iconCount = iconCount + 1;
 			}
-			left = left + legend.dll(  );
+			left = left + legend.CaptionGap(  );
 		}
-		legend.tH7aDh6ux.Font.Assign( Legend.FontTitle );
-		legend.tH7aDh6ux.Font.Color = Legend.FontTitleColor;
-		legend.tH7aDh6ux.Font.GdiCharset = Layer.GdiCharset;
+		legend.FCanvas.Font.Assign( Legend.FontTitle );
+		legend.FCanvas.Font.Color = Legend.FontTitleColor;
+		legend.FCanvas.Font.GdiCharset = Layer.GdiCharset;
 		// The caption is centred vertically in the header using its current font height.
-		top = itemRect.Top + 1 + ( ( HeaderHeight - legend.tH7aDh6ux.TextHeight( CaptionText ) ) / 2 );
+		top = itemRect.Top + 1 + ( ( HeaderHeight - legend.FCanvas.TextHeight( CaptionText ) ) / 2 );
 		// A clear brush keeps TextOut from boxing the caption. The solid brush is restored right
 		// after for the later fills.
-		legend.tH7aDh6ux.Brush.Style = LorlaRel.NDK.TGIS_BrushStyle.gisBsClear;
-		legend.tH7aDh6ux.TextOut( left, top, CaptionText );
-		legend.tH7aDh6ux.Brush.Style = LorlaRel.NDK.TGIS_BrushStyle.gisBsSolid;
+		legend.FCanvas.Brush.Style = LorlaRel.NDK.TGIS_BrushStyle.gisBsClear;
+		legend.FCanvas.TextOut( left, top, CaptionText );
+		legend.FCanvas.Brush.Style = LorlaRel.NDK.TGIS_BrushStyle.gisBsSolid;
 		if( !legend.xuwOKbfuV ) {
 			if( iconCount > 0 ) {
 				// Rows are indented so they start under the last drawn icon rather than under the
 				// caption.
-				left = left - ( legend.HiBH03xg2.ImageSize.Width + 1 );
+				left = left - ( legend.FImages.ImageSize.Width + 1 );
 			}
 		}
 		else {
-			left = itemRect.Left + legend.tH7aDh6ux.TextWidth( TextHelpers.DecodeBase64Unicode( "YQBXAA==" ));
+			left = itemRect.Left + legend.FCanvas.TextWidth( TextHelpers.DecodeBase64Unicode( "YQBXAA==" ));
 		}
 		// A collapsed item stops after its header. The finally block still runs.
 		if( ( LegendLayer != null ) && LegendLayer.Collapsed ) {
@@ -451,35 +451,35 @@ public void Paint( [System.Runtime.InteropServices.InAttribute()]System.Drawing.
 		// colour, the parts of the item that overlap the right-hand strips at the top and bottom
 		// of the legend.
 		owner = Legend;
-		if( owner.J5AVVhStL != null ) {
+		if( owner.FMoveButtons != null ) {
 			// With Options bit 1 and a selected layer, the strip is two image widths wide.
 			// Otherwise it is one.
 			if( ( owner.GIS_Layer != null ) && ( 1 & ( ( byte )(owner.Options) ) ) == 1 ) {
-				buttonsLeft = owner.Width - owner.HiBH03xg2.ImageSize.Width - owner.HiBH03xg2.ImageSize.Width;
+				buttonsLeft = owner.Width - owner.FImages.ImageSize.Width - owner.FImages.ImageSize.Width;
 			}
 			else {
-				buttonsLeft = owner.Width - owner.HiBH03xg2.ImageSize.Width;
+				buttonsLeft = owner.Width - owner.FImages.ImageSize.Width;
 			}
-			buttonsTop = owner.Height - owner.HiBH03xg2.ImageSize.Height;
+			buttonsTop = owner.Height - owner.FImages.ImageSize.Height;
 			if( object.Equals( owner.GIS_Layer, Layer ) ) {
-				owner.tH7aDh6ux.Brush.Color = (Elrevia.Vcl.TColor) System.Drawing.ColorTranslator.ToWin32( owner.ColorSelected );
+				owner.FCanvas.Brush.Color = (Elrevia.Vcl.TColor) System.Drawing.ColorTranslator.ToWin32( owner.ColorSelected );
 			}
 			else {
-				owner.tH7aDh6ux.Brush.Color = (Elrevia.Vcl.TColor) System.Drawing.ColorTranslator.ToWin32( owner.BackColor );
+				owner.FCanvas.Brush.Color = (Elrevia.Vcl.TColor) System.Drawing.ColorTranslator.ToWin32( owner.BackColor );
 			}
 			// The top strip is filled only where it overlaps the item, clamped to the strip's
 			// extent.
 			if( ( ( buttonsLeft <= itemRect.Right ) && ( owner.Width >= itemRect.Left ) ) && ( 0 <= itemRect.Bottom ) ) {
-				if( owner.HiBH03xg2.ImageSize.Height >= itemRect.Top ) {
-					owner.tH7aDh6ux.FillRect( LorlaRel.NDK.Units.GisDefs.ConvertRect( Math.Max( buttonsLeft, itemRect.Left ), 
+				if( owner.FImages.ImageSize.Height >= itemRect.Top ) {
+					owner.FCanvas.FillRect( LorlaRel.NDK.Units.GisDefs.ConvertRect( Math.Max( buttonsLeft, itemRect.Left ), 
 						Math.Max( 0, itemRect.Top ), Math.Min( owner.Width, itemRect.Right ), 
-						Math.Min( owner.HiBH03xg2.ImageSize.Height, itemRect.Bottom ) ) );
+						Math.Min( owner.FImages.ImageSize.Height, itemRect.Bottom ) ) );
 				}
 			}
 			// The same overlap clamp is applied to the bottom strip, whose top is the legend
 			// height minus one image height.
 			if( ( ( ( buttonsLeft <= itemRect.Right ) && ( owner.Width >= itemRect.Left ) ) && ( buttonsTop <= itemRect.Bottom ) ) && ( owner.Height >= itemRect.Top ) ) {
-				owner.tH7aDh6ux.FillRect( LorlaRel.NDK.Units.GisDefs.ConvertRect( Math.Max( buttonsLeft, itemRect.Left ), 
+				owner.FCanvas.FillRect( LorlaRel.NDK.Units.GisDefs.ConvertRect( Math.Max( buttonsLeft, itemRect.Left ), 
 					Math.Max( buttonsTop, itemRect.Top ), Math.Min( owner.Width, itemRect.Right ), 
 					Math.Min( owner.Height, itemRect.Bottom ) ) );
 			}

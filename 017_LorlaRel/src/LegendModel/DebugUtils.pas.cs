@@ -111,18 +111,18 @@ MeasureLegend();
                 
                 var LLegend = Host.Legend;
                 
-                LLegend.tH7aDh6ux.Font.Assign(LLegend.FontSubtitle);
-                LLegend.tH7aDh6ux.Font.Color = LLegend.FontSubtitleColor;
+                LLegend.FCanvas.Font.Assign(LLegend.FontSubtitle);
+                LLegend.FCanvas.Font.Color = LLegend.FontSubtitleColor;
 
                     if ((Host.LegendLayer != null))
-                    LLegend.tH7aDh6ux.Font.GdiCharset = Host.LegendLayer.GdiCharset;
+                    LLegend.FCanvas.Font.GdiCharset = Host.LegendLayer.GdiCharset;
 
                 var release_suppressor_1 = false;
                 // Without a canvas TextHeight cannot measure, so one is borrowed from
                 // CreateGraphics and detached again in the finally block.
-                if ((!LLegend.tH7aDh6ux.AssignedCanvas))
+                if ((!LLegend.FCanvas.AssignedCanvas))
                 {
-                    LLegend.tH7aDh6ux.Canvas = LLegend.CreateGraphics();
+                    LLegend.FCanvas.Canvas = LLegend.CreateGraphics();
                     release_suppressor_1 = true;
                 }
                 try 
@@ -130,14 +130,14 @@ MeasureLegend();
                 // The height is the taller of symbol and caption, plus one. Example: symbol 16,
                 // text 13 gives 17.
                 LegendHeight = System.Math.Max((int)(LegendHeight), (int)(
-                    LLegend.tH7aDh6ux.TextHeight(LegendText)
+                    LLegend.FCanvas.TextHeight(LegendText)
                     )) + 1;
                     
                 }
                 finally 
                 {
                     if ((release_suppressor_1 == Shield))
-                        LLegend.tH7aDh6ux.Canvas = null;
+                        LLegend.FCanvas.Canvas = null;
                 }
                 } while(false);
            
@@ -152,11 +152,11 @@ MeasureLegend();
            
            var LLegend = Host.Legend;
            
-           LLegend.tH7aDh6ux.Font.Assign(LLegend.FontSubtitle);
-           LLegend.tH7aDh6ux.Font.Color = LLegend.FontSubtitleColor;
+           LLegend.FCanvas.Font.Assign(LLegend.FontSubtitle);
+           LLegend.FCanvas.Font.Color = LLegend.FontSubtitleColor;
 
             if ((Host.LegendLayer != null))
-                LLegend.tH7aDh6ux.Font.GdiCharset = Host.LegendLayer.GdiCharset;
+                LLegend.FCanvas.Font.GdiCharset = Host.LegendLayer.GdiCharset;
 
             x = left;
             if ((Metafile != null) && Elrevia.Vcl.THandleHelper.op_Inequality(Metafile.Handle, 0L))
@@ -165,23 +165,23 @@ MeasureLegend();
                 // gives top + 0.
                 y = (int)(top + ((LegendHeight - Metafile.Height) / 2));
 
-                    GdiInterop.GdiNative.TwhPYXgtcO(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.tH7aDh6ux.Handle), System.IntPtr.Zero);
-                    GdiInterop.GdiNative.aow(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.tH7aDh6ux.Handle), clipRect.Left, clipRect.Top, clipRect.Right, clipRect.Bottom);
-                    GdiInterop.GdiNative.aow(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.tH7aDh6ux.Handle), x, y, x + Metafile.Width, y + Metafile.Height);
+                    GdiInterop.GdiNative.TwhPYXgtcO(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.FCanvas.Handle), System.IntPtr.Zero);
+                    GdiInterop.GdiNative.aow(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.FCanvas.Handle), clipRect.Left, clipRect.Top, clipRect.Right, clipRect.Bottom);
+                    GdiInterop.GdiNative.aow(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.FCanvas.Handle), x, y, x + Metafile.Width, y + Metafile.Height);
 
                 Elrevia.Vcl.TRect r;
                 // If the call reports NullRegion, the method returns without drawing either the
                 // symbol or the caption.
-                if (GdiInterop.GdiNative.yufnhHIuZg(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.tH7aDh6ux.Handle), out r) == NullRegion)
+                if (GdiInterop.GdiNative.yufnhHIuZg(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.FCanvas.Handle), out r) == NullRegion)
                     return;
 
                     // Every Lock is matched by the Unlock in the finally block, even when drawing
                     // throws.
-                    LLegend.tH7aDh6ux.Lock();
+                    LLegend.FCanvas.Lock();
                     try 
                     {
                         if (LLegend.xuwOKbfuV)
-                            LLegend.tH7aDh6ux.Draw(x, y, (Elrevia.Vcl.TGraphic)Metafile);
+                            LLegend.FCanvas.Draw(x, y, (Elrevia.Vcl.TGraphic)Metafile);
                         else
                         {
                                 try {
@@ -198,7 +198,7 @@ MeasureLegend();
                                     LBitmap.TransparentColor = (Elrevia.Vcl.TColor)Elrevia.Vcl.Units.Graphics.ColorToRGB((Elrevia.Vcl.TColor)(System.Drawing.ColorTranslator.ToWin32(Host.Legend.BackColor)));
                                     LBitmap.Transparent = true;
 
-                                    LLegend.tH7aDh6ux.Draw(x, y, (Elrevia.Vcl.TGraphic)LBitmap);
+                                    LLegend.FCanvas.Draw(x, y, (Elrevia.Vcl.TGraphic)LBitmap);
 
                                 }
                                 finally {
@@ -211,32 +211,32 @@ MeasureLegend();
                     }
                     finally 
                     {
-                        LLegend.tH7aDh6ux.Unlock();
+                        LLegend.FCanvas.Unlock();
                     }
                 
-                // The caption starts after the symbol plus the gap from dll(). With no symbol it
+                // The caption starts after the symbol plus the gap from CaptionGap(). With no symbol it
                 // starts at left.
-                x = x + Metafile.Width + LLegend.dll();
+                x = x + Metafile.Width + LLegend.CaptionGap();
             }
             
             // This must stay before the font change below. The caption is centred with the height
             // under FontSubtitle, the same font MeasureLegend used.
-            y = top + ((LegendHeight - LLegend.tH7aDh6ux.TextHeight(LegendText)) / 2);
+            y = top + ((LegendHeight - LLegend.FCanvas.TextHeight(LegendText)) / 2);
             
-            LLegend.tH7aDh6ux.Font.Assign(LLegend.FontSubtitle);
-            LLegend.tH7aDh6ux.Font.Color = LLegend.FontSubtitleColor;
+            LLegend.FCanvas.Font.Assign(LLegend.FontSubtitle);
+            LLegend.FCanvas.Font.Color = LLegend.FontSubtitleColor;
 
             if ((Host.LegendLayer != null))
-                LLegend.tH7aDh6ux.Font.GdiCharset = Host.LegendLayer.GdiCharset;
+                LLegend.FCanvas.Font.GdiCharset = Host.LegendLayer.GdiCharset;
 
 
-                    GdiInterop.GdiNative.TwhPYXgtcO(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.tH7aDh6ux.Handle), System.IntPtr.Zero);
-                    GdiInterop.GdiNative.aow(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.tH7aDh6ux.Handle), clipRect.Left, clipRect.Top, clipRect.Right, clipRect.Bottom);
+                    GdiInterop.GdiNative.TwhPYXgtcO(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.FCanvas.Handle), System.IntPtr.Zero);
+                    GdiInterop.GdiNative.aow(Elrevia.Vcl.THandleHelper.op_Implicit((int)(System.IntPtr)LLegend.FCanvas.Handle), clipRect.Left, clipRect.Top, clipRect.Right, clipRect.Bottom);
             // A clear brush keeps the text background from painting over the row. It is set back
             // to solid afterwards.
-            LLegend.tH7aDh6ux.Brush.Style = LorlaRel.NDK.TGIS_BrushStyle.gisBsClear;
-            LLegend.tH7aDh6ux.TextOut(x, y, LegendText);
-            LLegend.tH7aDh6ux.Brush.Style = LorlaRel.NDK.TGIS_BrushStyle.gisBsSolid;
+            LLegend.FCanvas.Brush.Style = LorlaRel.NDK.TGIS_BrushStyle.gisBsClear;
+            LLegend.FCanvas.TextOut(x, y, LegendText);
+            LLegend.FCanvas.Brush.Style = LorlaRel.NDK.TGIS_BrushStyle.gisBsSolid;
 
        }
          
@@ -316,7 +316,7 @@ MeasureLegend();
 
 
       /// <summary>
-      /// Rebuilds the shared sample geometry only when the sample size has changed or K6TBrfG44 is
+      /// Rebuilds the shared sample geometry only when the sample size has changed or FRebuildSample is
       /// set.
       /// </summary>
       private static void PrepareSampleShapes([In] LegendModel.LegendRenderer renderer)
@@ -326,22 +326,22 @@ MeasureLegend();
            int LHeight;
 
            var LLegend = renderer.Host.Legend;
-           LWidth = LLegend.doLF0hFUa();
-           LHeight = LLegend.k04qCvlMj();
+           LWidth = LLegend.SampleWidth();
+           LHeight = LLegend.SampleHeight();
 
            var LMetafile =
-               LLegend.bW9Mye7Y9.Metafile;
+               LLegend.SampleViewer.Metafile;
            
            // Shape 1 must already exist in Items[1] to Items[3]. Coordinates span plus and minus
            // the size, so each extent is twice the pixel size.
-           if (((LMetafile.Width != LWidth) || (LMetafile.Height != LHeight)) || (LLegend.K6TBrfG44))
+           if (((LMetafile.Width != LWidth) || (LMetafile.Height != LHeight)) || (LLegend.FRebuildSample))
                {
                    LMetafile.Width = LWidth;
                    LMetafile.Height = LHeight;
 
-                   LLegend.bW9Mye7Y9.Canvas.Font.PixelsPerInch = LLegend.tH7aDh6ux.Font.PixelsPerInch;
+                   LLegend.SampleViewer.Canvas.Font.PixelsPerInch = LLegend.FCanvas.Font.PixelsPerInch;
 
-                   var LGISLayerVector = LLegend.bW9Mye7Y9.Items[1] as LorlaRel.NDK.TGIS_LayerVector;
+                   var LGISLayerVector = LLegend.SampleViewer.Items[1] as LorlaRel.NDK.TGIS_LayerVector;
                    LShape = LGISLayerVector.GetShape(1);
                    LShape.Reset();
                    LShape.Lock(LorlaRel.NDK.TGIS_Lock.gisLockExtent);
@@ -351,7 +351,7 @@ MeasureLegend();
                    LShape.AddPoint(LorlaRel.NDK.Units.GisDefs.GisPoint((double)(LWidth), (double)(LHeight)));
                    LShape.Unlock();
 
-                   LGISLayerVector = LLegend.bW9Mye7Y9.Items[2] as LorlaRel.NDK.TGIS_LayerVector;
+                   LGISLayerVector = LLegend.SampleViewer.Items[2] as LorlaRel.NDK.TGIS_LayerVector;
                    LShape = LGISLayerVector.GetShape(1);
                    LShape.Reset();
                    LShape.Lock(LorlaRel.NDK.TGIS_Lock.gisLockExtent);
@@ -363,7 +363,7 @@ MeasureLegend();
                    LShape.AddPoint(LorlaRel.NDK.Units.GisDefs.GisPoint((double)(-LWidth), (double)(-LHeight)));
                    LShape.Unlock();
 
-                   LGISLayerVector = LLegend.bW9Mye7Y9.Items[3] as LorlaRel.NDK.TGIS_LayerVector;
+                   LGISLayerVector = LLegend.SampleViewer.Items[3] as LorlaRel.NDK.TGIS_LayerVector;
                    LShape = LGISLayerVector.GetShape(1);
                    LShape.Reset();
                    LShape.Lock(LorlaRel.NDK.TGIS_Lock.gisLockExtent);
@@ -378,9 +378,9 @@ MeasureLegend();
 
                    // The view is fitted to the shapes and then centred on the origin, where all
                    // shapes are centred.
-                   LLegend.bW9Mye7Y9.FullExtent();
-                   LLegend.bW9Mye7Y9.CenterPtg = LorlaRel.NDK.Units.GisDefs.GisPoint(0, 0);
-                   LLegend.bW9Mye7Y9.Zoom = LLegend.bW9Mye7Y9.Zoom * 20000;
+                   LLegend.SampleViewer.FullExtent();
+                   LLegend.SampleViewer.CenterPtg = LorlaRel.NDK.Units.GisDefs.GisPoint(0, 0);
+                   LLegend.SampleViewer.Zoom = LLegend.SampleViewer.Zoom * 20000;
                }
        }
 
@@ -482,7 +482,7 @@ MeasureLegend();
                     record.Layer.Params.Render.Chart = p;
 
                 if (record.Layer.Params.Chart.Size == (int)(-268435455))
-                    record.Layer.Params.Chart.Size = -(renderer.Host.Legend.k04qCvlMj()-2);
+                    record.Layer.Params.Chart.Size = -(renderer.Host.Legend.SampleHeight()-2);
 
 
             }
@@ -560,13 +560,13 @@ MeasureLegend();
       /// </summary>
       private static void RenderSample([In] LegendModel.LegendRenderer renderer, [In] ref LayerRecords2.LayerRecord record)
        {
-           record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
+           record.Layer = renderer.Host.Legend.SampleViewer.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
            record.Layer.Active = false;
-           record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[1] as LorlaRel.NDK.TGIS_LayerVector;
+           record.Layer = renderer.Host.Legend.SampleViewer.Items[1] as LorlaRel.NDK.TGIS_LayerVector;
            record.Layer.Active = false;
-           record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[2] as LorlaRel.NDK.TGIS_LayerVector;
+           record.Layer = renderer.Host.Legend.SampleViewer.Items[2] as LorlaRel.NDK.TGIS_LayerVector;
            record.Layer.Active = false;
-           record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[3] as LorlaRel.NDK.TGIS_LayerVector;
+           record.Layer = renderer.Host.Legend.SampleViewer.Items[3] as LorlaRel.NDK.TGIS_LayerVector;
            record.Layer.Active = false;
 
            switch (renderer.LegendType)
@@ -574,25 +574,25 @@ MeasureLegend();
                case 0:
                    // Type 0 uses the rectangle in Items[3]. Types 1, 4, 5 and any unknown type use
                    // Items[0].
-                   record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[3] as LorlaRel.NDK.TGIS_LayerVector;
+                   record.Layer = renderer.Host.Legend.SampleViewer.Items[3] as LorlaRel.NDK.TGIS_LayerVector;
                    break;
                case 1:
-                   record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
+                   record.Layer = renderer.Host.Legend.SampleViewer.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
                    break;
                case 2:
-                   record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[1] as LorlaRel.NDK.TGIS_LayerVector;
+                   record.Layer = renderer.Host.Legend.SampleViewer.Items[1] as LorlaRel.NDK.TGIS_LayerVector;
                    break;
                case 3:
-                   record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[2] as LorlaRel.NDK.TGIS_LayerVector;
+                   record.Layer = renderer.Host.Legend.SampleViewer.Items[2] as LorlaRel.NDK.TGIS_LayerVector;
                    break;
                case 4:
-                   record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
+                   record.Layer = renderer.Host.Legend.SampleViewer.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
                    break;
                case 5:
-                   record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
+                   record.Layer = renderer.Host.Legend.SampleViewer.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
                    break;
                default:
-                   record.Layer = renderer.Host.Legend.bW9Mye7Y9.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
+                   record.Layer = renderer.Host.Legend.SampleViewer.Items[0] as LorlaRel.NDK.TGIS_LayerVector;
                    break;
                }
            
@@ -606,15 +606,15 @@ MeasureLegend();
                 ApplyGridParams(renderer, ref record);
 
 
-            renderer.Host.Legend.bW9Mye7Y9.Canvas.Font.PixelsPerInch = renderer.Host.Legend.tH7aDh6ux.Font.PixelsPerInch;
+            renderer.Host.Legend.SampleViewer.Canvas.Font.PixelsPerInch = renderer.Host.Legend.FCanvas.Font.PixelsPerInch;
 
 
-            renderer.Host.Legend.bW9Mye7Y9.BackColor = renderer.Host.Legend.BackColor;
-            renderer.Host.Legend.bW9Mye7Y9.Draw();
+            renderer.Host.Legend.SampleViewer.BackColor = renderer.Host.Legend.BackColor;
+            renderer.Host.Legend.SampleViewer.Draw();
 
             // Requires renderer.Metafile to be non-null. MeasureLegend creates it before calling
             // here.
-            renderer.Metafile.Assign(renderer.Host.Legend.bW9Mye7Y9.Metafile);
+            renderer.Metafile.Assign(renderer.Host.Legend.SampleViewer.Metafile);
             renderer.Metafile.Transparent = true;
             
        }

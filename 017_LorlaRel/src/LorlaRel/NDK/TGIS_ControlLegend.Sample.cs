@@ -10,9 +10,9 @@ namespace LorlaRel.NDK
     private TGIS_Viewer sampleViewer;
 
     // Set to make the renderer rebuild the sample shapes even when the size did not change.
-    internal bool K6TBrfG44;
+    internal bool FRebuildSample;
 
-    internal TGIS_Viewer bW9Mye7Y9
+    internal TGIS_Viewer SampleViewer
     {
       get
       {
@@ -36,8 +36,8 @@ namespace LorlaRel.NDK
     }
 
     // Sample size in pixels: the size of the legend's icons.
-    internal int doLF0hFUa() { return HiBH03xg2.ImageSize.Width; }
+    internal int SampleWidth() { return FImages.ImageSize.Width; }
 
-    internal int k04qCvlMj() { return HiBH03xg2.ImageSize.Height; }
+    internal int SampleHeight() { return FImages.ImageSize.Height; }
   }
 }

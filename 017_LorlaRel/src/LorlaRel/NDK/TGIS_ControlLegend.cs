@@ -21,12 +21,12 @@ namespace LorlaRel.NDK
     // Height of an item whose own height is not known yet.
     private const int DefaultItemHeight = 18;
 
-    internal TGIS_Viewer IO9vkS87U;
-    internal TGIS_GDI tH7aDh6ux = new TGIS_GDI();
-    internal ImageList HiBH03xg2 = new ImageList();
+    internal TGIS_Viewer FViewer;
+    internal TGIS_GDI FCanvas = new TGIS_GDI();
+    internal ImageList FImages = new ImageList();
     internal bool xuwOKbfuV;
     // Move buttons of the selected layer; none are shown here.
-    internal object J5AVVhStL;
+    internal object FMoveButtons;
 
     private TGIS_LayerAbstract selected;
     private readonly List<LegendLayerItem> legendItems = new List<LegendLayerItem>();
@@ -43,9 +43,9 @@ namespace LorlaRel.NDK
 
     public TGIS_ControlLegend()
     {
-      HiBH03xg2.ImageSize = new Size(16, 16);
+      FImages.ImageSize = new Size(16, 16);
       for (int i = 0; i < 4; i++)
-        HiBH03xg2.Images.Add(new Bitmap(16, 16));
+        FImages.Images.Add(new Bitmap(16, 16));
       Options = (TGIS_ControlLegendOptions)31;
       Spacing = 3;
       ColorSelected = SystemColors.Highlight;
@@ -59,20 +59,20 @@ namespace LorlaRel.NDK
     /// <summary>The viewer whose layers are listed.</summary>
     public TGIS_Viewer GIS_Viewer
     {
-      get { return IO9vkS87U; }
+      get { return FViewer; }
       set
       {
-        if (IO9vkS87U != null)
+        if (FViewer != null)
         {
-          IO9vkS87U.LayerAdd -= viewerLayersChanged;
-          IO9vkS87U.LayerDelete -= viewerLayersChanged;
+          FViewer.LayerAdd -= viewerLayersChanged;
+          FViewer.LayerDelete -= viewerLayersChanged;
         }
-        IO9vkS87U = value;
+        FViewer = value;
         selected = null;
-        if (IO9vkS87U != null)
+        if (FViewer != null)
         {
-          IO9vkS87U.LayerAdd += viewerLayersChanged;
-          IO9vkS87U.LayerDelete += viewerLayersChanged;
+          FViewer.LayerAdd += viewerLayersChanged;
+          FViewer.LayerDelete += viewerLayersChanged;
         }
         Update();
       }
@@ -84,7 +84,7 @@ namespace LorlaRel.NDK
     {
       get
       {
-        if (selected != null && (IO9vkS87U == null || IO9vkS87U.Items.IndexOf(selected) < 0))
+        if (selected != null && (FViewer == null || FViewer.Items.IndexOf(selected) < 0))
           selected = null;
         return selected;
       }
@@ -123,7 +123,7 @@ namespace LorlaRel.NDK
     }
 
     // Indent of the caption after the icons.
-    internal int dll() { return Spacing; }
+    internal int CaptionGap() { return Spacing; }
 
     private bool allows(TGIS_ControlLegendOptions _option) { return (Options & _option) == _option; }
 
@@ -147,11 +147,11 @@ namespace LorlaRel.NDK
     private List<TGIS_LayerAbstract> displayLayers()
     {
       List<TGIS_LayerAbstract> list = new List<TGIS_LayerAbstract>();
-      if (IO9vkS87U == null)
+      if (FViewer == null)
         return list;
-      for (int i = 0; i < IO9vkS87U.Items.Count; i++)
+      for (int i = 0; i < FViewer.Items.Count; i++)
       {
-        TGIS_LayerAbstract la = IO9vkS87U.Items[i] as TGIS_LayerAbstract;
+        TGIS_LayerAbstract la = FViewer.Items[i] as TGIS_LayerAbstract;
         if (la != null && !la.HideFromLegend)
           list.Add(la);
       }
@@ -191,7 +191,7 @@ namespace LorlaRel.NDK
     protected override void OnPaint(PaintEventArgs _e)
     {
       base.OnPaint(_e);
-      tH7aDh6ux.Canvas = _e.Graphics;
+      FCanvas.Canvas = _e.Graphics;
       try
       {
         int top = 0;
@@ -203,7 +203,7 @@ namespace LorlaRel.NDK
       }
       finally
       {
-        tH7aDh6ux.Canvas = null;
+        FCanvas.Canvas = null;
       }
     }
 
@@ -225,8 +225,8 @@ namespace LorlaRel.NDK
         {
           item.Layer.Active = !item.Layer.Active;
           Invalidate();
-          if (IO9vkS87U != null)
-            IO9vkS87U.Invalidate();
+          if (FViewer != null)
+            FViewer.Invalidate();
         }
         else
         {
@@ -243,17 +243,17 @@ namespace LorlaRel.NDK
     {
       int top;
       LegendLayerItem target = itemAt(_e.Location, out top);
-      if (dragItem != null && target != null && target != dragItem && IO9vkS87U != null)
+      if (dragItem != null && target != null && target != dragItem && FViewer != null)
       {
-        int from = IO9vkS87U.Items.IndexOf(dragItem.Layer);
-        int to = IO9vkS87U.Items.IndexOf(target.Layer);
+        int from = FViewer.Items.IndexOf(dragItem.Layer);
+        int to = FViewer.Items.IndexOf(target.Layer);
         if (from >= 0 && to >= 0)
         {
-          IO9vkS87U.Items.Move(from, to);
-          IO9vkS87U.IsModified = true;
+          FViewer.Items.Move(from, to);
+          FViewer.IsModified = true;
           legendItems.Clear();
           Invalidate();
-          IO9vkS87U.Invalidate();
+          FViewer.Invalidate();
           if (FOnOrderChange != null)
             FOnOrderChange(this, EventArgs.Empty);
         }

@@ -46,15 +46,11 @@ namespace LorlaRel.NDK
     internal double zoomValue = 1;
     internal TGIS_Point centerPtg;
 
-    // TGIS_Viewer.cs names the same state otherwise: ZHbbEMIV1W is the zoom window, PanOffset
-    // the viewport, ScreenScale the zoom, ClientOffset the viewport offset, uN5bAcrkDr the print
-    // shift and K1cbakYoLa the restricted extent.
-    internal ref TGIS_Extent ZHbbEMIV1W { get { return ref FZoomWindow; } }
-    internal ref TGIS_Extent K1cbakYoLa { get { return ref FRestrictedExtent; } }
+    // TGIS_Viewer.cs names the same state otherwise: PanOffset the viewport, ScreenScale the
+    // zoom and ClientOffset the viewport offset.
     internal ref TGIS_Point PanOffset { get { return ref viewport; } }
     internal ref double ScreenScale { get { return ref zoomValue; } }
     internal ref Point ClientOffset { get { return ref viewportOffset; } }
-    internal ref TPoint uN5bAcrkDr { get { return ref FPrnShiftPt; } }
 
     internal double rotationAngle;
     internal TGIS_Point rotationPoint;

@@ -23,7 +23,7 @@ namespace LorlaRel.NDK
                         this.ScaleAsFloat = _scale;
                     _scale = this.ScaleAsFloat;
                     LabelsReg.Reset();
-                    uN5bAcrkDr = Elrevia.Vcl.Units.Types.Point(_rect.Left, _rect.Top);
+                    FPrnShiftPt = Elrevia.Vcl.Units.Types.Point(_rect.Left, _rect.Top);
                     PaintToCanvas(ref paintRecord, this, _rect);
                 }
                 finally
@@ -516,19 +516,19 @@ namespace LorlaRel.NDK
             {
                 viewportPtg = ScreenToMap(LorlaRel.NDK.Units.GisDefs.ConvertPoint(0, 0));
             }
-            extPrev = ZHbbEMIV1W;
-            ZHbbEMIV1W = LorlaRel.NDK.Units.GisDefs.GisNoWorld();
+            extPrev = FZoomWindow;
+            FZoomWindow = LorlaRel.NDK.Units.GisDefs.GisNoWorld();
             int last = Items.Count - 1;
             for (int i = 0; i <= last; i++)
             {
                 (this.Items[i] as TGIS_LayerAbstract).RecalcProjectedExtent();
                 if (!LorlaRel.NDK.Units.GisDefs.GisIsNoWorld((Items[i] as TGIS_LayerAbstract).ProjectedExtent))
                 {
-                    ZHbbEMIV1W = LorlaRel.NDK.Units.GisDefs.GisMaxExtent(Extent, (Items[i] as TGIS_LayerAbstract).ProjectedExtent);
+                    FZoomWindow = LorlaRel.NDK.Units.GisDefs.GisMaxExtent(Extent, (Items[i] as TGIS_LayerAbstract).ProjectedExtent);
                 }
             }
-            ZHbbEMIV1W = LorlaRel.NDK.Units.GisDefs.GisCommonExtent(K1cbakYoLa, Extent);
-            if (!LorlaRel.NDK.Units.GisDefs.GisIsSameExtent(ZHbbEMIV1W, extPrev))
+            FZoomWindow = LorlaRel.NDK.Units.GisDefs.GisCommonExtent(FRestrictedExtent, Extent);
+            if (!LorlaRel.NDK.Units.GisDefs.GisIsSameExtent(FZoomWindow, extPrev))
             {
                 if (!LorlaRel.NDK.Units.GisDefs.GisIsNoWorld(extPrev))
                 {
@@ -734,8 +734,8 @@ namespace LorlaRel.NDK
                 result = LorlaRel.NDK.Units.GisDefs.ConvertPoint(0, 0);
                 Elrevia.Vcl.Units.SysUtils.Abort();
             }
-            result.X = (int)(System.Math.Round((_ptg.X - ZHbbEMIV1W.XMin - PanOffset.X) * ScreenScale) + ClientOffset.X + uN5bAcrkDr.X);
-            result.Y = (int)(System.Math.Round((ZHbbEMIV1W.YMax - _ptg.Y - PanOffset.Y) * ScreenScale) + ClientOffset.Y + uN5bAcrkDr.Y);
+            result.X = (int)(System.Math.Round((_ptg.X - FZoomWindow.XMin - PanOffset.X) * ScreenScale) + ClientOffset.X + FPrnShiftPt.X);
+            result.Y = (int)(System.Math.Round((FZoomWindow.YMax - _ptg.Y - PanOffset.Y) * ScreenScale) + ClientOffset.Y + FPrnShiftPt.Y);
             return result;
         }
         public TGIS_Point ScreenToMap([System.Runtime.InteropServices.In] System.Drawing.Point _pt)
@@ -746,8 +746,8 @@ namespace LorlaRel.NDK
                 result = LorlaRel.NDK.Units.GisDefs.GisPoint(0, 0);
                 Elrevia.Vcl.Units.SysUtils.Abort();
             }
-            result.X = ZHbbEMIV1W.XMin + ((_pt.X - ClientOffset.X - uN5bAcrkDr.X) / ScreenScale + PanOffset.X);
-            result.Y = ZHbbEMIV1W.YMax - ((_pt.Y - ClientOffset.Y - uN5bAcrkDr.Y) / ScreenScale + PanOffset.Y);
+            result.X = FZoomWindow.XMin + ((_pt.X - ClientOffset.X - FPrnShiftPt.X) / ScreenScale + PanOffset.X);
+            result.Y = FZoomWindow.YMax - ((_pt.Y - ClientOffset.Y - FPrnShiftPt.Y) / ScreenScale + PanOffset.Y);
             return result;
         }
         public TGIS_Point MapToScreenEx([System.Runtime.InteropServices.In] TGIS_Point _pt)
@@ -758,8 +758,8 @@ namespace LorlaRel.NDK
                 result = LorlaRel.NDK.Units.GisDefs.GisPoint(0, 0);
                 Elrevia.Vcl.Units.SysUtils.Abort();
             }
-            result.X = (_pt.X - ZHbbEMIV1W.XMin - PanOffset.X) * ScreenScale + ClientOffset.X + uN5bAcrkDr.X;
-            result.Y = (ZHbbEMIV1W.YMax - _pt.Y - PanOffset.Y) * ScreenScale + ClientOffset.Y + uN5bAcrkDr.Y;
+            result.X = (_pt.X - FZoomWindow.XMin - PanOffset.X) * ScreenScale + ClientOffset.X + FPrnShiftPt.X;
+            result.Y = (FZoomWindow.YMax - _pt.Y - PanOffset.Y) * ScreenScale + ClientOffset.Y + FPrnShiftPt.Y;
             return result;
         }
     }

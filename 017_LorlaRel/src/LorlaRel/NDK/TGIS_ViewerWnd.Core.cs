@@ -7,16 +7,14 @@ namespace LorlaRel.NDK
   // MK_* key state (1 left, 2 right, 4 Shift, 8 Ctrl, 16 middle button).
   public partial class TWMMouse
   {
-    internal int luAbcbYDJ { get { return (short)(Pos & 0xFFFF); } }
-    internal int aoVn89W4n { get { return (short)((Pos >> 16) & 0xFFFF); } }
-    internal int dGEPEiNGn { get { return Keys; } }
+    internal int XPos { get { return (short)(Pos & 0xFFFF); } }
+    internal int YPos { get { return (short)((Pos >> 16) & 0xFFFF); } }
   }
 
   public partial class TWMMouseMove
   {
-    internal int luAbcbYDJ { get { return (short)(Pos & 0xFFFF); } }
-    internal int aoVn89W4n { get { return (short)((Pos >> 16) & 0xFFFF); } }
-    internal int dGEPEiNGn { get { return Keys; } }
+    internal int XPos { get { return (short)(Pos & 0xFFFF); } }
+    internal int YPos { get { return (short)((Pos >> 16) & 0xFFFF); } }
   }
 
   public partial class TGIS_ViewerWnd

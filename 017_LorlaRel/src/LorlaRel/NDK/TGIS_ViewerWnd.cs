@@ -290,7 +290,7 @@ namespace LorlaRel.NDK
 			// re-entry guard of eventTimerZoomBy and starts at the (0) value.
 			ZoomTimer.Interval = 600 ;
 			ZoomTimer.Tick += new System.EventHandler( eventTimerZoomBy ) ;
-			ZoomTimer.Tag = LorlaRel.NDK.Units.GisViewerWnd.LwNbDCG3l(0) ;
+			ZoomTimer.Tag = LorlaRel.NDK.Units.GisViewerWnd.ZoomTimerState(0) ;
 			Released = false ;
 		}
 
@@ -937,7 +937,7 @@ namespace LorlaRel.NDK
 						if ( ( ( 1 << (int)CurrentMode ) & ( 1 << (int)TGIS_ViewerMode.gisDrag ) ) != 0 ) {
 							IsPanning = true ;
 							CaptureExtent();
-							SetDragStart(_msg.luAbcbYDJ, _msg.aoVn89W4n);
+							SetDragStart(_msg.XPos, _msg.YPos);
 							// Kept for button-up, which repaints only if the viewport then differs
 							// from this.
 							ViewportAtStart = Viewport ;
@@ -946,12 +946,12 @@ namespace LorlaRel.NDK
 						if ( ( ( ( 1 << (int)CurrentMode ) & ( 1 << (int)TGIS_ViewerMode.gisZoom    ) ) != 0 ) ||
 							 ( ( ( 1 << (int)CurrentMode ) & ( 1 << (int)TGIS_ViewerMode.gisZoomEx  ) ) != 0 ) ) {
 							IsZoomingRect = true ;
-							SetDragStart(_msg.luAbcbYDJ, _msg.aoVn89W4n);
+							SetDragStart(_msg.XPos, _msg.YPos);
 						}
 						if ( ( ( 1 << (int)CurrentMode ) & ( 1 << (int)TGIS_ViewerMode.gisEdit    ) ) != 0 ) {
 							IsEditing = true ;
-							SetDragStart(_msg.luAbcbYDJ, _msg.aoVn89W4n);
-							this.Editor.MouseBegin(GisDefs.ConvertPoint(_msg.luAbcbYDJ, _msg.aoVn89W4n), ((_msg.dGEPEiNGn & 8) == 0));
+							SetDragStart(_msg.XPos, _msg.YPos);
+							this.Editor.MouseBegin(GisDefs.ConvertPoint(_msg.XPos, _msg.YPos), ((_msg.Keys & 8) == 0));
 						}
 					} finally {
 						Canvas.Canvas = null;
@@ -1031,7 +1031,7 @@ namespace LorlaRel.NDK
 							// In select mode, button-up only recentres on the click point, and
 							// only when AutoCenter is on.
 							if (AutoCenter)
-							CenterViewport(ScreenToMap(GisDefs.ConvertPoint(_msg.luAbcbYDJ, _msg.aoVn89W4n)));
+							CenterViewport(ScreenToMap(GisDefs.ConvertPoint(_msg.XPos, _msg.YPos)));
 							Elrevia.Delphi.Units.System.baf = null;
 						return;
 					}
@@ -1160,7 +1160,7 @@ namespace LorlaRel.NDK
 						if ((this.DragEnd.X != Int32.MinValue) && (Canvas.Canvas != null))
 								Canvas.DrawZoomingLine(this.DragEnd.X, this.DragEnd.Y, DragStart.X, DragStart.Y);
 
-						this.Editor.MouseEnd(GisDefs.ConvertPoint(_msg.luAbcbYDJ, _msg.aoVn89W4n));
+						this.Editor.MouseEnd(GisDefs.ConvertPoint(_msg.XPos, _msg.YPos));
 						this.IsEditing = false;
 						Elrevia.Delphi.Units.System.baf = null;
 						return;
@@ -1213,12 +1213,12 @@ namespace LorlaRel.NDK
 		[MessageMethod(512)]
 		public virtual void msgMouseMove(ref TWMMouseMove _msg)
 		{
-			int x = _msg.luAbcbYDJ;
-			int y = _msg.aoVn89W4n;
+			int x = _msg.XPos;
+			int y = _msg.YPos;
 
 			// When the key state has none of the bits in mask 19, the pan, zoom and edit flags are
 			// cleared first, so none of the branches below act on this move.
-			if ((_msg.dGEPEiNGn & 19) == 0)
+			if ((_msg.Keys & 19) == 0)
 			{
 				IsPanning = false;
 				IsZoomingRect = false;
@@ -1340,7 +1340,7 @@ namespace LorlaRel.NDK
 					}
 					this.DragEnd.X = x;
 					this.DragEnd.Y = y;
-						this.Editor.MouseMove(GisDefs.ConvertPoint(_msg.luAbcbYDJ, _msg.aoVn89W4n));
+						this.Editor.MouseMove(GisDefs.ConvertPoint(_msg.XPos, _msg.YPos));
 					Elrevia.Delphi.Units.System.baf = null; return;
 				}
 			} finally {
@@ -1453,12 +1453,12 @@ namespace LorlaRel.NDK
 
 			// Tag is a re-entry guard. It holds the (1) value while a zoom is being applied and
 			// gets the (0) value back in the finally below, so a nested tick or call does nothing.
-			if (!object.Equals(ZoomTimer.Tag, LorlaRel.NDK.Units.GisViewerWnd.LwNbDCG3l(1)))
+			if (!object.Equals(ZoomTimer.Tag, LorlaRel.NDK.Units.GisViewerWnd.ZoomTimerState(1)))
 			{
 				this.HourglassPrepare();
 				try
 				{
-					this.ZoomTimer.Tag = LorlaRel.NDK.Units.GisViewerWnd.LwNbDCG3l(1);
+					this.ZoomTimer.Tag = LorlaRel.NDK.Units.GisViewerWnd.ZoomTimerState(1);
 					this.ZoomTimer.Enabled = false;
 					angle = this.RotationAngle;
 					// Rotation is 0 while the zoom and scroll are applied and is restored
@@ -1497,7 +1497,7 @@ namespace LorlaRel.NDK
 					finally
 					{
 						this.Unlock();
-						this.ZoomTimer.Tag = LorlaRel.NDK.Units.GisViewerWnd.LwNbDCG3l(0);
+						this.ZoomTimer.Tag = LorlaRel.NDK.Units.GisViewerWnd.ZoomTimerState(0);
 					}
 				}
 				finally

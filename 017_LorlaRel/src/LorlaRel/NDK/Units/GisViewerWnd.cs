@@ -14,7 +14,7 @@ namespace LorlaRel.NDK.Units
 		/// The boxed state value kept in the zoom timer's Tag: (0) idle, (1) a zoom being applied.
 		/// Equal states compare equal through object.Equals.
 		/// </summary>
-		public static object LwNbDCG3l(int _state)
+		public static object ZoomTimerState(int _state)
 		{
 			return _state;
 		}

@@ -30,7 +30,7 @@ namespace LorlaRel.NDK
       System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(global::LorlaRel.NDK.Units.GisLayerWMS).TypeHandle);
     }
 
-    protected internal override void fg65HpjDTU()
+    protected internal override void setUp()
     {
       FFoundLayers.Clear();
       LorlaRel.NDK.TGIS_XML xml;
@@ -65,7 +65,7 @@ namespace LorlaRel.NDK
         FVersion = cs.akt("MQAuADEALgAwAA==");
       try
       {
-        base.fg65HpjDTU();
+        base.setUp();
       }
       catch (System.Exception ex)
       {

@@ -49,9 +49,9 @@ namespace LorlaRel.NDK
         /// transfer, so shapes and fields survive only in the layer, and each transfer is used by
         /// one load.
         /// </summary>
-        protected internal override void fg65HpjDTU()
+        protected internal override void setUp()
         {
-            base.fg65HpjDTU();
+            base.setUp();
 
             if ( FFileSDTS == null )
                 throw new EGIS_Exception( Units.GisResource.GIS_RS_ERR_FILEBADFORMAT, Path, 0 );

@@ -2281,12 +2281,12 @@ namespace LorlaRel.NDK {
     }
 
     /// <inheritdoc/>
-    protected internal override void fg65HpjDTU(
+    protected internal override void setUp(
                                               ) {
       TGIS_Extent ext = new TGIS_Extent() ;
 
       FUseRTree = false ;
-      base.fg65HpjDTU(  ) ;
+      base.setUp(  ) ;
 
       FSubType = FSubType | TGIS_LayerSubType.gisLayerSubTypePersistent ;
 

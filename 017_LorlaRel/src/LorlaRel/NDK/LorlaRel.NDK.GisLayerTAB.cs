@@ -1023,9 +1023,9 @@ namespace LorlaRel.NDK {
             return result ;
         }
 
-       protected internal override void fg65HpjDTU(
+       protected internal override void setUp(
         ) {
-            base.fg65HpjDTU(
+            base.setUp(
                );
             TGIS_FileTAB tabFile = new TGIS_FileTAB( PathTAB, false );
             Elrevia.Vcl.TStrings connectionParams;

@@ -21,7 +21,7 @@ using System;
 			this.ShapeType = TGIS_ShapeType.gisShapeTypePoint;
         }
         
-		protected internal override void fg65HpjDTU()
+		protected internal override void setUp()
 		{
 			StringListGroup.StringListGroup2 lists = new StringListGroup.StringListGroup2();
 			StreamReader oStream;
@@ -36,7 +36,7 @@ using System;
 			string arr;
 			TGIS_Point p = default(TGIS_Point);
 			bool sl = false;
-			base.fg65HpjDTU();
+			base.setUp();
 			iRelative = 0;
 			iSize = 0;
 			iCount = 0;

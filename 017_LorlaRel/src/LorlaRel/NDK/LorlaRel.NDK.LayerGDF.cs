@@ -1181,9 +1181,9 @@ namespace LorlaRel.NDK
          }
          return;
       }
-      protected internal override void fg65HpjDTU()
+      protected internal override void setUp()
       {
-         base.fg65HpjDTU();
+         base.setUp();
          this.DataStream = new TGIS_BufferedFileStream(this.Path, false, null, null);
          if( this.Viewer != null )
          {

@@ -208,7 +208,7 @@ namespace LorlaRel.NDK
 
 		#region Protected
 
-		protected internal override void fg65HpjDTU() 
+		protected internal override void setUp() 
 		{
 			string fileName ;
 
@@ -219,7 +219,7 @@ namespace LorlaRel.NDK
 			object obj ;
 			#endregion -> decl
 
-			base.fg65HpjDTU(  ) ;
+			base.setUp(  ) ;
 			if ( !string.IsNullOrEmpty( Path ) )
 				 {
 				if ( FindField( TextHelpers.DecodeBase64Unicode("RABYAEYAXwBIAEEATgBEAEwARQA=") ) < 0 )

@@ -74,9 +74,9 @@ namespace LorlaRel.NDK
     public Elrevia.Vcl.TStringList ShortTags { get { return ygOWjiLvb; } }
 
     /// <summary>Reads the file in two passes: one that counts its elements, one that builds shapes.</summary>
-    protected internal override void fg65HpjDTU()
+    protected internal override void setUp()
     {
-      base.fg65HpjDTU();
+      base.setUp();
       readInTwoPasses(
         () => { bnP8rcwQj = true; KECbPx1BeG = 0; parse(); },
         () => { bnP8rcwQj = false; PSRbZT6vc1 = 0; parse(); });

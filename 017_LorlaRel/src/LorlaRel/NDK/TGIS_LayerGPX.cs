@@ -67,9 +67,9 @@ namespace LorlaRel.NDK
     }
 
     /// <summary>Reads the file in two passes: one that counts its elements, one that builds shapes.</summary>
-    protected internal override void fg65HpjDTU()
+    protected internal override void setUp()
     {
-      base.fg65HpjDTU();
+      base.setUp();
       readInTwoPasses(
         () => { Mv3gMRQ36 = true; tlm51BaXV = 0; parse(); },
         () => { Mv3gMRQ36 = false; x8uAMHaFE = 0; u7kpntcnx = ""; parse(); FFileInfo = u7kpntcnx; });

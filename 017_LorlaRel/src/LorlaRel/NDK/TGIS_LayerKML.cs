@@ -44,9 +44,9 @@ namespace LorlaRel.NDK
     }
 
     /// <summary>Reads the file in two passes: one that counts its elements, one that builds shapes.</summary>
-    protected internal override void fg65HpjDTU()
+    protected internal override void setUp()
     {
-      base.fg65HpjDTU();
+      base.setUp();
       readInTwoPasses(
         () => { Aborted = true; ProgressEnd = 0; parse(); },
         () => { Aborted = false; ElementCount = 0; parse(); });

@@ -157,7 +157,7 @@ namespace LorlaRel.NDK
         protected internal virtual void PrepareLayer() { }
         protected internal virtual void LoadSheets() { }
         public virtual void ReadConfig() { }
-        protected internal virtual void fg65HpjDTU() { }
+        protected internal virtual void setUp() { }
 
         /// <summary>Fills the DIB header from the raster size and bit depth.</summary>
         protected internal virtual void PrepareBitmapInfo()

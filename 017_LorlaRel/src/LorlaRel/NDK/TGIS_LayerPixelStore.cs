@@ -121,7 +121,7 @@ namespace LorlaRel.NDK {
             this.setUpInternal();
         }
 
-        protected internal override void fg65HpjDTU()
+        protected internal override void setUp()
         {
             string storePath;
             try
@@ -169,7 +169,7 @@ namespace LorlaRel.NDK {
                 }
                 this.realBitCount = 0x18;
                 this.intBitCount = 0x18;
-                base.fg65HpjDTU();
+                base.setUp();
                 this.Extent = this.FPixelStore.Extent;
             }
             catch (Exception exception)

@@ -239,9 +239,9 @@ namespace LorlaRel.NDK
     #region TGIS_LayerVector
 
       /// <inheritdoc/>
-      protected internal override void fg65HpjDTU()
+      protected internal override void setUp()
       {
-          base.fg65HpjDTU();
+          base.setUp();
 
           lastRecordUid = -1 ;
           fSHP = new TGIS_FileSHP( PathSHP, false, FOnRead, FOnWrite ) ;
@@ -670,7 +670,7 @@ namespace LorlaRel.NDK
                             Items.Clear() ;
                             Fields.Clear() ;
 
-                            fg65HpjDTU() ;
+                            setUp() ;
 
                             UseRTree = ql ;
 

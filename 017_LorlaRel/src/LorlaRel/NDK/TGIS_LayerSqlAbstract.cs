@@ -537,9 +537,9 @@ namespace LorlaRel.NDK
     #region TGIS_LayerVector
 
     /// <summary>Opens the layer: connects, reads its catalogue row (extent, shape type) and its fields.</summary>
-    protected internal override void fg65HpjDTU()
+    protected internal override void setUp()
     {
-      base.fg65HpjDTU();
+      base.setUp();
       macroConnect();
       if (isReadOnly)
         FSubType = (TGIS_LayerSubType)((int)FSubType & ~1);

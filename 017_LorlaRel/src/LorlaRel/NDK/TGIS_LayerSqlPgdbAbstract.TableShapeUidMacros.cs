@@ -558,10 +558,10 @@ namespace LorlaRel.NDK
 		///     Internal use only
 		///   </para>
 		/// </summary>
-		protected internal override void fg65HpjDTU(  )
+		protected internal override void setUp(  )
 		{
 			FUseRTree = false;
-			base.fg65HpjDTU();
+			base.setUp();
 			
 			FSubType = FSubType | LorlaRel.NDK.TGIS_LayerSubType.gisLayerSubTypePersistent | LorlaRel.NDK.TGIS_LayerSubType.gisLayerSubTypeExportable;
 			

@@ -33,7 +33,7 @@ namespace LorlaRel.NDK
 		}
 
 		/// <summary>Opens the layer's table file (Path).</summary>
-		protected internal override void fg65HpjDTU()
+		protected internal override void setUp()
 		{
 			try
 			{

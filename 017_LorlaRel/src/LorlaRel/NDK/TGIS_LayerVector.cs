@@ -58,11 +58,11 @@ namespace LorlaRel.NDK
     protected internal virtual string getPathRTree() { return GetPathNoExt(Path) + ".rtx"; }
 
     /// <summary>Reads the layer's file; the in-memory layer has none.</summary>
-    protected internal virtual void fg65HpjDTU() { }
+    protected internal virtual void setUp() { }
 
     public override void Open()
     {
-      fg65HpjDTU();
+      setUp();
       RecalcExtent();
       base.Open();
     }

@@ -741,7 +741,7 @@ namespace LorlaRel.NDK
                     sz = (UInt32)(5 + PartsSize + PointsSize);
                     _wkb = Variants.VarArrayCreate(new int[] { 0, (Int32)(sz - 1) }, 17);
                     byte[] array;
-                    Int32 wko = 0;
+                    Int32 offset = 0;
                     byte bv;
                     UInt32 iv;
                     TGIS_Point ptg;
@@ -749,13 +749,13 @@ namespace LorlaRel.NDK
                     array = _wkb as byte[];
                     // byte order: little endian
                     bv = 1;
-                    GisLayerVector.WriteBytes(ref array, ref wko, new byte[] { bv }, 1u);
+                    GisLayerVector.WriteBytes(ref array, ref offset, new byte[] { bv }, 1u);
                     // geometry type: point
                     iv = 1u;
-                    GisLayerVector.WriteBytes(ref array, ref wko, System.BitConverter.GetBytes(iv), 4u);
+                    GisLayerVector.WriteBytes(ref array, ref offset, System.BitConverter.GetBytes(iv), 4u);
                     ptg = GetPoint(0, 0);
-                    GisLayerVector.WriteBytes(ref array, ref wko, System.BitConverter.GetBytes(ptg.X), 8u);
-                    GisLayerVector.WriteBytes(ref array, ref wko, System.BitConverter.GetBytes(ptg.Y), 8u);
+                    GisLayerVector.WriteBytes(ref array, ref offset, System.BitConverter.GetBytes(ptg.X), 8u);
+                    GisLayerVector.WriteBytes(ref array, ref offset, System.BitConverter.GetBytes(ptg.Y), 8u);
                 }
                 finally
                 {
@@ -778,22 +778,22 @@ namespace LorlaRel.NDK
                     sz = 40;
                     _gdo = Variants.VarArrayCreate(new int[] { 0, (Int32)(sz - 1) }, 17);
                     byte[] array;
-                    Int32 wko = 0;
+                    Int32 offset = 0;
 
                     array = _gdo as byte[];
                     iv = 265486272u;
-                    writeUInt32(ref array, ref wko, iv);
+                    writeUInt32(ref array, ref offset, iv);
                     iv = 298814652u;
-                    writeUInt32(ref array, ref wko, iv);
+                    writeUInt32(ref array, ref offset, iv);
                     iv = 581291u;
-                    writeUInt32(ref array, ref wko, iv);
+                    writeUInt32(ref array, ref offset, iv);
                     iv = 1773601078u;
-                    writeUInt32(ref array, ref wko, iv);
+                    writeUInt32(ref array, ref offset, iv);
                     TGIS_Point ptg;
 
                     ptg = GetPoint(0, 0);
-                    writeDoubleXY(ref array, ref wko, ptg);
-                    writeDouble(ref array, ref wko, 0d);
+                    writeDoubleXY(ref array, ref offset, ptg);
+                    writeDouble(ref array, ref offset, 0d);
                 }
                 finally
                 {

@@ -108,9 +108,9 @@ namespace Gis.Topology
 			this.Origin.X = _shape.ProjectedExtent.XMin;
 			this.Origin.Y = _shape.ProjectedExtent.YMin;
 			this.IsClosed = true;
-			// SnapTolerance is 5% of UJ9bvowMeB. For example, 0.1 gives 0.005.
-			this.SnapTolerance = work.Topology.UJ9bvowMeB * 0.05;
-			this.Tolerance = work.Topology.UJ9bvowMeB;
+			// SnapTolerance is 5% of Tolerance3. For example, 0.1 gives 0.005.
+			this.SnapTolerance = work.Topology.Tolerance3 * 0.05;
+			this.Tolerance = work.Topology.Tolerance3;
 			this.InsideFlag = false;
 			this.OutsideFlag = false;
 			this.OnEdgeFlag = false;
@@ -200,9 +200,9 @@ namespace Gis.Topology
 					}
 					point = open && lastIndex + 1 == partSize - 1 ? first : _shape.GetPoint(i, lastIndex + 1);
 					area = area + work.End.EndPoint.X * point.Y - work.End.EndPoint.Y * point.X;
-					// Drops trailing nodes that lie within UJ9bvowMeB of the first point, so the
+					// Drops trailing nodes that lie within Tolerance3 of the first point, so the
 					// ring does not end on a near-copy of its start. It never goes below 3 nodes.
-					while (global::LorlaRel.NDK.Units.GisDefs.GisPoint2Point(first, (this.CurrentRing.Nodes[this.CurrentRing.Nodes.Count - 1] as global::Objects.DelphiObject).StartPoint) < work.Topology.UJ9bvowMeB && this.CurrentRing.Nodes.Count >= 3)
+					while (global::LorlaRel.NDK.Units.GisDefs.GisPoint2Point(first, (this.CurrentRing.Nodes[this.CurrentRing.Nodes.Count - 1] as global::Objects.DelphiObject).StartPoint) < work.Topology.Tolerance3 && this.CurrentRing.Nodes.Count >= 3)
 					{
 						this.CurrentRing.Nodes.Delete(this.CurrentRing.Nodes.Count - 1);
 						work.End = work.Start.Sibling;
@@ -315,7 +315,7 @@ namespace Gis.Topology
 			this.Origin.X = _shape.ProjectedExtent.XMin;
 			this.Origin.Y = _shape.ProjectedExtent.YMin;
 			this.IsClosed = false;
-			this.SnapTolerance = _topology.UJ9bvowMeB * 0.05;
+			this.SnapTolerance = _topology.Tolerance3 * 0.05;
 			this.InsideFlag = false;
 			this.OutsideFlag = false;
 			this.OnEdgeFlag = false;
@@ -343,7 +343,7 @@ namespace Gis.Topology
 					this.CurrentRing.BoundsExtent.XMax = first.X;
 					this.CurrentRing.BoundsExtent.YMin = first.Y;
 					this.CurrentRing.BoundsExtent.YMax = first.Y;
-					this.Tolerance = _topology.UJ9bvowMeB;
+					this.Tolerance = _topology.Tolerance3;
 					minDistance = _topology.Tolerance2;
 					// Every point is read, including the last one, because an open part has no
 					// repeated closing point.
@@ -1106,7 +1106,7 @@ namespace Gis.Topology
 						global::LorlaRel.NDK.TGIS_Topology combiner = new global::LorlaRel.NDK.TGIS_Topology();
 						combiner.Tolerance = _self.Topology.Tolerance;
 						global::Gis.Topology.PolygonTopology parentPart = new global::Gis.Topology.PolygonTopology();
-						parentPart.Tolerance = _self.Topology.UJ9bvowMeB;
+						parentPart.Tolerance = _self.Topology.Tolerance3;
 						parentPart.SnapTolerance = parentPart.Tolerance * 0.05;
 						global::Gis.Topology.PolygonTopology ringPart = new global::Gis.Topology.PolygonTopology();
 						parentPart.IsClosed = true;

@@ -323,7 +323,7 @@ namespace LorlaRel.NDK
                     link.Third.EndPoint   = node.EndPoint ;
                     link.Third.StartPoint = node.StartPoint ;
                     link.Third.StartPoint.X = link.Third.StartPoint.X +
-                                              topology.UJ9bvowMeB * 10000 ;
+                                              topology.Tolerance3 * 10000 ;
                     if (node.IsActive)
                     {
                         linkIndex = 0 ;

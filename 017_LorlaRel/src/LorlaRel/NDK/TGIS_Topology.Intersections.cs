@@ -103,17 +103,17 @@ namespace LorlaRel.NDK
 
             // Extent is not the same
 
-            if ( t.BoundsExtent.YMin > otherShp.Extent.YMax + UJ9bvowMeB )        continue ;
-            // Parts whose extent, widened by UJ9bvowMeB, does not reach other's extent are skipped
+            if ( t.BoundsExtent.YMin > otherShp.Extent.YMax + Tolerance3 )        continue ;
+            // Parts whose extent, widened by Tolerance3, does not reach other's extent are skipped
             // whole, so their segment extents are never built.
-            if ( t.BoundsExtent.YMax < otherShp.Extent.YMin - UJ9bvowMeB )        continue ;
-            if ( t.BoundsExtent.XMin > otherShp.Extent.XMax + UJ9bvowMeB )        continue ;
-            if ( t.BoundsExtent.XMax < otherShp.Extent.XMin - UJ9bvowMeB )        continue ;
+            if ( t.BoundsExtent.YMax < otherShp.Extent.YMin - Tolerance3 )        continue ;
+            if ( t.BoundsExtent.XMin > otherShp.Extent.XMax + Tolerance3 )        continue ;
+            if ( t.BoundsExtent.XMax < otherShp.Extent.XMin - Tolerance3 )        continue ;
 
             // Segment extents in ExtentBuffer are built lazily, and only for parts that pass the
             // extent test.
             if ( t.ExtentBuffer == null )
-               t.UpdateExtents( UJ9bvowMeB, 0, true ) ;
+               t.UpdateExtents( Tolerance3, 0, true ) ;
 
             // i1, jPos and kPos are resume points. After an edit restarts the scan, the do loop
             // picks up where it stopped instead of going back to the start of the part.
@@ -172,10 +172,10 @@ namespace LorlaRel.NDK
 
                   // For example, a segment from (0,0) to (10,5) with tolerance 1 gives the box X
                   // −1..11, Y −1..6.
-                  part1ext.YMin   = Math.Min( part1.StartPoint.Y, l_l1.StartPoint.Y ) - UJ9bvowMeB;
-                  part1ext.YMax   = Math.Max( part1.StartPoint.Y, l_l1.StartPoint.Y ) + UJ9bvowMeB;
-                  part1ext.XMin   = Math.Min( part1.StartPoint.X, l_l1.StartPoint.X ) - UJ9bvowMeB;
-                  part1ext.XMax   = Math.Max( part1.StartPoint.X, l_l1.StartPoint.X ) + UJ9bvowMeB;
+                  part1ext.YMin   = Math.Min( part1.StartPoint.Y, l_l1.StartPoint.Y ) - Tolerance3;
+                  part1ext.YMax   = Math.Max( part1.StartPoint.Y, l_l1.StartPoint.Y ) + Tolerance3;
+                  part1ext.XMin   = Math.Min( part1.StartPoint.X, l_l1.StartPoint.X ) - Tolerance3;
+                  part1ext.XMax   = Math.Max( part1.StartPoint.X, l_l1.StartPoint.X ) + Tolerance3;
 
                   // A segment whose widened box misses other is skipped, but the scan of the part
                   // goes on.
@@ -211,10 +211,10 @@ namespace LorlaRel.NDK
                      // part; with a single part the whole-shape test above already covers it.
                      if ( otherShp.TotalRings > 1 )
                      {
-                       if ( t.BoundsExtent.YMin > other.BoundsExtent.YMax + UJ9bvowMeB )  continue ;
-                       if ( t.BoundsExtent.YMax < other.BoundsExtent.YMin - UJ9bvowMeB )  continue ;
-                       if ( t.BoundsExtent.XMin > other.BoundsExtent.XMax + UJ9bvowMeB )  continue ;
-                       if ( t.BoundsExtent.XMax < other.BoundsExtent.XMin - UJ9bvowMeB )  continue ;
+                       if ( t.BoundsExtent.YMin > other.BoundsExtent.YMax + Tolerance3 )  continue ;
+                       if ( t.BoundsExtent.YMax < other.BoundsExtent.YMin - Tolerance3 )  continue ;
+                       if ( t.BoundsExtent.XMin > other.BoundsExtent.XMax + Tolerance3 )  continue ;
+                       if ( t.BoundsExtent.XMax < other.BoundsExtent.XMin - Tolerance3 )  continue ;
                      }
 
                      // A stale kPos left over from a longer part is reset, and that part is
@@ -226,7 +226,7 @@ namespace LorlaRel.NDK
                      }
 
                      if ( other.ExtentBuffer == null )
-                        other.UpdateExtents( UJ9bvowMeB, 0, true ) ;
+                        other.UpdateExtents( Tolerance3, 0, true ) ;
 
                      // l_l2 and l_l2next are the endpoints of other's current segment. n1 is the
                      // list index of l_l2next and wraps to 0 on the last vertex.
@@ -622,7 +622,7 @@ namespace LorlaRel.NDK
 
                                             swap = false ;
                                             t.Nodes.Delete( i2 ) ;
-                                            t.UpdateExtents( UJ9bvowMeB, i2, false ) ;
+                                            t.UpdateExtents( Tolerance3, i2, false ) ;
                                             if ( GisDefs.GisPoint2Point( l_l1.StartPoint, part1.StartPoint ) < HalfTolerance )
                                             {
                                                 if ( l_l1.Child != null )
@@ -636,12 +636,12 @@ namespace LorlaRel.NDK
                                                 if ( n2 != 0 )
                                                 {
                                                    t.Nodes.Delete( i2 ) ;
-                                                   t.UpdateExtents( UJ9bvowMeB, i2, false ) ;
+                                                   t.UpdateExtents( Tolerance3, i2, false ) ;
                                                 }
                                                 else
                                                 {
                                                    t.Nodes.Delete( n2 ) ;
-                                                   t.UpdateExtents( UJ9bvowMeB, n2, false ) ;
+                                                   t.UpdateExtents( Tolerance3, n2, false ) ;
                                                 }
                                             }
                                             i1--;
@@ -663,7 +663,7 @@ namespace LorlaRel.NDK
                                             part1.Last = l_l1 ;
                                             swap = false ;
                                             t.Nodes.Delete( n2 ) ;
-                                            t.UpdateExtents( UJ9bvowMeB, n2, false ) ;
+                                            t.UpdateExtents( Tolerance3, n2, false ) ;
                                         }
                                         else
                                             if ( part1.Child == null )
@@ -676,7 +676,7 @@ namespace LorlaRel.NDK
                                             l_l1.Sibling = part1 ;
                                             swap = false ;
                                             t.Nodes.Delete( i2 ) ;
-                                            t.UpdateExtents( UJ9bvowMeB, i2, false ) ;
+                                            t.UpdateExtents( Tolerance3, i2, false ) ;
                                         }
                                         else
                                            swap = true ;
@@ -757,7 +757,7 @@ namespace LorlaRel.NDK
                                         selfShp.Current.Nodes.Insert( n2, (prrCrossPoint)) ;
                                     else
                                         selfShp.Current.Nodes.Add( (prrCrossPoint)) ;
-                                    selfShp.Current.UpdateExtents( UJ9bvowMeB, n2, true ) ;
+                                    selfShp.Current.UpdateExtents( Tolerance3, n2, true ) ;
                                     swap = false;
                                 }
                             }
@@ -796,7 +796,7 @@ namespace LorlaRel.NDK
                                           l_l2.Last = l_l2next ;
                                           swap = false ;
                                           other.Nodes.Delete( k ) ;
-                                          other.UpdateExtents( UJ9bvowMeB, k, false ) ;
+                                          other.UpdateExtents( Tolerance3, k, false ) ;
                                           if ( !Object.Equals( l_l2next, l_l2next.Last ) )
                                               if ( GisDefs.GisPoint2Point( l_l2next.StartPoint, l_l2.StartPoint ) < HalfTolerance  )
                                               {
@@ -812,12 +812,12 @@ namespace LorlaRel.NDK
                                                   if ( n1 != 0 )
                                                   {
                                                      other.Nodes.Delete( k ) ;
-                                                     other.UpdateExtents( UJ9bvowMeB, k, false ) ;
+                                                     other.UpdateExtents( Tolerance3, k, false ) ;
                                                   }
                                                   else
                                                   {
                                                      other.Nodes.Delete( n1 ) ;
-                                                     other.UpdateExtents( UJ9bvowMeB, n1, false ) ;
+                                                     other.UpdateExtents( Tolerance3, n1, false ) ;
                                                   }
                                               }
 
@@ -842,7 +842,7 @@ namespace LorlaRel.NDK
                                           l_l2.Last = l_l2next ;
                                           swap = false ;
                                           other.Nodes.Delete( n1 ) ;
-                                          other.UpdateExtents( UJ9bvowMeB, n1, false ) ;
+                                          other.UpdateExtents( Tolerance3, n1, false ) ;
                                       }
                                       else
                                           if ( l_l2.Child == null )
@@ -855,7 +855,7 @@ namespace LorlaRel.NDK
                                           l_l2next.Sibling = l_l2 ;
                                           swap = false ;
                                           other.Nodes.Delete( k ) ;
-                                          other.UpdateExtents( UJ9bvowMeB, k, false ) ;
+                                          other.UpdateExtents( Tolerance3, k, false ) ;
                                       }
                                       else
                                            swap = true ;
@@ -931,7 +931,7 @@ namespace LorlaRel.NDK
                                       otherShp.Current.Nodes.Insert( n1, (prrOffsetPoint)) ;
                                   else
                                       otherShp.Current.Nodes.Add( (prrOffsetPoint)) ;
-                                  other.UpdateExtents( UJ9bvowMeB, n1, true ) ;
+                                  other.UpdateExtents( Tolerance3, n1, true ) ;
                                   swap = false ;
                                 }
                             }

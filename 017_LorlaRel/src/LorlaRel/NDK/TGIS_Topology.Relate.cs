@@ -22,8 +22,6 @@ namespace LorlaRel.NDK
     /// <summary>Topology tolerance in map units.</summary>
     public double Tolerance { get { return Tolerance3; } set { setTolerance(value); } }
 
-    internal double UJ9bvowMeB { get { return Tolerance3; } }
-
     public void Free() { Elrevia.Delphi.TObjectHelper.Free(this); }
 
     /// <summary>

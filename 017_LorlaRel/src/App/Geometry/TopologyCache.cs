@@ -148,7 +148,7 @@ namespace App.Geometry
 		{
 			// state carries the shift direction, the start slot and the last slot into
 			// ShiftExtents.
-			BUrEi42hX5HBl1JYTMO.RangeState state ;
+			RangeState state ;
 			state.RuubiQy8j = shiftUp ;
 			Objects.DelphiObject node ;
 			// Nodes must hold at least one node, because both ends are read before any check.
@@ -483,7 +483,7 @@ namespace App.Geometry
 		/// KxrPTtNWU up to VaIn2a5xN takes the slot after it.
 		/// </summary>
 		private static void ShiftExtents(                   [In] App.Geometry.TopologyCache cache ,
-			                 [In] ref BUrEi42hX5HBl1JYTMO.RangeState state  )
+			                 [In] ref RangeState state  )
 		{
 			int index ;
 			if ( state.RuubiQy8j )

@@ -84,7 +84,7 @@ namespace bk
   }
 }
 
-namespace BUrEi42hX5HBl1JYTMO
+namespace App.Geometry
 {
   internal struct RangeState
   {

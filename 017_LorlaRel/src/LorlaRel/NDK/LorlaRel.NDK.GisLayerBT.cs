@@ -661,7 +661,7 @@ namespace LorlaRel.NDK
 		private static void ReadGridHeader( [System.Runtime.InteropServices.In] TGIS_LayerBT _layer ,
 		                                    [System.Runtime.InteropServices.In] ref BtLayerHeaders.ExtentRecord _reader )
 		{
-			PhGYqrLIeS6tf1whVyv.ParsedLine fmtext ;
+			BtLayerHeaders.ParsedLine fmtext ;
 			fmtext.Tokens = new System.String[2 ] ; 
 			System.Boolean centered = false ;
 			System.Double centerX = 0 ;
@@ -751,7 +751,7 @@ namespace LorlaRel.NDK
 		/// <param name="_reader">the definition object to be set</param>
 		/// <param name="_fmtext">key and value read from the line</param>
 		private static void ReadHeaderLine( [System.Runtime.InteropServices.In] ref BtLayerHeaders.ExtentRecord _reader ,
-		                                    [System.Runtime.InteropServices.In] ref PhGYqrLIeS6tf1whVyv.ParsedLine _fmtext )
+		                                    [System.Runtime.InteropServices.In] ref BtLayerHeaders.ParsedLine _fmtext )
 		{
 			System.String text ;
 			System.Int32 length ;

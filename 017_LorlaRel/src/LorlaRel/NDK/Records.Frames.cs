@@ -1,7 +1,7 @@
 // Frames shared by a kernel method and its helpers: the BT layer's header line split into key and
 // value (ReadGridHeader/ReadHeaderLine), the legend grid wizard's count of step decimals
 // (CountStepDecimals), and the SQL parameters read from a path (TGIS_DbAbstract's storage test).
-namespace PhGYqrLIeS6tf1whVyv
+namespace BtLayerHeaders
 {
 	internal struct ParsedLine
 	{

@@ -9,7 +9,7 @@ namespace BtLayerHeaders
 	}
 }
 
-namespace R0U9eoLyxVMA9P8Bc8J
+namespace LorlaRel.NDK
 {
 	internal struct StepDecimals
 	{

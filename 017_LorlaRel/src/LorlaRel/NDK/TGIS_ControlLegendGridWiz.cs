@@ -280,7 +280,7 @@ namespace LorlaRel.NDK
 
             private void bApplyClick( object b, System.EventArgs c )
             {
-              R0U9eoLyxVMA9P8Bc8J.StepDecimals _ds = new R0U9eoLyxVMA9P8Bc8J.StepDecimals();
+              StepDecimals _ds = new StepDecimals();
               CountStepDecimals( ref _ds, this ) ;
               TGIS_ParamsSectionPixel p ;
               double _pMin ;
@@ -642,7 +642,7 @@ namespace LorlaRel.NDK
 
             private static
             void CountStepDecimals( 
-              ref R0U9eoLyxVMA9P8Bc8J.StepDecimals b,
+              ref StepDecimals b,
               TGIS_ControlLegendGridWiz c )
             {
               int i;
@@ -679,7 +679,7 @@ namespace LorlaRel.NDK
     		
             private static
             double RoundToDecimals( 
-              ref R0U9eoLyxVMA9P8Bc8J.StepDecimals b,
+              ref StepDecimals b,
                double c) 
             {
               double result_;

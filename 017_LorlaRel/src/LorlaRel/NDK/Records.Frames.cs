@@ -17,7 +17,7 @@ namespace LorlaRel.NDK
 	}
 }
 
-namespace utVkay6FVvOly14n3vR
+namespace LorlaRel.NDK
 {
 	internal struct StorageParams
 	{

@@ -351,7 +351,7 @@ namespace LorlaRel.NDK {
 		)
 		{
 			bool Result ;
-			utVkay6FVvOly14n3vR.StorageParams manual = default( utVkay6FVvOly14n3vR.StorageParams ) ;
+			StorageParams manual = default( StorageParams ) ;
 			int l_dbtype ;
 			string t_dialect = default( string ) ;
 			
@@ -764,7 +764,7 @@ namespace LorlaRel.NDK {
 
 		#region private static
 		private static bool isStorageMatching(
-			[global::System.Runtime.InteropServices.In] ref utVkay6FVvOly14n3vR.StorageParams _params ,
+			[global::System.Runtime.InteropServices.In] ref StorageParams _params ,
 			[global::System.Runtime.InteropServices.In] string _storage
 		)
 		{

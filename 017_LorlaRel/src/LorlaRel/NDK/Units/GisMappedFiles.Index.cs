@@ -1,4 +1,4 @@
-namespace TXraQfVgM26SssDWGVr
+namespace LorlaRel.NDK.Units
 {
   /// <summary>
   ///   Index of the files that GisMappedFiles maps into memory, shared by the process: created

@@ -155,7 +155,7 @@ namespace LorlaRel.NDK.Units
     public sealed class GisMappedFiles
     {
         internal static Elrevia.Vcl.TCriticalSection CriticalSection;
-        internal static TXraQfVgM26SssDWGVr.MappedFileIndex MappedFileStore;
+        internal static MappedFileIndex MappedFileStore;
         static GisMappedFiles()
         {
             // The critical section type from SyncObjs must be initialized before
@@ -219,7 +219,7 @@ namespace LorlaRel.NDK.Units
         public static void InitializeMappedFiles()
         {
             CriticalSection = new Elrevia.Vcl.TCriticalSection();
-            MappedFileStore = new TXraQfVgM26SssDWGVr.MappedFileIndex();
+            MappedFileStore = new MappedFileIndex();
         }
     }
 

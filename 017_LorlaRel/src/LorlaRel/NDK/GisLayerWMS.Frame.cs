@@ -1,6 +1,6 @@
 // The frame of Draw's nested procedure (mst30Jega): the locals of Draw that the procedure
 // shares, passed to it by reference. It shares one: the map request's URL (dhs).
-namespace sjA0N8LdY4CeFVsVHAl
+namespace LorlaRel.NDK
 {
   internal struct MapRequest
   {
@@ -18,7 +18,7 @@ namespace LorlaRel.NDK
     ///   one and sent. Nothing in these sources tells of a change it makes: the request stays as
     ///   Draw built it.
     /// </summary>
-    private static void mst30Jega(ref sjA0N8LdY4CeFVsVHAl.MapRequest _frame)
+    private static void mst30Jega(ref MapRequest _frame)
     {
     }
   }

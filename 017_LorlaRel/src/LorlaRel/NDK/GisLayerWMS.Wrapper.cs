@@ -193,7 +193,7 @@ namespace LorlaRel.NDK
 
     public override bool Draw()
     {
-      sjA0N8LdY4CeFVsVHAl.MapRequest request = new sjA0N8LdY4CeFVsVHAl.MapRequest();
+      MapRequest request = new MapRequest();
       int width, height;
       bool drawn = false;
       global::LorlaRel.NDK.TGIS_Extent common, visible;

@@ -10,7 +10,7 @@ namespace CheckerboardCache {
     using Elrevia.Vcl;
     using Elrevia.Vcl.Units;
     internal class BrushCache {
-        internal RLsi8DPg74YLmP7gXkE.TileNode Entries;
+        internal TileNode Entries;
         [global::System.Runtime.InteropServices.ComVisible(false)]
         [global::System.CLSCompliant(false)]
         public class BrushCacheClass: ClassRef {
@@ -77,10 +77,10 @@ namespace CheckerboardCache {
             
             return bitmap;
         }
-        public RLsi8DPg74YLmP7gXkE.TileNode GetOrCreateEntry(uint backColor, uint foreColor) {
+        public TileNode GetOrCreateEntry(uint backColor, uint foreColor) {
             // Entered before the try so that ExitLock only runs once the lock is actually held.
             EnterLock();
-            RLsi8DPg74YLmP7gXkE.TileNode entry;
+            TileNode entry;
             try {
                 entry = Entries;
                 // Entries are matched on the ordered pair, so (a, b) and (b, a) get separate
@@ -92,7 +92,7 @@ namespace CheckerboardCache {
                 // Creation stays inside the lock so that two threads asking for the same new pair
                 // cannot both add an entry. Nothing in this class removes entries.
                 if (entry == null) {
-                    entry = new RLsi8DPg74YLmP7gXkE.TileNode();
+                    entry = new TileNode();
                     entry.NextNode = Entries;
                     // The bitmap is built before the entry is linked into Entries, so if drawing
                     // throws the list stays unchanged and the finally block still releases the

@@ -26,7 +26,7 @@ namespace SizedRecords
 	{
 	}
 }
-namespace RLsi8DPg74YLmP7gXkE
+namespace CheckerboardCache
 {
 	/// <summary>
 	/// Nodes link forward through NextNode, and each one carries a thumbnail with its use count and

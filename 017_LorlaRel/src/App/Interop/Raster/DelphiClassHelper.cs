@@ -15,7 +15,7 @@ namespace App.Interop.Raster
         public int StripCount;
         public byte Compression;
         public bool IsTiled;
-        public RmXwl4Izr7QOBkKLYpl.xl Reader;
+        public xl Reader;
         public TGIS_FileTIFF_StripInfo[] Strips = new TGIS_FileTIFF_StripInfo[1];
 
         static DelphiClassHelper()

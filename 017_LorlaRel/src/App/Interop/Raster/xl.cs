@@ -1,4 +1,4 @@
-namespace RmXwl4Izr7QOBkKLYpl
+namespace App.Interop.Raster
 {
     /// <summary>
     /// Reader of a raster's strips (App.Interop.Raster.DelphiClassHelper.Reader); nothing in this

@@ -5,7 +5,6 @@ namespace VclComponents
   using global::System.Runtime.InteropServices;
   using global::Elrevia.Delphi;
   using global::Elrevia.Vcl;
-  using global::S9exMbPQ21LAtRFQncH;
 
   /// <summary>
   /// A component whose behaviour lives in TComponentHelper, TPersistentHelper and TObjectHelper.
@@ -61,15 +60,15 @@ namespace VclComponents
     /// with each other or with event subscription.
     /// </summary>
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-    public S9exMbPQ21LAtRFQncH.ComponentNotify GetNotifyHandler()
+    public ComponentNotify GetNotifyHandler()
     {
-      S9exMbPQ21LAtRFQncH.ComponentNotify b;
+      ComponentNotify b;
       b = notifyHandler;
       return b;
     }
 
     [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-    public void SetNotifyHandler(S9exMbPQ21LAtRFQncH.ComponentNotify b)
+    public void SetNotifyHandler(ComponentNotify b)
     {
       notifyHandler = b;
     }

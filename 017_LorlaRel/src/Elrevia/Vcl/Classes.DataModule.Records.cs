@@ -1,6 +1,6 @@
 // Frames shared by DefineProperties and its stored-test helpers: TDataModule's (the ancestor
 // module being compared) and TObjectField's (the filer the properties are defined on).
-namespace U4Up4obLRrPlvRXNusi
+namespace Elrevia.Vcl
 {
 	internal struct DataModuleAncestorFrame
 	{

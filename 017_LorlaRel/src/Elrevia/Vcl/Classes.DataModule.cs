@@ -182,7 +182,7 @@ namespace Elrevia.Vcl
 		{
 			TComponentHelper.DefineProperties(this, Filer);
 
-			U4Up4obLRrPlvRXNusi.DataModuleAncestorFrame rec;
+			DataModuleAncestorFrame rec;
 			
 			rec.i2ObgHMb2 = Filer.Ancestor as TDataModule;
 
@@ -791,7 +791,7 @@ namespace Elrevia.Vcl
 		private static bool DoWriteWidth(
 			[System.Runtime.InteropServices.In] TDataModule b,
 			[System.Runtime.InteropServices.In] 
-			ref U4Up4obLRrPlvRXNusi.DataModuleAncestorFrame c)
+			ref DataModuleAncestorFrame c)
 		{
 			bool result = true;
 			
@@ -807,7 +807,7 @@ namespace Elrevia.Vcl
 		private static bool DoWriteHorizontalOffset(
 			[System.Runtime.InteropServices.In] TDataModule b,
 			[System.Runtime.InteropServices.In] 
-			ref U4Up4obLRrPlvRXNusi.DataModuleAncestorFrame c)
+			ref DataModuleAncestorFrame c)
 		{
 			bool result;
 			
@@ -827,7 +827,7 @@ namespace Elrevia.Vcl
 		private static bool DoWriteVerticalOffset(
 			[System.Runtime.InteropServices.In] TDataModule b,
 			[System.Runtime.InteropServices.In] 
-			ref U4Up4obLRrPlvRXNusi.DataModuleAncestorFrame c)
+			ref DataModuleAncestorFrame c)
 		{
 			bool result;
 			
@@ -847,7 +847,7 @@ namespace Elrevia.Vcl
 		private static bool DoWriteHeight(
 			[System.Runtime.InteropServices.In] TDataModule b,
 			[System.Runtime.InteropServices.In] 
-			ref U4Up4obLRrPlvRXNusi.DataModuleAncestorFrame c)
+			ref DataModuleAncestorFrame c)
 		{
 			bool result = true;
 			

@@ -26,7 +26,7 @@ namespace ToggleChoices {
     }
 }
 
-namespace V92wdeupSbOQctduIjg {
+namespace Ndk.FieldTypeByteSets {
     [Serializable]
     [Flags]
     [Elrevia.Delphi.TSetElementType(typeof(Elrevia.Vcl.TFieldType))]

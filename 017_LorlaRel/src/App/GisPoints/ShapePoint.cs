@@ -4,7 +4,7 @@ using System.Windows.Forms;
 using System.Runtime.InteropServices;
 using LorlaRel.NDK;
 using Elrevia.Vcl;
-using iwR4nWIWH75d0WgQQsx;
+using App.GisShapes;
 
 namespace App.GisPoints
 {

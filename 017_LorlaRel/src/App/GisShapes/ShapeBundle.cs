@@ -2,7 +2,6 @@ using System.Windows.Forms;
 using System.Runtime.InteropServices;
 using LorlaRel.NDK;
 using Elrevia.Vcl;
-using iwR4nWIWH75d0WgQQsx;
 
 namespace App.GisShapes
 {

@@ -1,4 +1,4 @@
-namespace iwR4nWIWH75d0WgQQsx
+namespace App.GisShapes
 {
   /// <summary>
   /// Metadata of a shape bundle (App.GisShapes.ShapeBundle); nothing in this build reads or sets it,

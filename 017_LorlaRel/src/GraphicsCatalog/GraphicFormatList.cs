@@ -83,7 +83,7 @@ namespace GraphicsCatalog {
             [TAliasType(typeof(TGraphic.TGraphicClass))] TGraphic.TGraphicClass aGraphic
         )
         {
-            var obj = new DGdnanPBARarihsS3VG.DelphiObject() ;
+            var obj = new GraphicsCatalog.DelphiObject() ;
             obj.Caption = SysUtils.WideLowerCase(ext);
             obj.Graphic = aGraphic;
             obj.Hint = friendlyName;
@@ -112,7 +112,7 @@ namespace GraphicsCatalog {
                 -- i
             )
             {
-                var obj = this[i] as DGdnanPBARarihsS3VG.DelphiObject ;
+                var obj = this[i] as GraphicsCatalog.DelphiObject ;
                 if ( Elrevia.Delphi.Units.System.bdb(obj.Caption, ext) == 0 )
                     return obj.Graphic;
             }
@@ -137,7 +137,7 @@ namespace GraphicsCatalog {
                 -- i
             )
             {
-                var obj = this[i] as DGdnanPBARarihsS3VG.DelphiObject ;
+                var obj = this[i] as GraphicsCatalog.DelphiObject ;
                 if ( Elrevia.Delphi.Units.System.bdb(TGraphic.ClassName(obj.Graphic), className) == 0 )
                     return obj.Graphic;
             }
@@ -158,7 +158,7 @@ namespace GraphicsCatalog {
                 -- i
             )
             {
-                var obj = this[i] as DGdnanPBARarihsS3VG.DelphiObject ;
+                var obj = this[i] as GraphicsCatalog.DelphiObject ;
                 if ( TGraphic.InheritsFrom(obj.Graphic, aGraphic) )
                 {
                     obj.Release();
@@ -185,7 +185,7 @@ namespace GraphicsCatalog {
             ref string filterExt
         )
         {
-            DGdnanPBARarihsS3VG.DelphiObject searchItem;
+            GraphicsCatalog.DelphiObject searchItem;
             int i, nbCount;
             var sFilter = new StringBuilder() ;
             var sFilterExt = new StringBuilder() ;
@@ -196,7 +196,7 @@ namespace GraphicsCatalog {
                 -- i
             )
             {
-                searchItem = this[i] as DGdnanPBARarihsS3VG.DelphiObject ;
+                searchItem = this[i] as GraphicsCatalog.DelphiObject ;
                 if (
                     TGraphic.InheritsFrom(searchItem.Graphic, aGraphic)
                     && Elrevia.Delphi.Units.System.bdb(searchItem.Caption, "") != 0

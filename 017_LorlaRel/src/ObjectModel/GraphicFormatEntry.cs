@@ -4,7 +4,7 @@ using System.Runtime.CompilerServices;
 using System.Runtime.InteropServices;
 using Elrevia.Delphi;
 
-namespace DGdnanPBARarihsS3VG
+namespace GraphicsCatalog
 {
     using TGraphic = Elrevia.Vcl.TGraphic;
 

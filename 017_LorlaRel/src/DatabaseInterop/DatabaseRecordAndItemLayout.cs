@@ -23,7 +23,7 @@ namespace DatabaseInterop {
     }
     #endregion
 }
-namespace LWePFjPufZBX0Rp6yIX {
+namespace ItemLayouts {
     using Elrevia.Vcl;
     using Elrevia.Vcl.Design.DesignIntf;
     using Elrevia.Vcl.Design.DesignEditors;

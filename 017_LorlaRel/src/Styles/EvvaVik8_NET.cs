@@ -4,7 +4,7 @@ using ag;
 using TypeSets;
 using Stages;
 using TypeKinds;
-using lxSGxFKDOnoQHIuo3no;
+using SlotKinds;
 
 namespace Styles
 {
@@ -197,7 +197,7 @@ namespace TypeKinds
     }
 }
 
-namespace lxSGxFKDOnoQHIuo3no
+namespace SlotKinds
 {
     internal enum SlotKind : byte
     {

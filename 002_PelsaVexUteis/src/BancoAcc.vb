@@ -115,6 +115,7 @@ Public Class BancoAcc
                         .nl = Cmd.ExecuteNonQuery
                     Case Tp_Retorno.DataSet
                         Dim Adaptador As New OleDbDataAdapter(Cmd)
+                        QueryRes.ds = New DataSet
                         Adaptador.Fill(QueryRes.ds)
                 End Select
                 If Retorno <> Tp_Retorno.DataReader Then Fecha()

@@ -68,11 +68,11 @@ Public Class BancoSQL
     <CLSCompliant(False)>
     Public Function _SetCom(tp_com As CommandType, strSql As String, Optional LimpaPar As Boolean = True) As Boolean
         Try
-            _conectar()
-
             If Not _Rd Is Nothing Then
                 _Rd.Close()
             End If
+
+            _conectar()
 
             _Com = New SqlCommand
             With _Com
@@ -102,6 +102,7 @@ Public Class BancoSQL
                 If Not _Rd.IsClosed Then
                     _Rd.Close()
                     _conectar()
+                    _Com.Connection = _Conexao
                 End If
             End If
 

@@ -9,7 +9,7 @@ Public Module Criptografia
     Public Function Encripta(chave As String, Valor As String) As String
 
         If ChaveIni(chave) = True Then
-            key = Encoding.UTF8.GetBytes(chave)
+            If Encoding.UTF8.GetByteCount(chave) = 8 Then key = Encoding.UTF8.GetBytes(chave)
         Else
             Return "Erro"
         End If
@@ -31,7 +31,7 @@ Public Module Criptografia
     Public Function Decripta(chave As String, Valor As String) As String
 
         If ChaveIni(chave) = True Then
-            key = Encoding.UTF8.GetBytes(chave)
+            If Encoding.UTF8.GetByteCount(chave) = 8 Then key = Encoding.UTF8.GetBytes(chave)
         Else
             Return "Erro"
         End If

@@ -7,22 +7,24 @@ Public Class Email
                           Remente As MailAddress, FormatoHtml As Boolean,
                           ServidorSMTP As String, PortaSMTP As Integer)
         Try
-            Dim msg As New MailMessage
-            msg.Body = Texto
-            msg.Subject = Assunto
+            Using msg As New MailMessage
+                msg.Body = Texto
+                msg.Subject = Assunto
 
-            For r As Integer = 0 To Destinatarios.Count - 1
-                msg.To.Add(Destinatarios.Item(r))
-            Next
-            msg.IsBodyHtml = FormatoHtml
+                For r As Integer = 0 To Destinatarios.Count - 1
+                    msg.To.Add(Destinatarios.Item(r))
+                Next
+                msg.IsBodyHtml = FormatoHtml
 
-            msg.From = Remente
-            msg.Headers.Add("Charset", "ISO-8859-1")
-            msg.Headers.Add("Content-Type", "text/plain")
-            msg.Headers.Add("ContentTransferEncoding", "Quoted-Printable")
+                msg.From = Remente
+                msg.Headers.Add("Charset", "ISO-8859-1")
+                msg.Headers.Add("Content-Type", "text/plain")
+                msg.Headers.Add("ContentTransferEncoding", "Quoted-Printable")
 
-            Dim mSmtp As SmtpClient = New SmtpClient(ServidorSMTP, PortaSMTP)
-            mSmtp.Send(msg)
+                Using mSmtp As SmtpClient = New SmtpClient(ServidorSMTP, PortaSMTP)
+                    mSmtp.Send(msg)
+                End Using
+            End Using
         Catch ex As Exception
             Throw
         End Try

@@ -40,10 +40,10 @@ Public Class FormataSpread
         Sheet.OperationMode = OperationMode.SingleSelect
         ' Enter moves down to the next row rather than keeping the current cell.
         Spread.GetInputMap(InputMapMode.WhenFocused).Put(New Keystroke(System.Windows.Forms.Keys.Return, Keys.None), SpreadActions.MoveToNextRow)
-        Sheet.ColumnHeader.DefaultStyle.Font = New Font("Verdadana", 9, FontStyle.Bold, GraphicsUnit.Point)
+        Sheet.ColumnHeader.DefaultStyle.Font = New Font("Verdana", 9, FontStyle.Bold, GraphicsUnit.Point)
         Sheet.ColumnHeader.DefaultStyle.ForeColor = Color.White
         Sheet.ColumnHeader.DefaultStyle.BackColor = Color.RoyalBlue
-        Sheet.DefaultStyle.Font = New Font("Verdadana", 8.25, FontStyle.Regular, GraphicsUnit.Point)
+        Sheet.DefaultStyle.Font = New Font("Verdana", 8.25, FontStyle.Regular, GraphicsUnit.Point)
         Sheet.DefaultStyle.ForeColor = Color.Gray
         Sheet.DefaultStyle.BackColor = Color.White
 
@@ -128,6 +128,7 @@ Public Class FormataSpread
                 'Tipo de Coluna
                 Dim Cbt As New CellType.CheckBoxCellType()
                 Sheet.Columns.Item(Coluna).CellType = Cbt
+                Sheet.Columns.Item(Coluna).Locked = SomenteLeitura
             Case SpreadTipoColuna.ComboBox
                 'Tipo de Coluna
                 Dim Cbt As New CellType.ComboBoxCellType()
@@ -138,6 +139,7 @@ Public Class FormataSpread
                 Cbt.ItemData = Valores
                 Cbt.EditorValue = EditorValue.ItemData
                 Sheet.Columns.Item(Coluna).CellType = Cbt
+                Sheet.Columns.Item(Coluna).Locked = SomenteLeitura
             Case SpreadTipoColuna.TextBox
                 'Tipo de Coluna
                 Dim Txt As New CellType.TextCellType()

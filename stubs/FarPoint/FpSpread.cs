@@ -252,7 +252,7 @@ namespace FarPoint.Win.Spread
         static bool Editable(SheetView s, int r, int c)
         {
             var type = s.TypeAt(r, c);
-            return !(s.DataAt(r, c)?.Locked ?? false) && !(type?.IsReadOnly ?? false) && !(type is ButtonCellType);
+            return !(s.DataAt(r, c)?.Locked ?? false) && !(s.Columns.Find(c)?.Locked ?? false) && !(type?.IsReadOnly ?? false) && !(type is ButtonCellType);
         }
 
         // ---- grid -> sheet ----

@@ -128,12 +128,14 @@ namespace FarPoint.Win.Spread
         int width;
         BaseCellType cellType;
         CellHorizontalAlignment alignment;
+        bool locked;
 
         internal Column(SheetView sheet, int index, int width) { this.sheet = sheet; this.index = index; this.width = width; }
 
         public int Width { get => width; set { width = value; sheet.Changed(true); } }
         public BaseCellType CellType { get => cellType; set { cellType = value; sheet.Changed(true); } }
         public CellHorizontalAlignment HorizontalAlignment { get => alignment; set { alignment = value; sheet.Changed(true); } }
+        public bool Locked { get => locked; set { locked = value; sheet.Changed(true); } }
 
         /// <summary>Name of the data field the column shows when the sheet is bound.</summary>
         public string DataField { get; set; } = "";
@@ -359,7 +361,7 @@ namespace FarPoint.Win.Spread
                 for (int j = 0; j < parts.Length; j++)
                 {
                     int r = ActiveRowIndex + i, c = ActiveColumnIndex + j;
-                    if (r >= RowCount || c >= ColumnCount || (DataAt(r, c)?.Locked ?? false)) continue;
+                    if (r >= RowCount || c >= ColumnCount || (DataAt(r, c)?.Locked ?? false) || (Columns.Find(c)?.Locked ?? false)) continue;
                     Cells(r, c).Text = parts[j];
                 }
             }

@@ -52,8 +52,8 @@ Public Class FormataSpreadWeb
             .Columns.Default.Width = 66
 
             With .Sheets(0)
-                .ColumnCount = linhas
-                .RowCount = colunas
+                .ColumnCount = colunas
+                .RowCount = linhas
 
                 .DefaultStyle.Font.Name = "Verdana"
                 .DefaultStyle.Font.Size = FontUnit.XXSmall
@@ -64,7 +64,7 @@ Public Class FormataSpreadWeb
                 .DefaultStyle.HorizontalAlign = HorizontalAlign.Center
                 .Columns(0).CellType = cellTypeTexto
                 With .ColumnHeader.DefaultStyle
-                    .Font.Name = "Vernada"
+                    .Font.Name = "Verdana"
                     .Font.Size = FontUnit.XXSmall
                     .Font.Bold = True
                     .VerticalAlign = VerticalAlign.Middle
@@ -116,6 +116,7 @@ Public Class FormataSpreadWeb
             Case SpreadTipoColuna.ComboBox
                 Dim cbx As New FarPoint.Web.Spread.ComboBoxCellType
                 cbx.Items = Itens ' Colocar o texto aqui.. no Caso, Nome, e Valor, ID.. 
+                cbx.Values = Valores
                 Sheet.Columns(Coluna).CellType = cbx
             Case SpreadTipoColuna.TextBox
                 Dim cbt As New FarPoint.Web.Spread.TextCellType
@@ -123,7 +124,7 @@ Public Class FormataSpreadWeb
             Case SpreadTipoColuna.Numero
                 Dim numC As New DoubleCellType
                 Dim nfi As New NumberFormatInfo
-                nfi.NumberDecimalDigits = 3
+                nfi.NumberDecimalDigits = CasasDecimais
                 numC.NumberFormat = nfi
                 ' Zero stands for "no bound given", so the 99999999 default applies; a maximum of
                 ' exactly zero cannot be asked for through this parameter.
@@ -144,9 +145,11 @@ Public Class FormataSpreadWeb
                 Dim dtm As New DateTimeCellType
                 Dim dtmf As New DateTimeFormatInfo
                 ' Both patterns are set, so short and long date display both come out as
-                ' day/month/year.
-                dtmf.ShortDatePattern = "dd/MM/yyyy"
-                dtmf.LongDatePattern = "dd/MM/yyyy"
+                ' day/month/year, or month/year when only year and month are requested.
+                Dim padraoData As String = "dd/MM/yyyy"
+                If SomenteAnoMes Then padraoData = "MM/yyyy"
+                dtmf.ShortDatePattern = padraoData
+                dtmf.LongDatePattern = padraoData
                 dtm.DateTimeFormat = dtmf
                 Sheet.Columns(Coluna).CellType = dtm
         End Select
@@ -156,6 +159,7 @@ Public Class FormataSpreadWeb
         Sheet.Columns(Coluna).Label = HeaderTxt
         Sheet.Columns(Coluna).Width = Largura
         Sheet.Columns(Coluna).HorizontalAlign = AlinhamentoH
+        Sheet.Columns(Coluna).Locked = SomenteLeitura
     End Sub
 
    

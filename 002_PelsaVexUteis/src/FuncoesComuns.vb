@@ -369,18 +369,20 @@ Public Class FuncoesComuns
 
     Public Shared Sub EnviaEmail(ByVal para As List(Of String), ByVal de As String, ByVal texto As String, ByVal assunto As String, ByVal smtpserver As String, ByVal porta As Integer, Optional ByVal FlagIsHTML As Boolean = False)
         Try
-            Dim cliente As New SmtpClient
-            Dim msg As New MailMessage
-            For X = 0 To para.Count - 1
-                msg.To.Add(para.Item(X))
-            Next
-            msg.From = New MailAddress(de)
-            msg.Body = texto
-            msg.Subject = assunto
-            msg.IsBodyHtml = FlagIsHTML
-            cliente.Host = smtpserver
-            cliente.Port = porta
-            cliente.Send(msg)
+            Using cliente As New SmtpClient
+                Using msg As New MailMessage
+                    For X = 0 To para.Count - 1
+                        msg.To.Add(para.Item(X))
+                    Next
+                    msg.From = New MailAddress(de)
+                    msg.Body = texto
+                    msg.Subject = assunto
+                    msg.IsBodyHtml = FlagIsHTML
+                    cliente.Host = smtpserver
+                    cliente.Port = porta
+                    cliente.Send(msg)
+                End Using
+            End Using
         Catch ex As Exception
             ' Throw on its own rethrows the exception with its original stack trace.
             Throw
@@ -510,6 +512,8 @@ Public Class FuncoesComuns
 
         ' Verifica se o CPF possui 11 dígitos
         If CPF.Length <> 11 Then Return False
+        If Not CPF.All(Function(c) c >= "0"c AndAlso c <= "9"c) Then Return False
+        If CPF.Distinct().Count() = 1 Then Return False
 
         Dim soma As Integer
         For a = 0 To 1

@@ -25,12 +25,16 @@ Public Class frmResul
 
                 TxtIdioma(0) = "Error in the routine"
 
+                Me.Text = "Results - Risk Aversion Curves (% of Useful Volume)"
+
             Case AcquaNetComum.modVariaveisAcquaNetComum.AcqIdioma.Esp
                 botGraf.Text = "Gráfico"
                 botPlan.Text = "Planilla"
                 botSair.Text = "Salir"
 
                 TxtIdioma(0) = "Error en la rutina"
+
+                Me.Text = "Resultados - Curvas de Aversión al Riesgo (% del Volumen Útil)"
 
         End Select
     End Sub

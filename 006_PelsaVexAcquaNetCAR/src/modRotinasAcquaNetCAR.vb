@@ -50,9 +50,11 @@ Public Module modRotinasAcquaNetCAR
 
         AcqMontaIdioma()
 
+        Dim cn As OleDbConnection = Nothing
+
         Try
 
-            Dim cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" &
+            cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" &
                                           "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD")
             cn.Open()
 
@@ -554,6 +556,7 @@ Public Module modRotinasAcquaNetCAR
             AcqCalculaCAR = True
 
         Catch ex As Exception
+            If cn IsNot Nothing Then cn.Close()
             frmCalcCAR.Cursor = Cursors.Default
             frmCalcCAR.Close()
             MessageBox.Show(TxtIdioma(7) & " AcqCalculaCAR." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -657,22 +660,52 @@ Public Module modRotinasAcquaNetCAR
                 TxtIdioma(21) = "% do Volume Útil"
             Case AcqIdioma.Inglês
                 TxtIdioma(0) = "Beginning Year"
+                TxtIdioma(1) = "Final Year"
+                TxtIdioma(2) = "Qavg (m³/s)"
+                TxtIdioma(3) = "Reliability (%)"
+                TxtIdioma(4) = "Current withdrawal flow:"
+                TxtIdioma(5) = "Attempt"
+                TxtIdioma(6) = "Starting ..."
                 TxtIdioma(7) = "Error in the routine"
                 TxtIdioma(8) = "Calculation progress..."
                 TxtIdioma(9) = "To effect the calculations it´s necessary that at least one reservoir exists."
                 TxtIdioma(10) = "To effect the calculations it´s necessary that at least one demand exists."
                 TxtIdioma(11) = "To effect the calculations it´s necessary that at least one link exists."
+                TxtIdioma(12) = "To effect the calculations it´s mandatory to save the AcquaNet network. Do you want to save the network now?"
+                TxtIdioma(13) = "Saving and compacting AcquaNet network..."
+                TxtIdioma(14) = "Building the data file:"
+                TxtIdioma(15) = "Initial volume ="
                 TxtIdioma(16) = "Calculating..."
                 TxtIdioma(17) = "There is no possible solution using the Out-of-Kilter algorithm."
+                TxtIdioma(18) = "The Risk Aversion Curves calculation process did not converge in " & 100 & " attempts. The Risk " &
+                "Aversion Curve, for the current withdrawal flow, will be shown with the last values obtained."
+                TxtIdioma(19) = "Saving results ..."
+                TxtIdioma(20) = "Month / Year"
+                TxtIdioma(21) = "% of Useful Volume"
             Case AcqIdioma.Espanhol
                 TxtIdioma(0) = "Año inicial"
+                TxtIdioma(1) = "Año final"
+                TxtIdioma(2) = "Qmed (m³/s)"
+                TxtIdioma(3) = "Garantía (%)"
+                TxtIdioma(4) = "Caudal de extracción actual:"
+                TxtIdioma(5) = "Intento"
+                TxtIdioma(6) = "Iniciando ..."
                 TxtIdioma(7) = "Error en la rutina"
                 TxtIdioma(8) = "Procesando el cálculo..."
                 TxtIdioma(9) = "Para realizar los cálculos es necesario que exista por lo menos un almacenamiento de agua."
                 TxtIdioma(10) = "Para realizar los cálculos es necesario que exista por lo menos una demanda."
                 TxtIdioma(11) = "Para realizar los cálculos es necesario que exista por lo menos un vínculo."
+                TxtIdioma(12) = "Para realizar los cálculos es obligatorio guardar la red de AcquaNet. ¿Desea guardar la red ahora?"
+                TxtIdioma(13) = "Guardando y compactando la red AcquaNet..."
+                TxtIdioma(14) = "Montando el archivo de datos:"
+                TxtIdioma(15) = "Volumen inicial ="
                 TxtIdioma(16) = "Calculando..."
                 TxtIdioma(17) = "No existe solución posible utilizando el algoritmo Out-of-Kilter."
+                TxtIdioma(18) = "El proceso de cálculo de las Curvas de Aversión al Riesgo no convergió en " & 100 & " intentos. La Curva de " &
+                "Aversión al Riesgo, para el caudal de extracción actual, se presentará con los últimos valores obtenidos."
+                TxtIdioma(19) = "Guardando resultados ..."
+                TxtIdioma(20) = "Mes / Año"
+                TxtIdioma(21) = "% del Volumen Útil"
         End Select
 
     End Sub

@@ -12,8 +12,9 @@ Partial Public Module modRotinasAcquanet
     ''' results.
     ''' </summary>
     Private Sub AcqTracaRede(pt As TGIS_Point)
-        Dim Conexao As OleDb.OleDbConnection
+        Dim Conexao As OleDb.OleDbConnection = Nothing
         Dim Trans As OleDb.OleDbTransaction
+        Dim NoPendente As Boolean = False
         ' Name prefixes indexed by the numeric value of AcqFlagDesenha, so their order must follow
         ' the flag values. A flag above 4 would fall outside the array.
         Dim TxtNos() As String = {"xxx", "No_", "Res_", "Dem_", "Rsl_"}
@@ -28,6 +29,7 @@ Partial Public Module modRotinasAcquanet
                 Case AcqFlag.acqNo, AcqFlag.acqReservatorio, AcqFlag.acqRelevo, AcqFlag.acqDemanda
                     TtkTmpLayer = AcqTtkVWGis.Get(AcqNomeLayer(AcqFlagDesenha))
                     shpEdit = TtkTmpLayer.CreateShape(TGIS_ShapeType.Point)
+                    NoPendente = True
 
                     With shpEdit
                         ' Geometry and fields are set while the shape is locked. Unlock must run
@@ -135,6 +137,7 @@ Partial Public Module modRotinasAcquanet
                     myCommand.Parameters.AddWithValue("@NumPto", AcqTkG.AcqLastNumPto)
                     myCommand.ExecuteNonQuery()
                     Trans.Commit()
+                    NoPendente = False
                     myCommand.Dispose()
 
                     ' Fechando a conexão com o banco de dados
@@ -463,6 +466,14 @@ Partial Public Module modRotinasAcquanet
 
             ' TxtIdioma(0) is the message prefix loaded by AcqMontaIdioma at the start.
             MessageBox.Show(TxtIdioma(0) & " AcqTracaRede." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Conexao IsNot Nothing Then
+                Conexao.Dispose()
+            End If
+            ' A node created in this call whose table row was not committed is removed from the layer.
+            If NoPendente Then
+                TtkTmpLayer.Delete(shpEdit.Uid)
+                NoPendente = False
+            End If
             ' A half-drawn link is removed and tracing ends, so the next click in link mode starts
             ' a new link.
             If AcqTracandoLink = True Then

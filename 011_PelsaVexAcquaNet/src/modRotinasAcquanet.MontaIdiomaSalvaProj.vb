@@ -133,10 +133,45 @@ Partial Module modRotinasAcquanet
 
                 'case 1 => inglês: textos elaborados no Assistente de Tradução do Visual Studio
             Case 1
-                ' English sets only TxtIdioma(0), so entries 1 to 20 stay Nothing in this
-                ' language. Items not assigned here keep whatever text they already had, such as
+                ' Items not assigned here keep whatever text they already had, such as
                 ' tsmnuAcqModCAR, tsmnuAcqModEner, tsmnuAcqSobre and tsmnuAcqEncerraTracDad_mnu.
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "One of the executable files (NetFlowV5.exe) was not found. " & _
+                               "This execution of PelsaVex-AcquaNet will be closed. It is necessary " & _
+                               "to install PelsaVex-AcquaNet again."
+                TxtIdioma(2) = "The template Database (AcqBcoVazio.mdb) was not found. " & _
+                               "This execution of PelsaVex-AcquaNet will be closed. It is necessary " & _
+                               "to install PelsaVex-AcquaNet again."
+                TxtIdioma(3) = "PelsaVex-AcquaNet cannot start because the working Database " & _
+                               "(AcqBcoTrab.mdb) already exists and is open in the installation " & _
+                               "directory. This happens because another instance of PelsaVex-" & _
+                               "AcquaNet is running or a problem occurred when the previous " & _
+                               "execution ended. This execution of PelsaVex-AcquaNet will be closed. " & _
+                               "If no other instance of PelsaVex-AcquaNet is running it is " & _
+                               "necessary to close and delete the working Database (" & _
+                               AcqDirInst & "AcqBcoTrab.mdb)."
+                TxtIdioma(4) = "Shows information"
+                TxtIdioma(5) = "Selects components"
+                TxtIdioma(6) = "Delete the selected element?"
+                TxtIdioma(7) = "AcquaNet network files"
+                TxtIdioma(8) = "The name chosen for the AcquaNet network file is invalid because " & _
+                               "it belongs to PelsaVex-AcquaNet."
+                TxtIdioma(9) = "Save the AcquaNet network that is on the screen?"
+                TxtIdioma(10) = "Opens AcquaNet network file"
+                TxtIdioma(11) = "GIS project files"
+                TxtIdioma(12) = "Saves the current GIS project"
+                TxtIdioma(13) = "GIS project saved successfully."
+                TxtIdioma(14) = "Calculation completed successfully."
+                TxtIdioma(15) = "The PelsaVex-AcquaNet registry file was not found. " & _
+                               "This execution of PelsaVex-AcquaNet will be closed. It is necessary " & _
+                               "to install PelsaVex-AcquaNet again."
+                TxtIdioma(16) = "belongs"
+                TxtIdioma(17) = "AcquaNet network:"
+                TxtIdioma(18) = " meters"
+                TxtIdioma(19) = "To view the priority order there must be " & _
+                               "at least one reservoir and/or one demand."
+                TxtIdioma(20) = "With this option on, ONE CLICK on a network element " & _
+                               "DELETES IT permanently. Confirm?"
 
                 tsbtnAcqAbrir.ToolTipText = "Opens a project"
                 tsbtnAcqCalc.ToolTipText = "Calculate"
@@ -181,9 +216,44 @@ Partial Module modRotinasAcquanet
 
                 'case 2 => espanhol: textos elaborados no Assistente de Tradução do Visual Studio
             Case 2
-                ' As in English, only TxtIdioma(0) is set, and unlisted items keep their earlier
-                ' text.
+                ' As in English, unlisted items keep their earlier text.
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "Uno de los archivos ejecutables (NetFlowV5.exe) no fue encontrado. " & _
+                               "Esta ejecución de PelsaVex-AcquaNet será cerrada. Es necesario " & _
+                               "instalar nuevamente PelsaVex-AcquaNet."
+                TxtIdioma(2) = "La Base de Datos modelo (AcqBcoVazio.mdb) no fue encontrada. " & _
+                               "Esta ejecución de PelsaVex-AcquaNet será cerrada. Es necesario " & _
+                               "instalar nuevamente PelsaVex-AcquaNet."
+                TxtIdioma(3) = "No es posible iniciar PelsaVex-AcquaNet porque la Base de Datos de " & _
+                               "trabajo (AcqBcoTrab.mdb) ya existe y está abierta en el directorio de " & _
+                               "instalación. Esto ocurre porque ya existe una instancia de PelsaVex-" & _
+                               "AcquaNet en ejecución u ocurrió algún problema al término de la " & _
+                               "ejecución anterior. Esta ejecución de PelsaVex-AcquaNet será cerrada. " & _
+                               "Si no existe otra instancia de PelsaVex-AcquaNet en ejecución es " & _
+                               "necesario cerrar y borrar la Base de Datos de trabajo (" & _
+                               AcqDirInst & "AcqBcoTrab.mdb)."
+                TxtIdioma(4) = "Muestra información"
+                TxtIdioma(5) = "Selecciona componentes"
+                TxtIdioma(6) = "¿Borra el elemento seleccionado?"
+                TxtIdioma(7) = "Archivos de la red de AcquaNet"
+                TxtIdioma(8) = "El nombre elegido para el archivo de la red de AcquaNet es inválido porque " & _
+                               "pertenece a PelsaVex-AcquaNet."
+                TxtIdioma(9) = "¿Guarda la red de AcquaNet que está en la pantalla?"
+                TxtIdioma(10) = "Abre archivo de la red de AcquaNet"
+                TxtIdioma(11) = "Archivos de proyecto SIG"
+                TxtIdioma(12) = "Guarda el proyecto SIG actual"
+                TxtIdioma(13) = "Proyecto SIG guardado con éxito."
+                TxtIdioma(14) = "Cálculo concluido con éxito."
+                TxtIdioma(15) = "El archivo de registro de PelsaVex-AcquaNet no fue encontrado. " & _
+                               "Esta ejecución de PelsaVex-AcquaNet será cerrada. Es necesario " & _
+                               "instalar nuevamente PelsaVex-AcquaNet."
+                TxtIdioma(16) = "pertenece"
+                TxtIdioma(17) = "Red AcquaNet:"
+                TxtIdioma(18) = " metros"
+                TxtIdioma(19) = "Para visualizar el orden de prioridades es necesario que " & _
+                               "exista por lo menos un almacenamiento y/o una demanda."
+                TxtIdioma(20) = "Con esta opción activada, basta UN CLIC en un elemento de la red " & _
+                               "para BORRARLO definitivamente. ¿Confirma?"
 
                 tsbtnAcqAbrir.ToolTipText = "Abrir Proyecto"
                 tsbtnAcqCalc.ToolTipText = "Calcular"
@@ -421,10 +491,11 @@ Partial Module modRotinasAcquanet
             Grava.Filter = TxtIdioma(11) & " (*.ttkgp)|*.ttkgp"
             Grava.Title = TxtIdioma(12)
             Grava.DefaultExt = "ttkgp"
+            Grava.InitialDirectory = AcqDirPrjSIG
             ' Lets the user type a file that does not exist yet.
             Grava.CheckFileExists = False
             If Grava.ShowDialog = DialogResult.Cancel Then
-                Exit Sub
+                Grava.FileName = ""
             End If
             ' Guards against an empty name even after OK; with no name, nothing is saved and
             ' AcqMudouGis keeps its value.

@@ -73,7 +73,7 @@ Partial Public Module modRotinasAcquanet
                                     ' AcqPtoClicado is already updated.
                                     Select Case AcqModelo
                                         Case AcqMod.HidSetorial, AcqMod.HidTotal, AcqMod.Completo
-                                            Dim vltela As New PelsaVex.AcquaNetAloca.frmDadPas
+                                            Using vltela As New PelsaVex.AcquaNetAloca.frmDadPas
                                             If vltela.ShowDialog() = DialogResult.OK Then
                                                 ' SetField is called on the shape returned by
                                                 ' MakeEditable, which is why the variable is
@@ -90,6 +90,7 @@ Partial Public Module modRotinasAcquanet
                                                     tsbtnAcqResul.Enabled = False
                                                 End If
                                             End If
+                                            End Using
                                             AcqTtkVWGis.Update()
 
                                         Case AcqMod.Qualidade
@@ -529,12 +530,10 @@ Partial Public Module modRotinasAcquanet
                                     ' right-clicks over nodes or links.
                                     AcqTtkVWGis.ContextMenuStrip = cmnuAcqTrac
 
-                                    ' ContextMenuStrip.Show with two integers takes screen
-                                    ' coordinates, so the click position is shifted by the legend
-                                    ' width plus 5 and by 70 to land near the cursor; a click at
-                                    ' (100, 50) with a 200-pixel legend opens the menu at (305,
-                                    ' 120).
-                                    AcqTtkVWGis.ContextMenuStrip.Show(e.X + AcqTtkCLLeg.Width + 5, e.Y + 70)
+                                    ' The menu is shown relative to the viewer, so the click
+                                    ' position in the viewer's client coordinates places it at
+                                    ' the cursor.
+                                    AcqTtkVWGis.ContextMenuStrip.Show(AcqTtkVWGis, e.X, e.Y)
                                     AcqTtkVWGis.ContextMenuStrip = Nothing
                                 End If
                             End If

@@ -23,6 +23,10 @@ Partial Public Module modRotinasAcquanet
             Exit Sub
         End If
 
+        Dim Comando As OleDb.OleDbCommand = Nothing
+        Dim conexao As OleDb.OleDbConnection = Nothing
+        Dim res As OleDb.OleDbDataReader = Nothing
+
         Try
             If e.Button = System.Windows.Forms.MouseButtons.Right Then
                 Exit Sub
@@ -34,9 +38,6 @@ Partial Public Module modRotinasAcquanet
             Dim QueryExeca As String
             Dim No As Integer
 
-            Dim Comando As OleDb.OleDbCommand
-            Dim conexao As OleDb.OleDbConnection
-            Dim res As OleDb.OleDbDataReader
             Dim Puto As TGIS_Point
 
             If AcqFlagDesenha = AcqFlag.AcqFlagMoveNo Then
@@ -101,9 +102,9 @@ Partial Public Module modRotinasAcquanet
                     'Atualiza coordenadas geográficas do nó...........................
                     With Numb
                         ' The node fields take their values from the node's own geometry (part
-                        ' 0, index 1), not from the mouse point.
-                        .SetField("Coord_X", .GetPoint(0, 1).X)
-                        .SetField("Coord_Y", .GetPoint(0, 1).Y)
+                        ' 0, index 0), not from the mouse point.
+                        .SetField("Coord_X", .GetPoint(0, 0).X)
+                        .SetField("Coord_Y", .GetPoint(0, 0).Y)
                     End With
 
                     ' The pipe layer is always saved. The whole viewer is saved only when
@@ -126,6 +127,10 @@ Partial Public Module modRotinasAcquanet
             End If
         Catch erro As Exception
             MessageBox.Show(TxtIdioma(0) & " AcqTtkVWGis_OnMouseUp." & System.Environment.NewLine & erro.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If res IsNot Nothing Then res.Close()
+            If Comando IsNot Nothing Then Comando.Dispose()
+            If conexao IsNot Nothing Then conexao.Close()
         End Try
 
         ' This is outside the Try, so the map redraws in Edit mode even after an error was
@@ -283,6 +288,7 @@ Partial Public Module modRotinasAcquanet
                         AcqFlagDesenha = AcqFlag.AcqFlagCompleto
                     Else
                         MessageBox.Show(TxtIdioma(8))
+                        Continue For
                     End If
 
                     Select Case AcqModelo

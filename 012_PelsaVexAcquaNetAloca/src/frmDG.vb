@@ -102,6 +102,9 @@ Public Class frmDG
                 Me.rbotPT.Text = "Tactical Planning"
                 Me.rbotSC.Text = "Continuous Simulation"
 
+                TxtIdioma(0) = "monthly"
+                TxtIdioma(1) = "daily"
+                TxtIdioma(2) = "hourly"
                 TxtIdioma(8) = "Error in the routine"
                 TxtIdioma(15) = _
 "The number of hydrological states must be between " & CStr(2) & " and " & CStr(20) & "."
@@ -125,6 +128,9 @@ Public Class frmDG
                 Me.rbotPT.Text = "Planeamiento Táctico"
                 Me.rbotSC.Text = "Simulación Continua"
 
+                TxtIdioma(0) = "mensual"
+                TxtIdioma(1) = "diario"
+                TxtIdioma(2) = "horario"
                 TxtIdioma(8) = "Error en la rutina"
                 TxtIdioma(15) = _
 "El número de estados hidrológicos debe estar entre " & CStr(2) & " y " & CStr(20) & "."
@@ -303,6 +309,7 @@ Public Class frmDG
 
             Dim FormSubsist As New frmSubsist(ContaTmp, NumEH)
             FormSubsist.ShowDialog()
+            FormSubsist.Dispose()
 
         Catch Except As Exception
             MessageBox.Show(TxtIdioma(8) & " botSubsist_Click." & System.Environment.NewLine & _

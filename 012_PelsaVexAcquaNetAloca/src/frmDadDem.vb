@@ -78,7 +78,15 @@ Public Class frmDadDem
         TabPage3.Text = "Natural flow"
 
         TxtIdioma(0) = "Error in the routine"
+        TxtIdioma(1) = "A name must be provided for the demand."
         TxtIdioma(2) = "HS"
+        TxtIdioma(3) = "The demand is not valid."
+        TxtIdioma(4) = "The priority is not valid."
+        TxtIdioma(5) = "The return fraction is not valid."
+        TxtIdioma(6) = "A demand cannot have more than one return for the same node."
+        TxtIdioma(7) = "The sum of the return fractions must be less than or equal to 1."
+        TxtIdioma(8) = "The natural flow is not valid."
+        TxtIdioma(9) = "The return node cannot be the node itself."
 
         Me.Text = "Demand properties"
       Case modVariaveisAcquaNetComum.AcqIdioma.AcqIdiomaEsp
@@ -98,7 +106,15 @@ Public Class frmDadDem
         TabPage3.Text = "Caudal natural"
 
         TxtIdioma(0) = "Error en la rutina"
+        TxtIdioma(1) = "Es necesario proporcionar un nombre para la demanda."
         TxtIdioma(2) = "EH"
+        TxtIdioma(3) = "La demanda no es válida."
+        TxtIdioma(4) = "La prioridad no es válida."
+        TxtIdioma(5) = "La fracción de retorno no es válida."
+        TxtIdioma(6) = "Una demanda no puede tener más de un retorno para el mismo nodo."
+        TxtIdioma(7) = "La suma de las fracciones de retorno debe ser menor o igual a 1."
+        TxtIdioma(8) = "El caudal natural no es válido."
+        TxtIdioma(9) = "El nodo de retorno no puede ser el propio nodo."
 
         Me.Text = "Datos de la demanda"
     End Select
@@ -113,6 +129,7 @@ Public Class frmDadDem
   End Sub
 
   Private Sub frmDadDem_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Dim OleDbBDAux As OleDb.OleDbConnection = Nothing
     Try
       ' Resetting ClicouBotOk means a close cancelled by validation will not re-run the save when
       ' the user later closes another way.
@@ -174,6 +191,7 @@ Public Class frmDadDem
         Dim HLanc() As Integer
         Dim SomHLanc As Single
         Dim FLanc() As Single
+        Dim RowLanc() As Integer
 
         If MudouLanc Then
           ' Lançamento
@@ -194,6 +212,8 @@ Public Class frmDadDem
                   NumLanc += 1
                   ReDim Preserve HLanc(NumLanc)
                   ReDim Preserve FLanc(NumLanc)
+                  ReDim Preserve RowLanc(NumLanc)
+                  RowLanc(NumLanc) = Row
                   ' Columns 1 to 4 are tried in order, and the first positive point number found
                   ' is stored. If none is positive, the entry stays 0.
                   For Col As Integer = 1 To 4
@@ -215,7 +235,7 @@ Public Class frmDadDem
             For Row As Integer = 0 To NumLanc
               For Row1 As Integer = Row + 1 To NumLanc
                 If HLanc(Row) = HLanc(Row1) Then
-                  AcqMostraMensagem(TxtIdioma(6), tabDem, 1, sprLanc, 0, Row, 0)
+                  AcqMostraMensagem(TxtIdioma(6), tabDem, 1, sprLanc, 0, RowLanc(Row), 0)
                   e.Cancel = True
                   Exit Sub
                 End If
@@ -232,7 +252,7 @@ Public Class frmDadDem
             ' The sum may equal 1 but not exceed it. For example, 0.6 + 0.4 passes, while 0.6 +
             ' 0.5 = 1.1 is rejected.
             If SomHLanc > 1 Then
-              AcqMostraMensagem(TxtIdioma(7), tabDem, 1, sprLanc, 0, RowSom, 1)
+              AcqMostraMensagem(TxtIdioma(7), tabDem, 1, sprLanc, 0, RowLanc(NumLanc), 1)
               e.Cancel = True
               Exit Sub
             End If
@@ -254,7 +274,6 @@ Public Class frmDadDem
           End With
         End If
 
-        Dim OleDbBDAux As OleDb.OleDbConnection
         Dim OleDbComando As OleDb.OleDbCommand
         Dim OleDbTrans As OleDb.OleDbTransaction
 
@@ -462,6 +481,7 @@ Public Class frmDadDem
               "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
       ' Keeps the dialog open after any error, including one after some groups were already
       ' committed.
+      If OleDbBDAux IsNot Nothing Then OleDbBDAux.Close()
       e.Cancel = True
     End Try
   End Sub
@@ -469,10 +489,10 @@ Public Class frmDadDem
   Private Sub frmDadDem_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
     AcqMontaIdioma()
 
-    Dim OleDbBDProj As OleDb.OleDbConnection
+    Dim OleDbBDProj As OleDb.OleDbConnection = Nothing
     Dim OleDbComando As OleDb.OleDbCommand
     OleDbComando = Nothing
-    Dim OleDbDataReader As OleDb.OleDbDataReader
+    Dim OleDbDataReader As OleDb.OleDbDataReader = Nothing
     Dim Plan As Integer
 
     Try
@@ -547,6 +567,9 @@ Public Class frmDadDem
       ' Set last so that filling the text box and sheets during load raises no change flags.
       Carregou = True
    Catch ex As Exception
+      If OleDbDataReader IsNot Nothing Then OleDbDataReader.Close()
+      If OleDbComando IsNot Nothing Then OleDbComando.Dispose()
+      If OleDbBDProj IsNot Nothing Then OleDbBDProj.Close()
       MessageBox.Show(TxtIdioma(0) & " frmDadDem_Load." & Environment.NewLine & ex.Message, _
          "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
       ' On any load error the dialog closes without saving.

@@ -210,6 +210,8 @@ Public Class frmDadLnk
     ''' </summary>
     Private Sub frmDadLnk_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         '
+        Dim SQLBco As OleDbConnection = Nothing
+        '
         Try
             '
             If Me.ClicouBotOk And Me.Mudou Then
@@ -249,7 +251,6 @@ Public Class frmDadLnk
                 Dim Contador4 As Integer
                 Dim DataHora As Date
                 Dim IntCmd As OleDbCommand
-                Dim SQLBco As OleDbConnection
                 Dim Trans As OleDbTransaction
                 '
                 If Me.MudouCarac Then
@@ -560,6 +561,8 @@ Public Class frmDadLnk
             '
         Catch excThr As System.Exception
             '
+            If SQLBco IsNot Nothing Then SQLBco.Close()
+            '
             System.Windows.Forms.MessageBox.Show( _
                 Me.TxtIdioma(0) & " frmDadLnk_FormClosing." & Environment.NewLine & excThr.Message, "PelsaVex-AcquaNet", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
             ' Any failure keeps the dialog open so the user's edits are not lost.
@@ -579,11 +582,12 @@ Public Class frmDadLnk
         '
         Call AcqMontaIdioma()
         '
+        Dim SqlBco As OleDbConnection = Nothing
+        Dim SqlRead As OleDbDataReader = Nothing
+        '
         Try
             '
             Dim Contador1 As Integer
-            Dim SqlBco As OleDbConnection
-            Dim SqlRead As OleDbDataReader
             Dim SqlStr As OleDbCommand
             '
             SqlBco = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
@@ -707,6 +711,9 @@ Public Class frmDadLnk
             Me.Carregou = True
             '
         Catch excThr As Exception
+            '
+            If SqlRead IsNot Nothing AndAlso Not SqlRead.IsClosed Then SqlRead.Close()
+            If SqlBco IsNot Nothing Then SqlBco.Close()
             '
             System.Windows.Forms.MessageBox.Show( _
                 Me.TxtIdioma(0) & " frmDadLnk_Load." & Environment.NewLine & excThr.Message, "PelsaVex-AcquaNet", Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)

@@ -63,6 +63,9 @@ Public Class frmDadPas
 
                 ' TxtIdioma
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "A name must be given for the node."
+                TxtIdioma(2) = "The discharge is not valid."
+                TxtIdioma(3) = "The natural flow is not valid."
 
                 Text = "Node properties"
 
@@ -79,6 +82,9 @@ Public Class frmDadPas
 
                 ' TxtIdioma
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "Es necesario proporcionar un nombre para el nudo."
+                TxtIdioma(2) = "La descarga no es válida."
+                TxtIdioma(3) = "El caudal natural no es válido."
 
                 Text = "Datos del nudo"
 
@@ -95,6 +101,8 @@ Public Class frmDadPas
     End Sub
 
     Private Sub frmDadPas_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+
+        Dim Cnx As OleDbConnection = Nothing
 
         Try
             ' Saving happens only when the Ok button closed the form and something was edited.
@@ -187,7 +195,6 @@ Public Class frmDadPas
 
                 '--------------------------------------------------------------------------------------------------------
 
-                Dim Cnx As OleDbConnection
                 Dim Cmd As OleDbCommand
                 Dim Trans As OleDbTransaction
                 Dim Data As DateTime
@@ -423,6 +430,7 @@ Public Class frmDadPas
                             MessageBoxIcon.Error)
             ' On any error during saving the dialog stays open.
             e.Cancel = True
+            If Cnx IsNot Nothing Then Cnx.Close()
         End Try
 
 
@@ -432,11 +440,12 @@ Public Class frmDadPas
 
         AcqMontaIdioma()
 
+        Dim Cnx As OleDbConnection = Nothing
+        Dim Dr As OleDbDataReader = Nothing
+
         Try
 
-            Dim Cnx As OleDbConnection
             Dim Cmd As OleDbCommand
-            Dim Dr As OleDbDataReader
 
             ' carrega os dados do ponto
 
@@ -499,6 +508,8 @@ Public Class frmDadPas
                              MessageBoxButtons.OK, _
                              MessageBoxIcon.Error)
             ' If loading fails the form closes, and Carregou stays False.
+            If Dr IsNot Nothing Then Dr.Close()
+            If Cnx IsNot Nothing Then Cnx.Close()
             Me.Close()
         End Try
 

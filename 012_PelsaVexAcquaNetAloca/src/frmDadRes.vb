@@ -86,12 +86,20 @@ Public Class frmDadRes
                 TabPage2.Text = "Priority / Goal storage"
                 TabPage3.Text = "Natural flow / Evaporation"
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "A name must be given for the reservoir."
+                TxtIdioma(2) = "At least one of the characteristic storages is not valid."
                 TxtIdioma(3) = "The minimum storage can't be negative."
                 TxtIdioma(4) = "The initial storage can't be smaller than the minimum storage."
                 TxtIdioma(5) = "The maximum storage can't be smaller than the initial storage."
+                TxtIdioma(6) = "The value of the table elevation x area x storage is not valid."
                 TxtIdioma(7) = "The table elevation x area x storage will only be saved until the row"
                 TxtIdioma(8) = "and will cancel the values below it. Do you want to continue?"
+                TxtIdioma(9) = "The priority is not valid."
                 TxtIdioma(10) = "HS"
+                TxtIdioma(11) = "The goal storage is not valid."
+                TxtIdioma(12) = "The natural flow is not valid."
+                TxtIdioma(13) = "The evaporation rate is not valid."
+                TxtIdioma(14) = "The goal storage can't be smaller than the minimum storage."
                 Me.Text = "Reservoir properties"
             Case Is = AcqIdioma.Español
                 botCanc.Text = "Cancelar"
@@ -118,12 +126,20 @@ Public Class frmDadRes
                 TabPage2.Text = "Prioridad / Volumen meta"
                 TabPage3.Text = "Caudal natural / Evaporación"
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "Es necesario proporcionar un nombre para el almacenamiento de agua."
+                TxtIdioma(2) = "Por lo menos uno de los volúmenes característicos no es válido."
                 TxtIdioma(3) = "El volumen mínimo no puede ser negativo."
                 TxtIdioma(4) = "El volumen inicial no puede ser menor que el volumen mínimo."
                 TxtIdioma(5) = "El volumen máximo no puede ser menor que el volumen inicial."
+                TxtIdioma(6) = "El valor de la tabla cota x área x volumen no es válido."
                 TxtIdioma(7) = "La tabla cota x área x volumen solo guardará hasta la línea"
                 TxtIdioma(8) = "igualando a cero los valores debajo de ella. Desea continuar?"
+                TxtIdioma(9) = "La prioridad no es válida."
                 TxtIdioma(10) = "EH"
+                TxtIdioma(11) = "El volumen meta no es válido."
+                TxtIdioma(12) = "El caudal natural no es válido."
+                TxtIdioma(13) = "La tasa de evaporación no es válida."
+                TxtIdioma(14) = "El volumen meta no puede ser menor que el volumen mínimo."
                 Me.Text = "Datos del almacenamiento de agua"
         End Select
     End Sub
@@ -138,6 +154,7 @@ Public Class frmDadRes
 
     Private Sub frmDadRes_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim NumLin As Integer
+        Dim BcoTrab As OleDbConnection = Nothing
         Try
             ' Edits are validated and saved only when OK was pressed and something changed. Any
             ' other way of closing discards the edits. The flag is cleared at once, so after a
@@ -330,7 +347,6 @@ Public Class frmDadRes
                 ' Each changed section opens its own connection and commits its own transaction.
                 ' If a later section throws, the sections already committed stay saved, the error
                 ' is shown, and the form stays open.
-                Dim BcoTrab As OleDbConnection
                 Dim Comando As OleDbCommand
                 Dim DbTrans As OleDbTransaction
                 If MudouTabCAV Then
@@ -562,6 +578,7 @@ Public Class frmDadRes
         Catch ExcPdr As Exception
             ' Any exception during validation or saving is reported with the routine name, and the
             ' form stays open.
+            If BcoTrab IsNot Nothing Then BcoTrab.Close()
             Windows.Forms.MessageBox.Show(TxtIdioma(0) & " frmDadRes_FormClosing." & Environment.NewLine & ExcPdr.Message, "PelsaVex-AcquaNet", _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
@@ -572,14 +589,15 @@ Public Class frmDadRes
         ' The texts are built before the Try, so that TxtIdioma(0) exists for the error message in
         ' the Catch.
         AcqMontaIdioma()
+        Dim BcoTrab As OleDbConnection = Nothing
+        Dim RegComando As OleDbDataReader = Nothing
         Try
-            Dim BcoTrab As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & _
+            BcoTrab = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & _
                     AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=SENHA_DO_BANCO")
             BcoTrab.Open()
             Dim Comando As New OleDbCommand("SELECT Nome, VolMax, VolMin, VolIni FROM Tk_Res_FEA " & _
                     "WHERE NumPonto = @P", BcoTrab)
             Comando.Parameters.AddWithValue("@P", AcqPtoClicado)
-            Dim RegComando As OleDbDataReader
             RegComando = Comando.ExecuteReader()
             ' If no row matches the clicked point, the boxes keep their designer defaults and
             ' loading carries on.
@@ -646,6 +664,8 @@ Public Class frmDadRes
         Catch ExcPdr As Exception
             Windows.Forms.MessageBox.Show(TxtIdioma(0) & " frmDadRes_Load." & Environment.NewLine & ExcPdr.Message, "PelsaVex-AcquaNet", _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If RegComando IsNot Nothing Then RegComando.Close()
+            If BcoTrab IsNot Nothing Then BcoTrab.Close()
             ' If loading fails, the form closes. Nothing was edited, so FormClosing saves nothing.
             Me.Close()
         End Try

@@ -203,6 +203,8 @@ Public Class frmDefAnaCompPT
                 tabpgResPas.Text = tabpgDadPas.Text
                 tabpgResLnk.Text = tabpgDadLnk.Text
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "Show networks summary"
+                TxtIdioma(2) = "Hide networks summary"
                 TxtIdioma(3) = "To visualize data it's necessary to choose one element."
                 TxtIdioma(4) = "To visualize the results it's necessary that at least " & _
                                "one element and one result of the same type are " & _
@@ -294,6 +296,8 @@ Public Class frmDefAnaCompPT
                 tabpgResPas.Text = tabpgDadPas.Text
                 tabpgResLnk.Text = tabpgDadLnk.Text
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "Mostrar resumen de las redes"
+                TxtIdioma(2) = "Ocultar resumen de las redes"
                 TxtIdioma(3) = "Para visualizar los datos es necesario escoger algún elemento."
                 TxtIdioma(4) = "Para visualizar los resultados es necesario que exista " & _
                                "por lo menos un elemento y un resultado del mismo tipo " & _
@@ -486,6 +490,7 @@ Public Class frmDefAnaCompPT
         AcqEstaComparando = True
         Dim Dado As New frmDados
         Dado.ShowDialog()
+        Dado.Dispose()
 
     End Sub
 
@@ -845,6 +850,7 @@ Public Class frmDefAnaCompPT
         AcqTotResulPTsist = TotSist
         Dim Resul As New frmResulPT
         Resul.ShowDialog()
+        Resul.Dispose()
 
     End Sub
 
@@ -907,7 +913,7 @@ Public Class frmDefAnaCompPT
         sprResumRedes.Focus()
 
         Dim Cont As Integer, Cont1 As Integer
-        Dim CmdDad As OleDbCommand, DadRead As OleDbDataReader, ResulOti As Boolean
+        Dim CmdDad As OleDbCommand = Nothing, DadRead As OleDbDataReader = Nothing, ResulOti As Boolean
 
         Try
             Call AcqMontaPlanAnaCompResumRedes(sprResumRedes.Sheets(0))
@@ -1091,6 +1097,8 @@ Public Class frmDefAnaCompPT
             End If
 
         Catch ex As Exception
+            If DadRead IsNot Nothing AndAlso Not DadRead.IsClosed Then DadRead.Close()
+            If CmdDad IsNot Nothing Then CmdDad.Dispose()
             ' Any failure while opening a network or filling the lists shows the routine name with
             ' the message and closes the form.
             MessageBox.Show(TxtIdioma(0) & " frmDefAnaCompPT_Load." & _

@@ -493,9 +493,9 @@ Public Class frmDefDados
         '            famílias como o controle se já fez a marcação inicial
         ' ********************************************************************************
 
-        Dim ConBcoTrab As OleDbConnection ' Representam a conexão e o comando usados para
+        Dim ConBcoTrab As OleDbConnection = Nothing ' Representam a conexão e o comando usados para
         Dim BcoTrabCmd As OleDbCommand = Nothing   '    o banco de trabalho e testar lo 
-        Dim BcoTrabDR As OleDbDataReader ' Local onde os dados do banco de trabalho serão 
+        Dim BcoTrabDR As OleDbDataReader = Nothing ' Local onde os dados do banco de trabalho serão 
         '                                                            armazenados
 
         Dim lstDef As ListBox = Nothing   ' Promover ajuste turbo 23-04-02
@@ -652,6 +652,9 @@ Public Class frmDefDados
             rbotLnk0.Checked = True
 
         Catch qError As Exception
+
+            If BcoTrabDR IsNot Nothing Then BcoTrabDR.Close()
+            If ConBcoTrab IsNot Nothing Then ConBcoTrab.Close()
 
             ' TxtIdioma was filled at the start of Load, so the error prefix is already in the
             ' chosen language.

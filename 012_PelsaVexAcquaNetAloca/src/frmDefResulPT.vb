@@ -505,6 +505,8 @@ Public Class frmDefResulPT
         Dim Conta As Integer
         Dim KCont As Integer
         Dim ListPoint As ListBox = Nothing
+        Dim AcqConexaoTrabOle As OleDb.OleDbConnection = Nothing
+        Dim LeitorTab As OleDb.OleDbDataReader = Nothing
 
         AcqMontaIdioma()
 
@@ -512,20 +514,16 @@ Public Class frmDefResulPT
 
             ' The path is joined by plain concatenation, so AcqDirInst must end with a directory
             ' separator. The Jet 4.0 OLE DB provider is only available to 32-bit processes.
-            Dim AcqConexaoTrabOle As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=<DB_PASSWORD>")
+            AcqConexaoTrabOle = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=<DB_PASSWORD>")
 
             AcqConexaoTrabOle.Open()
 
             For KCont = 1 To 5
 
-                ' Conta is the list index of the item just added and is passed to SetSelected.
-                ' This matches only while Add appends at the end.
-                Conta = 0
-
                 ' The table name is AcqNomeTabela(KCont) with the suffix "_FEA".
                 CmdSql = New OleDb.OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(KCont) & "_FEA", AcqConexaoTrabOle)
 
-                Dim LeitorTab As OleDb.OleDbDataReader = CmdSql.ExecuteReader()
+                LeitorTab = CmdSql.ExecuteReader()
 
                 While LeitorTab.Read()
 
@@ -540,15 +538,15 @@ Public Class frmDefResulPT
                             ListPoint = lstDefLnk
                     End Select
 
-                    ListPoint.Items.Add(LeitorTab.GetString(LeitorTab.GetOrdinal("Nome")))
+                    ' Conta is the list index of the item just added, as Add returns it, and is
+                    ' passed to SetSelected.
+                    Conta = ListPoint.Items.Add(LeitorTab.GetString(LeitorTab.GetOrdinal("Nome")))
 
                     ' CInt throws on a DBNull Marcado, which ends loading in the Catch block.
                     If CInt(LeitorTab.GetValue(LeitorTab.GetOrdinal("Marcado"))) = 1 Then
                         ListPoint.SetSelected(Conta, True)
                         TabMarc(KCont) = True
                     End If
-
-                    Conta += 1
 
                 End While
 
@@ -562,8 +560,7 @@ Public Class frmDefResulPT
             CmdSql.Dispose()
             AcqConexaoTrabOle.Close()
 
-            ' Sorting is switched on only after loading. A sorted list inserts items in order,
-            ' which would break the Conta indexes used by SetSelected.
+            ' Sorting is switched on only after loading.
             lstDefDem.Sorted = True
             lstDefLnk.Sorted = True
             lstDefPas.Sorted = True
@@ -618,6 +615,8 @@ Public Class frmDefResulPT
             rbotLnk0.Checked = True
         Catch ex As Exception
             ' Close inside Load ends the form after the message. Lists may then be partly filled.
+            If LeitorTab IsNot Nothing Then LeitorTab.Close()
+            If AcqConexaoTrabOle IsNot Nothing Then AcqConexaoTrabOle.Close()
             MessageBox.Show(TxtIdioma(0) & " frmDefResulPT_Load." & System.Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
         End Try

@@ -35,6 +35,9 @@ Public Class frmSubsist
                 Me.grpFront.Text = "Borders"
                 Me.grpSubsist.Text = "Subsystem"
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "The border value is not valid."
+                TxtIdioma(2) = "The border value must be greater than zero and less than one."
+                TxtIdioma(3) = "The border values must be increasing."
                 Me.Text = "Reservoirs Subsystem"
             Case AcqIdioma.Span
                 Me.botCanc.Text = "Cancelar"
@@ -42,6 +45,9 @@ Public Class frmSubsist
                 Me.grpFront.Text = "Fronteras"
                 Me.grpSubsist.Text = "Subsistema"
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "El valor de la frontera no es válido."
+                TxtIdioma(2) = "El valor de la frontera debe ser mayor que cero y menor que uno."
+                TxtIdioma(3) = "Los valores de las fronteras deben ser crecientes."
                 Me.Text = "Subsistema de Almacenamientos"
         End Select
     End Sub
@@ -53,6 +59,7 @@ Public Class frmSubsist
         ClicouBotOk = True
     End Sub
     Private Sub frmSubsist_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        Dim CnBco As OleDbConnection = Nothing
         Try
             'Se clicou OK e mudou algum valor
             ' Under Mono the OK button's DialogResult closes the form before its Click sets ClicouBotOk.
@@ -66,7 +73,6 @@ Public Class frmSubsist
                 Dim Plan As FarPoint.Win.Spread.SheetView
 
                 Dim CmBco As OleDbCommand
-                Dim CnBco As OleDbConnection
                 Dim TrnBco As OleDbTransaction
 
                 Dim Cell02 As FarPoint.Win.Spread.CellType.NumberCellType
@@ -143,6 +149,10 @@ Public Class frmSubsist
                     TrnBco.Commit()
                     CmBco.Dispose()
                     CnBco.Close()
+                    ' Earlier results are cleared after each committed write, so a failed
+                    ' boundary write below leaves none of them stale.
+                    AcqApagaResultadosBco()
+                    AcqMudouRede = True
                 End If
 
                 ' This is a separate transaction from the subsystem update. If it fails, the
@@ -174,19 +184,17 @@ Public Class frmSubsist
                     TrnBco.Commit()
                     CmBco.Dispose()
                     CnBco.Close()
+                    AcqApagaResultadosBco()
+                    'Mudou DP
+                    AcqMudouRede = True
                 End If
-
-                ' Earlier results are cleared only when both writes succeed. An exception jumps to
-                ' the handler and skips this.
-                AcqApagaResultadosBco()
-                'Mudou DP
-                AcqMudouRede = True
             End If
 
         Catch ex As Exception
             ' Cancelling the close keeps the dialog open after an error, so the user's edits are
             ' not lost.
             MessageBox.Show(TxtIdioma(0) & " frmSubsist_FormClosing." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If CnBco IsNot Nothing Then CnBco.Close()
             e.Cancel = True
         End Try
     End Sub

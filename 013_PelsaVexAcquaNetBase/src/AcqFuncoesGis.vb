@@ -93,6 +93,7 @@ Public Class AcqFuncoesGis
         'quando clicar no botao de área limite, ou cancela edição ou inicia uma nova
         If TracandoArea OrElse NomeArea <> "" Then
             GIS_AreaLimiteApaga(True)
+            If NomeArea <> "" Then Exit Sub
         End If
         GisAux.Update()
         ' With TracandoArea False, the next click in Area mode creates a new boundary layer.
@@ -190,6 +191,7 @@ Public Class AcqFuncoesGis
                 layArea = AcqLeDoBancoTTKLS(NomeTab, GisAux, True)
             Next
         End If
+        If frm.DialogResult <> DialogResult.OK Then layArea = Nothing
 
         frm.Dispose()
 
@@ -316,8 +318,8 @@ Public Class AcqFuncoesGis
                         End If
 
                         Ok = AcqGravaFeicao(LayGrava) <> "" 'se não gravou OK, não quero perder as alterações feitas na área limite, pois vai que o erro é de conexão ruim...
-                        ' From here on, ShpArea refers to the last shape of the saved layer.
-                        ShpArea = CType(LayGrava.GetShape(LayGrava.GetLastUid()), TGIS_ShapePolygon)
+                        ' From here on, ShpArea refers to the last shape of the boundary layer on the map.
+                        ShpArea = CType(layArea.GetShape(layArea.GetLastUid()), TGIS_ShapePolygon)
                         If Not Ok Then
                             Concluiu = (MessageBox.Show("Erro ao salvar Área Limite. Tenta de novo?", "Confirme", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No)
                         Else
@@ -993,6 +995,7 @@ Public Class AcqFuncoesGis
             Acao = True
         ElseIf PegandoDist OrElse PegandoCompr OrElse PegandoArea Then
             PegandoDist = False : PegandoCompr = False : PegandoArea = False
+            PtDist.X = 0 : PtDist.Y = 0
             stLblMsg.Text = " "
             Try
                 GisAux.Delete("LayDist")
@@ -1094,6 +1097,7 @@ Public Class AcqFuncoesGis
         GisAux.Refresh()
 
         GisGraph.DrawRectangle(pen, rt)
+        pen.Dispose()
 
     End Sub
 
@@ -1105,10 +1109,10 @@ Public Class AcqFuncoesGis
         End If
 
         Try
-            ' The central meridian of UTM zone n is 6n - 186 degrees. For example, zone 23 gives
-            ' 138 - 186 = -48, zone 1 gives -180 and zone 60 gives 174. The next line converts it
+            ' The central meridian of UTM zone n is 6n - 183 degrees. For example, zone 23 gives
+            ' 138 - 183 = -45, zone 1 gives -177 and zone 60 gives 177. The next line converts it
             ' to radians for SetUp.
-            Dim meridiano As Double = 6 * Zona - 186 ' The central meridian for the given zone
+            Dim meridiano As Double = 6 * Zona - 183 ' The central meridian for the given zone
             meridiano = (System.Math.PI * meridiano / 180) ' The central meridian for the utm zone
             prjUTM = New TGIS_ProjectionUTM()
             prjUTM.Datum = Me.Gis_Datum

@@ -6,7 +6,7 @@ namespace LorlaRel.Tests
 {
   /// <summary>
   ///   The projection that the layer import sets up (AcqFuncoesGis.GIS_UTMSetup for the zone
-  ///   chosen in frmSisProj): datum SAN-C, central meridian 6 * zone - 186 degrees.
+  ///   chosen in frmSisProj): datum SAN-C, central meridian 6 * zone - 183 degrees.
   /// </summary>
   public class ProjectionUTMTests
   {
@@ -16,7 +16,7 @@ namespace LorlaRel.Tests
     {
       TGIS_ProjectionUTM prj = new TGIS_ProjectionUTM();
       prj.Datum = TGIS_Utils.DatumList.FindEx("SAN-C");
-      prj.SetUp((6 * _zone - 186) * Deg, 0.0, 500000.0, 10000000.0, 0.0, 0.0, _zone, 0.9996, 0, 0, 0, 0, 0, 0, 0);
+      prj.SetUp((6 * _zone - 183) * Deg, 0.0, 500000.0, 10000000.0, 0.0, 0.0, _zone, 0.9996, 0, 0, 0, 0, 0, 0, 0);
       return prj;
     }
 

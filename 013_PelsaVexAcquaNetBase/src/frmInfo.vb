@@ -78,7 +78,7 @@ Public Class frmInfo
                 IndItem = 0
                 For i = 0 To layer.Fields.Count - 1
                     If layer.FieldInfo(i).Deleted = True Then
-                        Exit For
+                        Continue For
                     Else
                         Name = layer.FieldInfo(i).NewName
                         .Items.Add("")

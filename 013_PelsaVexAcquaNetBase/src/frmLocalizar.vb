@@ -36,6 +36,8 @@ Public Class frmLocalizar
                 lblElem.Text = "Choose the element:"
                 lblLay.Text = "Choose the layer:"
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "There are no elements in this layer."
+                TxtIdioma(2) = "Choose one of the"
                 TxtIdioma(3) = "elements:"
                 Me.Text = "Search element"
             Case AcqIdioma.Espanhol
@@ -43,6 +45,8 @@ Public Class frmLocalizar
                 lblElem.Text = "Escoja el elemento:"
                 lblLay.Text = "Escoja el layer:"
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "No hay elementos en este layer."
+                TxtIdioma(2) = "Escoja uno de los"
                 TxtIdioma(3) = "elementos:"
                 Me.Text = "Localizar elemento"
         End Select
@@ -91,6 +95,9 @@ Public Class frmLocalizar
         AcqMontaIdioma()
 
         Dim m_StrNomeCampo As String = ""
+        Dim m_OleConexao As OleDbConnection = Nothing
+        Dim m_OleComando As OleDbCommand = Nothing
+        Dim m_OleDtrLeitor As OleDbDataReader = Nothing
         Try
             Dim m_IntCont As Integer
             Dim m_StrPalavraBcoGis, m_StrNomeElemento As String
@@ -140,9 +147,6 @@ Public Class frmLocalizar
                         .Refresh()
                     End With
                     Dim m_OleAdpDados As OleDbDataAdapter
-                    Dim m_OleConexao As OleDbConnection
-                    Dim m_OleComando As OleDbCommand
-                    Dim m_OleDtrLeitor As OleDbDataReader
                     ' This first tries the Jet file in the install folder. Any failure while
                     ' opening it or running the COUNT switches to the layer's own ADO connection
                     ' string.
@@ -157,6 +161,7 @@ Public Class frmLocalizar
                         m_OleComando = New OleDbCommand("SELECT COUNT(*) FROM " & tLyrSel.Table & "_FEA", m_OleConexao)
                         m_OleDtrLeitor = m_OleComando.ExecuteReader
                     Catch
+                        If m_OleConexao IsNot Nothing Then m_OleConexao.Close()
                         m_OleConexao = New OleDbConnection(tLyrSel.SQLParameter("ADO"))
                         m_OleConexao.Open()
                         m_OleComando = New OleDbCommand("SELECT COUNT(*) FROM " & tLyrSel.Table & "_FEA", m_OleConexao)
@@ -246,6 +251,11 @@ Public Class frmLocalizar
             Me.proAguarde.Visible = False
             '*** LABEL AGUARDE ***
             Me.lblAguarde.Visible = False
+            If m_OleDtrLeitor IsNot Nothing Then m_OleDtrLeitor.Close()
+            If m_OleComando IsNot Nothing Then m_OleComando.Dispose()
+            If m_OleConexao IsNot Nothing Then m_OleConexao.Close()
+            Me.botLoca.Enabled = True
+            Me.cboElem.Enabled = True
             '*** MENSAGEM DE ERRO ***
             MessageBox.Show(TxtIdioma(0) & " cboAtrib_SelectedIndexChanged." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
@@ -342,8 +352,6 @@ Public Class frmLocalizar
             m_StrTabDados = AcqGetNomesTabLayer(Me.cboLay.Text).AcqNomeTable
             '*** LIMPA LISTVIEW COM AS INFORMAÇÕES ***
             Me.lstvInfo.Items.Clear()
-            '*** LABEL ESCOLHA ***
-            Me.lblElem.Text = "Escolha um elemento:"
             '**********************************************************
             Dim tLyrSel As TGIS_LayerSqlAbstract = My.Forms.frmPrincipal.ttkvwGis.Get(Me.cboLay.Text)
             '**********************************************************

@@ -16,8 +16,8 @@ Partial Public Class frmPrincipal
     '******************
     Private Sub AcqMontaIdioma(ByVal Inicializando As Boolean)
 
-        ' ReDim without Preserve leaves every entry as Nothing. Only the Portuguese branch fills
-        ' all fifteen; English and Spanish set only 0 and 8.
+        ' ReDim without Preserve leaves every entry as Nothing. Each language branch fills all
+        ' fifteen.
         ReDim TxtIdioma(14)
 
         ' Menu captions not assigned in a branch keep whatever Text they already had.
@@ -105,7 +105,33 @@ Partial Public Class frmPrincipal
 
                 TxtIdioma(0) = "Error in the routine"
 
+                TxtIdioma(1) = "Add a layer"
+
+                TxtIdioma(2) = "This file does not exist."
+
+                TxtIdioma(3) = "Removing the AcquaNet-specific layers is not allowed."
+
+                TxtIdioma(4) = "Include this layer in the database?"
+
+                TxtIdioma(5) = "This permanently removes the selected layer from the database. Continue?"
+
+                TxtIdioma(6) = "The selected layer is not in the database. Remove the layer from the legend?"
+
+                TxtIdioma(7) = "Scale"
+
                 TxtIdioma(8) = "Cancel"
+
+                TxtIdioma(9) = "The geographic Database (AcqBcoGis.mdb) was not found. This execution of PelsaVex-AcquaNet will be terminated. PelsaVex-AcquaNet must be installed again."
+
+                TxtIdioma(10) = "GIS project files"
+
+                TxtIdioma(11) = "Opens an existing GIS project"
+
+                TxtIdioma(12) = "Opening a GIS project removes the AcquaNet network. If the network is not saved, it can be saved first. Continue opening the GIS project?"
+
+                TxtIdioma(13) = "Name of the file to be generated"
+
+                TxtIdioma(14) = "Layer exported successfully."
 
                 'Algumas modificações para melhoria do simulador de rede SIG
 
@@ -131,7 +157,33 @@ Partial Public Class frmPrincipal
 
                 TxtIdioma(0) = "Error en la rutina"
 
+                TxtIdioma(1) = "Agrega un layer"
+
+                TxtIdioma(2) = "Este archivo no existe."
+
+                TxtIdioma(3) = "No está permitido quitar los layers específicos del AcquaNet."
+
+                TxtIdioma(4) = "¿Incluye este layer en la base de datos?"
+
+                TxtIdioma(5) = "Esto quita definitivamente el layer seleccionado de la base de datos. ¿Continúa?"
+
+                TxtIdioma(6) = "El layer seleccionado no está en la base de datos. ¿Desea quitar el layer de la leyenda?"
+
+                TxtIdioma(7) = "Escala"
+
                 TxtIdioma(8) = "Cancela"
+
+                TxtIdioma(9) = "La Base de Datos geográfica (AcqBcoGis.mdb) no fue encontrada. Esta ejecución del PelsaVex-AcquaNet será terminada. Es necesario instalar nuevamente el PelsaVex-AcquaNet."
+
+                TxtIdioma(10) = "Archivos de proyecto SIG"
+
+                TxtIdioma(11) = "Abre un proyecto SIG existente"
+
+                TxtIdioma(12) = "Al abrir un proyecto SIG la red del AcquaNet será quitada. Si la red no está guardada será posible guardarla. ¿Continúa abriendo el proyecto SIG?"
+
+                TxtIdioma(13) = "Nombre del archivo a ser generado"
+
+                TxtIdioma(14) = "Layer exportado con éxito."
 
                 'Algumas modificações para melhoria do simulador de rede SIG
 

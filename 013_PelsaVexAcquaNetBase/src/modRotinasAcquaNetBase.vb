@@ -228,6 +228,10 @@ Module modRotinasAcquaNetBase
             MessageBox.Show(TxtIdioma(5) & " AcqAtualizaListaLayers_List." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' The list is cleared on error so a partly filled list is not left on screen.
             Lst.Items.Clear()
+        Finally
+            If dtrISAM IsNot Nothing Then dtrISAM.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If conISAM IsNot Nothing Then conISAM.Close()
         End Try
     End Sub
     Private Sub AcqCheckExtent(ByRef GisViewer As LorlaRel.NDK.TGIS_ViewerWnd)
@@ -299,6 +303,7 @@ Module modRotinasAcquaNetBase
                             .ttkvwGisMini.Delete(Lay.Name)
                             If nCont > 0 Then nCont -= 1
                         Catch ex As Exception
+                            nCont += 1
                         End Try
                     Else
                         nCont += 1
@@ -399,6 +404,7 @@ Module modRotinasAcquaNetBase
     Private Function AcqInsereNomeLayer(ByVal Nomes As AcqTabelaLayer) As Boolean
         ' Insere um novo nome real do layer gravado na tabela Nome_Layer (Nomes de cada layer)
 
+        Dim conISAM As OleDb.OleDbConnection = Nothing
         Try
             Dim lRtn As Boolean
             '
@@ -406,7 +412,6 @@ Module modRotinasAcquaNetBase
             '
             Dim strConn As String
             Dim cmd As OleDb.OleDbCommand
-            Dim conISAM As OleDb.OleDbConnection
 
             strConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoGis.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD"
             conISAM = New OleDb.OleDbConnection(strConn)
@@ -437,6 +442,8 @@ Module modRotinasAcquaNetBase
             End If
             AcqInsereNomeLayer = False
             Exit Function
+        Finally
+            If conISAM IsNot Nothing Then conISAM.Close()
         End Try
     End Function
     Public Function AcqLocateSeletivo(ByVal x As Integer, ByVal y As Integer, ByVal PegaAdeCima As Boolean) As LorlaRel.NDK.TGIS_Shape
@@ -553,8 +560,8 @@ Module modRotinasAcquaNetBase
                             Dim nResp As Object
                             Dim OK As Boolean
                             OK = False
-                            ' This loop ends only when some item in the layer menu becomes
-                            ' checked. AcqCmnuLayers_Click sets Checked, and DoEvents lets that
+                            ' This loop ends when some item in the layer menu becomes checked
+                            ' or the menu closes. AcqCmnuLayers_Click sets Checked, and DoEvents lets that
                             ' click be processed while this method waits.
                             Do
                                 Application.DoEvents()
@@ -572,7 +579,7 @@ Module modRotinasAcquaNetBase
                                         End If
                                     End If
                                 Next
-                            Loop While Not OK
+                            Loop While Not OK AndAlso .cmnuLayers.Visible
                             ' The menu is emptied afterwards so no checked item carries over into
                             ' the next pick.
                             .cmnuLayers.Items.Clear()
@@ -678,11 +685,29 @@ Module modRotinasAcquaNetBase
                 TxtIdioma(9) = "Erro na leitura do arquivo de projeto."
                 TxtIdioma(10) = "Verifique se todos os arquivos (.shp, .dbf,.ttkls) necessários estão presentes na rota do arquivo de projeto."
             Case AcqIdioma.AcqIngles
+                TxtIdioma(0) = "Error trying to save layer"
+                TxtIdioma(1) = "Try again?"
+                TxtIdioma(2) = "Enter a name for this new layer:"
+                TxtIdioma(3) = "Layer name"
+                TxtIdioma(4) = "This name already exists. Try another."
                 TxtIdioma(5) = "Error in the routine"
                 TxtIdioma(6) = "Layer"
+                TxtIdioma(7) = "successfully saved in the Database"
+                TxtIdioma(8) = "Select a layer"
+                TxtIdioma(9) = "Error reading the project file."
+                TxtIdioma(10) = "Check that all required files (.shp, .dbf,.ttkls) are present in the project file path."
             Case AcqIdioma.AcqEspanhol
+                TxtIdioma(0) = "Error al intentar grabar el layer"
+                TxtIdioma(1) = "¿Intentar otra vez?"
+                TxtIdioma(2) = "Proporcione un nombre para este nuevo layer:"
+                TxtIdioma(3) = "Nombre del layer"
+                TxtIdioma(4) = "Este nombre ya existe. Intente otro."
                 TxtIdioma(5) = "Error en la rutina"
                 TxtIdioma(6) = "Layer"
+                TxtIdioma(7) = "grabado con éxito en el Banco"
+                TxtIdioma(8) = "Seleccione un layer"
+                TxtIdioma(9) = "Error en la lectura del archivo de proyecto."
+                TxtIdioma(10) = "Verifique que todos los archivos (.shp, .dbf,.ttkls) necesarios estén presentes en la ruta del archivo de proyecto."
         End Select
     End Sub
     Public Sub AcqProcessaTipoInfo(ByVal Shape As LorlaRel.NDK.TGIS_Shape)

@@ -24,9 +24,12 @@ Public Class BancoDados
     Sub Comando(Query As String)
 
         BD_AcquaNet.Open()
-        Dim cmd As New OleDbCommand(Query, BD_AcquaNet)
-        cmd.ExecuteNonQuery()
-        BD_AcquaNet.Close()
+        Try
+            Dim cmd As New OleDbCommand(Query, BD_AcquaNet)
+            cmd.ExecuteNonQuery()
+        Finally
+            BD_AcquaNet.Close()
+        End Try
 
     End Sub
 

@@ -315,13 +315,14 @@ Public Class ClasseCalculo
     Private Function AcqSalvaResulBcoPCX(NumRodadas As Integer) As Boolean
 
         Dim DtaAux As Date, Interv As Integer, Cont As Integer
+        Dim Cnx As OleDb.OleDbConnection = Nothing
 
         AcqMontaIdioma()
 
         Try
 
             AcqApagaResultadosBco()
-            Dim Cnx As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD")
+            Cnx = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD")
             Cnx.Open()
             Dim Cmd As New OleDb.OleDbCommand
             Cmd.Connection = Cnx
@@ -529,6 +530,7 @@ Public Class ClasseCalculo
 
         Catch ex As Exception
             MessageBox.Show(TxtIdioma(13) & " AcqSalvaResulBcoPCX." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If Cnx IsNot Nothing Then Cnx.Close()
             Return False
 
         End Try
@@ -629,6 +631,7 @@ Public Class ClasseCalculo
 
         Cmd.Connection = Cnx
         If Cnx.State <> ConnectionState.Open Then Cnx.Open()
+        Try
 
         ' Only continuous simulation in calibration mode is accepted. Other modes stop here,
         ' before any array is sized.
@@ -914,7 +917,7 @@ Public Class ClasseCalculo
                 Dim SumVolColuna As Double = 0
                 Dim SomaArea As Double = 0
                 j = 0
-                While j < (Ponto(i).TabAVC.GetUpperBound(0))  ' OBTEM OS SOMATORIOS
+                While j <= (Ponto(i).TabAVC.GetUpperBound(0))  ' OBTEM OS SOMATORIOS
                     SumAVColuna = SumAVColuna + Ponto(i).TabAVC(j).Area * Ponto(i).TabAVC(j).Volume
                     SumVolColuna = SumVolColuna + Ponto(i).TabAVC(j).Volume
                     SumVolQuadrado = SumVolQuadrado + (Ponto(i).TabAVC(j).Volume) ^ 2
@@ -922,9 +925,9 @@ Public Class ClasseCalculo
                     j += 1
                 End While
 
-                ' j > 0 keeps a table with a single row, where the loop runs zero times, from
+                ' j > 1 keeps a table with a single row, where the loop runs once, from
                 ' dividing by zero. If SumVolQuadrado is also 0, neither coefficient is assigned.
-                If (Ponto(i).TabAVC(0).Volume <> 0) AndAlso (j > 0) Then       'CASO VOLINI NÃO SEJA ZERO, TEM VOLUME E A MÉDIA NÃO É ZERO
+                If (Ponto(i).TabAVC(0).Volume <> 0) AndAlso (j > 1) Then       'CASO VOLINI NÃO SEJA ZERO, TEM VOLUME E A MÉDIA NÃO É ZERO
                     ' ENÃO KVMEDIO = A + B*VOLINI, COM OS VALORES DE A E B RESOLVIDOS PELA EQUAÇÃO DA RETA
                     Ponto(i).TabAVCReta.CoefB = (SumAVColuna - SumVolColuna * (SomaArea / j)) / (SumVolQuadrado - (SumVolColuna ^ 2) / j)
                     Ponto(i).TabAVCReta.CoefA = (SomaArea / j) - Ponto(i).TabAVCReta.CoefB * (SumVolColuna / j)
@@ -958,14 +961,14 @@ Public Class ClasseCalculo
                     Dim SumVolColuna As Double = 0
                     Dim SomaArea As Double = 0
                     j = 0
-                    While j < (Ponto(i).TabAVC.GetUpperBound(0))  ' OBTEM OS SOMATORIOS
+                    While j <= (Ponto(i).TabAVC.GetUpperBound(0))  ' OBTEM OS SOMATORIOS
                         SumAVColuna = SumAVColuna + Ponto(i).TabAVC(j).Area * Ponto(i).TabAVC(j).Volume
                         SumVolColuna = SumVolColuna + Ponto(i).TabAVC(j).Volume
                         SumVolQuadrado = SumVolQuadrado + (Ponto(i).TabAVC(j).Volume) ^ 2
                         SomaArea = SomaArea + Ponto(i).TabAVC(j).Area
                         j += 1
                     End While
-                    If (Ponto(i).TabAVC(0).Volume <> 0) AndAlso (j > 0) Then       'CASO VOLINI NÃO SEJA ZERO, TEM VOLUME E A MÉDIA NÃO É ZERO
+                    If (Ponto(i).TabAVC(0).Volume <> 0) AndAlso (j > 1) Then       'CASO VOLINI NÃO SEJA ZERO, TEM VOLUME E A MÉDIA NÃO É ZERO
                         ' ENÃO KVMEDIO = A + B*VOLINI, COM OS VALORES DE A E B RESOLVIDOS PELA EQUAÇÃO DA RETA
                         Ponto(i).TabAVCReta.CoefB = (SumAVColuna - SumVolColuna * (SomaArea / j)) / (SumVolQuadrado - (SumVolColuna ^ 2) / j)
                         Ponto(i).TabAVCReta.CoefA = (SomaArea / j) - Ponto(i).TabAVCReta.CoefB * (SumVolColuna / j)
@@ -1177,6 +1180,9 @@ Public Class ClasseCalculo
         Cmd.Dispose()
         Cnx.Close()
         LeDados = Variaveis.ResLeitura.Ok
+        Finally
+            Cnx.Close()
+        End Try
 
     End Function
 
@@ -1280,9 +1286,9 @@ Public Class ClasseCalculo
                                     cntROW += 1
                                     Mps.Rhs(cntRHS).NameEq = "BR" & strPto & "_" & strJ
                                     ' QNat is scaled by CV, like the Q coefficients. The
-                                    ' CoefB·Evap part of the evaporation term is constant and
+                                    ' CoefA·Evap part of the evaporation term is constant and
                                     ' moves to the right-hand side.
-                                    Mps.Rhs(cntRHS).Valor = Ponto(intPto).QNat(j) * CV(intMes) - Ponto(intPto).TabAVCReta.CoefB * Ponto(intPto).Evap(intMes)
+                                    Mps.Rhs(cntRHS).Valor = Ponto(intPto).QNat(j) * CV(intMes) - Ponto(intPto).TabAVCReta.CoefA * Ponto(intPto).Evap(intMes)
                                     cntRHS += 1
                                     Mps.Rhs(cntRHS).NameEq = "VM" & strPto & "_" & strJ
                                     ' VM row: RF + D − P = Vmax·VMeta. D is the shortfall below
@@ -1295,7 +1301,7 @@ Public Class ClasseCalculo
                                     If j = 0 Then
                                         Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & strJ
                                         Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & j.ToString
-                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(intMes) * (Ponto(intPto).TabAVCReta.CoefA / 2)) * -1
+                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(intMes) * (Ponto(intPto).TabAVCReta.CoefB / 2)) * -1
                                         cntCOL += 1
                                         cntCOLAux += 1
                                     End If
@@ -1304,16 +1310,16 @@ Public Class ClasseCalculo
                                     If j < nPeriodos - 1 Then
                                         Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & (j + 2).ToString
                                         Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & strJ
-                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(intMes + 1) * (Ponto(intPto).TabAVCReta.CoefA / 2)) * -1
+                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap((intMes + 1) Mod 12) * (Ponto(intPto).TabAVCReta.CoefB / 2)) * -1
                                         cntCOL += 1
                                         cntCOLAux += 1
                                     End If
                                     Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & strJ
                                     Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & strJ
-                                    ' The current storage gets 1 + Evap·CoefA/2 and the previous
-                                    ' one −(1 − Evap·CoefA/2). Evaporation is thus taken on the
+                                    ' The current storage gets 1 + Evap·CoefB/2 and the previous
+                                    ' one −(1 − Evap·CoefB/2). Evaporation is thus taken on the
                                     ' mean of the two storages.
-                                    Mps.Column(cntCOL).Valor = 1 + Ponto(intPto).Evap(intMes) * (Ponto(intPto).TabAVCReta.CoefA / 2)
+                                    Mps.Column(cntCOL).Valor = 1 + Ponto(intPto).Evap(intMes) * (Ponto(intPto).TabAVCReta.CoefB / 2)
                                     cntCOL += 1
                                     Mps.Bound(cntBND).NomeVar = "RF" & strPto & "_" & strJ
                                     Mps.Bound(cntBND).TipoBND = "UP"
@@ -1381,9 +1387,9 @@ Public Class ClasseCalculo
                                 cntCOL += 1
                                 ' Release rows apply only when the demand is the arriving end. In
                                 ' each destination balance, DR (fixed to this period's demand)
-                                ' enters with −1 and the shortfall X enters with the release
-                                ' fraction.
-                                If t = 1 AndAlso Ponto(intPto).TemLanc Then
+                                ' enters with the negated release fraction and the shortfall X
+                                ' with the release fraction.
+                                If t = 1 AndAlso Ponto(intPto).TemLanc AndAlso Not Ponto(intPto).IsInDemRows(j) Then
                                     For k = 0 To Ponto(intPto).DemLanc.GetUpperBound(0)
                                         If Ponto(Ponto(intPto).DemLanc(k).NoDestinoI).Tipo = 3 Then
                                             Mps.Column(cntCOL).NameEq = "BD" & Ponto(intPto).DemLanc(k).NoDestinoI.ToString & "_" & strJ
@@ -1393,7 +1399,7 @@ Public Class ClasseCalculo
                                             Mps.Column(cntCOL).NameEq = "BN" & Ponto(intPto).DemLanc(k).NoDestinoI.ToString & "_" & strJ
                                         End If
                                         Mps.Column(cntCOL).NameVar = "DR" & strPto & "_" & strJ
-                                        Mps.Column(cntCOL).Valor = -1
+                                        Mps.Column(cntCOL).Valor = -Ponto(intPto).DemLanc(k).Fracao
                                         cntCOL += 1
                                         Mps.Bound(cntBND).TipoBND = "FX"
                                         Mps.Bound(cntBND).NomeVar = "DR" & strPto & "_" & strJ
@@ -1561,7 +1567,7 @@ Public Class ClasseCalculo
                                     Mps.Row(cntROW).Tipo = "E"c
                                     cntROW += 1
                                     Mps.Rhs(cntRHS).NameEq = "BR" & strPto & "_" & strJ
-                                    Mps.Rhs(cntRHS).Valor = Ponto(intPto).QNat(j) * CV(0) - Ponto(intPto).TabAVCReta.CoefB * Ponto(intPto).Evap(IdxEvap)
+                                    Mps.Rhs(cntRHS).Valor = Ponto(intPto).QNat(j) * CV(0) - Ponto(intPto).TabAVCReta.CoefA * Ponto(intPto).Evap(IdxEvap)
                                     cntRHS += 1
                                     Mps.Rhs(cntRHS).NameEq = "VM" & strPto & "_" & strJ
                                     Mps.Rhs(cntRHS).Valor = Ponto(intPto).Vmax * Ponto(intPto).VMeta(j)
@@ -1569,20 +1575,20 @@ Public Class ClasseCalculo
                                     If j = 0 Then
                                         Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & strJ
                                         Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & j.ToString
-                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(IdxEvap) * (Ponto(intPto).TabAVCReta.CoefA / 2)) * -1
+                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(IdxEvap) * (Ponto(intPto).TabAVCReta.CoefB / 2)) * -1
                                         cntCOL += 1
                                         cntCOLAux += 1
                                     End If
                                     If j < nPeriodos - 1 Then
                                         Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & (j + 2).ToString
                                         Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & strJ
-                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(IdxEvap + 1) * (Ponto(intPto).TabAVCReta.CoefA / 2)) * -1
+                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(IdxEvap + 1) * (Ponto(intPto).TabAVCReta.CoefB / 2)) * -1
                                         cntCOL += 1
                                         cntCOLAux += 1
                                     End If
                                     Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & strJ
                                     Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & strJ
-                                    Mps.Column(cntCOL).Valor = 1 + Ponto(intPto).Evap(IdxEvap) * (Ponto(intPto).TabAVCReta.CoefA / 2)
+                                    Mps.Column(cntCOL).Valor = 1 + Ponto(intPto).Evap(IdxEvap) * (Ponto(intPto).TabAVCReta.CoefB / 2)
                                     cntCOL += 1
                                     Mps.Bound(cntBND).NomeVar = "RF" & strPto & "_" & strJ
                                     Mps.Bound(cntBND).TipoBND = "UP"
@@ -1647,7 +1653,7 @@ Public Class ClasseCalculo
                                 Mps.Column(cntCOL).NameVar = strVar & strI & "_" & strJ
                                 Mps.Column(cntCOL).Valor = -1 + 2 * t
                                 cntCOL += 1
-                                If t = 1 AndAlso Ponto(intPto).TemLanc Then
+                                If t = 1 AndAlso Ponto(intPto).TemLanc AndAlso Not Ponto(intPto).IsInDemRows(j) Then
                                     For k = 0 To Ponto(intPto).DemLanc.GetUpperBound(0)
                                         If Ponto(Ponto(intPto).DemLanc(k).NoDestinoI).Tipo = 3 Then
                                             Mps.Column(cntCOL).NameEq = "BD" & Ponto(intPto).DemLanc(k).NoDestinoI.ToString & "_" & strJ
@@ -1657,7 +1663,7 @@ Public Class ClasseCalculo
                                             Mps.Column(cntCOL).NameEq = "BN" & Ponto(intPto).DemLanc(k).NoDestinoI.ToString & "_" & strJ
                                         End If
                                         Mps.Column(cntCOL).NameVar = "DR" & strPto & "_" & strJ
-                                        Mps.Column(cntCOL).Valor = -1
+                                        Mps.Column(cntCOL).Valor = -Ponto(intPto).DemLanc(k).Fracao
                                         cntCOL += 1
                                         Mps.Bound(cntBND).TipoBND = "FX"
                                         Mps.Bound(cntBND).NomeVar = "DR" & strPto & "_" & strJ
@@ -1698,13 +1704,13 @@ Public Class ClasseCalculo
                         End Select
                         If t = 0 Then
                             ' The MK row holds O_j − C0·Q_j − C1·Q_(j−1) − C2·O_(j−1) = 0. It is
-                            ' named after the start node and the period.
+                            ' named after the link and the period.
                             If Link(i).k <> 0 Then
-                                Mps.Column(cntCOL).NameEq = "MK" & strPto & "_" & strJ
+                                Mps.Column(cntCOL).NameEq = "MK" & strI & "_" & strJ
                                 Mps.Column(cntCOL).NameVar = "O" & strI & "_" & strJ
                                 Mps.Column(cntCOL).Valor = 1
                                 cntCOL += 1
-                                Mps.Column(cntCOL).NameEq = "MK" & strPto & "_" & strJ
+                                Mps.Column(cntCOL).NameEq = "MK" & strI & "_" & strJ
                                 Mps.Column(cntCOL).NameVar = "Q" & strI & "_" & strJ
                                 Mps.Column(cntCOL).Valor = -C0
                                 cntCOL += 1
@@ -1712,19 +1718,19 @@ Public Class ClasseCalculo
                                 ' the earlier inflow and outflow were zero. Previous-period names
                                 ' use j, which is one less than strJ.
                                 If j > 0 Then
-                                    Mps.Column(cntCOL).NameEq = "MK" & strPto & "_" & strJ
+                                    Mps.Column(cntCOL).NameEq = "MK" & strI & "_" & strJ
                                     Mps.Column(cntCOL).NameVar = "Q" & strI & "_" & j.ToString
                                     Mps.Column(cntCOL).Valor = -C1
                                     cntCOL += 1
-                                    Mps.Column(cntCOL).NameEq = "MK" & strPto & "_" & strJ
+                                    Mps.Column(cntCOL).NameEq = "MK" & strI & "_" & strJ
                                     Mps.Column(cntCOL).NameVar = "O" & strI & "_" & j.ToString
                                     Mps.Column(cntCOL).Valor = -C2
                                     cntCOL += 1
                                 End If
-                                Mps.Row(cntROW).Name = "MK" & strPto & "_" & strJ
+                                Mps.Row(cntROW).Name = "MK" & strI & "_" & strJ
                                 Mps.Row(cntROW).Tipo = "E"c
                                 cntROW += 1
-                                Mps.Rhs(cntRHS).NameEq = "MK" & strPto & "_" & strJ
+                                Mps.Rhs(cntRHS).NameEq = "MK" & strI & "_" & strJ
                                 Mps.Rhs(cntRHS).Valor = 0
                                 cntRHS += 1
                             End If
@@ -1837,7 +1843,7 @@ Public Class ClasseCalculo
                                     Mps.Row(cntROW).Tipo = "E"c
                                     cntROW += 1
                                     Mps.Rhs(cntRHS).NameEq = "BR" & strPto & "_" & strJ
-                                    Mps.Rhs(cntRHS).Valor = Ponto(intPto).QNat(j) * CV(intMes) - Ponto(intPto).TabAVCReta.CoefB * Ponto(intPto).Evap(intMes)
+                                    Mps.Rhs(cntRHS).Valor = Ponto(intPto).QNat(j) * CV(intMes) - Ponto(intPto).TabAVCReta.CoefA * Ponto(intPto).Evap(intMes)
                                     cntRHS += 1
                                     Mps.Rhs(cntRHS).NameEq = "VM" & strPto & "_" & strJ
                                     Mps.Rhs(cntRHS).Valor = Ponto(intPto).Vmax * Ponto(intPto).VMeta(j)
@@ -1845,20 +1851,20 @@ Public Class ClasseCalculo
                                     If j = 0 Then
                                         Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & strJ
                                         Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & j.ToString
-                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(intMes) * (Ponto(intPto).TabAVCReta.CoefA / 2)) * -1
+                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(intMes) * (Ponto(intPto).TabAVCReta.CoefB / 2)) * -1
                                         cntCOL += 1
                                         cntCOLAux += 1
                                     End If
                                     If j < nPeriodos - 1 Then
                                         Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & (j + 2).ToString
                                         Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & strJ
-                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap(intMes + 1) * (Ponto(intPto).TabAVCReta.CoefA / 2)) * -1
+                                        Mps.Column(cntCOL).Valor = (1 - Ponto(intPto).Evap((intMes + 1) Mod 12) * (Ponto(intPto).TabAVCReta.CoefB / 2)) * -1
                                         cntCOL += 1
                                         cntCOLAux += 1
                                     End If
                                     Mps.Column(cntCOL).NameEq = "BR" & strPto & "_" & strJ
                                     Mps.Column(cntCOL).NameVar = "RF" & strPto & "_" & strJ
-                                    Mps.Column(cntCOL).Valor = 1 + Ponto(intPto).Evap(intMes) * (Ponto(intPto).TabAVCReta.CoefA / 2)
+                                    Mps.Column(cntCOL).Valor = 1 + Ponto(intPto).Evap(intMes) * (Ponto(intPto).TabAVCReta.CoefB / 2)
                                     cntCOL += 1
                                     Mps.Bound(cntBND).NomeVar = "RF" & strPto & "_" & strJ
                                     Mps.Bound(cntBND).TipoBND = "UP"
@@ -1941,7 +1947,7 @@ Public Class ClasseCalculo
                                         Mps.Column(cntCOL).Valor = Seg * (Ponto(intPto).Dem(j) / 5)
                                         cntCOL += 1
                                     Next
-                                    If Ponto(intPto).TemLanc Then
+                                    If Ponto(intPto).TemLanc AndAlso Not Ponto(intPto).IsInDemRows(j) Then
                                         For k = 0 To Ponto(intPto).DemLanc.GetUpperBound(0)
                                             If Ponto(Ponto(intPto).DemLanc(k).NoDestinoI).Tipo = 3 Then
                                                 Mps.Column(cntCOL).NameEq = "BD" & Ponto(intPto).DemLanc(k).NoDestinoI.ToString & "_" & strJ
@@ -1951,7 +1957,7 @@ Public Class ClasseCalculo
                                                 Mps.Column(cntCOL).NameEq = "BN" & Ponto(intPto).DemLanc(k).NoDestinoI.ToString & "_" & strJ
                                             End If
                                             Mps.Column(cntCOL).NameVar = "DR" & strPto & "_" & strJ
-                                            Mps.Column(cntCOL).Valor = -1
+                                            Mps.Column(cntCOL).Valor = -Ponto(intPto).DemLanc(k).Fracao
                                             cntCOL += 1
                                             Mps.Bound(cntBND).TipoBND = "FX"
                                             Mps.Bound(cntBND).NomeVar = "DR" & strPto & "_" & strJ

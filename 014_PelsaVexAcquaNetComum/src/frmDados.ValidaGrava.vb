@@ -362,9 +362,9 @@ Partial Public Class frmDados
 
                                 If Result > 1 Then
 
-                                    ' After the For loop, i equals NumLnk(x)+1. The cell activated
-                                    ' is therefore column 1 of row (x-1)*3 + NumLnk(x)+1.
-                                    AcqMostraMensagem(TxtIdioma(10), Nothing, 0, sprDados, 0, (x - 1) * 3 + i, 1)
+                                    ' The cell activated is column 1 of row (x-1)*3 + NumLnk(x),
+                                    ' inside this demand's block.
+                                    AcqMostraMensagem(TxtIdioma(10), Nothing, 0, sprDados, 0, (x - 1) * 3 + NumLnk(x), 1)
                                     e.Cancel = True
                                     Exit Sub
 
@@ -1612,9 +1612,9 @@ Partial Public Class frmDados
 
                                             ' Jet reads #m/d/yyyy# literals in month/day order
                                             ' whatever the locale, so the parts are assembled in
-                                            ' that order. Only the date part goes into the
-                                            ' literal.
-                                            cmdIn.CommandText = "UPDATE AcqQualConcSC SET " & BcoRes & " = '" & .Cells(i, j - 1).Value.ToString & "' WHERE NumPto = " & AcqVarDados(j).AcqNumElemento.ToString & " AND Data = #" & DataMesAno.Month.ToString & "/" & DataMesAno.Day.ToString & "/" & DataMesAno.Year.ToString & "#"
+                                            ' that order. The time of day follows the date in
+                                            ' the literal.
+                                            cmdIn.CommandText = "UPDATE AcqQualConcSC SET " & BcoRes & " = '" & .Cells(i, j - 1).Value.ToString & "' WHERE NumPto = " & AcqVarDados(j).AcqNumElemento.ToString & " AND Data = #" & DataMesAno.Month.ToString & "/" & DataMesAno.Day.ToString & "/" & DataMesAno.Year.ToString & " " & DataMesAno.Hour.ToString & ":" & DataMesAno.Minute.ToString & ":" & DataMesAno.Second.ToString & "#"
 
                                             cmdIn.Execute()
 
@@ -2230,6 +2230,8 @@ Partial Public Class frmDados
         Catch ex As Exception
             ' Any exception shows its message and cancels the close, keeping the edits on screen.
             MessageBox.Show(TxtIdioma(0) & " frmDados_FormClosing." & System.Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If rdsIn IsNot Nothing AndAlso rdsIn.State <> ADODB.ObjectStateEnum.adStateClosed Then rdsIn.Close()
+            If conIn.State <> ADODB.ObjectStateEnum.adStateClosed Then conIn.Close()
             e.Cancel = True
         End Try
 

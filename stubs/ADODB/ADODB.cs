@@ -15,6 +15,8 @@ namespace ADODB
 
     public enum ParameterDirectionEnum { adParamInput = 1 }
 
+    public enum ObjectStateEnum { adStateClosed = 0, adStateOpen = 1 }
+
     public class Connection
     {
         internal OleDbConnection Inner;
@@ -34,6 +36,8 @@ namespace ADODB
             Inner.Close();
             Inner = null;
         }
+
+        public ObjectStateEnum State => Inner == null ? ObjectStateEnum.adStateClosed : ObjectStateEnum.adStateOpen;
 
         internal OleDbConnection Opened =>
             Inner ?? throw new InvalidOperationException("Operation is not allowed when the object is closed.");
@@ -107,6 +111,14 @@ namespace ADODB
                 for (int i = 0; i < fields.Length; i++) cmd.Parameters.AddWithValue("?", i < values.Length ? values[i] : null);
                 cmd.ExecuteNonQuery();
             }
+        }
+
+        public ObjectStateEnum State => table == null ? ObjectStateEnum.adStateClosed : ObjectStateEnum.adStateOpen;
+
+        public void Close()
+        {
+            if (table == null) throw new InvalidOperationException("Operation is not allowed when the object is closed.");
+            table = null;
         }
 
         /// <summary>Writes pending changes: a row added with field and value lists is already written.</summary>

@@ -766,10 +766,8 @@ Partial Public Class frmDados
                         For NumCol = 1 To AcqTotAnaComp
                             'Analisar 4 tipos de reservatório
                             For K = 1 To 4
-                                ' The connection comes from the network of element NumCol of
-                                ' AcqVarDados, so AcqVarDados must hold at least AcqTotAnaComp
-                                ' entries.
-                                CmdAccess = New OleDbCommand("SELECT Nome FROM " & AcqNomeTabela(K) & "_FEA", AcqVarAnaComp(AcqVarDados(NumCol).AcqNumRede).CnxTrab)
+                                ' The connection comes from compared network NumCol.
+                                CmdAccess = New OleDbCommand("SELECT Nome FROM " & AcqNomeTabela(K) & "_FEA", AcqVarAnaComp(NumCol).CnxTrab)
                                 Leitor = CmdAccess.ExecuteReader()
 
                                 Do While Leitor.Read = True
@@ -1241,6 +1239,12 @@ Partial Public Class frmDados
                             "Qual_ConcNitri, Qual_ConcNitra, Qual_ConcTemp " & _
                             "FROM Tk_Res_FEA WHERE " & _
                             "NumPonto = " & AcqVarDados(K).AcqNumElemento, CnxTrab)
+                        Else
+                            CmdAccess = New OleDbCommand("SELECT Qual_ConcColi, Qual_ConcFosf, Qual_ConcDBO, " & _
+                            "Qual_ConcOD, Qual_ConcTDS, Qual_ConcAlgas, Qual_ConcNitro, Qual_ConcAmonia, " & _
+                            "Qual_ConcNitri, Qual_ConcNitra, Qual_ConcTemp " & _
+                            "FROM Tk_Res_FEA WHERE " & _
+                            "NumPonto = " & AcqVarDados(K).AcqNumElemento, AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                         End If
                         Leitor = CmdAccess.ExecuteReader()
 
@@ -1303,6 +1307,11 @@ Partial Public Class frmDados
                                 "FROM " & Tabela & " WHERE " & _
                                 "NumPto = " & AcqVarDados(K).AcqNumElemento & _
                                 " ORDER BY Data", CnxTrab)
+                            Else
+                                CmdAccess = New OleDbCommand("SELECT Data, " & CampoChave & " " & _
+                                "FROM " & Tabela & " WHERE " & _
+                                "NumPto = " & AcqVarDados(K).AcqNumElemento & _
+                                " ORDER BY Data", AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                             End If
                             Leitor = CmdAccess.ExecuteReader()
 
@@ -1343,6 +1352,11 @@ Partial Public Class frmDados
                                 "FROM " & Tabela & " " & _
                                 "WHERE NumPto = " & AcqVarDados(K).AcqNumElemento, _
                                 CnxTrab)
+                            Else
+                                CmdAccess = New OleDbCommand("SELECT MAX(NumValor) " & _
+                                "FROM " & Tabela & " " & _
+                                "WHERE NumPto = " & AcqVarDados(K).AcqNumElemento, _
+                                AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                             End If
                             Leitor = CmdAccess.ExecuteReader()
 
@@ -1366,6 +1380,11 @@ Partial Public Class frmDados
                                     "FROM " & Tabela & " " & _
                                     "WHERE NumPto = " & AcqVarDados(K).AcqNumElemento & _
                                     " ORDER BY NumValor", CnxTrab)
+                                Else
+                                    CmdAccess = New OleDbCommand("SELECT NumValor, " & CampoChave & " " & _
+                                    "FROM " & Tabela & " " & _
+                                    "WHERE NumPto = " & AcqVarDados(K).AcqNumElemento & _
+                                    " ORDER BY NumValor", AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                                 End If
                                 Leitor = CmdAccess.ExecuteReader()
 
@@ -1411,6 +1430,10 @@ Partial Public Class frmDados
                             CmdAccess = New OleDbCommand("SELECT Qual_TratColi, Qual_TratFosf, " & _
                             "Qual_TratDBO, Qual_TratNitro FROM " & Tabela & " WHERE " & _
                             "NumPonto = " & AcqVarDados(K).AcqNumElemento, CnxTrab)
+                        Else
+                            CmdAccess = New OleDbCommand("SELECT Qual_TratColi, Qual_TratFosf, " & _
+                            "Qual_TratDBO, Qual_TratNitro FROM " & Tabela & " WHERE " & _
+                            "NumPonto = " & AcqVarDados(K).AcqNumElemento, AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                         End If
                         Leitor = CmdAccess.ExecuteReader()
 
@@ -1434,6 +1457,11 @@ Partial Public Class frmDados
                                 "Qual_Manning, Qual_Veloc, Qual_Classe, Qual_Altitude, Qual_T1, Qual_T2 " & _
                                 "FROM Tk_Lnk_FEA WHERE " & _
                                 "UID = " & AcqVarDados(K).AcqNumElemento, CnxTrab)
+                        Else
+                            CmdAccess = New OleDbCommand("SELECT ComprGeo, ComprCalc, Qual_Base, Qual_Decliv, " & _
+                                "Qual_Manning, Qual_Veloc, Qual_Classe, Qual_Altitude, Qual_T1, Qual_T2 " & _
+                                "FROM Tk_Lnk_FEA WHERE " & _
+                                "UID = " & AcqVarDados(K).AcqNumElemento, AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                         End If
                         Leitor = CmdAccess.ExecuteReader()
 
@@ -1485,6 +1513,11 @@ Partial Public Class frmDados
                             "FROM AcqQualLnkParam WHERE " & _
                             "NumLnk = " & AcqVarDados(K).AcqNumElemento & _
                             " ORDER BY NumValor", CnxTrab)
+                        Else
+                            CmdAccess = New OleDbCommand("SELECT NumValor, Qual_CoefColi, Qual_CoefFosf " & _
+                            "FROM AcqQualLnkParam WHERE " & _
+                            "NumLnk = " & AcqVarDados(K).AcqNumElemento & _
+                            " ORDER BY NumValor", AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                         End If
                         Leitor = CmdAccess.ExecuteReader()
 
@@ -1523,6 +1556,12 @@ Partial Public Class frmDados
                             "FROM AcqQualLnkParam WHERE " & _
                             "NumLnk = " & AcqVarDados(K).AcqNumElemento & _
                             " ORDER BY NumValor", CnxTrab)
+                        Else
+                            CmdAccess = New OleDbCommand("SELECT NumValor, Qual_CoefKd, Qual_CoefKs, " & _
+                            "Qual_FormulaK2, Qual_CoefK2, Qual_CoefSOD " & _
+                            "FROM AcqQualLnkParam WHERE " & _
+                            "NumLnk = " & AcqVarDados(K).AcqNumElemento & _
+                            " ORDER BY NumValor", AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                         End If
                         Leitor = CmdAccess.ExecuteReader()
 
@@ -1569,6 +1608,12 @@ Partial Public Class frmDados
                             "FROM AcqQualLnkParam WHERE " & _
                             "NumLnk = " & AcqVarDados(K).AcqNumElemento & _
                             " ORDER BY NumValor", CnxTrab)
+                        Else
+                            CmdAccess = New OleDbCommand("SELECT NumValor, Qual_Gmax, Qual_Kra, Qual_Va, " & _
+                            "Qual_RoA, Qual_RoRA, Qual_N, Qual_P, Qual_FatorF, Qual_SD, Qual_Ia, Qual_Il " & _
+                            "FROM AcqQualLnkParam WHERE " & _
+                            "NumLnk = " & AcqVarDados(K).AcqNumElemento & _
+                            " ORDER BY NumValor", AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                         End If
                         Leitor = CmdAccess.ExecuteReader()
 
@@ -1614,6 +1659,12 @@ Partial Public Class frmDados
                             "FROM AcqQualLnkParam WHERE " & _
                             "NumLnk = " & AcqVarDados(K).AcqNumElemento & _
                             " ORDER BY NumValor", CnxTrab)
+                        Else
+                            CmdAccess = New OleDbCommand("SELECT NumValor, Qual_CoefNitrogenio, " & _
+                            "Qual_CoefAmonia, Qual_CoefNitrito, Qual_Fnit, Qual_Ksn, Qual_Ksp " & _
+                            "FROM AcqQualLnkParam WHERE " & _
+                            "NumLnk = " & AcqVarDados(K).AcqNumElemento & _
+                            " ORDER BY NumValor", AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                         End If
                         Leitor = CmdAccess.ExecuteReader()
 
@@ -1666,6 +1717,12 @@ Partial Public Class frmDados
                             "Qual_QnatConcNitri, Qual_QnatConcNitra, Qual_QnatConcTemp " & _
                             "FROM " & Tabela & " WHERE " & _
                             "NumPonto = " & AcqVarDados(K).AcqNumElemento, CnxTrab)
+                        Else
+                            CmdAccess = New OleDbCommand("SELECT Qual_QnatConcColi, Qual_QnatConcFosf, Qual_QnatConcDBO, " & _
+                            "Qual_QnatConcOD, Qual_QnatConcTDS, Qual_QnatConcAlgas, Qual_QnatConcNitro, Qual_QnatConcAmonia, " & _
+                            "Qual_QnatConcNitri, Qual_QnatConcNitra, Qual_QnatConcTemp " & _
+                            "FROM " & Tabela & " WHERE " & _
+                            "NumPonto = " & AcqVarDados(K).AcqNumElemento, AcqVarAnaComp(AcqVarDados(K).AcqNumRede).CnxTrab)
                         End If
                         Leitor = CmdAccess.ExecuteReader()
 
@@ -1691,6 +1748,8 @@ Partial Public Class frmDados
             Carregou = True
 
         Catch ex As Exception
+            If Leitor IsNot Nothing Then Leitor.Close()
+            If CnxTrab IsNot Nothing Then CnxTrab.Close()
             ' Any exception shows TxtIdioma(0), the method name and the message, then closes the
             ' window.
             MessageBox.Show(TxtIdioma(0) & " frmDados_Load." _

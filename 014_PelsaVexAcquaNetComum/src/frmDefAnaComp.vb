@@ -124,7 +124,11 @@ Public Class frmDefAnaComp
     End Sub
 
     Private Sub drvlstExist_DropDownClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles drvlstExist.DropDownClosed
-        dirlstExist.Path = drvlstExist.Drive
+        Try
+            dirlstExist.Path = drvlstExist.Drive
+        Catch ex As Exception
+            MessageBox.Show(TxtIdioma(0) & " drvlstExist_DropDownClosed." & System.Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub flelstExist_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles flelstExist.DoubleClick
@@ -206,7 +210,14 @@ Public Class frmDefAnaComp
             End If
         Catch ex As Exception
             MessageBox.Show(TxtIdioma(0) & " frmDefAnaComp_FormClosing." & System.Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            ' Connections already opened for earlier entries stay open in their entries.
+            ' Connections already opened for the entries are closed here.
+            If AcqVarAnaComp IsNot Nothing Then
+                For k As Integer = 1 To AcqVarAnaComp.GetUpperBound(0)
+                    If AcqVarAnaComp(k).CnxTrab IsNot Nothing Then
+                        AcqVarAnaComp(k).CnxTrab.Dispose()
+                    End If
+                Next
+            End If
             e.Cancel = True
         End Try
     End Sub

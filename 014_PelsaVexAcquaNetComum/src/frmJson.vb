@@ -6,7 +6,9 @@ Public Class frmJson
 
   Private Sub btnCopiar1_Click(sender As Object, e As EventArgs) Handles btnCopiar1.Click
     Clipboard.Clear()
-    Clipboard.SetText(txtCodigoIN.Text)
+    If txtCodigoIN.Text <> "" Then
+      Clipboard.SetText(txtCodigoIN.Text)
+    End If
   End Sub
 
   Private Sub btnFechar_Click(sender As Object, e As EventArgs) Handles btnFechar.Click

@@ -23,10 +23,10 @@ Public Class frmLote
     Private _lnk As New Dictionary(Of String, Integer)
     Private Sub btnCarrega_Click(sender As System.Object, e As System.EventArgs) Handles btnCarrega.Click
         Cursor.Current = Cursors.WaitCursor
-        _cenarios = New List(Of String)
-        ' The list is emptied before the dialog opens. If the dialog is cancelled, _cenarios stays
-        ' empty while lstCenarios keeps its previous binding.
+        ' The list is emptied only after the dialog is confirmed. If the dialog is cancelled,
+        ' _cenarios and lstCenarios keep their previous contents.
         If OpenFileDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            _cenarios = New List(Of String)
             'change to the full list of projects
             For Each cenario In OpenFileDialog1.FileNames
                 _cenarios.Add(cenario)
@@ -39,7 +39,7 @@ Public Class frmLote
             lstCenarios.SelectionMode = SelectionMode.MultiExtended
 
             'read reservoirs from selected file
-            Dim eacqconn As OleDbConnection
+            Dim eacqconn As OleDbConnection = Nothing
             Dim eacqcmd As OleDbCommand
             Dim eacqdr As OleDbDataReader
             Try
@@ -109,6 +109,8 @@ Public Class frmLote
                 eacqconn.Close()
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
+            Finally
+                If eacqconn IsNot Nothing Then eacqconn.Close()
             End Try
         End If
         Cursor.Current = Cursors.Arrow
@@ -122,6 +124,7 @@ Public Class frmLote
         Dim str As String
         For Each cenario In lstCenarios.SelectedItems
             eacqconn = New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+            Try
             eacqconn.Open()
             ' Only the checked fields go into the SET list. VolMax, VolMin and VolIni share one
             ' UPDATE, and the priority is written separately to AcqResPrior.
@@ -163,12 +166,14 @@ Public Class frmLote
             If chkResPrior.Checked Then
                 str = "UPDATE [AcqResPrior] SET [Valor] = ? WHERE [NumPto] = " & lstRes.SelectedValue.ToString
                 eacqcmd = New OleDbCommand(str, eacqconn)
-                ' Unlike the volume fields, the priority text gets no comma replacement. Under the
-                ' invariant culture with NumberStyles.Float, a comma makes the parse throw.
-                eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtResPrior.Text, NumberStyles.Float, CultureInfo.InvariantCulture))
+                ' Like the volume fields, a comma in the priority text is turned into a point
+                ' before the invariant parse.
+                eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtResPrior.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
                 eacqcmd.ExecuteNonQuery()
             End If
+            Finally
             eacqconn.Close()
+            End Try
         Next
         Cursor.Current = Cursors.Arrow
     End Sub
@@ -187,6 +192,7 @@ Public Class frmLote
             Dim _File As New FileStream(SaveFileDialog1.FileName, FileMode.CreateNew)
             'create streamwriter
             Dim _StreamWriter As New StreamWriter(_File, System.Text.Encoding.Default)
+            Try
             'write text to file
             _StreamWriter.Write("Reservatório - Volume armazenado (Mm³)" & vbCrLf & lstRes.SelectedItem.ToString & vbCrLf & "Data")
             Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
@@ -196,6 +202,7 @@ Public Class frmLote
                 ' "C:\dados\base.mdb" has idx = 8 and length 17, so Substring(9, 4) gives "base".
                 _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
                 Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+                Try
                 _acqconn.Open()
                 Dim _data As New Dictionary(Of DateTime, String)
                 Dim _acqcmd = New OleDbCommand("SELECT [Data], [VolFim] FROM [AcqResulResSC] WHERE [NumPto] = " & lstRes.SelectedValue.ToString, _acqconn)
@@ -205,7 +212,9 @@ Public Class frmLote
                     _data.Add(DateTime.Parse(_acqdr("Data").ToString), _acqdr("VolFim").ToString)
                 End While
                 _rounddata.Add(_data)
+                Finally
                 _acqconn.Close()
+                End Try
             Next
             _StreamWriter.WriteLine("")
             ' Rows come from the dates of the first scenario. Every other scenario must hold each
@@ -224,7 +233,9 @@ Public Class frmLote
                 Next
                 _StreamWriter.WriteLine("")
             Next
+            Finally
             _StreamWriter.Dispose()
+            End Try
             MessageBox.Show("Resultados gravados.")
         End If
         Cursor.Current = Cursors.Arrow
@@ -247,7 +258,7 @@ Public Class frmLote
             If chkDemPrior.Checked Then
                 str = "UPDATE [AcqDemPrior] SET [Valor] = ? WHERE [NumPto] = " & lstDem.SelectedValue.ToString
                 eacqcmd = New OleDbCommand(str, eacqconn)
-                eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtDemPrior.Text, NumberStyles.Float, CultureInfo.InvariantCulture))
+                eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtDemPrior.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
                 eacqcmd.ExecuteNonQuery()
             End If
             eacqconn.Close()
@@ -448,12 +459,16 @@ Public Class frmLote
         ' "first" marks that no reference value has been taken yet. The first scenario's values
         ' become the reference.
         Dim _vmaxfirst As String = "first"
+        Dim _vmaxdiff As Boolean = False
         Dim _vmin As String = ""
         Dim _vminfirst As String = "first"
+        Dim _vmindiff As Boolean = False
         Dim _vini As String = ""
         Dim _vinifirst As String = "first"
+        Dim _vinidiff As Boolean = False
         Dim _prior As String = ""
         Dim _priorfirst As String = "first"
+        Dim _priordiff As Boolean = False
         For Each cenario In lstCenarios.SelectedItems
             Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
             _acqconn.Open()
@@ -481,28 +496,31 @@ Public Class frmLote
                 _vinifirst = _vini
                 _priorfirst = _prior
             End If
-            ' Each pass compares its scenario with the first one and overwrites the box. The last
-            ' selected scenario decides what stays shown: blank if it differs from the first, the
-            ' value if it matches.
-            If _vmax = _vmaxfirst Then
+            ' Each pass compares its scenario with the first one and overwrites the box. A box
+            ' stays blank once any scenario differs from the first.
+            If _vmax = _vmaxfirst AndAlso Not _vmaxdiff Then
                 txtVmax.Text = _vmax
             Else
                 txtVmax.Text = ""
+                _vmaxdiff = True
             End If
-            If _vmin = _vminfirst Then
+            If _vmin = _vminfirst AndAlso Not _vmindiff Then
                 txtVmin.Text = _vmin
             Else
                 txtVmin.Text = ""
+                _vmindiff = True
             End If
-            If _vini = _vinifirst Then
+            If _vini = _vinifirst AndAlso Not _vinidiff Then
                 txtVini.Text = _vini
             Else
                 txtVini.Text = ""
+                _vinidiff = True
             End If
-            If _prior = _priorfirst Then
+            If _prior = _priorfirst AndAlso Not _priordiff Then
                 txtResPrior.Text = _prior
             Else
                 txtResPrior.Text = ""
+                _priordiff = True
             End If
         Next
         Cursor.Current = Cursors.Arrow

@@ -94,6 +94,8 @@ Public Class frmMerge
 
         ' On any error the message is shown and the progress bar is reset. Changes already written
         ' to the A+B file are kept.
+        Dim connection1 As OleDbConnection = Nothing
+        Dim connection2 As OleDbConnection = Nothing
         Try
             Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
@@ -138,11 +140,11 @@ Public Class frmMerge
 
             Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;"
 
-            Dim connection1 As OleDbConnection = New OleDbConnection(String.Format(connectionString, txtRedeC.Text))
+            connection1 = New OleDbConnection(String.Format(connectionString, txtRedeC.Text))
             connection1.Open()
             ' The A and B paths are already known to differ from A+B, so B is read from a
             ' different file than the one being written.
-            Dim connection2 As OleDbConnection = New OleDbConnection(String.Format(connectionString, txtRedeB.Text))
+            connection2 = New OleDbConnection(String.Format(connectionString, txtRedeB.Text))
             connection2.Open()
 
             Dim dt As New DataTable
@@ -327,12 +329,13 @@ Public Class frmMerge
                             cmdNome.Parameters.AddWithValue("@Nome", uid)
                             Dim rdoQuery As OleDbDataReader = cmdNome.ExecuteReader
                             Do While rdoQuery.Read
+                                Dim emUso As Boolean = True
 Refaz:
                                 ' The row being renamed still holds the old name, so the first
                                 ' check always matches and the rename form opens. The new name is
                                 ' then checked against B's rows and, through the re-run query,
                                 ' against A+B, so it must be free in both before it is kept.
-                                If CheckValue(dt12, "Nome", uid) Then
+                                If emUso OrElse CheckValue(dt12, "Nome", uid) Then
                                     Dim frm As New frmMergeElementoIgual
                                     frm.txtRedeA.Text = uid
                                     frm.txtRedeB.Text = uid
@@ -340,6 +343,7 @@ Refaz:
                                         uid = frm.txtRedeB.Text
                                     End If
                                     frm.Dispose()
+                                    emUso = False
                                     GoTo Refaz
                                 End If
 
@@ -463,6 +467,9 @@ Refaz:
             lblProgress.Refresh()
             progressBar.Value = 0
             progressBar.Refresh()
+        Finally
+            If connection1 IsNot Nothing Then connection1.Close()
+            If connection2 IsNot Nothing Then connection2.Close()
         End Try
     End Sub
     Private Sub txtRedeA_TextChanged(sender As Object, e As EventArgs)

@@ -109,7 +109,11 @@ Public Class frmResulPT
                 TxtIdioma(1) = "Guarantee (%)"
                 TxtIdioma(2) = "Storage (%)"
                 TxtIdioma(3) = "Probability (%)"
-                ' Entries 4, 5, 17 to 19, 32 and 33 are filled only in the Portuguese branch.
+                ' Entries 1 to 3 are copied into the titles below, so they are assigned first.
+                TxtIdioma(4) = "Reservoirs - Final storage (Mm³) as a function of the """ & _
+                               TxtIdioma(1) & """"
+                TxtIdioma(5) = "Reservoirs - Probability (%) of the final storage being greater than or equal to the """ & _
+                               TxtIdioma(2) & """"
                 TxtIdioma(6) = "Reservoirs - Initial storage (Mm³)"
                 TxtIdioma(7) = "Reservoirs - Final storage (Mm³)"
                 TxtIdioma(8) = "Reservoirs - Goal storage (Mm³)"
@@ -121,6 +125,12 @@ Public Class frmResulPT
                 TxtIdioma(14) = "Reservoirs - Transference of (m³/s)"
                 TxtIdioma(15) = "Demands - Fail probability (%) in the month"
                 TxtIdioma(16) = "Demands - Consecutive fails probability (%) (2 or more months)"
+                TxtIdioma(17) = "Demands - Deficit (m³/s) as a function of the """ & _
+                                TxtIdioma(3) & """"
+                TxtIdioma(18) = "Demands - Monthly supplied flow (m³/s) as a function of the """ & _
+                                TxtIdioma(1) & """"
+                TxtIdioma(19) = "Demands - Annual mean supplied flow (m³/s) as a function of the """ & _
+                                TxtIdioma(1) & """"
                 TxtIdioma(20) = "Demands - Necessary Demand (m³/s)"
                 TxtIdioma(21) = "Demands - Deficit on the demand (m³/s)"
                 TxtIdioma(22) = "Demands - Natural flow (m³/s)"
@@ -133,6 +143,9 @@ Public Class frmResulPT
                 TxtIdioma(29) = "Passages - Affluent flow (m³/s)"
                 TxtIdioma(30) = "Passages - Effluent flow (m³/s)"
                 TxtIdioma(31) = "Passages - Transference from (m³/s)"
+                TxtIdioma(32) = "Passages - Release (m³/s)"
+                TxtIdioma(33) = "Links - Optimum flows (m³/s) as a function of the """ & _
+                                TxtIdioma(1) & """"
                 TxtIdioma(34) = "Links - Minimum Flow (m³/s)"
                 TxtIdioma(35) = "Links - Maximum Flow (m³/s)"
                 TxtIdioma(36) = "Links - Optimum Flow (m³/s)"
@@ -150,6 +163,10 @@ Public Class frmResulPT
                 TxtIdioma(1) = "Garantía (%)"
                 TxtIdioma(2) = "Volumen final (%)"
                 TxtIdioma(3) = "Probabilidad (%)"
+                TxtIdioma(4) = "Almacenamientos - Volumen final (Mm³) en función de la """ & _
+                               TxtIdioma(1) & """"
+                TxtIdioma(5) = "Almacenamientos - Probabilidad (%) del volumen final ser mayor o igual al """ & _
+                               TxtIdioma(2) & """"
                 TxtIdioma(6) = "Almacenamientos - Volumen inicial (Mm³)"
                 TxtIdioma(7) = "Almacenamientos - Volumen final (Mm³)"
                 TxtIdioma(8) = "Almacenamientos - Volumen meta (Mm³)"
@@ -161,6 +178,12 @@ Public Class frmResulPT
                 TxtIdioma(14) = "Almacenamientos - Transferencia de (m³/s)"
                 TxtIdioma(15) = "Demandas - Probabilidad (%) de fallas en el mes"
                 TxtIdioma(16) = "Demandas - Probabilidad (%) de fallas consecutivas (2 o mas meses)"
+                TxtIdioma(17) = "Demandas - Déficit (m³/s) en función de la """ & _
+                                TxtIdioma(3) & """"
+                TxtIdioma(18) = "Demandas - Caudal mensual suministrado (m³/s) en función de la """ & _
+                                TxtIdioma(1) & """"
+                TxtIdioma(19) = "Demandas - Caudal medio anual suministrado (m³/s) en función de la """ & _
+                                TxtIdioma(1) & """"
                 TxtIdioma(20) = "Demandas - Demanda necesaria (m³/s)"
                 TxtIdioma(21) = "Demandas - Déficit en la demanda (m³/s)"
                 TxtIdioma(22) = "Demandas - Caudal natural (m³/s)"
@@ -173,6 +196,9 @@ Public Class frmResulPT
                 TxtIdioma(29) = "Passagem - Caudal afluente (m³/s)"
                 TxtIdioma(30) = "Passagem - Caudal efluente (m³/s)"
                 TxtIdioma(31) = "Passagem - Transferencia de (m³/s)"
+                TxtIdioma(32) = "Passagem - Descarga (m³/s)"
+                TxtIdioma(33) = "Vínculo - Caudales óptimos (m³/s) en función de la """ & _
+                                TxtIdioma(1) & """"
                 TxtIdioma(34) = "Vínculo - Caudal mínimo (m³/s)"
                 TxtIdioma(35) = "Vínculo - Caudal máximo (m³/s)"
                 TxtIdioma(36) = "Vínculo - Caudal óptimo (m³/s)"

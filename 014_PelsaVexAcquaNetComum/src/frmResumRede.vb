@@ -49,6 +49,7 @@ Public Class frmResumRede
                 TxtIdioma(14) = "November"
                 TxtIdioma(15) = "December"
                 TxtIdioma(16) = "Error in the routine"
+                Me.Text = "Network summary"
             Case modVariaveisAcquaNetComum.AcqIdioma.AcqEsp
                 botSair.Text = "Salir"
                 TxtIdioma(0) = "Simulación Continua"
@@ -68,6 +69,7 @@ Public Class frmResumRede
                 TxtIdioma(14) = "Noviembre"
                 TxtIdioma(15) = "Diciembre"
                 TxtIdioma(16) = "Error en la rutina"
+                Me.Text = "Resumen de la red"
         End Select
     End Sub
     

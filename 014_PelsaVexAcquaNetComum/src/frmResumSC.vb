@@ -21,13 +21,23 @@ Public Class frmResumSC
                 Me.Text = "Resumo"
             Case AcqIdioma.AcqEng
                 'Inglês
+                botExpResumDem.Text = "Export summary"
                 botSair.Text = "Exit"
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "Database with the demand summary"
+                TxtIdioma(2) = "Export demand summary"
+                TxtIdioma(3) = "The name chosen for the database with the demand summary is invalid because it belongs to PelsaVex-AcquaNet."
+                TxtIdioma(4) = "Demand summary exported successfully."
                 Me.Text = "Summary"
             Case AcqIdioma.AcqEsp
                 'Espanhol
+                botExpResumDem.Text = "Exportar resumen"
                 botSair.Text = "Salir"
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "Base de datos con el resumen de las demandas"
+                TxtIdioma(2) = "Exporta resumen de las demandas"
+                TxtIdioma(3) = "El nombre elegido para la base de datos con el resumen de las demandas no es válido porque pertenece a PelsaVex-AcquaNet."
+                TxtIdioma(4) = "Resumen de las demandas exportado con éxito."
                 Me.Text = "Resumen"
         End Select
     End Sub
@@ -63,7 +73,7 @@ Public Class frmResumSC
                         ' Names the program uses itself are refused, so the final copy can never
                         ' overwrite the template or its working databases; the dialog reopens
                         ' until an allowed name is chosen or the user cancels.
-                        If NomeBcoDemResum <> "AcqBcoTrab.mdb" And NomeBcoDemResum <> "AcqBcoVazio.mdb" And NomeBcoDemResum <> "AcqBcoGis.mdb" And NomeBcoDemResum <> "AcqBcoDemResum.mdb" Then
+                        If Not String.Equals(NomeBcoDemResum, "AcqBcoTrab.mdb", StringComparison.OrdinalIgnoreCase) And Not String.Equals(NomeBcoDemResum, "AcqBcoVazio.mdb", StringComparison.OrdinalIgnoreCase) And Not String.Equals(NomeBcoDemResum, "AcqBcoGis.mdb", StringComparison.OrdinalIgnoreCase) And Not String.Equals(NomeBcoDemResum, "AcqBcoDemResum.mdb", StringComparison.OrdinalIgnoreCase) Then
                             ' The chosen folder and name are kept globally and offered again on
                             ' the next export.
                             AcqDirBcoDemResum = DirBcoDemResum

@@ -37,6 +37,13 @@ Public Class frmSimbolos
         End If
     End Sub
 
+    Private Sub frmSimbolos_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If G IsNot Nothing Then
+            G.Dispose()
+            G = Nothing
+        End If
+    End Sub
+
     Private Sub frmSimbolos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         AcqMontaIdioma()
         ' G must exist before NumUpDown.Value is set below, since that assignment can raise

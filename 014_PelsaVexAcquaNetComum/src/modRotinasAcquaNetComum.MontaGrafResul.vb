@@ -54,7 +54,7 @@ Partial Public Module modRotinasAcquaNetComum
 
             For i = 0 To QualPlanSheet.ColumnCount - 1
 
-                ReDim Vals(NumVals)
+                ReDim Vals(NumVals - 1)
                 For j = 0 To QualPlanSheet.RowCount - 1
                     Vals(j) = CSng(QualPlanSheet.Cells(j, i).Value)
                 Next
@@ -402,7 +402,7 @@ Partial Public Module modRotinasAcquaNetComum
                     Case 1 'Utilizador por dias
                         .Labels.DateTimeFormat = "dd/MMM/yyyy"
                     Case 2 'Utilizador por horas
-                        .Labels.DateTimeFormat = "dd/MMM/yyyy hh:00"
+                        .Labels.DateTimeFormat = "dd/MMM/yyyy HH:00"
                 End Select
             End With
 

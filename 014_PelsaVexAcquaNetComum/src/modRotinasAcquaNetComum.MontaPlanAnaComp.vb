@@ -110,9 +110,9 @@ Partial Public Module modRotinasAcquaNetComum
                     For linha = 0 To .RowCount - 1
                         With .Cells(linha, coluna)
                             Select Case linha
-                                Case 0, 6, 7, 8, 9, 11, 12, 13
+                                Case 0, 6, 7, 8, 9, 11
                                     .CellType = AcqCellTxt01
-                                Case 1, 2, 3, 4, 5, 10
+                                Case 1, 2, 3, 4, 5, 10, 12, 13
                                     .CellType = AcqCellNum05
                             End Select
                         End With

@@ -441,15 +441,17 @@ Partial Public Module modRotinasAcquaNetComum
                     Lin = DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, Dat)
                     Col = Dat.Day - 1
                 Case 2
-                    ' Hourly records are placed in the first row whose header day-of-month equals
-                    ' the record's day. The header text is parsed back into a Date for this. The
-                    ' column is the hour itself, matching the 0:00 to 23:00 headers.
+                    ' Hourly records are placed in the row whose date equals the record's date.
+                    ' Each row's date is rebuilt from the start date, as for the row headers.
+                    ' Records outside the rows are skipped. The column is the hour itself,
+                    ' matching the 0:00 to 23:00 headers.
                     For Lin = 0 To QualPlanSheet.RowCount - 1
-                        Dim Dat2 As Date = CType(QualPlanSheet.RowHeader.Cells(Lin, 0).Text, Date)
-                        If Dat.Day = Dat2.Day Then
+                        Dim Dat2 As Date = DateAdd(DateInterval.Day, Lin, AcqTkG.AcqDataHoraIni)
+                        If Dat.Date = Dat2.Date Then
                             Exit For
                         End If
                     Next
+                    If Lin > QualPlanSheet.RowCount - 1 Then Continue Do
                     Col = Dat.Hour
             End Select
             ' Stored values overwrite the defaults written above. Cells without a record keep

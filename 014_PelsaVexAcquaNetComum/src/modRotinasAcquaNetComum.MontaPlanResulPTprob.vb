@@ -36,7 +36,7 @@ Partial Public Module modRotinasAcquaNetComum
         'variaveis de bancos de dados
         Dim AcqBcoVarTrab As OleDbConnection
         Dim CommBcoV As OleDbCommand = Nothing
-        Dim ReadBcoV As OleDbDataReader
+        Dim ReadBcoV As OleDbDataReader = Nothing
 
         'tamanho dos vetores
         Dim MatrixResultV(,) As Single = Nothing
@@ -171,6 +171,7 @@ Partial Public Module modRotinasAcquaNetComum
         AcqBcoVarTrab = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb" & ";Jet OLEDB:Database Password=" & "<DATABASE_PASSWORD>")
 
         AcqBcoVarTrab.Open()
+        Try
 
         'variavel contendo o total acumulado maximo da rede
         ValMaxGraf = 0
@@ -271,9 +272,9 @@ Partial Public Module modRotinasAcquaNetComum
                     If AcqResulSist = False Then
                         For Mes = 1 To AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1
                             QualLinhaInd = Mes - 1
-                            For QualColuna = 1 To AcqTkG.AcqHorizonte * 12
+                            For QualColuna = 1 To QteCol
                                 ' For example, result 2 with Horizonte 2 fills columns 25 to 48.
-                                QualColunaInd = (QualLinha - 1) * AcqTkG.AcqHorizonte * 12 + QualColuna
+                                QualColunaInd = (QualLinha - 1) * QteCol + QualColuna
                                 If QualColunaInd = 1 Then
                                     ' The percentage is written only while filling the first data
                                     ' column. With 9 rows, row 1 gets 11.1 and row 9 gets 100.
@@ -296,8 +297,8 @@ Partial Public Module modRotinasAcquaNetComum
                     Else
                         For Mes = 1 To AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1
                             QualLinhaInd = Mes - 1
-                            For QualColuna = 1 To AcqTkG.AcqHorizonte * 12
-                                QualColunaInd = (AcqVarResul(QualLinha).AcqOrdemResul - 1) * AcqTkG.AcqHorizonte * 12 + QualColuna
+                            For QualColuna = 1 To QteCol
+                                QualColunaInd = (AcqVarResul(QualLinha).AcqOrdemResul - 1) * QteCol + QualColuna
                                 If QualColunaInd = 1 Then
                                     .Cells(QualLinhaInd, 0).Value = Mes / (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1) * 100
                                 End If
@@ -373,8 +374,12 @@ Partial Public Module modRotinasAcquaNetComum
             Next
         End With
 
-        ' The connection is opened for the whole method and closed only here.
-        AcqBcoVarTrab.Close()
+        Finally
+            If ReadBcoV IsNot Nothing AndAlso Not ReadBcoV.IsClosed Then ReadBcoV.Close()
+            If CommBcoV IsNot Nothing Then CommBcoV.Dispose()
+            ' The connection is opened for the whole method and closed only here.
+            AcqBcoVarTrab.Close()
+        End Try
 
     End Sub
 

@@ -356,6 +356,7 @@ Partial Public Module modRotinasAcquaNetComum
 
                     AcqQr.Close()
                     AcqQr = Nothing
+                    AcqComQuery.Dispose()
                     AcqFlagComp = False
 
                     ' A group is closed when the next element's AcqOrdemResul is higher than the
@@ -464,6 +465,7 @@ Partial Public Module modRotinasAcquaNetComum
 
                     AcqQr.Close()
                     AcqQr = Nothing
+                    AcqComQuery.Dispose()
                     AcqFlagComp = False
 
                     If AcqEstaComparando And AcqResulSist Then
@@ -559,6 +561,7 @@ Partial Public Module modRotinasAcquaNetComum
 
                     AcqQr.Close()
                     AcqQr = Nothing
+                    AcqComQuery.Dispose()
 
                     AcqFlagComp = False
 
@@ -631,6 +634,7 @@ Partial Public Module modRotinasAcquaNetComum
 
                     AcqQr.Close()
                     AcqQr = Nothing
+                    AcqComQuery.Dispose()
                     AcqFlagComp = False
 
                     If AcqEstaComparando And AcqResulSist Then
@@ -666,6 +670,10 @@ Partial Public Module modRotinasAcquaNetComum
                     If Not AcqEstaComparando Then
                         AcqComQuery = New OleDbCommand("SELECT VolFim, VolMeta FROM AcqResulResSC WHERE NumPto = " & _
                                                         AcqVarResum(AcqItem).AcqNumElemento & " ORDER BY Data;", AcqCnx)
+                    Else
+                        AcqComQuery = New OleDbCommand("SELECT VolFim, VolMeta FROM AcqResulResSC WHERE NumPto = " & _
+                                                        AcqVarResum(AcqItem).AcqNumElemento & " ORDER BY Data;",
+                                                        AcqVarAnaComp(AcqVarResum(AcqItem).AcqNumRede).CnxTrab)
                     End If
 
 
@@ -689,6 +697,7 @@ Partial Public Module modRotinasAcquaNetComum
 
                     AcqQr.Close()
                     AcqQr = Nothing
+                    AcqComQuery.Dispose()
                     AcqFlagComp = False
 
                     If Not AcqResulSist Or _

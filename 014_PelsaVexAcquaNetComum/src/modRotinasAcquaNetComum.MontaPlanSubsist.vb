@@ -51,6 +51,7 @@ Public Module modRotinasAcquaNetComum
         Con = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & _
             "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
         Con.Open()
+        Try
         ' Ordering by Nome gives the rows an alphabetical order, and row i takes the i-th record.
         SQLStmt = "SELECT Nome, Subsist FROM Tk_Res_FEA ORDER BY Nome"
         Cmd = New OleDbCommand(SQLStmt, Con)
@@ -72,8 +73,11 @@ Public Module modRotinasAcquaNetComum
             Loop
             .Close()
         End With
-        Cmd.Dispose()
-        Con.Close()
+        Finally
+            If RSFEA IsNot Nothing Then RSFEA.Close()
+            If Cmd IsNot Nothing Then Cmd.Dispose()
+            Con.Close()
+        End Try
 
     End Sub
 

@@ -24,7 +24,8 @@ Partial Public Module modRotinasAcquaNetComum
         Dim pb, lb As Integer
 
         Dim comm As OleDbCommand = Nothing
-        Dim CteReader As OleDbDataReader
+        Dim CteReader As OleDbDataReader = Nothing
+        Dim conn As OleDbConnection = Nothing
         Dim AcqEvapt(,) As Single
         Dim VetEvaptNat() As Integer                         'Indica se havia evaporação potencial no banco de dados (NÃO=0 SIM=1)
 
@@ -139,7 +140,6 @@ Partial Public Module modRotinasAcquaNetComum
             ReDim VetEvaptNat(NumMaxPto)
 
             '--------------- Lê arquivo de bacos -------------------
-            Dim conn As OleDbConnection
             ' AcqDirInst is joined directly to the file name, so it must end with a path
             ' separator.
             conn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
@@ -801,6 +801,8 @@ Partial Public Module modRotinasAcquaNetComum
         Catch move As Exception
             ' Any failure, including an index out of range from table data, ends here. The arrays
             ' may be left partly filled, and the caller receives False.
+            If CteReader IsNot Nothing Then CteReader.Close()
+            If conn IsNot Nothing Then conn.Close()
             MessageBox.Show(TxtIdioma(0) & " AcqMontaVarArqDadosOOK." & Environment.NewLine & move.Message, "PelsaVex-AcquaNet",
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False

@@ -627,6 +627,7 @@ Partial Public Module modRotinasAcquaNetComum
 
             ' Any failure while deleting, opening or writing ends here with False. Rows written
             ' before the failure are kept.
+            If BcoTrab.State <> ADODB.ObjectStateEnum.adStateClosed Then BcoTrab.Close()
             MessageBox.Show(TxtIdioma(0) & " AcqSalvaResulBcoOOK." & Environment.NewLine & exc.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
 
@@ -724,15 +725,18 @@ Partial Public Module modRotinasAcquaNetComum
 
         End With
 
+        Try
         'Executa insert
         CmBcoTrab.ExecuteNonQuery()
 
         'Finaliza atualizações
         transBcoTrab.Commit()
+        Finally
         ' Commit comes before disposing of the command and closing the connection. Closing with
         ' the transaction still pending would discard the update.
         CmBcoTrab.Dispose()
         BcoTrab.Close()
+        End Try
 
     End Sub
 
@@ -760,6 +764,7 @@ Partial Public Module modRotinasAcquaNetComum
         BcoTrab = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
         BcoTrab.Open()
 
+        Try
         'Lê tabelas FEA em busca de algum item cadastrado
         For i = 1 To 5
             ' The table names come from AcqNomeTabela at positions 1 to 5, each with the suffix
@@ -791,7 +796,9 @@ Partial Public Module modRotinasAcquaNetComum
             CmLeBcoTrab.Dispose()
         Next i
 
+        Finally
         BcoTrab.Close()
+        End Try
 
         Return AcqTemElementoAcquaNet
 
@@ -850,6 +857,8 @@ Partial Public Module modRotinasAcquaNetComum
         Catch exc As Exception
 
             ' On a read or write error the user sees the message, and the function returns False.
+            If Arquivo IsNot Nothing Then Arquivo.Close()
+            Escrita.Close()
             MessageBox.Show(TxtIdioma(0) & " AcqTrocaSeparadorDecimal." & Environment.NewLine & exc.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
 

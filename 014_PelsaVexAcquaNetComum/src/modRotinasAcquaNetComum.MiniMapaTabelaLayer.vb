@@ -148,10 +148,10 @@ Partial Public Module modRotinasAcquaNetComum
   ''' stay "" when nothing matches or the query fails.
   ''' </summary>
   Public Function AcqGetNomesTabLayer(ByVal Nome As String) As AcqTabelaLayer
-    Dim Con As OleDbConnection
+    Dim Con As OleDbConnection = Nothing
     Dim cmd As OleDbCommand
     Dim TabLayer As AcqTabelaLayer = New AcqTabelaLayer
-    Dim Dr As OleDbDataReader
+    Dim Dr As OleDbDataReader = Nothing
     Dim Sql As String
 
     AcqMontaIdioma()
@@ -180,6 +180,9 @@ Partial Public Module modRotinasAcquaNetComum
 
     Catch ex As Exception
       MessageBox.Show(TxtIdioma(5) & " AcqGetNomesTabLayer." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+    Finally
+      If Dr IsNot Nothing Then Dr.Close()
+      If Con IsNot Nothing Then Con.Close()
     End Try
 
     Return TabLayer
@@ -253,7 +256,7 @@ Partial Public Module modRotinasAcquaNetComum
           Return l
 
         Catch ex1 As Exception
-          MessageBox.Show(TxtIdioma(5) & " AcqLeDoBancoTTKLS." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+          MessageBox.Show(TxtIdioma(5) & " AcqLeDoBancoTTKLS." & Environment.NewLine & ex1.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
       End If
 

@@ -25,16 +25,16 @@ Partial Public Module modRotinasAcquaNetComum
         Try
 
             ' Inicializa variáveis e objetos de trabalho
-            Dim dbconn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD")
+            Using dbconn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD")
             ' AcqDirInst is joined to the file name with no separator, so it must end with a path
             ' separator.
             dbconn.Open()
 
-            Dim cmd As New OleDbCommand
+            Using cmd As New OleDbCommand
             cmd.Connection = dbconn
             ' The flag reset and all deletes commit together in this transaction, so a flag never
             ' reads zero while its result tables still hold data.
-            Dim dbtrans As OleDbTransaction = dbconn.BeginTransaction(Data.IsolationLevel.ReadCommitted)
+            Using dbtrans As OleDbTransaction = dbconn.BeginTransaction(Data.IsolationLevel.ReadCommitted)
             cmd.Transaction = dbtrans
 
             ' valida alguns resultados da simulação conforme o modelo de dimensionamento
@@ -115,6 +115,9 @@ Partial Public Module modRotinasAcquaNetComum
             'close db connection
             cmd.Dispose()
             dbconn.Close()
+            End Using
+            End Using
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(TxtIdioma(0) & " AcqApagaResultados." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -182,8 +182,11 @@ Partial Public Module modRotinasAcquaNetComum
                 If VersaoExeMDB < 1.06 And Math.Abs(VersaoExeMDB - 1.06) > 0.001 Then
 
                     ' The rename runs with this connection closed, so all work done so far is
-                    ' committed here. Those steps stay applied even if a later step throws, while
-                    ' Versao is written only at the end.
+                    ' committed here. Those steps stay applied even if a later step throws, so
+                    ' Versao is set to 1.05 in the same commit.
+                    Sql = "UPDATE Tk_Gerais SET Versao = '" & CSng(1.05).ToString & "'"
+                    Cmd.CommandText = Sql
+                    Cmd.ExecuteNonQuery()
                     tran.Commit()
                     Cmd.Dispose()
                     Correio.Close()
@@ -272,7 +275,10 @@ Partial Public Module modRotinasAcquaNetComum
                 If VersaoExeMDB < 1.1 And Math.Abs(VersaoExeMDB - 1.1) > 0.001 Then
 
                     ' As in step 1.06, everything so far is committed before the two renames, and
-                    ' the connection is reopened afterwards.
+                    ' the connection is reopened afterwards. Versao is set to 1.09 in that commit.
+                    Sql = "UPDATE Tk_Gerais SET Versao = '" & CSng(1.09).ToString & "'"
+                    Cmd.CommandText = Sql
+                    Cmd.ExecuteNonQuery()
                     tran.Commit()
                     Cmd.Dispose()
                     Correio.Close()

@@ -16,7 +16,7 @@ Partial Public Module modRotinasAcquaNetComum
         Dim i, j, k, ContResul, ContComp As Integer
         Dim CmdLocal As OleDbCommand = Nothing
         Dim CnnLocal As OleDbConnection
-        Dim DtrLocal As OleDbDataReader
+        Dim DtrLocal As OleDbDataReader = Nothing
 
         Dim DemSolMes(,) As Single = Nothing
         Dim DefMes(,) As Single = Nothing
@@ -26,9 +26,12 @@ Partial Public Module modRotinasAcquaNetComum
         CnnLocal = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb" &
                                        ";" & "Jet OLEDB:Database Password=<DATABASE_PASSWORD>")
 
-        ' This connection stays open for the whole loop and is closed only after all results are
-        ' processed.
+        ' This connection stays open for the whole loop and is closed when the loop ends or fails.
         CnnLocal.Open()
+
+        ContComp = 1
+
+        Try
 
         For ContResul = 1 To AcqTotResulPT
 
@@ -112,7 +115,7 @@ Partial Public Module modRotinasAcquaNetComum
             If AcqEstaComparando And AcqResulSist Then
                 If ContResul < AcqTotResulPT Then
                     ' In compare mode a group ends when the next result has a higher order number
-                    ' than the groups counted so far. ContComp starts at zero and rises by one per
+                    ' than the current group. ContComp starts at one and rises by one per
                     ' finished group.
                     If AcqVarResul(ContResul + 1).AcqOrdemResul > ContComp Then
                         ContComp += 1
@@ -193,7 +196,11 @@ Partial Public Module modRotinasAcquaNetComum
 
         Next ContResul
 
-        CnnLocal.Close()
+        Finally
+            If DtrLocal IsNot Nothing Then DtrLocal.Close()
+            If CmdLocal IsNot Nothing Then CmdLocal.Dispose()
+            CnnLocal.Close()
+        End Try
 
         ' The chart reads its values from the sheet, so it must be drawn after every column is
         ' filled.

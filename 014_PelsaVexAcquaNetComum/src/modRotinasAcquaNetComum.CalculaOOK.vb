@@ -35,10 +35,11 @@ Partial Public Module modRotinasAcquaNetComum
 
         AcqMontaIdioma()
 
+        Dim cn As OleDbConnection = Nothing
         Try
 
             'Verifica se algum tipo de elemento não possui elemento
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=AcquaNet.NET")
+            cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=AcquaNet.NET")
             Dim cmd As OleDbCommand
             Dim drTrab As OleDbDataReader
             cn.Open()
@@ -372,6 +373,7 @@ AcaoCalc:
             Return True
 
         Catch ex As Exception
+            If cn IsNot Nothing Then cn.Close()
             frmCal.Cursor = Cursors.Default
             frmCal.Close()
             MessageBox.Show(TxtIdioma(0) & " AcqCalculaOOK." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -403,6 +405,7 @@ AcaoCalc:
 
         AcqMontaIdioma()
 
+        Dim cn As OleDbConnection = Nothing
         Try
 
             'liberar de ram os vetores usados na simulação
@@ -412,7 +415,7 @@ AcaoCalc:
             AcqNumPtoArqDados = Nothing
 
             'Verifica se algum tipo de elemento não possui elemento
-            Dim cn As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=AcquaNet.NET")
+            cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;" & "Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=AcquaNet.NET")
             Dim cmd As OleDbCommand
             Dim drTrab As OleDbDataReader
 
@@ -707,6 +710,7 @@ AcaoCalc:
             Return True
 
         Catch ex As Exception
+            If cn IsNot Nothing Then cn.Close()
             frmCal.Cursor = Cursors.Default
             frmCal.Close()
             MessageBox.Show(TxtIdioma(0) & " AcqCalculaOOKAlgVbNET." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)

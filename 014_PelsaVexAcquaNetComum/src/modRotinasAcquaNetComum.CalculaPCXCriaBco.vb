@@ -28,21 +28,24 @@ Partial Public Module modRotinasAcquaNetComum
                 Dim cnDadosPrgProjeto1 As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & _
                                                                AcqDirInst & "AcqBcoTrab.mdb" & ";Jet OLEDB:Database Password=<DB_PASSWORD>")
                 cnDadosPrgProjeto1.Open()
-                Dim cmDadosPrgProjeto1 As OleDbCommand
-                cmDadosPrgProjeto1 = New OleDbCommand _
-                                     ("SELECT Amort FROM Tk_Lnk_FEA ORDER BY UID", cnDadosPrgProjeto1)
-                Dim rdDadosPrgProjeto1 As OleDbDataReader = cmDadosPrgProjeto1.ExecuteReader()
-                ' One link with Amort = 1 is enough to switch to the damped model, so the scan
-                ' stops at the first match.
-                While rdDadosPrgProjeto1.Read()
-                    If CInt(rdDadosPrgProjeto1.GetValue(rdDadosPrgProjeto1.GetOrdinal("Amort"))) = 1 Then
-                        AcqAmortece = True
-                        Exit While
-                    End If
-                End While
-                rdDadosPrgProjeto1.Close() : rdDadosPrgProjeto1 = Nothing
-                cmDadosPrgProjeto1.Dispose()
-                cnDadosPrgProjeto1.Close()
+                Try
+                    Dim cmDadosPrgProjeto1 As OleDbCommand
+                    cmDadosPrgProjeto1 = New OleDbCommand _
+                                         ("SELECT Amort FROM Tk_Lnk_FEA ORDER BY UID", cnDadosPrgProjeto1)
+                    Dim rdDadosPrgProjeto1 As OleDbDataReader = cmDadosPrgProjeto1.ExecuteReader()
+                    ' One link with Amort = 1 is enough to switch to the damped model, so the scan
+                    ' stops at the first match.
+                    While rdDadosPrgProjeto1.Read()
+                        If CInt(rdDadosPrgProjeto1.GetValue(rdDadosPrgProjeto1.GetOrdinal("Amort"))) = 1 Then
+                            AcqAmortece = True
+                            Exit While
+                        End If
+                    End While
+                    rdDadosPrgProjeto1.Close() : rdDadosPrgProjeto1 = Nothing
+                    cmDadosPrgProjeto1.Dispose()
+                Finally
+                    cnDadosPrgProjeto1.Close()
+                End Try
             End If
 
 
@@ -118,6 +121,9 @@ Partial Public Module modRotinasAcquaNetComum
                         Return False
                     End If
                 End If
+            Else
+                DadosCalc.Cursor = Cursors.Default : DadosCalc.Close()
+                Return False
             End If
 
 

@@ -545,6 +545,7 @@ Partial Public Module modRotinasAcquaNetComum
 			' The message names this function, then the function returns False.
 			MessageBox.Show(TxtIdioma(0) & " AcqGravaArqDadosOOK." & System.Environment.NewLine & ex.Message, _
 			"PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+			If ArqDadosSt IsNot Nothing Then ArqDadosSt.Close()
 			AcqGravaArqDadosOOK = False
 			Exit Function
 		End Try

@@ -29,13 +29,15 @@ Partial Public Module modRotinasAcquaNetComum
       TotDem = TotDem + TotRsl
     End If
 
+    Dim SR_OUT As StreamReader = Nothing
+
     Try
 
       Dim i As Integer, j As Integer, k As Integer, l As Integer
       Dim Linha As String
 
       Dim ArqOut As String = AcqDirInst + "TesteOut.out"
-      Dim SR_OUT As StreamReader = New StreamReader(ArqOut)
+      SR_OUT = New StreamReader(ArqOut)
 
       ' The file holds one section per simulated year, and each section is read in a fixed order:
       ' the average-flow lines, then the links, reservoirs, demands and passage points. Each block
@@ -212,6 +214,8 @@ Partial Public Module modRotinasAcquaNetComum
       ' result can leave partly filled data for this run.
       MessageBox.Show(TxtIdioma(0) + " AcqLeArqOutOOK." + System.Environment.NewLine + ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
       AcqLeArqOutOOK = False
+    Finally
+      If SR_OUT IsNot Nothing Then SR_OUT.Close()
     End Try
 
   End Function
@@ -272,10 +276,11 @@ Partial Public Module modRotinasAcquaNetComum
 
     AcqMontaIdioma()
 
+    Dim DBConn As OleDbConnection = Nothing
+    Dim DBReader As OleDbDataReader = Nothing
+    Dim DBComm As OleDbCommand = Nothing
+
     Try
-      Dim DBConn As OleDbConnection
-      Dim DBReader As OleDbDataReader
-      Dim DBComm As OleDbCommand
 
       Dim SQLstr As String
 
@@ -355,6 +360,10 @@ Partial Public Module modRotinasAcquaNetComum
       MessageBox.Show(TxtIdioma(0) + " AcqLeGeraisDoWorkBco." + Environment.NewLine + ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
       ' Callers must check for Nothing before using the result.
       AcqLeGeraisDoWorkBco = Nothing
+    Finally
+      If DBReader IsNot Nothing Then DBReader.Close()
+      If DBComm IsNot Nothing Then DBComm.Dispose()
+      If DBConn IsNot Nothing Then DBConn.Close()
     End Try
 
   End Function
@@ -364,8 +373,8 @@ Partial Public Module modRotinasAcquaNetComum
     AcqMontaIdioma()
 
     Dim DBComm As OleDbCommand = Nothing
-    Dim DBConn As OleDbConnection
-    Dim DBReader As OleDbDataReader
+    Dim DBConn As OleDbConnection = Nothing
+    Dim DBReader As OleDbDataReader = Nothing
     Dim SQLStr As String = ""
 
     Try
@@ -409,6 +418,10 @@ Partial Public Module modRotinasAcquaNetComum
     Catch ex As Exception
       MessageBox.Show(TxtIdioma(0) + " AcqLeTabTkGeraisResul." + Environment.NewLine + ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
       AcqLeTabTkGeraisResul = False
+    Finally
+      If DBReader IsNot Nothing Then DBReader.Close()
+      If DBComm IsNot Nothing Then DBComm.Dispose()
+      If DBConn IsNot Nothing Then DBConn.Close()
     End Try
 
   End Function

@@ -179,6 +179,14 @@ Public Class frmDefResulSC
                 Legendas(18) = "Qmax (m³/s)"
                 Legendas(19) = "Qopt (m³/s)"
                 Legendas(20) = "Loss (m³/s)"
+                Legendas(21) = "Rsl:"
+                Legendas(22) = "Stor (Mm³)"
+                Legendas(23) = "StorGoal (Mm³)"
+                Legendas(24) = "Evapt (Mm³)"
+                Legendas(25) = "Contr (m³/s)"
+                Legendas(26) = "IRN (m³/s)"
+                Legendas(27) = "ITN (m³/s)"
+                Legendas(28) = "Disch (m³/s)"
                 TabPage1.Text = "Reservoirs"
                 TabPage2.Text = "Demands"
                 TabPage3.Text = "Passages"
@@ -253,6 +261,14 @@ Public Class frmDefResulSC
                 Legendas(18) = "Cmax (m³/s)"
                 Legendas(19) = "Cotm (m³/s)"
                 Legendas(20) = "Perd (m³/s)"
+                Legendas(21) = "Rsl:"
+                Legendas(22) = "Almac (Mm³)"
+                Legendas(23) = "AlmacMeta (Mm³)"
+                Legendas(24) = "Evapt (Mm³)"
+                Legendas(25) = "Contr (m³/s)"
+                Legendas(26) = "IRN (m³/s)"
+                Legendas(27) = "ITN (m³/s)"
+                Legendas(28) = "Desc (m³/s)"
                 TabPage1.Text = "Almacenamientos"
                 TabPage2.Text = "Demandas"
                 TabPage3.Text = "Pasajes"
@@ -734,7 +750,7 @@ Public Class frmDefResulSC
                                         Case 3
                                             .AcqNomeResul = "VazNat"
                                             .AcqLegenda = ConteudoStr & Legendas(25)
-                                            .AcqQualResulExiste = 1
+                                            .AcqQualResulExiste = 2
                                             AcqExisteResulVaz = True
                                         Case 4
                                             ' The factor is looked up for each selected soil

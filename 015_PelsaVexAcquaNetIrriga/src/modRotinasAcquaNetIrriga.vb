@@ -60,7 +60,7 @@ Public Module modRotinasAcquaNetIrriga
         Vet(9) = 225 : Vet(10) = 250
         ETpP(1) = 37.5 : ETpP(2) = 75 : ETpP(3) = 112.5 : ETpP(4) = 162.5
         ETpP(5) = 187.5 : ETpP(6) = 200 : ETpP(7) = 200 : ETpP(8) = 200
-        ETpP(9) = 200 : ETpP(10) = 50
+        ETpP(9) = 200 : ETpP(10) = 200
         PeP(1) = 24 : PeP(2) = 46 : PeP(3) = 69 : PeP(4) = 100
         PeP(5) = 120 : PeP(6) = 133 : PeP(7) = 141 : PeP(8) = 150
         PeP(9) = 159 : PeP(10) = 167
@@ -113,9 +113,11 @@ Public Module modRotinasAcquaNetIrriga
             Case AcqIdioma.AcqPortugues : AcqNomeMeses = "janfevmarabrmaijunjulagosetoutnovdez" : _
                                           TxtIdioma(0) = "dia" : TxtIdioma(1) = "hora"
 
-            Case AcqIdioma.AcqIngles : AcqNomeMeses = "janfebmaraprmayjunjulaugsepoctnovdec"
+            Case AcqIdioma.AcqIngles : AcqNomeMeses = "janfebmaraprmayjunjulaugsepoctnovdec" : _
+                                       TxtIdioma(0) = "day" : TxtIdioma(1) = "hour"
 
-            Case AcqIdioma.AcqEspanhol : AcqNomeMeses = "enefebmarabrmayjunjulagosepoctnovdic"
+            Case AcqIdioma.AcqEspanhol : AcqNomeMeses = "enefebmarabrmayjunjulagosepoctnovdic" : _
+                                         TxtIdioma(0) = "día" : TxtIdioma(1) = "hora"
 
         End Select
 

@@ -43,12 +43,38 @@ Public Class frmDG
                 botCanc.Text = "Cancel"
                 botOk.Text = "Ok"
 
+                chkAlgas.Text = "Algae"
+                chkColi.Text = "Total coliforms"
+                chkDBO.Text = "BOD - biochemical oxygen demand"
+                chkFosf.Text = "Total phosphorus"
+                chkNitro.Text = "Nitrogen cycle"
+                chkOD.Text = "DO - dissolved oxygen"
+                chkTDS.Text = "TDS - total dissolved solids"
+
+                grpSimular.Text = "Simulate the following variables"
+                grpVelocidade.Text = "Flow velocity"
+                rbtnAuto.Text = "Automatic calculation"
+                rbtnManu.Text = "Manual input"
+
                 TxtIdioma(0) = "Error in the routine"
 
                 Text = "General Definitions"
             Case AcqIdioma.Espanhol
                 botCanc.Text = "Cancelar"
                 botOk.Text = "Ok"
+
+                chkAlgas.Text = "Algas"
+                chkColi.Text = "Coliformes totales"
+                chkDBO.Text = "DBO - demanda bioquímica de oxígeno"
+                chkFosf.Text = "Fósforo total"
+                chkNitro.Text = "Ciclo del nitrógeno"
+                chkOD.Text = "OD - oxígeno disuelto"
+                chkTDS.Text = "TDS - sólidos totales disueltos"
+
+                grpSimular.Text = "Simular las siguientes variables"
+                grpVelocidade.Text = "Velocidad de flujo"
+                rbtnAuto.Text = "Cálculo automático"
+                rbtnManu.Text = "Entrada manual"
 
                 TxtIdioma(0) = "Error en la rutina"
 

@@ -37,6 +37,9 @@ Public Class frmDadDem
         Me.botOk.Text = "Ok"
 
         TxtIdioma(0) = "Error in the routine"
+        TxtIdioma(1) = "The discharge concentration value is not valid."
+        TxtIdioma(2) = "The treatment value is not valid."
+        TxtIdioma(3) = "The original condition value of the natural flow is not valid."
 
       Case PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum.AcqIdioma.Esp
 
@@ -44,6 +47,9 @@ Public Class frmDadDem
         Me.botOk.Text = "Ok"
 
         TxtIdioma(0) = "Error en la rutina"
+        TxtIdioma(1) = "El valor de la concentración del lanzamiento no es válido."
+        TxtIdioma(2) = "El valor del tratamiento no es válido."
+        TxtIdioma(3) = "El valor de la condición original del caudal natural no es válido."
 
     End Select
 
@@ -58,6 +64,9 @@ Public Class frmDadDem
 
   Private Sub frmDadDem_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
+    Dim Comando As OleDb.OleDbCommand = Nothing
+    Dim Conn As OleDb.OleDbConnection = Nothing
+
     Try
 
       ' Data is saved only when OK was clicked and something changed. Otherwise the form closes
@@ -67,9 +76,6 @@ Public Class frmDadDem
         ' The flag is cleared before validation. If validation cancels the close, a later close
         ' via Cancel or the window box will not save.
         ClicouBotOk = False
-
-        Dim Comando As OleDb.OleDbCommand
-        Dim Conn As OleDb.OleDbConnection
 
         Dim DataAux As Date
 
@@ -272,6 +278,10 @@ Public Class frmDadDem
       MessageBox.Show(Me.TxtIdioma(0) & " frmDadDem_FormClosing." & Environment.NewLine & ex.Message, _
                             "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+      ' Closing the connection rolls back any pending transaction.
+      If Comando IsNot Nothing Then Comando.Dispose()
+      If Conn IsNot Nothing Then Conn.Close()
+
       ' Any failure keeps the dialog open with the user's edits intact.
       e.Cancel = True
 
@@ -282,9 +292,9 @@ Public Class frmDadDem
 
   Private Sub frmDadDem_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
-    Dim Comando As OleDb.OleDbCommand
-    Dim Conn As OleDb.OleDbConnection
-    Dim DbReader As OleDb.OleDbDataReader
+    Dim Comando As OleDb.OleDbCommand = Nothing
+    Dim Conn As OleDb.OleDbConnection = Nothing
+    Dim DbReader As OleDb.OleDbDataReader = Nothing
 
     Dim Tabela As String = Nothing
 
@@ -375,6 +385,10 @@ Public Class frmDadDem
 
       MessageBox.Show(Me.TxtIdioma(0) & " frmDadDem_Load." & Environment.NewLine & ex.Message, _
                             "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
+
+      If DbReader IsNot Nothing Then DbReader.Close()
+      If Comando IsNot Nothing Then Comando.Dispose()
+      If Conn IsNot Nothing Then Conn.Close()
 
       ' Closing from Load reaches FormClosing with ClicouBotOk still False, so nothing is saved.
       Me.Close()

@@ -634,6 +634,8 @@ Public Class frmDadLnk
         Catch ex As Exception
             ' Any failure, in validation or while writing, cancels the close and keeps the dialog
             ' open with the values still in the grids.
+            If AcqBcoTrab.State = ObjectStateEnum.adStateOpen Then AcqBcoTrab.Close()
+
             MessageBox.Show(TxtIdioma(0) & " frmDadLnk_FormClosing." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             e.Cancel = True
@@ -641,9 +643,9 @@ Public Class frmDadLnk
     End Sub
 
     Private Sub frmDadLnk_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim AcqBcoTrab As OleDbConnection
+        Dim AcqBcoTrab As OleDbConnection = Nothing
         Dim Comando As OleDbCommand
-        Dim Reader As OleDbDataReader
+        Dim Reader As OleDbDataReader = Nothing
 
         Dim Mes As Integer
 
@@ -849,6 +851,9 @@ Public Class frmDadLnk
             Carregou = True
 
         Catch ex As Exception
+            If Reader IsNot Nothing Then Reader.Close()
+            If AcqBcoTrab IsNot Nothing Then AcqBcoTrab.Close()
+
             MessageBox.Show(TxtIdioma(0) & " frmDadLnk_Load." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' Closing from here runs FormClosing, which saves nothing because OK was not clicked.
             Me.Close()

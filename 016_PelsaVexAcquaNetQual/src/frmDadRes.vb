@@ -30,12 +30,20 @@ Public Class frmDadRes
       Case AcqIdioma.Eng
         botCanc.Text = "Cancel"
         botOk.Text = "Ok"
+        grpCond.Text = "Initial condition"
+        grpCondOrig.Text = "Original condition - natural flows"
         TxtIdioma(0) = "Error in the routine"
+        TxtIdioma(1) = "The initial condition value is not valid."
+        TxtIdioma(2) = "The natural flow original condition value is not valid."
         Me.Text = "Reservoir properties"
       Case AcqIdioma.Esp
         botCanc.Text = "Cancelar"
         botOk.Text = "Ok"
+        grpCond.Text = "Condición inicial"
+        grpCondOrig.Text = "Condición original - caudales naturales"
         TxtIdioma(0) = "Error en la rutina"
+        TxtIdioma(1) = "El valor de la condición inicial no es válido."
+        TxtIdioma(2) = "El valor de la condición original del caudal natural no es válido."
         Me.Text = "Datos del almacenamiento de agua"
     End Select
   End Sub
@@ -142,6 +150,8 @@ Public Class frmDadRes
       ' Set only after the grids are filled, so the fill itself does not mark the data as changed.
       Carregou = True
     Catch ex As Exception
+      If DbReader IsNot Nothing Then DbReader.Close()
+      BcoAcq.Close()
       MessageBox.Show(TxtIdioma(0) & " frmDadRes_Load." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
       ' A failed load closes the dialog without marking anything as changed.
       Me.Close()

@@ -372,6 +372,8 @@ Public Class frmDefDados
         Dim TipoElemento As Integer         '1=Pas, 2=Res, ...
         Dim ListaAtual As ListBox
         Dim CmdConsulta As OleDbCommand = Nothing       'Comando para a consulta no BD
+        Dim ConexaoBD As OleDbConnection = Nothing
+        Dim LeitorConsultas As OleDbDataReader = Nothing  'Variável de leitura das consultas ao BD
 
         '* Inicializa as variáveis
         ListaAtual = Nothing
@@ -379,18 +381,18 @@ Public Class frmDefDados
         '* Tenta se conectar ao banco de dados
         Try
             '* Configura a conexão com o banco de dados MS Access
-            Dim ConexaoBD As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=<DB_PASSWORD>")
+            ConexaoBD = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=<DB_PASSWORD>")
 
             '* Conecta ao banco
             ConexaoBD.Open()
 
             '* Verifica as listas
             For TipoElemento = 1 To 5          '1=Pas, 2=Res, 3=Dem, 5=Lnk, ...
-                Indice = 0
+                If CmdConsulta IsNot Nothing Then CmdConsulta.Dispose()
                 CmdConsulta = New OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(TipoElemento) & "_FEA", ConexaoBD)
 
                 '* Executa o comando para leitura
-                Dim LeitorConsultas As OleDbDataReader = CmdConsulta.ExecuteReader()  'Variável de leitura das consultas ao BD
+                LeitorConsultas = CmdConsulta.ExecuteReader()  'Variável de leitura das consultas ao BD
 
                 '* Lê os registros
                 While (LeitorConsultas.Read())
@@ -412,12 +414,9 @@ Public Class frmDefDados
                     End Select
 
                     '* Adiciona a nova linha no objeto listbox definido
-                    ListaAtual.Items.Add(LeitorConsultas.GetString(LeitorConsultas.GetOrdinal("Nome")))         'Adiciona na lista
+                    Indice = ListaAtual.Items.Add(LeitorConsultas.GetString(LeitorConsultas.GetOrdinal("Nome")))         'Adiciona na lista
                     '* Se estiver marcado então faz o item inicializar selecionado
                     If CInt(LeitorConsultas.GetValue(LeitorConsultas.GetOrdinal("Marcado"))) = 1 Then ListaAtual.SetSelected(Indice, True)
-
-                    '* Incrementa variável
-                    Indice += 1
                 End While
 
                 '* Fecha conjunto de objetos
@@ -450,6 +449,10 @@ Public Class frmDefDados
             MessageBox.Show(TxtIdioma(0) & " frmDefDados_Load." & Environment.NewLine & Ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' If loading fails, the dialog closes instead of showing partly filled lists.
             Me.Close()
+        Finally
+            If LeitorConsultas IsNot Nothing Then LeitorConsultas.Close()
+            If CmdConsulta IsNot Nothing Then CmdConsulta.Dispose()
+            If ConexaoBD IsNot Nothing Then ConexaoBD.Dispose()
         End Try
     End Sub
 

@@ -491,7 +491,7 @@ Partial Public Module modRotinasAcquaNetQual
                 M1(I, 2) = CType(DtrNos.Item(1), Integer)
                 M1(I, 3) = CType(DtrNos.Item(2), Integer)
                 If I1 < M1(I, 3) Then I1 = M1(I, 3)
-                If I1 < M1(I, 2) Then I1 = M1(I, 3)
+                If I1 < M1(I, 2) Then I1 = M1(I, 2)
                 M1(I, 4) = 0
                 I = I + 1
             Loop
@@ -1724,6 +1724,7 @@ Partial Public Module modRotinasAcquaNetQual
                                     ' point where it ran out is searched for below.
                                     ConcODLnk(M2(I, 1), PastaAtual, I1, 2) = 0
                                     SomaDeltaX = 0
+                                    Tempo1 = 0
                                     DeltaX = 0.1
                                     ' Marches from the link start in steps of 0.1, in the unit
                                     ' of Compr. The deficit is evaluated with TaxaKd only,
@@ -1737,7 +1738,7 @@ Partial Public Module modRotinasAcquaNetQual
                                             TaxaKd(M2(I, 1), I1) * ConcDBOLnk(M2(I, 1), PastaAtual, I1, 1) / (TaxaReaer(M2(I, 1), I1) - TaxaKd(M2(I, 1), I1)) *
                                             (Math.Exp(-TaxaKd(M2(I, 1), I1) * SomaDeltaX * 1000 / (Veloc * 86400)) - Math.Exp(-TaxaReaer(M2(I, 1), I1) * SomaDeltaX * 1000 / (Veloc * 86400)))
                                         If ConcODSat(M2(I, 1), PastaAtual, I1) - DCon <= 0 Then Exit Do
-                                        If SomaDeltaX = Compr Then
+                                        If SomaDeltaX >= Compr Then
                                             DeficitOD(M2(I, 1), I1, 2) = DeficitIni * Math.Exp(-TaxaReaer(M2(I, 1), I1) * SomaDeltaX * 1000 / (Veloc * 86400)) +
                                                 TaxaKd(M2(I, 1), I1) * ConcDBOLnk(M2(I, 1), PastaAtual, I1, 1) / (TaxaReaer(M2(I, 1), I1) - TaxaDBOTot(M2(I, 1), I1)) *
                                                 (Math.Exp(-TaxaDBOTot(M2(I, 1), I1) * SomaDeltaX * 1000 / (Veloc * 86400)) - Math.Exp(-TaxaReaer(M2(I, 1), I1) * SomaDeltaX * 1000 / (Veloc * 86400)))
@@ -2186,6 +2187,8 @@ Partial Public Module modRotinasAcquaNetQual
         Catch ex As Exception
             ' Any failure closes the progress form and returns False. Result rows already
             ' added through myConn stay, because their inserts run outside any transaction.
+            If cn IsNot Nothing Then cn.Close()
+            If myConn.State <> ADODB.ObjectStateEnum.adStateClosed Then myConn.Close()
             FrmProcesso.Cursor = Cursors.Default
             FrmProcesso.Close()
             MessageBox.Show(TxtIdioma(58) & " " & "AcqCalculaQual." & Environment.NewLine & ex.Message,

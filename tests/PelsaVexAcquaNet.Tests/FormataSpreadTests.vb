@@ -55,4 +55,17 @@ Public Class FormataSpreadTests
         Assert.False(semLimite.IsValid(100000000))
     End Sub
 
+    <Fact>
+    Public Sub FormataColunaCheckBox_SomenteLeituraNaoDeixaEditar()
+        Using spr As New FpSpread()
+            Dim sheet As New SheetView()
+            spr.Sheets.Add(sheet)
+            FormataSpread.FormataSpreadGeral(spr, sheet, 1, 0)
+            FormataSpread.FormataColunaCheckBox(sheet, -1, 40, "Ativo", "Ativo", CellHorizontalAlignment.Center, True)
+            sheet.Cells(0, 0).Value = True
+            spr.CreateControl()
+            Assert.True(Controles(spr).OfType(Of DataGridView)().First()(0, 0).ReadOnly)
+        End Using
+    End Sub
+
 End Class

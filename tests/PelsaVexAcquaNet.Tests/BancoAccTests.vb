@@ -55,6 +55,13 @@ Public Class BancoAccTests
     End Sub
 
     <Fact>
+    Public Sub SegundoDataSetTrazSoAsSuasLinhas()
+        Executa("SELECT Versao FROM Tk_Gerais", Tp_Retorno.DataSet)
+        Dim tabela = Executa("SELECT NumPto FROM AcqPto01", Tp_Retorno.DataSet).ds.Tables(0)
+        Assert.Equal(0, tabela.Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub SqlInvalidoDevolveOleDbException()
         Dim resultado = Executa("SELEC NumPto FROM AcqPto01", Tp_Retorno.NonQuery)
         Assert.True(resultado.dp)

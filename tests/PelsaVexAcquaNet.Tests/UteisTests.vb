@@ -12,6 +12,13 @@ Public Class UteisTests
     End Sub
 
     <Fact>
+    Public Sub Criptografia_SenhaSemOitoLetrasTambemEncripta()
+        Dim cifrado = Criptografia.Encripta("senha", "rede de teste")
+        Assert.NotEqual("Erro", cifrado)
+        Assert.Equal("rede de teste", Criptografia.Decripta("senha", cifrado))
+    End Sub
+
+    <Fact>
     Public Sub Validacao_ValidarTxt_RecusaVazioENuloEDemasiadoLongo()
         Assert.False(Validacao.ValidarTxt("", 1, 5, False))
         Assert.False(Validacao.ValidarTxt(Nothing, 1, 5, False))

@@ -162,6 +162,7 @@ Public Class BancoSQL
                         If Not _Rd.IsClosed Then
                             _Rd.Close()
                             _conectar()
+                            _Com.Connection = _Conexao
                         End If
                     End If
                     Query.rd = _Com.ExecuteReader(CommandBehavior.CloseConnection)

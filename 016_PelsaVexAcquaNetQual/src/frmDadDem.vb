@@ -36,20 +36,32 @@ Public Class frmDadDem
         Me.botCanc.Text = "Cancel"
         Me.botOk.Text = "Ok"
 
+        Me.grpCondOrig.Text = "Original condition - natural flows"
+        Me.grpLanc.Text = "Discharge - concentration"
+        Me.grpTrat.Text = "Treatment (%)"
+
         TxtIdioma(0) = "Error in the routine"
         TxtIdioma(1) = "The discharge concentration value is not valid."
         TxtIdioma(2) = "The treatment value is not valid."
         TxtIdioma(3) = "The original condition value of the natural flow is not valid."
+
+        Me.Text = "Discharge data"
 
       Case PelsaVex.AcquaNetComum.modVariaveisAcquaNetComum.AcqIdioma.Esp
 
         Me.botCanc.Text = "Cancelar"
         Me.botOk.Text = "Ok"
 
+        Me.grpCondOrig.Text = "Condición original - caudales naturales"
+        Me.grpLanc.Text = "Lanzamiento - concentración"
+        Me.grpTrat.Text = "Tratamiento (%)"
+
         TxtIdioma(0) = "Error en la rutina"
         TxtIdioma(1) = "El valor de la concentración del lanzamiento no es válido."
         TxtIdioma(2) = "El valor del tratamiento no es válido."
         TxtIdioma(3) = "El valor de la condición original del caudal natural no es válido."
+
+        Me.Text = "Datos del lanzamiento"
 
     End Select
 

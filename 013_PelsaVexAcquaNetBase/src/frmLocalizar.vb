@@ -287,10 +287,10 @@ Public Class frmLocalizar
             '*** PREENCHE AS INFORMACOES DO LISTVIEW DE INFORMACOES ***
             m_IntCont = 0
             With Me.lstvInfo
-                ' Fields are read from the shape in the layer, not from the database. Listing
-                ' stops at the first deleted field, so later fields are not shown.
+                ' Fields are read from the shape in the layer, not from the database. Deleted
+                ' fields are skipped.
                 For m_IntIndex = 0 To DirectCast(tLyrSel, TGIS_LayerVector).Fields.Count - 1
-                    If DirectCast(tLyrSel, TGIS_LayerVector).FieldInfo(m_IntIndex).Deleted Then Exit For
+                    If DirectCast(tLyrSel, TGIS_LayerVector).FieldInfo(m_IntIndex).Deleted Then Continue For
                     '***********************************************
                     '*** PEGA O NOME DO CAMPO ***
                     m_StrCampo = DirectCast(tLyrSel, TGIS_LayerVector).FieldInfo(m_IntIndex).NewName

@@ -270,6 +270,7 @@ Public Class AcqFuncoesGis
     Public Sub GIS_AreaLimiteCaptura()
         If Me.TracandoArea OrElse Me.NomeArea <> "" Then
             GIS_AreaLimiteApaga(True)
+            If Me.NomeArea <> "" Then Exit Sub
         End If
         GIS_DeSelect()
         Me.TracandoArea = False

@@ -137,6 +137,24 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
+    Public Sub DistanciaRecomecadaDepoisDeCanceladaNoPrimeiroPonto()
+        P.Item("Ajustar à Janela").PerformClick()
+        P.Item("mnuDistancia").PerformClick()
+        Assert.Empty(Responde(Sub()
+                                  P.Clica(MouseButtons.Left, 40, 60)
+                                  P.Clica(MouseButtons.Right, 10, 10)
+                              End Sub))
+
+        P.Item("mnuDistancia").PerformClick()
+        Dim mensagens = Responde(Sub()
+                                     P.Clica(MouseButtons.Left, 40, 60)
+                                     P.Clica(MouseButtons.Left, 240, 160)
+                                     P.Clica(MouseButtons.Right, 10, 10)
+                                 End Sub)
+        Assert.StartsWith("Distância = ", Assert.Single(mensagens))
+    End Sub
+
+    <Fact>
     Public Sub AreaLimiteDesenhadaEGravadaEmShapefileComOsPontosClicados()
         P.Item("Ajustar à Janela").PerformClick()
         Dim cliques = {New Point(50, 50), New Point(250, 50), New Point(250, 200), New Point(50, 200)}

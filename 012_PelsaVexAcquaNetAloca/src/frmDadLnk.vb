@@ -126,11 +126,18 @@ Public Class frmDadLnk
                 TabPage1.Text = "Characteristics"
                 '
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "A name must be given for the link."
+                TxtIdioma(2) = "At least one of the characteristics is not valid."
                 TxtIdioma(3) = "The minimum capacity can't be negative."
                 TxtIdioma(4) = "The unitary cost can't be negative."
                 TxtIdioma(5) = "The loss coefficient must be between zero and one."
+                TxtIdioma(6) = "At least one of the routing data is not valid."
+                TxtIdioma(7) = "The travel time K can't be negative or zero."
+                TxtIdioma(8) = "The routing coefficient must be between zero and 0.5."
                 TxtIdioma(9) = "HS"
+                TxtIdioma(10) = "The maximum capacity is not valid."
                 TxtIdioma(11) = "The maximum capacity can't be smaller than the minimum capacity."
+                TxtIdioma(12) = "The calculation length of the link can't be negative or zero."
                 '
                 Me.Text = "Link properties"
                 '
@@ -162,11 +169,18 @@ Public Class frmDadLnk
                 TabPage1.Text = "Características"
                 '
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "Es necesario proporcionar un nombre para el vínculo."
+                TxtIdioma(2) = "Por lo menos una de las características no es válida."
                 TxtIdioma(3) = "La capacidad mínima no puede ser negativa."
                 TxtIdioma(4) = "El costo unitario no puede ser negativo."
                 TxtIdioma(5) = "El coeficiente de pérdida debe estar entre 0 y 1."
+                TxtIdioma(6) = "Por lo menos uno de los datos del amortiguamiento no es válido."
+                TxtIdioma(7) = "El tiempo de desplazamiento K no puede ser negativo ni nulo."
+                TxtIdioma(8) = "El coeficiente de amortiguamiento debe estar entre 0 y 0.5."
                 TxtIdioma(9) = "EH"
+                TxtIdioma(10) = "La capacidad máxima no es válida."
                 TxtIdioma(11) = "La capacidad máxima no puede ser menor que la capacidad mínima."
+                TxtIdioma(12) = "La longitud de cálculo del vínculo no puede ser negativa ni nula."
                 '
                 Me.Text = "Datos del vínculo"
                 '

@@ -105,9 +105,29 @@ Public Class frmDG
                 TxtIdioma(0) = "monthly"
                 TxtIdioma(1) = "daily"
                 TxtIdioma(2) = "hourly"
+                TxtIdioma(3) = "Initial date:"
+                TxtIdioma(4) = "Initial date and time:"
+                TxtIdioma(5) = "year(s)"
+                TxtIdioma(6) = "day(s)"
+                TxtIdioma(7) = "hour(s)"
                 TxtIdioma(8) = "Error in the routine"
+                TxtIdioma(9) = _
+"The calculation interval was changed. All data of the AcquaNet network that depend on the calculation " & _
+"interval will be deleted. Do you want to continue?"
+                TxtIdioma(10) = "The calculation duration is not valid."
+                TxtIdioma(11) = "The calculation duration can't be negative or zero."
+                TxtIdioma(12) = "The calculation horizon is not valid."
+                TxtIdioma(13) = "The calculation horizon can't be greater than the calculation duration."
+                TxtIdioma(14) = "The number of states is not valid."
                 TxtIdioma(15) = _
 "The number of hydrological states must be between " & CStr(2) & " and " & CStr(20) & "."
+                TxtIdioma(16) = "The storages tolerance (%) is not valid."
+                TxtIdioma(17) = "The storages tolerance (%) must be between 0% and 5%."
+                TxtIdioma(18) = "The flows tolerance (%) is not valid."
+                TxtIdioma(19) = "The flows tolerance (%) must be between 0% and 5%."
+                TxtIdioma(20) = "The calculation horizon can't be greater than " & CStr(5)
+                TxtIdioma(21) = "The calculation horizon can't be negative or zero."
+                TxtIdioma(22) = "To create a reservoirs subsystem at least one reservoir must exist"
                 Me.Text = "General Definitions"
 
             Case AcqIdioma.Esp
@@ -131,9 +151,30 @@ Public Class frmDG
                 TxtIdioma(0) = "mensual"
                 TxtIdioma(1) = "diario"
                 TxtIdioma(2) = "horario"
+                TxtIdioma(3) = "Fecha inicial:"
+                TxtIdioma(4) = "Fecha y hora inicial:"
+                TxtIdioma(5) = "año(s)"
+                TxtIdioma(6) = "día(s)"
+                TxtIdioma(7) = "hora(s)"
                 TxtIdioma(8) = "Error en la rutina"
+                TxtIdioma(9) = _
+"El intervalo de cálculo fue modificado. Todos los datos existentes en la red del AcquaNet que dependen del " & _
+"intervalo de cálculo serán borrados. ¿Desea continuar?"
+                TxtIdioma(10) = "La duración del cálculo no es válida."
+                TxtIdioma(11) = "La duración del cálculo no puede ser negativa ni nula."
+                TxtIdioma(12) = "El horizonte de cálculo no es válido."
+                TxtIdioma(13) = "El horizonte de cálculo no puede ser mayor que la duración del cálculo."
+                TxtIdioma(14) = "El número de estados no es válido."
                 TxtIdioma(15) = _
 "El número de estados hidrológicos debe estar entre " & CStr(2) & " y " & CStr(20) & "."
+                TxtIdioma(16) = "La tolerancia de los volúmenes (%) no es válida."
+                TxtIdioma(17) = "La tolerancia de los volúmenes (%) debe estar entre 0% y 5%."
+                TxtIdioma(18) = "La tolerancia de los caudales (%) no es válida."
+                TxtIdioma(19) = "La tolerancia de los caudales (%) debe estar entre 0% y 5%."
+                TxtIdioma(20) = "El horizonte de cálculo no puede ser mayor que " & CStr(5)
+                TxtIdioma(21) = "El horizonte de cálculo no puede ser negativo ni nulo."
+                TxtIdioma(22) = "Para crear un subsistema de almacenamientos es necesario que exista " & _
+                    "por lo menos un almacenamiento"
                 Me.Text = "Definiciones Generales"
         End Select
     End Sub

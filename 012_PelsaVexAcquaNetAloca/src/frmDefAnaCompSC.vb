@@ -525,6 +525,7 @@ Public Class frmDefAnaCompSC
         modVariaveisAcquaNetComum.AcqEstaComparando = True
         Dim FormDad As New frmDados
         FormDad.ShowDialog()
+        FormDad.Dispose()
     End Sub
 #End Region
 
@@ -1067,6 +1068,7 @@ Public Class frmDefAnaCompSC
         modVariaveisAcquaNetComum.AcqTotResulSCsist = NumOrdem
         Dim FormResul As New frmResulSC
         FormResul.ShowDialog()
+        FormResul.Dispose()
     End Sub
 #End Region
 
@@ -1166,6 +1168,7 @@ Public Class frmDefAnaCompSC
         modVariaveisAcquaNetComum.AcqEstaComparando = True
         Dim FormResum As New frmResumSC(Tipo)
         FormResum.ShowDialog()
+        FormResum.Dispose()
     End Sub
 #End Region
 

@@ -1228,6 +1228,8 @@ Public Class frmDefAnaCompSC
         Me.botMarca.Visible = False
         Me.sprResumRedes.Focus()
         Dim TemLNK As Boolean
+        Dim CmdDesenho As OleDb.OleDbCommand = Nothing
+        Dim LeitorDesenho As OleDb.OleDbDataReader = Nothing
         Try
             'Insere o resumo das redes
             modRotinasAcquaNetComum.AcqMontaPlanAnaCompResumRedes(Me.sprResumRedes.Sheets(0))
@@ -1239,8 +1241,6 @@ Public Class frmDefAnaCompSC
                 .Width = 780
             End With
             Dim i, k As Integer
-            Dim CmdDesenho As OleDb.OleDbCommand
-            Dim LeitorDesenho As OleDb.OleDbDataReader
             'Monta os vetores com informações dos elementos existentes nas redes para o Sistema Composto
             For i = 1 To modVariaveisAcquaNetComum.AcqTotAnaComp
                 With modVariaveisAcquaNetComum.AcqVarAnaComp(i)
@@ -1372,6 +1372,8 @@ Public Class frmDefAnaCompSC
             ' Any failure while loading, such as opening a database, a missing table or a null
             ' Nome, shows this message and closes the form. The lists may be partly filled by
             ' then.
+            If LeitorDesenho IsNot Nothing AndAlso Not LeitorDesenho.IsClosed Then LeitorDesenho.Close()
+            If CmdDesenho IsNot Nothing Then CmdDesenho.Dispose()
             MessageBox.Show(Me.TxtIdioma(0) & " frmDefAnaCompSC_Load." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
         End Try

@@ -711,7 +711,6 @@ Public Class frmDefResulSC
             ' Table codes: 1 passages, 2 reservoirs, 3 and 4 demands, 5 links. Tables 3 and 4 both
             ' feed lstDefDem.
             For Ind = 1 To 5
-                i = 0
                 ' Each table is read through its "_FEA" companion, using only the Nome and Marcado
                 ' columns.
                 cmdBco = New OleDb.OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(Ind) & "_FEA", Conexao)
@@ -727,26 +726,23 @@ Public Class frmDefResulSC
                         Case 5
                             LstDef = lstDefLnk
                     End Select
-                    LstDef.Items.Add(drAcq.GetString(drAcq.GetOrdinal("Nome")))
+                    i = LstDef.Items.Add(drAcq.GetString(drAcq.GetOrdinal("Nome")))
                     ' A null in Nome or Marcado throws here. The Catch below then shows the error
                     ' and closes the form.
                     If CInt(drAcq.GetValue(drAcq.GetOrdinal("Marcado"))) = 1 Then
-                        ' i is the position of the item just added. This holds only while the list
-                        ' is unsorted, which is why Sorted is switched on after the loop.
+                        ' i is the position of the item just added, as Add returns it.
                         LstDef.SetSelected(i, True)
                         ' ExisRes records whether at least one row of that table was marked. It
                         ' drives the select-all fallback below.
                         ExisRes(Ind) = True
                     End If
-                    i += 1
                 End While
                 drAcq.Close()
                 drAcq = Nothing
             Next Ind
             cmdBco.Dispose()
             Conexao.Close()
-            ' Sorting is enabled only after all items and selections are in place, so the
-            ' insertion positions used by SetSelected stay valid during loading.
+            ' Sorting is enabled only after all items and selections are in place.
             lstDefDem.Sorted = True
             lstDefLnk.Sorted = True
             lstDefPas.Sorted = True

@@ -701,12 +701,14 @@ Public Class frmDefResulSC
         Dim i As Integer
         Dim cmdBco As OleDb.OleDbCommand = Nothing
         Dim LstDef As ListBox = Nothing
+        Dim Conexao As OleDb.OleDbConnection = Nothing
+        Dim drAcq As OleDb.OleDbDataReader = Nothing
         AcqMontaIdioma()
         Try
 
             ' The Jet 4.0 OLE DB provider is only available to 32-bit processes, so this
             ' connection opens only when the program runs as 32-bit.
-            Dim Conexao As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD")
+            Conexao = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=YOUR_DB_PASSWORD")
             Conexao.Open()
             ' Table codes: 1 passages, 2 reservoirs, 3 and 4 demands, 5 links. Tables 3 and 4 both
             ' feed lstDefDem.
@@ -714,7 +716,7 @@ Public Class frmDefResulSC
                 ' Each table is read through its "_FEA" companion, using only the Nome and Marcado
                 ' columns.
                 cmdBco = New OleDb.OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(Ind) & "_FEA", Conexao)
-                Dim drAcq As OleDb.OleDbDataReader = cmdBco.ExecuteReader
+                drAcq = cmdBco.ExecuteReader
                 While drAcq.Read
                     Select Case Ind
                         Case 1
@@ -792,6 +794,8 @@ Public Class frmDefResulSC
         Catch Ex As Exception
             ' A load failure shows the message and closes the form instead of leaving it half
             ' filled.
+            If drAcq IsNot Nothing Then drAcq.Close()
+            If Conexao IsNot Nothing Then Conexao.Close()
             MessageBox.Show(TxtIdioma(0) & " frmDefResulSC_Load." & NewLine & Ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
         End Try

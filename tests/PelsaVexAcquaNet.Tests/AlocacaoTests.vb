@@ -146,4 +146,25 @@ Public Class AlocacaoTests
         Assert.False(File.Exists(Projeto))
     End Sub
 
+    <Fact>
+    Public Sub DefinicoesGeraisEmInglesListaOsTresIntervalos()
+        NovaRede(Trab)
+        AcqQualIdioma = AcqIdioma.AcqEng
+        Dim itens As New List(Of String)
+        Dim mensagens As List(Of String)
+        Try
+            Using f As New PelsaVex.AcquaNetAloca.frmDG()
+                mensagens = Responde(Sub()
+                                         f.Show()
+                                         itens.AddRange(f.cboIntervalo.Items.Cast(Of String)())
+                                     End Sub)
+            End Using
+        Finally
+            AcqQualIdioma = AcqIdioma.AcqPrt
+        End Try
+
+        Assert.Empty(mensagens)
+        Assert.Equal({"monthly", "daily", "hourly"}, itens)
+    End Sub
+
 End Class

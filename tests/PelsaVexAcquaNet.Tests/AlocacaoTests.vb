@@ -167,4 +167,23 @@ Public Class AlocacaoTests
         Assert.Equal({"monthly", "daily", "hourly"}, itens)
     End Sub
 
+    <Fact>
+    Public Sub ResultadosPTMarcamADemandaDeIrrigacaoMarcada()
+        ' Demand D3 of table 3 is not marked, irrigation demand I4 of table 4 is: the demand
+        ' list holds both, and only I4 starts selected.
+        NovaRede(Trab, "INSERT INTO Tk_Dem_FEA (UID, Nome, NumPonto, Tipo, Marcado) VALUES (1, 'D3', 3, 3, 0)",
+                 "INSERT INTO Tk_Rsl_FEA (UID, Nome, NumPonto, Tipo, Marcado) VALUES (1, 'I4', 4, 4, 1)")
+        Dim escolhidas As New List(Of String)
+        Dim mensagens As List(Of String)
+        Using f As New PelsaVex.AcquaNetAloca.frmDefResulPT()
+            mensagens = Responde(Sub()
+                                     f.Show()
+                                     escolhidas.AddRange(f.lstDefDem.SelectedItems.Cast(Of String)())
+                                 End Sub)
+        End Using
+
+        Assert.Empty(mensagens)
+        Assert.Equal({"I4"}, escolhidas)
+    End Sub
+
 End Class

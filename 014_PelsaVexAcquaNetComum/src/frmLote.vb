@@ -248,6 +248,7 @@ Public Class frmLote
         Dim str As String
         For Each cenario In lstCenarios.SelectedItems
             eacqconn = New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+            Try
             eacqconn.Open()
             If chkDem.Checked Then
                 str = "UPDATE [AcqDemDemSC] SET [Valor] = ? WHERE [NumPto] = " & lstDem.SelectedValue.ToString
@@ -261,7 +262,9 @@ Public Class frmLote
                 eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtDemPrior.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
                 eacqcmd.ExecuteNonQuery()
             End If
+            Finally
             eacqconn.Close()
+            End Try
         Next
         Cursor.Current = Cursors.Arrow
     End Sub
@@ -274,6 +277,7 @@ Public Class frmLote
             Dim _File As New FileStream(SaveFileDialog1.FileName, FileMode.Create)
             'create streamwriter
             Dim _StreamWriter As New StreamWriter(_File, System.Text.Encoding.Default)
+            Try
             'write text to file
             _StreamWriter.Write("Demanda - Vazão Fornecida (m³/s)" & vbCrLf & lstDem.SelectedItem.ToString & vbCrLf & "Data")
             Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
@@ -281,6 +285,7 @@ Public Class frmLote
                 Dim idx As Integer = cenario.LastIndexOf("\"c)
                 _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
                 Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+                Try
                 _acqconn.Open()
                 Dim _data As New Dictionary(Of DateTime, String)
                 Dim _acqcmd = New OleDbCommand("SELECT [Data], [Demanda], [Deficit] FROM [AcqResulDemSC] WHERE [NumPto] = " & lstDem.SelectedValue.ToString, _acqconn)
@@ -291,7 +296,9 @@ Public Class frmLote
                     _data.Add(DateTime.Parse(_acqdr("Data").ToString), Double.Parse(_acqdr("Demanda").ToString).ToString)
                 End While
                 _rounddata.Add(_data)
+                Finally
                 _acqconn.Close()
+                End Try
             Next
             _StreamWriter.WriteLine("")
             For Each ddate As DateTime In _rounddata.Item(0).Keys
@@ -303,7 +310,9 @@ Public Class frmLote
                 Next
                 _StreamWriter.WriteLine("")
             Next
+            Finally
             _StreamWriter.Dispose()
+            End Try
             MessageBox.Show("Resultados gravados.")
         End If
         Cursor.Current = Cursors.Arrow
@@ -316,6 +325,7 @@ Public Class frmLote
             Dim _File As New FileStream(SaveFileDialog1.FileName, FileMode.Create)
             'create streamwriter
             Dim _StreamWriter As New StreamWriter(_File, System.Text.Encoding.Default)
+            Try
             'write text to file
             _StreamWriter.Write("Demanda - Vazão Fornecida (m³/s)" & vbCrLf & lstDem.SelectedItem.ToString & vbCrLf & "Data")
             Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
@@ -323,6 +333,7 @@ Public Class frmLote
                 Dim idx As Integer = cenario.LastIndexOf("\"c)
                 _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
                 Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+                Try
                 _acqconn.Open()
                 Dim _data As New Dictionary(Of DateTime, String)
                 Dim _acqcmd = New OleDbCommand("SELECT [Data], [Demanda], [Deficit] FROM [AcqResulDemSC] WHERE [NumPto] = " & lstDem.SelectedValue.ToString, _acqconn)
@@ -332,7 +343,9 @@ Public Class frmLote
                     _data.Add(DateTime.Parse(_acqdr("Data").ToString), Double.Parse(_acqdr("Deficit").ToString).ToString)
                 End While
                 _rounddata.Add(_data)
+                Finally
                 _acqconn.Close()
+                End Try
             Next
             _StreamWriter.WriteLine("")
             For Each ddate As DateTime In _rounddata.Item(0).Keys
@@ -345,7 +358,9 @@ Public Class frmLote
                 _StreamWriter.WriteLine("")
             Next
 
+            Finally
             _StreamWriter.Dispose()
+            End Try
             MessageBox.Show("Resultados gravados.")
         End If
         Cursor.Current = Cursors.Arrow
@@ -359,6 +374,7 @@ Public Class frmLote
         Dim str As String
         For Each cenario In lstCenarios.SelectedItems
             eacqconn = New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+            Try
             eacqconn.Open()
             ' Cmax is not part of this statement. It lives in AcqLnkCmaxSC and is updated
             ' separately below.
@@ -397,7 +413,9 @@ Public Class frmLote
                 eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtCmax.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
                 eacqcmd.ExecuteNonQuery()
             End If
+            Finally
             eacqconn.Close()
+            End Try
         Next
         Cursor.Current = Cursors.Arrow
     End Sub
@@ -409,6 +427,7 @@ Public Class frmLote
             Dim _File As New FileStream(SaveFileDialog1.FileName, FileMode.Create)
             'create streamwriter
             Dim _StreamWriter As New StreamWriter(_File, System.Text.Encoding.Default)
+            Try
             'write text to file
             _StreamWriter.Write("Link - Vazão Ótima (m³/s)" & vbCrLf & lstLnk.SelectedItem.ToString & vbCrLf & "Data")
             Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
@@ -416,6 +435,7 @@ Public Class frmLote
                 Dim idx As Integer = cenario.LastIndexOf("\"c)
                 _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
                 Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+                Try
                 _acqconn.Open()
                 Dim _data As New Dictionary(Of DateTime, String)
                 Dim _acqcmd = New OleDbCommand("SELECT [Data], [VazOtima] FROM [AcqResulLnkSC] WHERE [NumLnk] = " & lstLnk.SelectedValue.ToString, _acqconn)
@@ -424,7 +444,9 @@ Public Class frmLote
                     _data.Add(DateTime.Parse(_acqdr("Data").ToString), _acqdr("VazOtima").ToString)
                 End While
                 _rounddata.Add(_data)
+                Finally
                 _acqconn.Close()
+                End Try
             Next
             _StreamWriter.WriteLine("")
             For Each ddate As DateTime In _rounddata.Item(0).Keys
@@ -442,7 +464,9 @@ Public Class frmLote
                 Next
                 _StreamWriter.WriteLine("")
             Next
+            Finally
             _StreamWriter.Dispose()
+            End Try
             MessageBox.Show("Resultados gravados.")
         End If
 

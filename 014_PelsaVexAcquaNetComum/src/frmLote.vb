@@ -555,8 +555,10 @@ Public Class frmLote
         Dim _dem As String = ""
         ' Same "first" reference scheme as the reservoir handler.
         Dim _demfirst As String = "first"
+        Dim _demdiff As Boolean = False
         Dim _prior As String = ""
         Dim _priorfirst As String = "first"
+        Dim _priordiff As Boolean = False
         For Each cenario In lstCenarios.SelectedItems
             Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
             _acqconn.Open()
@@ -575,15 +577,17 @@ Public Class frmLote
                 _demfirst = _dem
                 _priorfirst = _prior
             End If
-            If _dem = _demfirst Then
+            If _dem = _demfirst AndAlso Not _demdiff Then
                 txtDem.Text = _dem
             Else
                 txtDem.Text = ""
+                _demdiff = True
             End If
-            If _prior = _priorfirst Then
+            If _prior = _priorfirst AndAlso Not _priordiff Then
                 txtDemPrior.Text = _prior
             Else
                 txtDemPrior.Text = ""
+                _priordiff = True
             End If
         Next
         Cursor.Current = Cursors.Arrow
@@ -594,12 +598,16 @@ Public Class frmLote
         Dim _cmax As String = ""
         ' Same "first" reference scheme. Cmax comes from AcqLnkCmaxSC, the rest from Tk_Lnk_FEA.
         Dim _cmaxfirst As String = "first"
+        Dim _cmaxdiff As Boolean = False
         Dim _cmin As String = ""
         Dim _cminfirst As String = "first"
+        Dim _cmindiff As Boolean = False
         Dim _custo As String = ""
         Dim _custofirst As String = "first"
+        Dim _custodiff As Boolean = False
         Dim _perdas As String = ""
         Dim _perdasfirst As String = "first"
+        Dim _perdasdiff As Boolean = False
         For Each cenario In lstCenarios.SelectedItems
             Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
             _acqconn.Open()
@@ -622,25 +630,29 @@ Public Class frmLote
                 _custofirst = _custo
                 _perdasfirst = _perdas
             End If
-            If _cmax = _cmaxfirst Then
+            If _cmax = _cmaxfirst AndAlso Not _cmaxdiff Then
                 txtCmax.Text = _cmax
             Else
                 txtCmax.Text = ""
+                _cmaxdiff = True
             End If
-            If _cmin = _cminfirst Then
+            If _cmin = _cminfirst AndAlso Not _cmindiff Then
                 txtCmin.Text = _cmin
             Else
                 txtCmin.Text = ""
+                _cmindiff = True
             End If
-            If _custo = _custofirst Then
+            If _custo = _custofirst AndAlso Not _custodiff Then
                 txtCusto.Text = _custo
             Else
                 txtCusto.Text = ""
+                _custodiff = True
             End If
-            If _perdas = _perdasfirst Then
+            If _perdas = _perdasfirst AndAlso Not _perdasdiff Then
                 txtPerdas.Text = _perdas
             Else
                 txtPerdas.Text = ""
+                _perdasdiff = True
             End If
         Next
         Cursor.Current = Cursors.Arrow

@@ -98,6 +98,46 @@ Public Class PcxTests
     End Sub
 
     <Fact>
+    Public Sub PCX_DemandaDevolveAoNoSoAFracaoDoQueRecebe()
+        ' Junction 1 (natural flow 10) feeds demand 2 (8, priority 1) and demand 3 (8, priority
+        ' 50); demand 2 returns half of what it gets to junction 4, which feeds demand 3 too.
+        Dim sql As New List(Of String) From {
+            "UPDATE Tk_Gerais SET Intervalo = 0, Duracao = 1, TipoSimul = 0, OptCalc = 0, NumEH = 1, DataHoraIni = '2000-01-01'",
+            "INSERT INTO AcqPto01 (NumPto) VALUES (1)", "INSERT INTO AcqPto01 (NumPto) VALUES (2)",
+            "INSERT INTO AcqPto01 (NumPto) VALUES (3)", "INSERT INTO AcqPto01 (NumPto) VALUES (4)",
+            "INSERT INTO Tk_Pas_FEA (UID, Nome, NumPonto, Tipo) VALUES (1, 'P1', 1, 1)",
+            "INSERT INTO Tk_Dem_FEA (UID, Nome, NumPonto, Tipo) VALUES (1, 'D2', 2, 3)",
+            "INSERT INTO Tk_Dem_FEA (UID, Nome, NumPonto, Tipo) VALUES (2, 'D3', 3, 3)",
+            "INSERT INTO Tk_Pas_FEA (UID, Nome, NumPonto, Tipo) VALUES (2, 'P4', 4, 1)",
+            "INSERT INTO AcqDemLanc (NumPto, NumNoLanc, FracLanc) VALUES (2, 4, 0.5)",
+            "INSERT INTO AcqDemPrior (NumPto, EstHidr, Valor) VALUES (2, 1, 1)",
+            "INSERT INTO AcqDemPrior (NumPto, EstHidr, Valor) VALUES (3, 1, 50)"}
+        For Each lnk In {"1, 'L1', 1, 2", "2, 'L2', 1, 3", "3, 'L3', 4, 3"}
+            sql.Add("INSERT INTO AcqLnk01 (NumLnk) VALUES (" & lnk.Split(","c)(0) & ")")
+            sql.Add("INSERT INTO Tk_Lnk_FEA (UID, Nome, NoIni, NoFim, Cmin, Cost, Coef, K, X, ComprCalc, Amort) VALUES (" & lnk & ", 0, 0, 0, 0, 0, 0, 0)")
+        Next
+        For m = 1 To 12
+            Dim data = String.Format("'2000-{0:00}-01'", m)
+            sql.Add("INSERT INTO AcqVazNat (NumPto, Data, Valor) VALUES (1, " & data & ", 10)")
+            For Each pto In {2, 3}
+                sql.Add("INSERT INTO AcqDemDemSC (NumPto, EstHidr, Data, Valor) VALUES (" & pto & ", 1, " & data & ", 8)")
+            Next
+            For Each lnk In {1, 2, 3}
+                sql.Add("INSERT INTO AcqLnkCmaxSC (NumLnk, EstHidr, Data, Valor) VALUES (" & lnk & ", 1, " & data & ", 100)")
+            Next
+        Next
+        NovaRede(Variaveis.ArqProjCaminho, sql.ToArray())
+        Dim ok As Boolean
+        Assert.Empty(Calcula(ok))
+        Assert.True(ok)
+
+        ' Demand 2 gets 8 and returns 4 through junction 4; demand 3 gets the 2 left at junction 1.
+        Dim vazoes = Consulta(Variaveis.ArqProjCaminho, "SELECT NumLnk, VazOtima FROM AcqResulLnkSC ORDER BY NumLnk, Data")
+        Assert.Equal(36, vazoes.Count)
+        Assert.All(vazoes, Sub(r) Assert.Equal({8.0, 2.0, 4.0}(CInt(r(0)) - 1), CDbl(r(1)), 3))
+    End Sub
+
+    <Fact>
     Public Sub PCX_RedeInviavelMostraOErroENaoGravaResultados()
         ' Links of at most 3 cannot carry the 10 that the junction must pass on.
         Rede(3)

@@ -169,6 +169,20 @@ Public Class ComumTests
     End Sub
 
     <Fact>
+    Public Sub BancoDados_UmComandoQueFalhaNaoImpedeOsSeguintes()
+        AcqDirPrj = Pasta
+        AcqNomePrj = "Projeto.mdb"
+        Rede(AcqNomePrj, "INSERT INTO Tk_Res_FEA (UID, Nome, NumPonto, Tipo) VALUES (1, 'R1', 7, 2)")
+        Dim banco As New BancoDados()
+
+        ' UID 1 is taken, so this insert fails.
+        Assert.ThrowsAny(Of Exception)(Sub() banco.Comando("INSERT INTO Tk_Res_FEA (UID, Nome, NumPonto, Tipo) VALUES (1, 'R2', 8, 2)"))
+        banco.Comando("INSERT INTO Tk_Res_FEA (UID, Nome, NumPonto, Tipo) VALUES (2, 'R2', 8, 2)")
+
+        Assert.Equal(2, banco.Consultar("SELECT Nome FROM Tk_Res_FEA").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub ResumSC_ExportaOResumoDasDemandasParaOBancoEscolhido()
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AcqBcoDemResum.mdb"), Pasta & "AcqBcoDemResum.mdb")
         Rede("AcqBcoTrab.mdb", Enumerable.Range(1, 12).Select(Function(m) String.Format(

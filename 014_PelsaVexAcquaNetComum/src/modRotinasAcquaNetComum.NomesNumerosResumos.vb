@@ -562,7 +562,7 @@ Partial Public Module modRotinasAcquaNetComum
                     NovaRota = AcqNomeArq_Rota(SalvarRede.FileName, "Rota")
                     ' These are the program's own database names, so a project is never saved
                     ' under one of them.
-                    If NovoNome <> "AcqBcoTrab.mdb" And NovoNome <> "AcqBcoVazio.mdb" And NovoNome <> "AcqBcoGis.mdb" And NovoNome <> "AcqBcoDemResum.mdb" Then
+                    If Not String.Equals(NovoNome, "AcqBcoTrab.mdb", StringComparison.OrdinalIgnoreCase) And Not String.Equals(NovoNome, "AcqBcoVazio.mdb", StringComparison.OrdinalIgnoreCase) And Not String.Equals(NovoNome, "AcqBcoGis.mdb", StringComparison.OrdinalIgnoreCase) And Not String.Equals(NovoNome, "AcqBcoDemResum.mdb", StringComparison.OrdinalIgnoreCase) Then
                         ' AcqDirPrj and AcqNomePrj must be set before AcqRedeAcquaNetSalva, which
                         ' builds the target path from them.
                         modVariaveisAcquaNetComum.AcqDirPrj = NovaRota

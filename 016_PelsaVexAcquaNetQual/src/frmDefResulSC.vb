@@ -447,10 +447,8 @@ Public Class frmDefResulSC
             Dim oconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD")
             oconn.Open()
             For i = 1 To 5
-                j = 0
                 ' Table index 1 fills passage nodes, 2 fills reservoirs, 3 and 4 both fill
-                ' demands, and 5 fills links. j restarts at 0 for each table because it indexes
-                ' the list's own items.
+                ' demands, and 5 fills links.
                 cmd = New OleDb.OleDbCommand("SELECT Nome, Marcado FROM " & AcqNomeTabela(i) & "_FEA", oconn)
                 reader = cmd.ExecuteReader()
                 While reader.Read()
@@ -464,21 +462,19 @@ Public Class frmDefResulSC
                         Case 5
                             lstBox = Me.lstDefLnk
                     End Select
-                    lstBox.Items.Add(reader.GetString(reader.GetOrdinal("Nome")))
+                    j = lstBox.Items.Add(reader.GetString(reader.GetOrdinal("Nome")))
                     ' Rows whose Marcado is 1 start selected. A null Marcado makes CInt throw,
                     ' which ends loading through the Catch.
                     If CInt(reader.GetValue(reader.GetOrdinal("Marcado"))) = 1 Then
                         lstBox.SetSelected(j, True)
                     End If
-                    j += 1
                 End While
                 reader.Close()
                 reader = Nothing
             Next
             oconn.Close()
 
-            ' Sorted is set only after loading so that j matched each item's index when
-            ' SetSelected ran. Sorting first would put Add results at other positions.
+            ' Sorted is set only after loading, and j is the index Add returned for each item.
             Me.lstDefDem.Sorted = True
             Me.lstDefLnk.Sorted = True
             Me.lstDefPas.Sorted = True

@@ -435,8 +435,9 @@ Public Class frmDefResulSC
     End Sub
 
     Private Sub frmDefResulSC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim reader As OleDb.OleDbDataReader
+        Dim reader As OleDb.OleDbDataReader = Nothing
         Dim cmd As OleDb.OleDbCommand = Nothing
+        Dim oconn As OleDb.OleDbConnection = Nothing
         Dim i As Integer, j As Integer
         Dim lstBox As System.Windows.Forms.ListBox = Nothing
 
@@ -444,7 +445,7 @@ Public Class frmDefResulSC
         Try
             ' All five element tables are read over one open connection. Any failure jumps to the
             ' Catch below, which shows the error and closes the form.
-            Dim oconn As New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD")
+            oconn = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data source=" & AcqDirInst & "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD")
             oconn.Open()
             For i = 1 To 5
                 ' Table index 1 fills passage nodes, 2 fills reservoirs, 3 and 4 both fill
@@ -520,6 +521,8 @@ Public Class frmDefResulSC
             End With
 
         Catch ex As Exception
+            If reader IsNot Nothing Then reader.Close()
+            If oconn IsNot Nothing Then oconn.Close()
             MessageBox.Show(TxtIdioma(0) & " frmDefResulSC_Load." & Environment.NewLine & ex.Message, "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
         End Try

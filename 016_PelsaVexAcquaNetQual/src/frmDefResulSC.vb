@@ -103,6 +103,10 @@ Public Class frmDefResulSC
                 Me.TabPage4.Text = "Links"
 
                 TxtIdioma(0) = "Error in the routine"
+                TxtIdioma(1) = "To visualize the results it's necessary that at least one element and one result are selected."
+                TxtIdioma(2) = "The charts with the results will not be shown because there are 3 or more different quantities among the chosen results. Do you want to continue?"
+                TxtIdioma(3) = "To visualize the detailed results it's necessary to choose only one link."
+                TxtIdioma(4) = "To visualize the detailed results it's necessary that at least one link and one result are selected."
                 Me.Text = "Existing elements / results"
 
             Case AcqIdioma.Espanhol
@@ -127,6 +131,10 @@ Public Class frmDefResulSC
                 Me.TabPage4.Text = "Vínculos"
 
                 TxtIdioma(0) = "Error en la rutina"
+                TxtIdioma(1) = "Para visualizar los resultados es necesario que exista por lo menos un elemento y un resultado seleccionados."
+                TxtIdioma(2) = "Los gráficos con los resultados no serán mostrados porque existen 3 o más magnitudes distintas entre los resultados escogidos. ¿Desea continuar?"
+                TxtIdioma(3) = "Para visualizar los resultados detallados es necesario escoger solamente un link."
+                TxtIdioma(4) = "Para visualizar los resultados detallados es necesario que exista por lo menos un link y un resultado seleccionados."
                 Me.Text = "Elementos / resultados existentes"
         End Select
     End Sub

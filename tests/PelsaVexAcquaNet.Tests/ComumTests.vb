@@ -144,6 +144,23 @@ Public Class ComumTests
     End Sub
 
     <Fact>
+    Public Sub Dur_HorarioPoeCadaValorNaLinhaDoSeuDia()
+        Rede("AcqBcoTrab.mdb", "INSERT INTO AcqPto01 (NumPto) VALUES (1)",
+             "INSERT INTO AcqVazNat (NumPto, Data, Valor) VALUES (1, '2000-02-01 05:00:00', 7)")
+        ' Hourly, from 1 Jan to 1 Feb 2000: one row a day, one column an hour.
+        AcqTkG.AcqIntervalo = 2
+        AcqTkG.AcqDuracao = 32 * 24
+        AcqPtoClicado = 1
+        Dim planilha As New FarPoint.Win.Spread.SheetView()
+
+        AcqMontaPlanDur(planilha, 0, 0)
+
+        Assert.Equal(32, planilha.RowCount)
+        Assert.Equal(7.0, CDbl(planilha.Cells(31, 5).Value))
+        Assert.Equal(0.0, CDbl(planilha.Cells(0, 5).Value))
+    End Sub
+
+    <Fact>
     Public Sub TkGeraisResul_LeDoBancoDeTrabalhoSeOModeloTemResultados()
         Rede("AcqBcoTrab.mdb", "UPDATE Tk_Gerais SET TemResulAloca = 1, TemResulQual = 0")
 

@@ -633,243 +633,211 @@ Public Class ClasseCalculo
         If Cnx.State <> ConnectionState.Open Then Cnx.Open()
         Try
 
-        ' Only continuous simulation in calibration mode is accepted. Other modes stop here,
-        ' before any array is sized.
-        If (AcqTkG.AcqTipoSimul = 1) Or (AcqTkG.AcqOptCalc = 1) Then
-            MessageBox.Show(TxtIdioma(4), "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            LeDados = Variaveis.ResLeitura.BancoComProlemas
-            Exit Function
-        End If
+            ' Only continuous simulation in calibration mode is accepted. Other modes stop here,
+            ' before any array is sized.
+            If (AcqTkG.AcqTipoSimul = 1) Or (AcqTkG.AcqOptCalc = 1) Then
+                MessageBox.Show(TxtIdioma(4), "PelsaVex-AcquaNet", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                LeDados = Variaveis.ResLeitura.BancoComProlemas
+                Exit Function
+            End If
 
-        Dim cntpas As Integer
-        Dim cntres As Integer
-        Dim cntdem As Integer
-        Dim cntresl As Integer
-        Dim cntDemLanc As Integer
+            Dim cntpas As Integer
+            Dim cntres As Integer
+            Dim cntdem As Integer
+            Dim cntresl As Integer
+            Dim cntDemLanc As Integer
 
-        ' LEITURA DOS DADOS DO BANCO DE DADOS
-        IntervDur = AcqTkG.AcqDuracao
+            ' LEITURA DOS DADOS DO BANCO DE DADOS
+            IntervDur = AcqTkG.AcqDuracao
 
-        'Nro de pontos e de links da rede apos o preprocessamento
-        Cmd.CommandText = "SELECT COUNT(*) FROM AcqPto01;"
-        ' ExecuteScalar returns an object that is converted implicitly. Array sizes below depend
-        ' on these counts, so an empty table gives nPontos or nLinks of 0 and ReDim with an upper
-        ' bound of -1.
-        nPontos = Cmd.ExecuteScalar
+            'Nro de pontos e de links da rede apos o preprocessamento
+            Cmd.CommandText = "SELECT COUNT(*) FROM AcqPto01;"
+            ' ExecuteScalar returns an object that is converted implicitly. Array sizes below depend
+            ' on these counts, so an empty table gives nPontos or nLinks of 0 and ReDim with an upper
+            ' bound of -1.
+            nPontos = Cmd.ExecuteScalar
 
-        Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Pas_FEA;"
-        cntpas = Cmd.ExecuteScalar
+            Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Pas_FEA;"
+            cntpas = Cmd.ExecuteScalar
 
-        Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Res_FEA;"
-        cntres = Cmd.ExecuteScalar
+            Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Res_FEA;"
+            cntres = Cmd.ExecuteScalar
 
-        Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Dem_FEA;"
-        cntdem = Cmd.ExecuteScalar
+            Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Dem_FEA;"
+            cntdem = Cmd.ExecuteScalar
 
-        Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Rsl_FEA;"
-        cntresl = Cmd.ExecuteScalar
-        ' The fourth point table counts as reservoirs in the irrigation model and as demands
-        ' otherwise. This must agree with the Tipo override when the points are read.
-        If AcqModelo = AcqMod.AcqModIrriga Then
-            cntres += cntresl
-        Else
-            cntdem += cntresl
-        End If
-        ' Counts links ending at a node that has release rows, for sizing.
-        Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Lnk_FEA WHERE NoFim IN (SELECT NumPto FROM AcqDemLanc)"
-        cntDemLanc = Convert.ToInt32(Cmd.ExecuteScalar)
+            Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Rsl_FEA;"
+            cntresl = Cmd.ExecuteScalar
+            ' The fourth point table counts as reservoirs in the irrigation model and as demands
+            ' otherwise. This must agree with the Tipo override when the points are read.
+            If AcqModelo = AcqMod.AcqModIrriga Then
+                cntres += cntresl
+            Else
+                cntdem += cntresl
+            End If
+            ' Counts links ending at a node that has release rows, for sizing.
+            Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Lnk_FEA WHERE NoFim IN (SELECT NumPto FROM AcqDemLanc)"
+            cntDemLanc = Convert.ToInt32(Cmd.ExecuteScalar)
 
-        Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Lnk_FEA;"
-        nLinks = Cmd.ExecuteScalar
+            Cmd.CommandText = "SELECT COUNT(*) FROM Tk_Lnk_FEA;"
+            nLinks = Cmd.ExecuteScalar
 
-        'Numeros máximos para dimensionamento de matrizes que não podem ser pela quantidade de NoINI e NoFim
-        Cmd.CommandText = "SELECT MAX(NumPto) From AcqPto01;"
-        ' MAX values size the lookup arrays by database number, since numbers can have gaps. MAX
-        ' over an empty table returns DBNull, and Convert.ToInt32 turns it into 0.
-        MAXNPONTOS = Convert.ToInt32(Cmd.ExecuteScalar())
+            'Numeros máximos para dimensionamento de matrizes que não podem ser pela quantidade de NoINI e NoFim
+            Cmd.CommandText = "SELECT MAX(NumPto) From AcqPto01;"
+            ' MAX values size the lookup arrays by database number, since numbers can have gaps. MAX
+            ' over an empty table returns DBNull, and Convert.ToInt32 turns it into 0.
+            MAXNPONTOS = Convert.ToInt32(Cmd.ExecuteScalar())
 
-        Cmd.CommandText = "SELECT MAX(UID) FROM Tk_Lnk_FEA;"
-        MAXNLINKS = Convert.ToInt32(Cmd.ExecuteScalar())
+            Cmd.CommandText = "SELECT MAX(UID) FROM Tk_Lnk_FEA;"
+            MAXNLINKS = Convert.ToInt32(Cmd.ExecuteScalar())
 
 
-        Dim NLinkPas As Integer, NLinkRes As Integer, NLinkDem As Integer, NLinkRsl As Integer
-        Dim NLinkChegaDem As Integer, NLinkSaiDem As Integer
+            Dim NLinkPas As Integer, NLinkRes As Integer, NLinkDem As Integer, NLinkRsl As Integer
+            Dim NLinkChegaDem As Integer, NLinkSaiDem As Integer
 
-        ' The cross join counts link–node pairs. A link whose two ends are both junctions is
-        ' counted twice.
-        Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Pas_FEA WHERE (Tk_Lnk_FEA.NoIni = Tk_Pas_FEA.NumPonto OR Tk_Lnk_FEA.NoFim = Tk_Pas_FEA.NumPonto);"
-        NLinkPas = Convert.ToInt32(Cmd.ExecuteScalar)
+            ' The cross join counts link–node pairs. A link whose two ends are both junctions is
+            ' counted twice.
+            Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Pas_FEA WHERE (Tk_Lnk_FEA.NoIni = Tk_Pas_FEA.NumPonto OR Tk_Lnk_FEA.NoFim = Tk_Pas_FEA.NumPonto);"
+            NLinkPas = Convert.ToInt32(Cmd.ExecuteScalar)
 
-        Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Res_FEA WHERE (Tk_Lnk_FEA.NoIni = Tk_Res_FEA.NumPonto or Tk_Lnk_FEA.NoFim = Tk_Res_FEA.NumPonto);"
-        NLinkRes = Convert.ToInt32(Cmd.ExecuteScalar)
+            Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Res_FEA WHERE (Tk_Lnk_FEA.NoIni = Tk_Res_FEA.NumPonto or Tk_Lnk_FEA.NoFim = Tk_Res_FEA.NumPonto);"
+            NLinkRes = Convert.ToInt32(Cmd.ExecuteScalar)
 
-        Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Dem_FEA WHERE (Tk_Lnk_FEA.NoIni = Tk_Dem_FEA.NumPonto or Tk_Lnk_FEA.NoFim = Tk_Dem_FEA.NumPonto);"
-        NLinkDem = Convert.ToInt32(Cmd.ExecuteScalar)
+            Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Dem_FEA WHERE (Tk_Lnk_FEA.NoIni = Tk_Dem_FEA.NumPonto or Tk_Lnk_FEA.NoFim = Tk_Dem_FEA.NumPonto);"
+            NLinkDem = Convert.ToInt32(Cmd.ExecuteScalar)
 
-        Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Rsl_FEA WHERE (Tk_Lnk_FEA.NoIni = Tk_Rsl_FEA.NumPonto or Tk_Lnk_FEA.NoFim = Tk_Rsl_FEA.NumPonto);"
-        NLinkRsl = Convert.ToInt32(Cmd.ExecuteScalar)
-        If AcqModelo = AcqMod.AcqModIrriga Then
-            NLinkRes += NLinkRsl
-        Else
-            NLinkDem += NLinkRsl
-        End If
+            Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Rsl_FEA WHERE (Tk_Lnk_FEA.NoIni = Tk_Rsl_FEA.NumPonto or Tk_Lnk_FEA.NoFim = Tk_Rsl_FEA.NumPonto);"
+            NLinkRsl = Convert.ToInt32(Cmd.ExecuteScalar)
+            If AcqModelo = AcqMod.AcqModIrriga Then
+                NLinkRes += NLinkRsl
+            Else
+                NLinkDem += NLinkRsl
+            End If
 
-        ' Only arriving and leaving links are counted here. The non-irrigation model adds its
-        ' fourth table to the demand counts.
-        Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Dem_FEA WHERE Tk_Lnk_FEA.NoFim = Tk_Dem_FEA.NumPonto;"
-        NLinkChegaDem = Convert.ToInt32(Cmd.ExecuteScalar)
+            ' Only arriving and leaving links are counted here. The non-irrigation model adds its
+            ' fourth table to the demand counts.
+            Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Dem_FEA WHERE Tk_Lnk_FEA.NoFim = Tk_Dem_FEA.NumPonto;"
+            NLinkChegaDem = Convert.ToInt32(Cmd.ExecuteScalar)
 
-        If AcqModelo <> AcqMod.AcqModIrriga Then
-            Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Rsl_FEA WHERE Tk_Lnk_FEA.NoFim = Tk_Rsl_FEA.NumPonto;"
-            NLinkChegaDem += Convert.ToInt32(Cmd.ExecuteScalar)
-        End If
-        Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Dem_FEA WHERE Tk_Lnk_FEA.NoIni = Tk_Dem_FEA.NumPonto;"
-        NLinkSaiDem = Convert.ToInt32(Cmd.ExecuteScalar)
-        If AcqModelo <> AcqMod.AcqModIrriga Then
-            Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Rsl_FEA WHERE Tk_Lnk_FEA.NoIni = Tk_Rsl_FEA.NumPonto;"
-            NLinkSaiDem += Convert.ToInt32(Cmd.ExecuteScalar)
-        End If
+            If AcqModelo <> AcqMod.AcqModIrriga Then
+                Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Rsl_FEA WHERE Tk_Lnk_FEA.NoFim = Tk_Rsl_FEA.NumPonto;"
+                NLinkChegaDem += Convert.ToInt32(Cmd.ExecuteScalar)
+            End If
+            Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Dem_FEA WHERE Tk_Lnk_FEA.NoIni = Tk_Dem_FEA.NumPonto;"
+            NLinkSaiDem = Convert.ToInt32(Cmd.ExecuteScalar)
+            If AcqModelo <> AcqMod.AcqModIrriga Then
+                Cmd.CommandText = "SELECT COUNT(Tk_Lnk_FEA.UID) AS NLink FROM Tk_Lnk_FEA, Tk_Rsl_FEA WHERE Tk_Lnk_FEA.NoIni = Tk_Rsl_FEA.NumPonto;"
+                NLinkSaiDem += Convert.ToInt32(Cmd.ExecuteScalar)
+            End If
 
-        ReDim ListaLnks_I_LNK(nLinks - 1)
-        ReDim ListaPtos_I_PTO(nPontos - 1)
-        ' These arrays are indexed by database number, and ReDim takes an inclusive upper bound,
-        ' so the maximum number itself fits.
-        ReDim ListaLnks_LNK_I(MAXNLINKS)
-        ReDim ListaPtos_PTO_I(MAXNPONTOS)
+            ReDim ListaLnks_I_LNK(nLinks - 1)
+            ReDim ListaPtos_I_PTO(nPontos - 1)
+            ' These arrays are indexed by database number, and ReDim takes an inclusive upper bound,
+            ' so the maximum number itself fits.
+            ReDim ListaLnks_LNK_I(MAXNLINKS)
+            ReDim ListaPtos_PTO_I(MAXNPONTOS)
 
-        ' Monthly horizons are given in years, so 2 years gives 24 periods.
-        If DT = Variaveis.enmDT.Mensal Then
-            nPeriodos = IntervDur * 12
-        Else
-            nPeriodos = IntervDur
-        End If
+            ' Monthly horizons are given in years, so 2 years gives 24 periods.
+            If DT = Variaveis.enmDT.Mensal Then
+                nPeriodos = IntervDur * 12
+            Else
+                nPeriodos = IntervDur
+            End If
 
-        ' Must run after the counts and before any read that indexes Ponto or Link.
-        DimensionVar(Ponto, Link, _Mps, IntervDur, nPontos, nLinks, NLinkPas, NLinkRes, NLinkDem, NLinkChegaDem, NLinkSaiDem, cntpas, cntres, cntdem, cntDemLanc, TpOtm)
+            ' Must run after the counts and before any read that indexes Ponto or Link.
+            DimensionVar(Ponto, Link, _Mps, IntervDur, nPontos, nLinks, NLinkPas, NLinkRes, NLinkDem, NLinkChegaDem, NLinkSaiDem, cntpas, cntres, cntdem, cntDemLanc, TpOtm)
 
-        'LEITURA DOS PONTOS
-        i = 0
-        ' Points are numbered 0 upwards across the four tables in table order, then by NumPonto.
-        ' This position is the array index used everywhere else.
-        For j = 1 To 4
-            Cmd.CommandText = "SELECT Nome, NumPonto, Tipo FROM " & AcqNomeTabela(j) & "_FEA ORDER BY NumPonto;"
-            Reader = Cmd.ExecuteReader
-            While Reader.Read
-                ' NumPonto goes through Int16, so values above 32767 throw OverflowException.
-                Dim NumPto As Integer = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("NumPonto")))
-                ListaPtos_PTO_I(NumPto) = i
-                ListaPtos_I_PTO(i) = NumPto
-                Ponto(i).NomePto = Reader.GetValue(Reader.GetOrdinal("Nome")).ToString
-                Ponto(i).NumPto = NumPto
-                Ponto(i).Tipo = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("Tipo")))
-                ' Points from the fourth table are retyped to 2 or 3 by model, so their stored
-                ' Tipo is ignored.
-                If j = 4 Then
-                    If AcqModelo = AcqMod.AcqModIrriga Then
-                        Ponto(i).Tipo = 2
-                    Else
-                        Ponto(i).Tipo = 3
+            'LEITURA DOS PONTOS
+            i = 0
+            ' Points are numbered 0 upwards across the four tables in table order, then by NumPonto.
+            ' This position is the array index used everywhere else.
+            For j = 1 To 4
+                Cmd.CommandText = "SELECT Nome, NumPonto, Tipo FROM " & AcqNomeTabela(j) & "_FEA ORDER BY NumPonto;"
+                Reader = Cmd.ExecuteReader
+                While Reader.Read
+                    ' NumPonto goes through Int16, so values above 32767 throw OverflowException.
+                    Dim NumPto As Integer = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("NumPonto")))
+                    ListaPtos_PTO_I(NumPto) = i
+                    ListaPtos_I_PTO(i) = NumPto
+                    Ponto(i).NomePto = Reader.GetValue(Reader.GetOrdinal("Nome")).ToString
+                    Ponto(i).NumPto = NumPto
+                    Ponto(i).Tipo = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("Tipo")))
+                    ' Points from the fourth table are retyped to 2 or 3 by model, so their stored
+                    ' Tipo is ignored.
+                    If j = 4 Then
+                        If AcqModelo = AcqMod.AcqModIrriga Then
+                            Ponto(i).Tipo = 2
+                        Else
+                            Ponto(i).Tipo = 3
+                        End If
                     End If
-                End If
-                ' These are default priorities. The priority tables read later overwrite them with
-                ' 100 - Valor.
-                Select Case Ponto(i).Tipo
-                    Case 2
-                        Ponto(i).Prior = 1
-                    Case 3
-                        Ponto(i).Prior = 99
-                End Select
+                    ' These are default priorities. The priority tables read later overwrite them with
+                    ' 100 - Valor.
+                    Select Case Ponto(i).Tipo
+                        Case 2
+                            Ponto(i).Prior = 1
+                        Case 3
+                            Ponto(i).Prior = 99
+                    End Select
+                    i += 1
+                End While
+                Reader.Close()
+            Next
+
+            Cmd.CommandText = "SELECT UID, Nome, NoIni, NoFim FROM Tk_Lnk_FEA ORDER BY UID;"
+            ' With SequentialAccess, columns must be read in the order they are selected. A column
+            ' before the last one read can no longer be fetched.
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+            i = 0
+            While Reader.Read
+                PtoAnt = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("UID")))
+                ListaLnks_I_LNK(i) = PtoAnt
+                ListaLnks_LNK_I(PtoAnt) = i
+                Link(i).NomeLnk = Reader.GetString(Reader.GetOrdinal("Nome"))
+                Link(i).PtoIni = Reader.GetInt16(Reader.GetOrdinal("NoIni"))
+                Link(i).PtoFim = Reader.GetInt16(Reader.GetOrdinal("NoFim"))
                 i += 1
             End While
             Reader.Close()
-        Next
 
-        Cmd.CommandText = "SELECT UID, Nome, NoIni, NoFim FROM Tk_Lnk_FEA ORDER BY UID;"
-        ' With SequentialAccess, columns must be read in the order they are selected. A column
-        ' before the last one read can no longer be fetched.
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        i = 0
-        While Reader.Read
-            PtoAnt = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("UID")))
-            ListaLnks_I_LNK(i) = PtoAnt
-            ListaLnks_LNK_I(PtoAnt) = i
-            Link(i).NomeLnk = Reader.GetString(Reader.GetOrdinal("Nome"))
-            Link(i).PtoIni = Reader.GetInt16(Reader.GetOrdinal("NoIni"))
-            Link(i).PtoFim = Reader.GetInt16(Reader.GetOrdinal("NoFim"))
-            i += 1
-        End While
-        Reader.Close()
-
-        Cmd.CommandText = "SELECT NumPonto, VolMax, VolMin, VolIni FROM Tk_Res_FEA ORDER BY NumPonto;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            PtoAnt = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("NumPonto")))
-            ' Reservoir volumes are written by database number through the lookup. A number
-            ' missing from the point tables maps to index 0.
-            Ponto(ListaPtos_PTO_I(PtoAnt)).Vmax = Reader.GetFloat(Reader.GetOrdinal("VolMax"))
-            Ponto(ListaPtos_PTO_I(PtoAnt)).Vmin = Reader.GetFloat(Reader.GetOrdinal("VolMin"))
-            Ponto(ListaPtos_PTO_I(PtoAnt)).Vini = Reader.GetFloat(Reader.GetOrdinal("VolIni"))
-        End While
-        Reader.Close()
-
-        If AcqModelo = AcqMod.AcqModIrriga Then
-            Cmd.CommandText = "SELECT NumPonto, Ai, Zr, Fstart, VolPeso, Rcap, Rmin, DS FROM Tk_Rsl_FEA ORDER BY NumPonto"
-            Reader = Cmd.ExecuteReader
+            Cmd.CommandText = "SELECT NumPonto, VolMax, VolMin, VolIni FROM Tk_Res_FEA ORDER BY NumPonto;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
             While Reader.Read
                 PtoAnt = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("NumPonto")))
-                If Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("VolPeso"))) = 0 Then
-                    ' Storage is capacity × Ai × Zr / 1,000,000. For example, Rcap 0.3, Ai
-                    ' 1,000,000 and Zr 500 give 150. When VolPeso is nonzero, DS multiplies in as
-                    ' well.
-                    Ponto(ListaPtos_PTO_I(PtoAnt)).Vmax = Reader.GetFloat(Reader.GetOrdinal("Rcap")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) / 1000000
-                    Ponto(ListaPtos_PTO_I(PtoAnt)).Vmin = Reader.GetFloat(Reader.GetOrdinal("Rmin")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) / 1000000
-                    Ponto(ListaPtos_PTO_I(PtoAnt)).Vini = Reader.GetFloat(Reader.GetOrdinal("Fstart")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) / 1000000
-                Else
-                    Ponto(ListaPtos_PTO_I(PtoAnt)).Vmax = Reader.GetFloat(Reader.GetOrdinal("Rcap")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) * Reader.GetFloat(Reader.GetOrdinal("DS")) / 1000000
-                    Ponto(ListaPtos_PTO_I(PtoAnt)).Vmin = Reader.GetFloat(Reader.GetOrdinal("Rmin")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) * Reader.GetFloat(Reader.GetOrdinal("DS")) / 1000000
-                    Ponto(ListaPtos_PTO_I(PtoAnt)).Vini = Reader.GetFloat(Reader.GetOrdinal("Fstart")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) * Reader.GetFloat(Reader.GetOrdinal("DS")) / 1000000
-                End If
+                ' Reservoir volumes are written by database number through the lookup. A number
+                ' missing from the point tables maps to index 0.
+                Ponto(ListaPtos_PTO_I(PtoAnt)).Vmax = Reader.GetFloat(Reader.GetOrdinal("VolMax"))
+                Ponto(ListaPtos_PTO_I(PtoAnt)).Vmin = Reader.GetFloat(Reader.GetOrdinal("VolMin"))
+                Ponto(ListaPtos_PTO_I(PtoAnt)).Vini = Reader.GetFloat(Reader.GetOrdinal("VolIni"))
             End While
             Reader.Close()
-        End If
 
-        'LEITURA DAS TABELAS CAV E EVAP
-        'Redimensionam array com tamanho da tabela
-        Cmd.CommandText = "SELECT NumPto, COUNT(NumPto) FROM AcqResCAV GROUP BY NumPto ORDER BY NumPto;"
-        ' First pass: sizes each point's TabAVC to its row count, so the second pass can fill it
-        ' by position.
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            PtoAnt = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
-            k = Reader.GetInt32(1)
-            Ponto(ListaPtos_PTO_I(PtoAnt)).TabAVC = New Variaveis.TabAVC(k - 1) {}
-        End While
-        Reader.Close()
-
-        ' The second pass resets j whenever NumPto changes, so it relies on ORDER BY NumPto.
-        ' PtoAnt starts at 0, so a first row numbered 0 would not reset j.
-        PtoAnt = 0
-        ' SELECT * with SequentialAccess means the table's column order must allow NumPto, Cota,
-        ' Area and Volume to be read in that order.
-        Cmd.CommandText = "SELECT * FROM AcqResCAV ORDER BY NumPto, Cota;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
-            If PtoAnt <> IndP Then
-                j = 0
-                PtoAnt = IndP
+            If AcqModelo = AcqMod.AcqModIrriga Then
+                Cmd.CommandText = "SELECT NumPonto, Ai, Zr, Fstart, VolPeso, Rcap, Rmin, DS FROM Tk_Rsl_FEA ORDER BY NumPonto"
+                Reader = Cmd.ExecuteReader
+                While Reader.Read
+                    PtoAnt = Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("NumPonto")))
+                    If Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("VolPeso"))) = 0 Then
+                        ' Storage is capacity × Ai × Zr / 1,000,000. For example, Rcap 0.3, Ai
+                        ' 1,000,000 and Zr 500 give 150. When VolPeso is nonzero, DS multiplies in as
+                        ' well.
+                        Ponto(ListaPtos_PTO_I(PtoAnt)).Vmax = Reader.GetFloat(Reader.GetOrdinal("Rcap")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) / 1000000
+                        Ponto(ListaPtos_PTO_I(PtoAnt)).Vmin = Reader.GetFloat(Reader.GetOrdinal("Rmin")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) / 1000000
+                        Ponto(ListaPtos_PTO_I(PtoAnt)).Vini = Reader.GetFloat(Reader.GetOrdinal("Fstart")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) / 1000000
+                    Else
+                        Ponto(ListaPtos_PTO_I(PtoAnt)).Vmax = Reader.GetFloat(Reader.GetOrdinal("Rcap")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) * Reader.GetFloat(Reader.GetOrdinal("DS")) / 1000000
+                        Ponto(ListaPtos_PTO_I(PtoAnt)).Vmin = Reader.GetFloat(Reader.GetOrdinal("Rmin")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) * Reader.GetFloat(Reader.GetOrdinal("DS")) / 1000000
+                        Ponto(ListaPtos_PTO_I(PtoAnt)).Vini = Reader.GetFloat(Reader.GetOrdinal("Fstart")) * Reader.GetFloat(Reader.GetOrdinal("Ai")) * Reader.GetFloat(Reader.GetOrdinal("Zr")) * Reader.GetFloat(Reader.GetOrdinal("DS")) / 1000000
+                    End If
+                End While
+                Reader.Close()
             End If
-            Ponto(ListaPtos_PTO_I(IndP)).TabAVC(j).Cota = Reader.GetFloat(Reader.GetOrdinal("Cota"))
-            Ponto(ListaPtos_PTO_I(IndP)).TabAVC(j).Area = Reader.GetFloat(Reader.GetOrdinal("Area"))
-            Ponto(ListaPtos_PTO_I(IndP)).TabAVC(j).Volume = Reader.GetFloat(Reader.GetOrdinal("Volume"))
-            j += 1
-        End While
-        Reader.Close()
 
-        If AcqModelo = AcqMod.AcqModIrriga Then
-            ' Irrigation CAV tables replace the TabAVC arrays of their points, so they must be
-            ' read after AcqResCAV and before the regression is recomputed.
-            Cmd.CommandText = "SELECT NumPto, COUNT(NumPto) FROM AcqIrrRslCAV GROUP BY NumPto ORDER BY NumPto;"
+            'LEITURA DAS TABELAS CAV E EVAP
+            'Redimensionam array com tamanho da tabela
+            Cmd.CommandText = "SELECT NumPto, COUNT(NumPto) FROM AcqResCAV GROUP BY NumPto ORDER BY NumPto;"
+            ' First pass: sizes each point's TabAVC to its row count, so the second pass can fill it
+            ' by position.
             Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
             While Reader.Read
                 PtoAnt = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
@@ -878,8 +846,12 @@ Public Class ClasseCalculo
             End While
             Reader.Close()
 
+            ' The second pass resets j whenever NumPto changes, so it relies on ORDER BY NumPto.
+            ' PtoAnt starts at 0, so a first row numbered 0 would not reset j.
             PtoAnt = 0
-            Cmd.CommandText = "SELECT * FROM AcqIrrRslCAV ORDER BY NumPto, Cota;"
+            ' SELECT * with SequentialAccess means the table's column order must allow NumPto, Cota,
+            ' Area and Volume to be read in that order.
+            Cmd.CommandText = "SELECT * FROM AcqResCAV ORDER BY NumPto, Cota;"
             Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
             While Reader.Read
                 IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
@@ -893,69 +865,53 @@ Public Class ClasseCalculo
                 j += 1
             End While
             Reader.Close()
-        End If
 
+            If AcqModelo = AcqMod.AcqModIrriga Then
+                ' Irrigation CAV tables replace the TabAVC arrays of their points, so they must be
+                ' read after AcqResCAV and before the regression is recomputed.
+                Cmd.CommandText = "SELECT NumPto, COUNT(NumPto) FROM AcqIrrRslCAV GROUP BY NumPto ORDER BY NumPto;"
+                Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+                While Reader.Read
+                    PtoAnt = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
+                    k = Reader.GetInt32(1)
+                    Ponto(ListaPtos_PTO_I(PtoAnt)).TabAVC = New Variaveis.TabAVC(k - 1) {}
+                End While
+                Reader.Close()
 
-        Cmd.CommandText = "SELECT * FROM AcqResEvap ORDER BY NumPto, NumValor;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
-            ' NumValor starts at 1 and the Evap index at 0.
-            j = Reader.GetInt16(Reader.GetOrdinal("NumValor")) - 1
-            Ponto(ListaPtos_PTO_I(IndP)).Evap(j) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
-        End While
-        Reader.Close()
-        '------------------DEFINIÇÃO RETA K=a+bV
-
-        i = 0
-        While i < nPontos  'TODOS OS PONTOS
-            If Ponto(i).Tipo = 2 Then  'APENAS NOS RESERVATÓRIOS
-                ' Least-squares line of Area against Volume. CoefB is the slope, ΣAV − ΣV·mean(A)
-                ' over ΣV² − (ΣV)²/n, and CoefA is the intercept, mean(A) − CoefB·mean(V).
-                Dim SumVolQuadrado As Double = 0
-                Dim SumAVColuna As Double = 0
-                Dim SumVolColuna As Double = 0
-                Dim SomaArea As Double = 0
-                j = 0
-                While j <= (Ponto(i).TabAVC.GetUpperBound(0))  ' OBTEM OS SOMATORIOS
-                    SumAVColuna = SumAVColuna + Ponto(i).TabAVC(j).Area * Ponto(i).TabAVC(j).Volume
-                    SumVolColuna = SumVolColuna + Ponto(i).TabAVC(j).Volume
-                    SumVolQuadrado = SumVolQuadrado + (Ponto(i).TabAVC(j).Volume) ^ 2
-                    SomaArea = SomaArea + Ponto(i).TabAVC(j).Area
+                PtoAnt = 0
+                Cmd.CommandText = "SELECT * FROM AcqIrrRslCAV ORDER BY NumPto, Cota;"
+                Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+                While Reader.Read
+                    IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
+                    If PtoAnt <> IndP Then
+                        j = 0
+                        PtoAnt = IndP
+                    End If
+                    Ponto(ListaPtos_PTO_I(IndP)).TabAVC(j).Cota = Reader.GetFloat(Reader.GetOrdinal("Cota"))
+                    Ponto(ListaPtos_PTO_I(IndP)).TabAVC(j).Area = Reader.GetFloat(Reader.GetOrdinal("Area"))
+                    Ponto(ListaPtos_PTO_I(IndP)).TabAVC(j).Volume = Reader.GetFloat(Reader.GetOrdinal("Volume"))
                     j += 1
                 End While
-
-                ' j > 1 keeps a table with a single row, where the loop runs once, from
-                ' dividing by zero. If SumVolQuadrado is also 0, neither coefficient is assigned.
-                If (Ponto(i).TabAVC(0).Volume <> 0) AndAlso (j > 1) Then       'CASO VOLINI NÃO SEJA ZERO, TEM VOLUME E A MÉDIA NÃO É ZERO
-                    ' ENÃO KVMEDIO = A + B*VOLINI, COM OS VALORES DE A E B RESOLVIDOS PELA EQUAÇÃO DA RETA
-                    Ponto(i).TabAVCReta.CoefB = (SumAVColuna - SumVolColuna * (SomaArea / j)) / (SumVolQuadrado - (SumVolColuna ^ 2) / j)
-                    Ponto(i).TabAVCReta.CoefA = (SomaArea / j) - Ponto(i).TabAVCReta.CoefB * (SumVolColuna / j)
-                ElseIf SumVolQuadrado > 0 Then                          'CASO A CURTO SALVO, NÃO FUNCIONA A EQUAÇÃO ACIMA (SENÃO DÁ DIVISÃO POR ZERO), 
-                    ' SALVAGUARDA NA REGRA DE 3 PARA ACHAR O B, PARA COLOCAR VALORES IMPLICITO NO CAV
-                    Ponto(i).TabAVCReta.CoefB = SumAVColuna / SumVolQuadrado
-                End If
+                Reader.Close()
             End If
-            i += 1
-        End While
-        '------------------FIM DO CÁLCULO DE DEFINIÇÃO DA RETA K=a+bV
-        If AcqModelo = AcqMod.AcqModIrriga Then
-            Cmd.CommandText = "SELECT NumPto, NumValor, Evapt FROM AcqIrrRslKVEP ORDER BY NumPto, NumValor;"
+
+
+            Cmd.CommandText = "SELECT * FROM AcqResEvap ORDER BY NumPto, NumValor;"
             Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
             While Reader.Read
                 IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
+                ' NumValor starts at 1 and the Evap index at 0.
                 j = Reader.GetInt16(Reader.GetOrdinal("NumValor")) - 1
-                ' Irrigation evaporation overwrites the AcqResEvap values for the same points. The
-                ' regression is then recomputed below with the irrigation CAV tables in place.
-                Ponto(ListaPtos_PTO_I(IndP)).Evap(j) = Reader.GetFloat(Reader.GetOrdinal("Evapt"))
+                Ponto(ListaPtos_PTO_I(IndP)).Evap(j) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
             End While
             Reader.Close()
-
-            'TEM QUE COPIAR ESTA PARCELA DO LOOP , PORQUE É ENTRE DOIS LOOPS, EXCETO PARA O SQL, OU SEJA NO CONDICIONAL, SELECT E LEITURA
+            '------------------DEFINIÇÃO RETA K=a+bV
 
             i = 0
             While i < nPontos  'TODOS OS PONTOS
                 If Ponto(i).Tipo = 2 Then  'APENAS NOS RESERVATÓRIOS
+                    ' Least-squares line of Area against Volume. CoefB is the slope, ΣAV − ΣV·mean(A)
+                    ' over ΣV² − (ΣV)²/n, and CoefA is the intercept, mean(A) − CoefB·mean(V).
                     Dim SumVolQuadrado As Double = 0
                     Dim SumAVColuna As Double = 0
                     Dim SumVolColuna As Double = 0
@@ -968,6 +924,9 @@ Public Class ClasseCalculo
                         SomaArea = SomaArea + Ponto(i).TabAVC(j).Area
                         j += 1
                     End While
+
+                    ' j > 1 keeps a table with a single row, where the loop runs once, from
+                    ' dividing by zero. If SumVolQuadrado is also 0, neither coefficient is assigned.
                     If (Ponto(i).TabAVC(0).Volume <> 0) AndAlso (j > 1) Then       'CASO VOLINI NÃO SEJA ZERO, TEM VOLUME E A MÉDIA NÃO É ZERO
                         ' ENÃO KVMEDIO = A + B*VOLINI, COM OS VALORES DE A E B RESOLVIDOS PELA EQUAÇÃO DA RETA
                         Ponto(i).TabAVCReta.CoefB = (SumAVColuna - SumVolColuna * (SomaArea / j)) / (SumVolQuadrado - (SumVolColuna ^ 2) / j)
@@ -980,206 +939,247 @@ Public Class ClasseCalculo
                 i += 1
             End While
             '------------------FIM DO CÁLCULO DE DEFINIÇÃO DA RETA K=a+bV
-        End If
-        Cmd.CommandText = "SELECT NumPto, Valor FROM AcqResPrior WHERE EstHidr = 1 ORDER BY NumPto;"
-        Reader = Cmd.ExecuteReader
-        While Reader.Read
-            IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
-            ' Stored priority is 100 minus the table value, so Valor 10 becomes 90. The objective
-            ' uses Prior as the cost per unit of shortfall.
-            Ponto(ListaPtos_PTO_I(IndP)).Prior = 100 - Reader.GetFloat(Reader.GetOrdinal("Valor"))
-        End While
-        Reader.Close()
-        If AcqModelo = AcqMod.AcqModIrriga Then
-            Cmd.CommandText = "SELECT NumPto, Valor FROM AcqIrrRslPrior WHERE EstHidr = 1 ORDER BY NumPto;"
+            If AcqModelo = AcqMod.AcqModIrriga Then
+                Cmd.CommandText = "SELECT NumPto, NumValor, Evapt FROM AcqIrrRslKVEP ORDER BY NumPto, NumValor;"
+                Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+                While Reader.Read
+                    IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
+                    j = Reader.GetInt16(Reader.GetOrdinal("NumValor")) - 1
+                    ' Irrigation evaporation overwrites the AcqResEvap values for the same points. The
+                    ' regression is then recomputed below with the irrigation CAV tables in place.
+                    Ponto(ListaPtos_PTO_I(IndP)).Evap(j) = Reader.GetFloat(Reader.GetOrdinal("Evapt"))
+                End While
+                Reader.Close()
+
+                'TEM QUE COPIAR ESTA PARCELA DO LOOP , PORQUE É ENTRE DOIS LOOPS, EXCETO PARA O SQL, OU SEJA NO CONDICIONAL, SELECT E LEITURA
+
+                i = 0
+                While i < nPontos  'TODOS OS PONTOS
+                    If Ponto(i).Tipo = 2 Then  'APENAS NOS RESERVATÓRIOS
+                        Dim SumVolQuadrado As Double = 0
+                        Dim SumAVColuna As Double = 0
+                        Dim SumVolColuna As Double = 0
+                        Dim SomaArea As Double = 0
+                        j = 0
+                        While j <= (Ponto(i).TabAVC.GetUpperBound(0))  ' OBTEM OS SOMATORIOS
+                            SumAVColuna = SumAVColuna + Ponto(i).TabAVC(j).Area * Ponto(i).TabAVC(j).Volume
+                            SumVolColuna = SumVolColuna + Ponto(i).TabAVC(j).Volume
+                            SumVolQuadrado = SumVolQuadrado + (Ponto(i).TabAVC(j).Volume) ^ 2
+                            SomaArea = SomaArea + Ponto(i).TabAVC(j).Area
+                            j += 1
+                        End While
+                        If (Ponto(i).TabAVC(0).Volume <> 0) AndAlso (j > 1) Then       'CASO VOLINI NÃO SEJA ZERO, TEM VOLUME E A MÉDIA NÃO É ZERO
+                            ' ENÃO KVMEDIO = A + B*VOLINI, COM OS VALORES DE A E B RESOLVIDOS PELA EQUAÇÃO DA RETA
+                            Ponto(i).TabAVCReta.CoefB = (SumAVColuna - SumVolColuna * (SomaArea / j)) / (SumVolQuadrado - (SumVolColuna ^ 2) / j)
+                            Ponto(i).TabAVCReta.CoefA = (SomaArea / j) - Ponto(i).TabAVCReta.CoefB * (SumVolColuna / j)
+                        ElseIf SumVolQuadrado > 0 Then                          'CASO A CURTO SALVO, NÃO FUNCIONA A EQUAÇÃO ACIMA (SENÃO DÁ DIVISÃO POR ZERO), 
+                            ' SALVAGUARDA NA REGRA DE 3 PARA ACHAR O B, PARA COLOCAR VALORES IMPLICITO NO CAV
+                            Ponto(i).TabAVCReta.CoefB = SumAVColuna / SumVolQuadrado
+                        End If
+                    End If
+                    i += 1
+                End While
+                '------------------FIM DO CÁLCULO DE DEFINIÇÃO DA RETA K=a+bV
+            End If
+            Cmd.CommandText = "SELECT NumPto, Valor FROM AcqResPrior WHERE EstHidr = 1 ORDER BY NumPto;"
             Reader = Cmd.ExecuteReader
+            While Reader.Read
+                IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
+                ' Stored priority is 100 minus the table value, so Valor 10 becomes 90. The objective
+                ' uses Prior as the cost per unit of shortfall.
+                Ponto(ListaPtos_PTO_I(IndP)).Prior = 100 - Reader.GetFloat(Reader.GetOrdinal("Valor"))
+            End While
+            Reader.Close()
+            If AcqModelo = AcqMod.AcqModIrriga Then
+                Cmd.CommandText = "SELECT NumPto, Valor FROM AcqIrrRslPrior WHERE EstHidr = 1 ORDER BY NumPto;"
+                Reader = Cmd.ExecuteReader
+                While Reader.Read
+                    IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
+                    Ponto(ListaPtos_PTO_I(IndP)).Prior = 100 - Reader.GetFloat(Reader.GetOrdinal("Valor"))
+                End While
+                Reader.Close()
+            End If
+            ' Only hydrological state 1 is loaded.
+            Cmd.CommandText = "SELECT Data, NumPto, Valor FROM AcqResVmetaSC WHERE EstHidr = 1 ORDER BY NumPto, Data;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+            While Reader.Read
+                DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
+                Select Case AcqTkG.AcqIntervalo
+                    Case 0
+                        ' The period index is the number of whole interval steps from the run start,
+                        ' stored 0-based. A row three months after the start goes to index 3. Rows
+                        ' must lie inside the horizon or the array index fails.
+                        IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 1
+                        IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 2
+                        IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                End Select
+                Ponto(ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumPto")))).VMeta(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
+            End While
+            Reader.Close()
+
+            If AcqModelo = AcqMod.AcqModIrriga Then
+                Cmd.CommandText = "SELECT NumPto, NumValor, Vmeta FROM AcqIrrRslKVEP ORDER BY NumPto, NumValor;"
+                Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+                While Reader.Read
+                    PtoAnt = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
+                    IndP = Reader.GetInt16(Reader.GetOrdinal("NumValor")) - 1
+                    Ponto(ListaPtos_PTO_I(PtoAnt)).VMeta(IndP) = Reader.GetFloat(Reader.GetOrdinal("Vmeta"))
+
+                    ' Monthly KVEP rows hold one value per calendar month, copied every 12 periods to
+                    ' the end of the horizon. NumValor 3 fills indices 2, 14, 26 and so on while they
+                    ' are below nPeriodos.
+                    If AcqTkG.AcqIntervalo = 0 Then
+                        k = 0
+                        Do
+                            k += 1
+                            If (IndP + k * 12) > nPeriodos - 1 Then Exit Do
+                            Ponto(ListaPtos_PTO_I(PtoAnt)).VMeta(IndP + k * 12) = Reader.GetFloat(Reader.GetOrdinal("Vmeta"))
+                        Loop
+                    End If
+
+                End While
+                Reader.Close()
+            End If
+
+            'LEITURA DAS VAZOES NATURAIS
+            Cmd.CommandText = "SELECT Data, NumPto, Valor FROM AcqVazNat ORDER BY NumPto, Data;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+            While Reader.Read
+                DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
+                Select Case AcqTkG.AcqIntervalo
+                    Case 0
+                        IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 1
+                        IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 2
+                        IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                End Select
+                Ponto(ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumPto")))).QNat(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
+            End While
+            Reader.Close()
+
+            'LEITURA DAS CAPACIDADES MAXIMAS E MINIMAS DOS LINKS
+            Dim ValCusto As Integer
+            ' Columns are read in select order, as SequentialAccess requires.
+            Cmd.CommandText = "SELECT UID, Cmin, Cost, Coef, K, X, ComprCalc FROM Tk_Lnk_FEA ORDER BY UID;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+            While Reader.Read
+                ValCusto = 0
+                PtoAnt = ListaLnks_LNK_I(Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("UID"))))
+                Link(PtoAnt).CMin = Reader.GetFloat(Reader.GetOrdinal("Cmin"))
+                ' CInt rounds the cost to an integer. Positive costs are stored offset by 99, for
+                ' example Cost 3 becomes Prior 102. Zero or negative costs become 0, and the model
+                ' builders then give that link no objective entry.
+                ValCusto = CInt(Reader.GetFloat(Reader.GetOrdinal("Cost")))
+                If ValCusto > 0 Then
+                    Link(PtoAnt).Prior = ValCusto + 99
+                Else
+                    Link(PtoAnt).Prior = 0
+                End If
+                Link(PtoAnt).Perda = Reader.GetFloat(Reader.GetOrdinal("Coef"))
+                Link(PtoAnt).k = Reader.GetFloat(Reader.GetOrdinal("K"))
+                Link(PtoAnt).x = Reader.GetFloat(Reader.GetOrdinal("X"))
+                Link(PtoAnt).Comp = Reader.GetFloat(Reader.GetOrdinal("ComprCalc"))
+            End While
+            Reader.Close()
+
+            'LEITURA DAS CAPACIDADES MAXIMAS
+            Cmd.CommandText = "SELECT Data, NumLnk, Valor FROM AcqLnkCmaxSC WHERE EstHidr = 1 ORDER BY NumLnk, Data;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+            While Reader.Read
+                DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
+                Select Case AcqTkG.AcqIntervalo
+                    Case 0
+                        IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 1
+                        IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 2
+                        IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                End Select
+                ' CMax is per period, while CMin is a single value per link.
+                Link(ListaLnks_LNK_I(CInt(Reader.GetInt16(Reader.GetOrdinal("NumLnk"))))).CMax(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
+            End While
+            Reader.Close()
+
+            'LEITURA DAS DEMANDAS E SUAS PRIORIDADES; MAS NAO LE OS LANCAMENTOS
+            Cmd.CommandText = "SELECT NumPto, Valor FROM AcqDemPrior WHERE EstHidr = 1 ORDER BY NumPto;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
             While Reader.Read
                 IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
                 Ponto(ListaPtos_PTO_I(IndP)).Prior = 100 - Reader.GetFloat(Reader.GetOrdinal("Valor"))
             End While
             Reader.Close()
-        End If
-        ' Only hydrological state 1 is loaded.
-        Cmd.CommandText = "SELECT Data, NumPto, Valor FROM AcqResVmetaSC WHERE EstHidr = 1 ORDER BY NumPto, Data;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
-            Select Case AcqTkG.AcqIntervalo
-                Case 0
-                    ' The period index is the number of whole interval steps from the run start,
-                    ' stored 0-based. A row three months after the start goes to index 3. Rows
-                    ' must lie inside the horizon or the array index fails.
-                    IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 1
-                    IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 2
-                    IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-            End Select
-            Ponto(ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumPto")))).VMeta(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
-        End While
-        Reader.Close()
 
-        If AcqModelo = AcqMod.AcqModIrriga Then
-            Cmd.CommandText = "SELECT NumPto, NumValor, Vmeta FROM AcqIrrRslKVEP ORDER BY NumPto, NumValor;"
+            ' Demand series use the same date-to-index rule as the other series.
+            Cmd.CommandText = "SELECT Data, NumPto, Valor FROM AcqDemDemSC WHERE EstHidr = 1 ORDER BY NumPto, Data;"
             Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
             While Reader.Read
-                PtoAnt = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
-                IndP = Reader.GetInt16(Reader.GetOrdinal("NumValor")) - 1
-                Ponto(ListaPtos_PTO_I(PtoAnt)).VMeta(IndP) = Reader.GetFloat(Reader.GetOrdinal("Vmeta"))
-
-                ' Monthly KVEP rows hold one value per calendar month, copied every 12 periods to
-                ' the end of the horizon. NumValor 3 fills indices 2, 14, 26 and so on while they
-                ' are below nPeriodos.
-                If AcqTkG.AcqIntervalo = 0 Then
-                    k = 0
-                    Do
-                        k += 1
-                        If (IndP + k * 12) > nPeriodos - 1 Then Exit Do
-                        Ponto(ListaPtos_PTO_I(PtoAnt)).VMeta(IndP + k * 12) = Reader.GetFloat(Reader.GetOrdinal("Vmeta"))
-                    Loop
-                End If
-
+                DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
+                Select Case AcqTkG.AcqIntervalo
+                    Case 0
+                        IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 1
+                        IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 2
+                        IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                End Select
+                Ponto(ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumPto")))).Dem(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
             End While
             Reader.Close()
-        End If
 
-        'LEITURA DAS VAZOES NATURAIS
-        Cmd.CommandText = "SELECT Data, NumPto, Valor FROM AcqVazNat ORDER BY NumPto, Data;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
-            Select Case AcqTkG.AcqIntervalo
-                Case 0
-                    IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 1
-                    IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 2
-                    IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-            End Select
-            Ponto(ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumPto")))).QNat(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
-        End While
-        Reader.Close()
+            'LEITURA DOS LANCAMENTOS
+            Cmd.CommandText = "SELECT Data, NumPto, Valor FROM AcqPasLancSC ORDER BY NumPto, Data;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+            While Reader.Read
+                DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
+                Select Case AcqTkG.AcqIntervalo
+                    Case 0
+                        IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 1
+                        IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                    Case 2
+                        IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
+                End Select
+                Ponto(ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumPto")))).PasLanc(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
+            End While
+            Reader.Close()
 
-        'LEITURA DAS CAPACIDADES MAXIMAS E MINIMAS DOS LINKS
-        Dim ValCusto As Integer
-        ' Columns are read in select order, as SequentialAccess requires.
-        Cmd.CommandText = "SELECT UID, Cmin, Cost, Coef, K, X, ComprCalc FROM Tk_Lnk_FEA ORDER BY UID;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            ValCusto = 0
-            PtoAnt = ListaLnks_LNK_I(Convert.ToInt16(Reader.GetValue(Reader.GetOrdinal("UID"))))
-            Link(PtoAnt).CMin = Reader.GetFloat(Reader.GetOrdinal("Cmin"))
-            ' CInt rounds the cost to an integer. Positive costs are stored offset by 99, for
-            ' example Cost 3 becomes Prior 102. Zero or negative costs become 0, and the model
-            ' builders then give that link no objective entry.
-            ValCusto = CInt(Reader.GetFloat(Reader.GetOrdinal("Cost")))
-            If ValCusto > 0 Then
-                Link(PtoAnt).Prior = ValCusto + 99
-            Else
-                Link(PtoAnt).Prior = 0
-            End If
-            Link(PtoAnt).Perda = Reader.GetFloat(Reader.GetOrdinal("Coef"))
-            Link(PtoAnt).k = Reader.GetFloat(Reader.GetOrdinal("K"))
-            Link(PtoAnt).x = Reader.GetFloat(Reader.GetOrdinal("X"))
-            Link(PtoAnt).Comp = Reader.GetFloat(Reader.GetOrdinal("ComprCalc"))
-        End While
-        Reader.Close()
+            Dim idxpto As Integer = 0
+            'LEITURA DOS LANCAMENTOS DE DEMANDAS
+            Cmd.CommandText = "SELECT NumPto, COUNT(*) AS NR FROM AcqDemLanc GROUP BY NumPto ORDER BY NumPto;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+            While Reader.Read
+                idxpto = ListaPtos_PTO_I(CInt(Reader.GetInt16(Reader.GetOrdinal("NumPto"))))
+                Ponto(idxpto).DemLanc = New Variaveis.DemLanc(Reader.GetInt32(1) - 1) {}
+                Ponto(idxpto).TemLanc = True
+            End While
+            Reader.Close()
 
-        'LEITURA DAS CAPACIDADES MAXIMAS
-        Cmd.CommandText = "SELECT Data, NumLnk, Valor FROM AcqLnkCmaxSC WHERE EstHidr = 1 ORDER BY NumLnk, Data;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
-            Select Case AcqTkG.AcqIntervalo
-                Case 0
-                    IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 1
-                    IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 2
-                    IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-            End Select
-            ' CMax is per period, while CMin is a single value per link.
-            Link(ListaLnks_LNK_I(CInt(Reader.GetInt16(Reader.GetOrdinal("NumLnk"))))).CMax(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
-        End While
-        Reader.Close()
+            'LEITURA DOS LANCAMENTOS
+            PtoAnt = -1
+            ' PtoAnt starts at -1 so the first row always resets j, whatever its point number.
+            Cmd.CommandText = "SELECT * FROM AcqDemLanc ORDER BY NumPto;"
+            Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
+            While Reader.Read
+                IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
+                If IndP <> PtoAnt Then
+                    PtoAnt = IndP
+                    j = 0
+                End If
+                Ponto(ListaPtos_PTO_I(PtoAnt)).DemLanc(j).NoDestinoBco = Reader.GetInt16(Reader.GetOrdinal("NumNoLanc"))
+                ' NoDestinoI is the array index of the destination. The builders use it to name the
+                ' destination's balance row, so it must stay an index, not the database number.
+                Ponto(ListaPtos_PTO_I(PtoAnt)).DemLanc(j).NoDestinoI = ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumNoLanc")))
+                Ponto(ListaPtos_PTO_I(PtoAnt)).DemLanc(j).Fracao = Reader.GetFloat(Reader.GetOrdinal("FracLanc"))
+                j += 1
+            End While
+            Reader.Close()
 
-        'LEITURA DAS DEMANDAS E SUAS PRIORIDADES; MAS NAO LE OS LANCAMENTOS
-        Cmd.CommandText = "SELECT NumPto, Valor FROM AcqDemPrior WHERE EstHidr = 1 ORDER BY NumPto;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
-            Ponto(ListaPtos_PTO_I(IndP)).Prior = 100 - Reader.GetFloat(Reader.GetOrdinal("Valor"))
-        End While
-        Reader.Close()
-
-        ' Demand series use the same date-to-index rule as the other series.
-        Cmd.CommandText = "SELECT Data, NumPto, Valor FROM AcqDemDemSC WHERE EstHidr = 1 ORDER BY NumPto, Data;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
-            Select Case AcqTkG.AcqIntervalo
-                Case 0
-                    IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 1
-                    IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 2
-                    IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-            End Select
-            Ponto(ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumPto")))).Dem(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
-        End While
-        Reader.Close()
-
-        'LEITURA DOS LANCAMENTOS
-        Cmd.CommandText = "SELECT Data, NumPto, Valor FROM AcqPasLancSC ORDER BY NumPto, Data;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            DtaAux = Reader.GetValue(Reader.GetOrdinal("Data"))
-            Select Case AcqTkG.AcqIntervalo
-                Case 0
-                    IndP = CInt(DateDiff(DateInterval.Month, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 1
-                    IndP = CInt(DateDiff(DateInterval.Day, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-                Case 2
-                    IndP = CInt(DateDiff(DateInterval.Hour, AcqTkG.AcqDataHoraIni, DtaAux)) + 1
-            End Select
-            Ponto(ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumPto")))).PasLanc(IndP - 1) = Reader.GetFloat(Reader.GetOrdinal("Valor"))
-        End While
-        Reader.Close()
-
-        Dim idxpto As Integer = 0
-        'LEITURA DOS LANCAMENTOS DE DEMANDAS
-        Cmd.CommandText = "SELECT NumPto, COUNT(*) AS NR FROM AcqDemLanc GROUP BY NumPto ORDER BY NumPto;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            idxpto = ListaPtos_PTO_I(CInt(Reader.GetInt16(Reader.GetOrdinal("NumPto"))))
-            Ponto(idxpto).DemLanc = New Variaveis.DemLanc(Reader.GetInt32(1) - 1) {}
-            Ponto(idxpto).TemLanc = True
-        End While
-        Reader.Close()
-
-        'LEITURA DOS LANCAMENTOS
-        PtoAnt = -1
-        ' PtoAnt starts at -1 so the first row always resets j, whatever its point number.
-        Cmd.CommandText = "SELECT * FROM AcqDemLanc ORDER BY NumPto;"
-        Reader = Cmd.ExecuteReader(CommandBehavior.SequentialAccess)
-        While Reader.Read
-            IndP = Reader.GetInt16(Reader.GetOrdinal("NumPto"))
-            If IndP <> PtoAnt Then
-                PtoAnt = IndP
-                j = 0
-            End If
-            Ponto(ListaPtos_PTO_I(PtoAnt)).DemLanc(j).NoDestinoBco = Reader.GetInt16(Reader.GetOrdinal("NumNoLanc"))
-            ' NoDestinoI is the array index of the destination. The builders use it to name the
-            ' destination's balance row, so it must stay an index, not the database number.
-            Ponto(ListaPtos_PTO_I(PtoAnt)).DemLanc(j).NoDestinoI = ListaPtos_PTO_I(Reader.GetInt16(Reader.GetOrdinal("NumNoLanc")))
-            Ponto(ListaPtos_PTO_I(PtoAnt)).DemLanc(j).Fracao = Reader.GetFloat(Reader.GetOrdinal("FracLanc"))
-            j += 1
-        End While
-        Reader.Close()
-
-        Cmd.Dispose()
-        Cnx.Close()
-        LeDados = Variaveis.ResLeitura.Ok
+            Cmd.Dispose()
+            Cnx.Close()
+            LeDados = Variaveis.ResLeitura.Ok
         Finally
             Cnx.Close()
         End Try

@@ -125,54 +125,54 @@ Public Class frmLote
         For Each cenario In lstCenarios.SelectedItems
             eacqconn = New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
             Try
-            eacqconn.Open()
-            ' Only the checked fields go into the SET list. VolMax, VolMin and VolIni share one
-            ' UPDATE, and the priority is written separately to AcqResPrior.
-            If chkVmax.Checked OrElse chkVmin.Checked OrElse chkVini.Checked Then
-                eacqcmd = New OleDbCommand()
-                str = "UPDATE [Tk_Res_FEA] SET"
-                If chkVmax.Checked Then
-                    ' OleDb binds "?" placeholders by position, and parameter names are ignored.
-                    ' Parameters must be added in the same order the placeholders are appended.
-                    str &= " [VolMax] = ?"
-                    ' A comma is turned into a point before the invariant parse, so "12,5" and
-                    ' "12.5" both give 12.5. Invalid text throws FormatException partway through
-                    ' the loop, after earlier scenarios are already updated.
-                    eacqcmd.Parameters.AddWithValue("VolMax", Double.Parse(txtVmax.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
-                End If
-                If chkVmin.Checked Then
+                eacqconn.Open()
+                ' Only the checked fields go into the SET list. VolMax, VolMin and VolIni share one
+                ' UPDATE, and the priority is written separately to AcqResPrior.
+                If chkVmax.Checked OrElse chkVmin.Checked OrElse chkVini.Checked Then
+                    eacqcmd = New OleDbCommand()
+                    str = "UPDATE [Tk_Res_FEA] SET"
                     If chkVmax.Checked Then
-                        ' A comma is needed only when an earlier field is already in the SET list.
-                        ' This keeps the SQL valid for any combination of the three boxes.
-                        str &= ","
+                        ' OleDb binds "?" placeholders by position, and parameter names are ignored.
+                        ' Parameters must be added in the same order the placeholders are appended.
+                        str &= " [VolMax] = ?"
+                        ' A comma is turned into a point before the invariant parse, so "12,5" and
+                        ' "12.5" both give 12.5. Invalid text throws FormatException partway through
+                        ' the loop, after earlier scenarios are already updated.
+                        eacqcmd.Parameters.AddWithValue("VolMax", Double.Parse(txtVmax.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
                     End If
-                    str &= " [VolMin] = ?"
-                    eacqcmd.Parameters.AddWithValue("VolMin", Double.Parse(txtVmin.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
-                End If
-                If chkVini.Checked Then
-                    If chkVmax.Checked OrElse chkVmin.Checked Then
-                        str &= ","
+                    If chkVmin.Checked Then
+                        If chkVmax.Checked Then
+                            ' A comma is needed only when an earlier field is already in the SET list.
+                            ' This keeps the SQL valid for any combination of the three boxes.
+                            str &= ","
+                        End If
+                        str &= " [VolMin] = ?"
+                        eacqcmd.Parameters.AddWithValue("VolMin", Double.Parse(txtVmin.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
                     End If
-                    str &= " [VolIni] = ?"
-                    eacqcmd.Parameters.AddWithValue("VolIni", Double.Parse(txtVini.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
+                    If chkVini.Checked Then
+                        If chkVmax.Checked OrElse chkVmin.Checked Then
+                            str &= ","
+                        End If
+                        str &= " [VolIni] = ?"
+                        eacqcmd.Parameters.AddWithValue("VolIni", Double.Parse(txtVini.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
+                    End If
+                    ' Requires a reservoir to be selected, because SelectedValue is used directly as
+                    ' the id.
+                    str &= " WHERE [NumPonto] = " & lstRes.SelectedValue.ToString
+                    eacqcmd.CommandText = str
+                    eacqcmd.Connection = eacqconn
+                    eacqcmd.ExecuteNonQuery()
                 End If
-                ' Requires a reservoir to be selected, because SelectedValue is used directly as
-                ' the id.
-                str &= " WHERE [NumPonto] = " & lstRes.SelectedValue.ToString
-                eacqcmd.CommandText = str
-                eacqcmd.Connection = eacqconn
-                eacqcmd.ExecuteNonQuery()
-            End If
-            If chkResPrior.Checked Then
-                str = "UPDATE [AcqResPrior] SET [Valor] = ? WHERE [NumPto] = " & lstRes.SelectedValue.ToString
-                eacqcmd = New OleDbCommand(str, eacqconn)
-                ' Like the volume fields, a comma in the priority text is turned into a point
-                ' before the invariant parse.
-                eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtResPrior.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
-                eacqcmd.ExecuteNonQuery()
-            End If
+                If chkResPrior.Checked Then
+                    str = "UPDATE [AcqResPrior] SET [Valor] = ? WHERE [NumPto] = " & lstRes.SelectedValue.ToString
+                    eacqcmd = New OleDbCommand(str, eacqconn)
+                    ' Like the volume fields, a comma in the priority text is turned into a point
+                    ' before the invariant parse.
+                    eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtResPrior.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
+                    eacqcmd.ExecuteNonQuery()
+                End If
             Finally
-            eacqconn.Close()
+                eacqconn.Close()
             End Try
         Next
         Cursor.Current = Cursors.Arrow
@@ -193,48 +193,48 @@ Public Class frmLote
             'create streamwriter
             Dim _StreamWriter As New StreamWriter(_File, System.Text.Encoding.Default)
             Try
-            'write text to file
-            _StreamWriter.Write("Reservatório - Volume armazenado (Mm³)" & vbCrLf & lstRes.SelectedItem.ToString & vbCrLf & "Data")
-            Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
-            For Each cenario As String In _cenarios
-                Dim idx As Integer = cenario.LastIndexOf("\"c)
-                ' Strips the folder and a four-character extension. For example,
-                ' "C:\dados\base.mdb" has idx = 8 and length 17, so Substring(9, 4) gives "base".
-                _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
-                Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
-                Try
-                _acqconn.Open()
-                Dim _data As New Dictionary(Of DateTime, String)
-                Dim _acqcmd = New OleDbCommand("SELECT [Data], [VolFim] FROM [AcqResulResSC] WHERE [NumPto] = " & lstRes.SelectedValue.ToString, _acqconn)
-                Dim _acqdr = _acqcmd.ExecuteReader
-                While _acqdr.Read
-                    ' A repeated date for the same point throws ArgumentException.
-                    _data.Add(DateTime.Parse(_acqdr("Data").ToString), _acqdr("VolFim").ToString)
-                End While
-                _rounddata.Add(_data)
-                Finally
-                _acqconn.Close()
-                End Try
-            Next
-            _StreamWriter.WriteLine("")
-            ' Rows come from the dates of the first scenario. Every other scenario must hold each
-            ' of those dates or Item throws KeyNotFoundException. Dates found only in later
-            ' scenarios are not written.
-            For Each ddate As DateTime In _rounddata.Item(0).Keys
-                For idx As Integer = 0 To _rounddata.Count - 1
-                    If idx = 0 Then
-                        ' The date is written once per row, before the first column, in the
-                        ' current culture's short date format.
-                        _StreamWriter.Write(String.Format("{0:d}", ddate))
-                    End If
-                    ' Values are written as the provider's text, separated by ";", with no
-                    ' quoting.
-                    _StreamWriter.Write(";" & _rounddata.Item(idx).Item(ddate))
+                'write text to file
+                _StreamWriter.Write("Reservatório - Volume armazenado (Mm³)" & vbCrLf & lstRes.SelectedItem.ToString & vbCrLf & "Data")
+                Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
+                For Each cenario As String In _cenarios
+                    Dim idx As Integer = cenario.LastIndexOf("\"c)
+                    ' Strips the folder and a four-character extension. For example,
+                    ' "C:\dados\base.mdb" has idx = 8 and length 17, so Substring(9, 4) gives "base".
+                    _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
+                    Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+                    Try
+                        _acqconn.Open()
+                        Dim _data As New Dictionary(Of DateTime, String)
+                        Dim _acqcmd = New OleDbCommand("SELECT [Data], [VolFim] FROM [AcqResulResSC] WHERE [NumPto] = " & lstRes.SelectedValue.ToString, _acqconn)
+                        Dim _acqdr = _acqcmd.ExecuteReader
+                        While _acqdr.Read
+                            ' A repeated date for the same point throws ArgumentException.
+                            _data.Add(DateTime.Parse(_acqdr("Data").ToString), _acqdr("VolFim").ToString)
+                        End While
+                        _rounddata.Add(_data)
+                    Finally
+                        _acqconn.Close()
+                    End Try
                 Next
                 _StreamWriter.WriteLine("")
-            Next
+                ' Rows come from the dates of the first scenario. Every other scenario must hold each
+                ' of those dates or Item throws KeyNotFoundException. Dates found only in later
+                ' scenarios are not written.
+                For Each ddate As DateTime In _rounddata.Item(0).Keys
+                    For idx As Integer = 0 To _rounddata.Count - 1
+                        If idx = 0 Then
+                            ' The date is written once per row, before the first column, in the
+                            ' current culture's short date format.
+                            _StreamWriter.Write(String.Format("{0:d}", ddate))
+                        End If
+                        ' Values are written as the provider's text, separated by ";", with no
+                        ' quoting.
+                        _StreamWriter.Write(";" & _rounddata.Item(idx).Item(ddate))
+                    Next
+                    _StreamWriter.WriteLine("")
+                Next
             Finally
-            _StreamWriter.Dispose()
+                _StreamWriter.Dispose()
             End Try
             MessageBox.Show("Resultados gravados.")
         End If
@@ -249,21 +249,21 @@ Public Class frmLote
         For Each cenario In lstCenarios.SelectedItems
             eacqconn = New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
             Try
-            eacqconn.Open()
-            If chkDem.Checked Then
-                str = "UPDATE [AcqDemDemSC] SET [Valor] = ? WHERE [NumPto] = " & lstDem.SelectedValue.ToString
-                eacqcmd = New OleDbCommand(str, eacqconn)
-                eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtDem.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
-                eacqcmd.ExecuteNonQuery()
-            End If
-            If chkDemPrior.Checked Then
-                str = "UPDATE [AcqDemPrior] SET [Valor] = ? WHERE [NumPto] = " & lstDem.SelectedValue.ToString
-                eacqcmd = New OleDbCommand(str, eacqconn)
-                eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtDemPrior.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
-                eacqcmd.ExecuteNonQuery()
-            End If
+                eacqconn.Open()
+                If chkDem.Checked Then
+                    str = "UPDATE [AcqDemDemSC] SET [Valor] = ? WHERE [NumPto] = " & lstDem.SelectedValue.ToString
+                    eacqcmd = New OleDbCommand(str, eacqconn)
+                    eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtDem.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
+                    eacqcmd.ExecuteNonQuery()
+                End If
+                If chkDemPrior.Checked Then
+                    str = "UPDATE [AcqDemPrior] SET [Valor] = ? WHERE [NumPto] = " & lstDem.SelectedValue.ToString
+                    eacqcmd = New OleDbCommand(str, eacqconn)
+                    eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtDemPrior.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
+                    eacqcmd.ExecuteNonQuery()
+                End If
             Finally
-            eacqconn.Close()
+                eacqconn.Close()
             End Try
         Next
         Cursor.Current = Cursors.Arrow
@@ -278,40 +278,40 @@ Public Class frmLote
             'create streamwriter
             Dim _StreamWriter As New StreamWriter(_File, System.Text.Encoding.Default)
             Try
-            'write text to file
-            _StreamWriter.Write("Demanda - Vazão Fornecida (m³/s)" & vbCrLf & lstDem.SelectedItem.ToString & vbCrLf & "Data")
-            Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
-            For Each cenario As String In _cenarios
-                Dim idx As Integer = cenario.LastIndexOf("\"c)
-                _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
-                Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
-                Try
-                _acqconn.Open()
-                Dim _data As New Dictionary(Of DateTime, String)
-                Dim _acqcmd = New OleDbCommand("SELECT [Data], [Demanda], [Deficit] FROM [AcqResulDemSC] WHERE [NumPto] = " & lstDem.SelectedValue.ToString, _acqconn)
-                Dim _acqdr = _acqcmd.ExecuteReader
-                While _acqdr.Read
-                    ' Parsing and reformatting gives the number in the current culture's format. A
-                    ' non-numeric or null Demanda throws.
-                    _data.Add(DateTime.Parse(_acqdr("Data").ToString), Double.Parse(_acqdr("Demanda").ToString).ToString)
-                End While
-                _rounddata.Add(_data)
-                Finally
-                _acqconn.Close()
-                End Try
-            Next
-            _StreamWriter.WriteLine("")
-            For Each ddate As DateTime In _rounddata.Item(0).Keys
-                For idx As Integer = 0 To _rounddata.Count - 1
-                    If idx = 0 Then
-                        _StreamWriter.Write(String.Format("{0:d}", ddate))
-                    End If
-                    _StreamWriter.Write(";" & _rounddata.Item(idx).Item(ddate))
+                'write text to file
+                _StreamWriter.Write("Demanda - Vazão Fornecida (m³/s)" & vbCrLf & lstDem.SelectedItem.ToString & vbCrLf & "Data")
+                Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
+                For Each cenario As String In _cenarios
+                    Dim idx As Integer = cenario.LastIndexOf("\"c)
+                    _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
+                    Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+                    Try
+                        _acqconn.Open()
+                        Dim _data As New Dictionary(Of DateTime, String)
+                        Dim _acqcmd = New OleDbCommand("SELECT [Data], [Demanda], [Deficit] FROM [AcqResulDemSC] WHERE [NumPto] = " & lstDem.SelectedValue.ToString, _acqconn)
+                        Dim _acqdr = _acqcmd.ExecuteReader
+                        While _acqdr.Read
+                            ' Parsing and reformatting gives the number in the current culture's format. A
+                            ' non-numeric or null Demanda throws.
+                            _data.Add(DateTime.Parse(_acqdr("Data").ToString), Double.Parse(_acqdr("Demanda").ToString).ToString)
+                        End While
+                        _rounddata.Add(_data)
+                    Finally
+                        _acqconn.Close()
+                    End Try
                 Next
                 _StreamWriter.WriteLine("")
-            Next
+                For Each ddate As DateTime In _rounddata.Item(0).Keys
+                    For idx As Integer = 0 To _rounddata.Count - 1
+                        If idx = 0 Then
+                            _StreamWriter.Write(String.Format("{0:d}", ddate))
+                        End If
+                        _StreamWriter.Write(";" & _rounddata.Item(idx).Item(ddate))
+                    Next
+                    _StreamWriter.WriteLine("")
+                Next
             Finally
-            _StreamWriter.Dispose()
+                _StreamWriter.Dispose()
             End Try
             MessageBox.Show("Resultados gravados.")
         End If
@@ -326,40 +326,40 @@ Public Class frmLote
             'create streamwriter
             Dim _StreamWriter As New StreamWriter(_File, System.Text.Encoding.Default)
             Try
-            'write text to file
-            _StreamWriter.Write("Demanda - Vazão Fornecida (m³/s)" & vbCrLf & lstDem.SelectedItem.ToString & vbCrLf & "Data")
-            Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
-            For Each cenario As String In _cenarios
-                Dim idx As Integer = cenario.LastIndexOf("\"c)
-                _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
-                Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
-                Try
-                _acqconn.Open()
-                Dim _data As New Dictionary(Of DateTime, String)
-                Dim _acqcmd = New OleDbCommand("SELECT [Data], [Demanda], [Deficit] FROM [AcqResulDemSC] WHERE [NumPto] = " & lstDem.SelectedValue.ToString, _acqconn)
-                Dim _acqdr = _acqcmd.ExecuteReader
-                While _acqdr.Read
-                    ' Same query as the demand export, but this one keeps the Deficit column.
-                    _data.Add(DateTime.Parse(_acqdr("Data").ToString), Double.Parse(_acqdr("Deficit").ToString).ToString)
-                End While
-                _rounddata.Add(_data)
-                Finally
-                _acqconn.Close()
-                End Try
-            Next
-            _StreamWriter.WriteLine("")
-            For Each ddate As DateTime In _rounddata.Item(0).Keys
-                For idx As Integer = 0 To _rounddata.Count - 1
-                    If idx = 0 Then
-                        _StreamWriter.Write(String.Format("{0:d}", ddate))
-                    End If
-                    _StreamWriter.Write(";" & _rounddata.Item(idx).Item(ddate))
+                'write text to file
+                _StreamWriter.Write("Demanda - Vazão Fornecida (m³/s)" & vbCrLf & lstDem.SelectedItem.ToString & vbCrLf & "Data")
+                Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
+                For Each cenario As String In _cenarios
+                    Dim idx As Integer = cenario.LastIndexOf("\"c)
+                    _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
+                    Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+                    Try
+                        _acqconn.Open()
+                        Dim _data As New Dictionary(Of DateTime, String)
+                        Dim _acqcmd = New OleDbCommand("SELECT [Data], [Demanda], [Deficit] FROM [AcqResulDemSC] WHERE [NumPto] = " & lstDem.SelectedValue.ToString, _acqconn)
+                        Dim _acqdr = _acqcmd.ExecuteReader
+                        While _acqdr.Read
+                            ' Same query as the demand export, but this one keeps the Deficit column.
+                            _data.Add(DateTime.Parse(_acqdr("Data").ToString), Double.Parse(_acqdr("Deficit").ToString).ToString)
+                        End While
+                        _rounddata.Add(_data)
+                    Finally
+                        _acqconn.Close()
+                    End Try
                 Next
                 _StreamWriter.WriteLine("")
-            Next
+                For Each ddate As DateTime In _rounddata.Item(0).Keys
+                    For idx As Integer = 0 To _rounddata.Count - 1
+                        If idx = 0 Then
+                            _StreamWriter.Write(String.Format("{0:d}", ddate))
+                        End If
+                        _StreamWriter.Write(";" & _rounddata.Item(idx).Item(ddate))
+                    Next
+                    _StreamWriter.WriteLine("")
+                Next
 
             Finally
-            _StreamWriter.Dispose()
+                _StreamWriter.Dispose()
             End Try
             MessageBox.Show("Resultados gravados.")
         End If
@@ -375,46 +375,46 @@ Public Class frmLote
         For Each cenario In lstCenarios.SelectedItems
             eacqconn = New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
             Try
-            eacqconn.Open()
-            ' Cmax is not part of this statement. It lives in AcqLnkCmaxSC and is updated
-            ' separately below.
-            If chkCmin.Checked OrElse chkCusto.Checked OrElse chkPerdas.Checked Then
-                eacqcmd = New OleDbCommand()
-                str = "UPDATE [Tk_Lnk_FEA] SET"
-                If chkCmin.Checked Then
-                    ' Placeholders and parameters are appended in the same order: Cmin, Cost, then
-                    ' Coef.
-                    str &= " [Cmin] = ?"
-                    eacqcmd.Parameters.AddWithValue("Cmin", Double.Parse(txtCmin.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
-                End If
-                If chkCusto.Checked Then
+                eacqconn.Open()
+                ' Cmax is not part of this statement. It lives in AcqLnkCmaxSC and is updated
+                ' separately below.
+                If chkCmin.Checked OrElse chkCusto.Checked OrElse chkPerdas.Checked Then
+                    eacqcmd = New OleDbCommand()
+                    str = "UPDATE [Tk_Lnk_FEA] SET"
                     If chkCmin.Checked Then
-                        str &= ","
+                        ' Placeholders and parameters are appended in the same order: Cmin, Cost, then
+                        ' Coef.
+                        str &= " [Cmin] = ?"
+                        eacqcmd.Parameters.AddWithValue("Cmin", Double.Parse(txtCmin.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
                     End If
-                    str &= " [Cost] = ?"
-                    eacqcmd.Parameters.AddWithValue("Cost", Double.Parse(txtCusto.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
-                End If
-                If chkPerdas.Checked Then
-                    If chkCmin.Checked OrElse chkCusto.Checked Then
-                        str &= ","
+                    If chkCusto.Checked Then
+                        If chkCmin.Checked Then
+                            str &= ","
+                        End If
+                        str &= " [Cost] = ?"
+                        eacqcmd.Parameters.AddWithValue("Cost", Double.Parse(txtCusto.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
                     End If
-                    str &= " [Coef] = ?"
-                    eacqcmd.Parameters.AddWithValue("Coef", Double.Parse(txtPerdas.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
+                    If chkPerdas.Checked Then
+                        If chkCmin.Checked OrElse chkCusto.Checked Then
+                            str &= ","
+                        End If
+                        str &= " [Coef] = ?"
+                        eacqcmd.Parameters.AddWithValue("Coef", Double.Parse(txtPerdas.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
+                    End If
+                    str &= " WHERE [UID] = " & lstLnk.SelectedValue.ToString
+                    eacqcmd.CommandText = str
+                    eacqcmd.Connection = eacqconn
+                    eacqcmd.ExecuteNonQuery()
                 End If
-                str &= " WHERE [UID] = " & lstLnk.SelectedValue.ToString
-                eacqcmd.CommandText = str
-                eacqcmd.Connection = eacqconn
-                eacqcmd.ExecuteNonQuery()
-            End If
-            If chkCmax.Checked Then
-                ' The link's UID is matched against NumLnk in this table.
-                str = "UPDATE [AcqLnkCmaxSC] SET [Valor] = ? WHERE [NumLnk] = " & lstLnk.SelectedValue.ToString
-                eacqcmd = New OleDbCommand(str, eacqconn)
-                eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtCmax.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
-                eacqcmd.ExecuteNonQuery()
-            End If
+                If chkCmax.Checked Then
+                    ' The link's UID is matched against NumLnk in this table.
+                    str = "UPDATE [AcqLnkCmaxSC] SET [Valor] = ? WHERE [NumLnk] = " & lstLnk.SelectedValue.ToString
+                    eacqcmd = New OleDbCommand(str, eacqconn)
+                    eacqcmd.Parameters.AddWithValue("Valor", Double.Parse(txtCmax.Text.Replace(",", "."), NumberStyles.Float, CultureInfo.InvariantCulture))
+                    eacqcmd.ExecuteNonQuery()
+                End If
             Finally
-            eacqconn.Close()
+                eacqconn.Close()
             End Try
         Next
         Cursor.Current = Cursors.Arrow
@@ -428,44 +428,44 @@ Public Class frmLote
             'create streamwriter
             Dim _StreamWriter As New StreamWriter(_File, System.Text.Encoding.Default)
             Try
-            'write text to file
-            _StreamWriter.Write("Link - Vazão Ótima (m³/s)" & vbCrLf & lstLnk.SelectedItem.ToString & vbCrLf & "Data")
-            Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
-            For Each cenario As String In _cenarios
-                Dim idx As Integer = cenario.LastIndexOf("\"c)
-                _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
-                Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
-                Try
-                _acqconn.Open()
-                Dim _data As New Dictionary(Of DateTime, String)
-                Dim _acqcmd = New OleDbCommand("SELECT [Data], [VazOtima] FROM [AcqResulLnkSC] WHERE [NumLnk] = " & lstLnk.SelectedValue.ToString, _acqconn)
-                Dim _acqdr = _acqcmd.ExecuteReader
-                While _acqdr.Read
-                    _data.Add(DateTime.Parse(_acqdr("Data").ToString), _acqdr("VazOtima").ToString)
-                End While
-                _rounddata.Add(_data)
-                Finally
-                _acqconn.Close()
-                End Try
-            Next
-            _StreamWriter.WriteLine("")
-            For Each ddate As DateTime In _rounddata.Item(0).Keys
-                For idx As Integer = 0 To _rounddata.Count - 1
-                    If idx = 0 Then
-                        _StreamWriter.Write(String.Format("{0:d}", ddate))
-                    End If
-                    ' Unlike the other exports, a scenario missing a date gets "###" in that cell
-                    ' instead of stopping the export.
-                    If _rounddata.Item(idx).ContainsKey(ddate) Then
-                        _StreamWriter.Write(";" & _rounddata.Item(idx).Item(ddate))
-                    Else
-                        _StreamWriter.Write(";###")
-                    End If
+                'write text to file
+                _StreamWriter.Write("Link - Vazão Ótima (m³/s)" & vbCrLf & lstLnk.SelectedItem.ToString & vbCrLf & "Data")
+                Dim _rounddata As New List(Of Dictionary(Of DateTime, String))
+                For Each cenario As String In _cenarios
+                    Dim idx As Integer = cenario.LastIndexOf("\"c)
+                    _StreamWriter.Write(";" & cenario.Substring(idx + 1, cenario.Length - idx - 5))
+                    Dim _acqconn As New OleDbConnection(String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0};User Id=;Password=;", cenario))
+                    Try
+                        _acqconn.Open()
+                        Dim _data As New Dictionary(Of DateTime, String)
+                        Dim _acqcmd = New OleDbCommand("SELECT [Data], [VazOtima] FROM [AcqResulLnkSC] WHERE [NumLnk] = " & lstLnk.SelectedValue.ToString, _acqconn)
+                        Dim _acqdr = _acqcmd.ExecuteReader
+                        While _acqdr.Read
+                            _data.Add(DateTime.Parse(_acqdr("Data").ToString), _acqdr("VazOtima").ToString)
+                        End While
+                        _rounddata.Add(_data)
+                    Finally
+                        _acqconn.Close()
+                    End Try
                 Next
                 _StreamWriter.WriteLine("")
-            Next
+                For Each ddate As DateTime In _rounddata.Item(0).Keys
+                    For idx As Integer = 0 To _rounddata.Count - 1
+                        If idx = 0 Then
+                            _StreamWriter.Write(String.Format("{0:d}", ddate))
+                        End If
+                        ' Unlike the other exports, a scenario missing a date gets "###" in that cell
+                        ' instead of stopping the export.
+                        If _rounddata.Item(idx).ContainsKey(ddate) Then
+                            _StreamWriter.Write(";" & _rounddata.Item(idx).Item(ddate))
+                        Else
+                            _StreamWriter.Write(";###")
+                        End If
+                    Next
+                    _StreamWriter.WriteLine("")
+                Next
             Finally
-            _StreamWriter.Dispose()
+                _StreamWriter.Dispose()
             End Try
             MessageBox.Show("Resultados gravados.")
         End If

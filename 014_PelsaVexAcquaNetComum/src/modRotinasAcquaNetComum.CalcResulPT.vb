@@ -33,168 +33,168 @@ Partial Public Module modRotinasAcquaNetComum
 
         Try
 
-        For ContResul = 1 To AcqTotResulPT
+            For ContResul = 1 To AcqTotResulPT
 
-            If Not AcqEstaComparando Then
-                With AcqVarResul(ContResul)
-                    CmdLocal = New OleDbCommand("SELECT TolerVaz FROM Tk_Gerais", CnnLocal)
-                End With
-            Else
-                With AcqVarResul(ContResul)
-                    ' In compare mode each result reads the tolerance from its own network's
-                    ' database, not the local one.
-                    CmdLocal = New OleDbCommand("SELECT TolerVaz FROM Tk_Gerais", AcqVarAnaComp(.AcqNumRede).CnxTrab)
-                End With
-            End If
+                If Not AcqEstaComparando Then
+                    With AcqVarResul(ContResul)
+                        CmdLocal = New OleDbCommand("SELECT TolerVaz FROM Tk_Gerais", CnnLocal)
+                    End With
+                Else
+                    With AcqVarResul(ContResul)
+                        ' In compare mode each result reads the tolerance from its own network's
+                        ' database, not the local one.
+                        CmdLocal = New OleDbCommand("SELECT TolerVaz FROM Tk_Gerais", AcqVarAnaComp(.AcqNumRede).CnxTrab)
+                    End With
+                End If
 
-            DtrLocal = CmdLocal.ExecuteReader
+                DtrLocal = CmdLocal.ExecuteReader
 
-            ' If Tk_Gerais has no row, the tolerance from the previous result is kept, or zero on
-            ' the first pass.
-            If DtrLocal.Read Then
-                ValorCriFal = DtrLocal.GetValue(DtrLocal.GetOrdinal("TolerVaz"))
-            End If
+                ' If Tk_Gerais has no row, the tolerance from the previous result is kept, or zero on
+                ' the first pass.
+                If DtrLocal.Read Then
+                    ValorCriFal = DtrLocal.GetValue(DtrLocal.GetOrdinal("TolerVaz"))
+                End If
 
-            DtrLocal.Close()
-            DtrLocal = Nothing
-            CmdLocal.Dispose()
+                DtrLocal.Close()
+                DtrLocal = Nothing
+                CmdLocal.Dispose()
 
-            If Not AcqEstaComparando Then
-                With AcqVarResul(ContResul)
-                    CmdLocal = New OleDbCommand("SELECT Rodada, NumValor, " & .AcqNomeResul & " FROM " & .AcqNomeTab &
-                                                " WHERE " & .AcqTipoResul & " = " & .AcqNumElemento &
-                                                " ORDER BY Rodada, NumValor" & ";", CnnLocal)
-                End With
-            Else
-                With AcqVarResul(ContResul)
-                    CmdLocal = New OleDbCommand("SELECT Rodada, NumValor, " & .AcqNomeResul & " FROM " & .AcqNomeTab &
-                                                " WHERE " & .AcqTipoResul & " = " & .AcqNumElemento &
-                                                " ORDER BY Rodada, NumValor" & ";", AcqVarAnaComp(.AcqNumRede).CnxTrab)
-                End With
-            End If
+                If Not AcqEstaComparando Then
+                    With AcqVarResul(ContResul)
+                        CmdLocal = New OleDbCommand("SELECT Rodada, NumValor, " & .AcqNomeResul & " FROM " & .AcqNomeTab &
+                                                    " WHERE " & .AcqTipoResul & " = " & .AcqNumElemento &
+                                                    " ORDER BY Rodada, NumValor" & ";", CnnLocal)
+                    End With
+                Else
+                    With AcqVarResul(ContResul)
+                        CmdLocal = New OleDbCommand("SELECT Rodada, NumValor, " & .AcqNomeResul & " FROM " & .AcqNomeTab &
+                                                    " WHERE " & .AcqTipoResul & " = " & .AcqNumElemento &
+                                                    " ORDER BY Rodada, NumValor" & ";", AcqVarAnaComp(.AcqNumRede).CnxTrab)
+                    End With
+                End If
 
-            DtrLocal = CmdLocal.ExecuteReader
+                DtrLocal = CmdLocal.ExecuteReader
 
-            If Not AcqResulSist Then
-                ' Outside system mode every result is evaluated on its own, so its sums start from
-                ' zero each time.
-                ReDim DemSolMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
-                ReDim DefMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
-            Else
-                ' In system mode the arrays are allocated only for the first result. Later results
-                ' add onto the same sums until a flush re-allocates them.
-                If ContResul = 1 Then
+                If Not AcqResulSist Then
+                    ' Outside system mode every result is evaluated on its own, so its sums start from
+                    ' zero each time.
                     ReDim DemSolMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
                     ReDim DefMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
-                End If
-            End If
-
-            Do While DtrLocal.Read
-
-                ' NumValor is the month row and Rodada the run column, both used as one-based
-                ' indices. A value outside 1..Horizonte*12 or 1..Duracao-Horizonte+1 throws. Both
-                ' columns are read by name, so the selected result columns must include Demanda
-                ' and Deficit.
-                DemSolMes(DtrLocal.GetValue(DtrLocal.GetOrdinal("NumValor")),
-                          DtrLocal.GetValue(DtrLocal.GetOrdinal("Rodada"))) +=
-                    CSng(DtrLocal.GetValue(DtrLocal.GetOrdinal("Demanda")))
-
-                DefMes(DtrLocal.GetValue(DtrLocal.GetOrdinal("NumValor")),
-                       DtrLocal.GetValue(DtrLocal.GetOrdinal("Rodada"))) +=
-                    CSng(DtrLocal.GetValue(DtrLocal.GetOrdinal("Deficit")))
-
-            Loop
-
-            DtrLocal.Close()
-            DtrLocal = Nothing
-            CmdLocal.Dispose()
-
-            ' Cleared for each result so only the current result can mark a group boundary.
-            VerifContCis = False
-
-            If AcqEstaComparando And AcqResulSist Then
-                If ContResul < AcqTotResulPT Then
-                    ' In compare mode a group ends when the next result has a higher order number
-                    ' than the current group. ContComp starts at one and rises by one per
-                    ' finished group.
-                    If AcqVarResul(ContResul + 1).AcqOrdemResul > ContComp Then
-                        ContComp += 1
-                        VerifContCis = True
+                Else
+                    ' In system mode the arrays are allocated only for the first result. Later results
+                    ' add onto the same sums until a flush re-allocates them.
+                    If ContResul = 1 Then
+                        ReDim DemSolMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
+                        ReDim DefMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
                     End If
                 End If
-            End If
 
-            ' Results are evaluated here only when one group is complete: every result outside
-            ' system mode, the last result, or a group boundary in compare mode. Until then the
-            ' monthly sums keep accumulating across results.
-            If Not AcqResulSist Or (AcqResulSist And ContResul = AcqTotResulPT) Or (AcqResulSist And VerifContCis) Then
+                Do While DtrLocal.Read
 
-                ' Failure counts are rebuilt for each evaluated group. Index 0 is unused.
-                ReDim QtdFalNo(AcqTkG.AcqHorizonte * 12)
+                    ' NumValor is the month row and Rodada the run column, both used as one-based
+                    ' indices. A value outside 1..Horizonte*12 or 1..Duracao-Horizonte+1 throws. Both
+                    ' columns are read by name, so the selected result columns must include Demanda
+                    ' and Deficit.
+                    DemSolMes(DtrLocal.GetValue(DtrLocal.GetOrdinal("NumValor")),
+                              DtrLocal.GetValue(DtrLocal.GetOrdinal("Rodada"))) +=
+                        CSng(DtrLocal.GetValue(DtrLocal.GetOrdinal("Demanda")))
 
-                For i = 1 To AcqTkG.AcqHorizonte * 12
+                    DefMes(DtrLocal.GetValue(DtrLocal.GetOrdinal("NumValor")),
+                           DtrLocal.GetValue(DtrLocal.GetOrdinal("Rodada"))) +=
+                        CSng(DtrLocal.GetValue(DtrLocal.GetOrdinal("Deficit")))
 
-                    For k = 1 To AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1
+                Loop
 
-                        ' AcqDemProbFmes counts each month on its own. Any other result type
-                        ' counts consecutive failing month pairs.
-                        If AcqResultadoPT = AcqResulPT.AcqDemProbFmes Then
-                            ' TolerVaz is a percentage of demand. With tolerance 10 and demand 50,
-                            ' only a deficit above 5 counts as a failure. With tolerance 0, any
-                            ' positive deficit counts.
-                            If DefMes(i, k) > DemSolMes(i, k) * (ValorCriFal / 100) Then
-                                QtdFalNo(i) += 1
-                            End If
-                        Else
-                            ' In this mode a run counts for month i only when months i and i+1
-                            ' both fail. The last month can never count, so its value is always
-                            ' zero.
-                            If i < AcqTkG.AcqHorizonte * 12 Then
-                                If DefMes(i, k) > DemSolMes(i, k) * (ValorCriFal / 100) And
-                                   DefMes(i + 1, k) > DemSolMes(i + 1, k) * (ValorCriFal / 100) Then
+                DtrLocal.Close()
+                DtrLocal = Nothing
+                CmdLocal.Dispose()
+
+                ' Cleared for each result so only the current result can mark a group boundary.
+                VerifContCis = False
+
+                If AcqEstaComparando And AcqResulSist Then
+                    If ContResul < AcqTotResulPT Then
+                        ' In compare mode a group ends when the next result has a higher order number
+                        ' than the current group. ContComp starts at one and rises by one per
+                        ' finished group.
+                        If AcqVarResul(ContResul + 1).AcqOrdemResul > ContComp Then
+                            ContComp += 1
+                            VerifContCis = True
+                        End If
+                    End If
+                End If
+
+                ' Results are evaluated here only when one group is complete: every result outside
+                ' system mode, the last result, or a group boundary in compare mode. Until then the
+                ' monthly sums keep accumulating across results.
+                If Not AcqResulSist Or (AcqResulSist And ContResul = AcqTotResulPT) Or (AcqResulSist And VerifContCis) Then
+
+                    ' Failure counts are rebuilt for each evaluated group. Index 0 is unused.
+                    ReDim QtdFalNo(AcqTkG.AcqHorizonte * 12)
+
+                    For i = 1 To AcqTkG.AcqHorizonte * 12
+
+                        For k = 1 To AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1
+
+                            ' AcqDemProbFmes counts each month on its own. Any other result type
+                            ' counts consecutive failing month pairs.
+                            If AcqResultadoPT = AcqResulPT.AcqDemProbFmes Then
+                                ' TolerVaz is a percentage of demand. With tolerance 10 and demand 50,
+                                ' only a deficit above 5 counts as a failure. With tolerance 0, any
+                                ' positive deficit counts.
+                                If DefMes(i, k) > DemSolMes(i, k) * (ValorCriFal / 100) Then
                                     QtdFalNo(i) += 1
                                 End If
+                            Else
+                                ' In this mode a run counts for month i only when months i and i+1
+                                ' both fail. The last month can never count, so its value is always
+                                ' zero.
+                                If i < AcqTkG.AcqHorizonte * 12 Then
+                                    If DefMes(i, k) > DemSolMes(i, k) * (ValorCriFal / 100) And
+                                       DefMes(i + 1, k) > DemSolMes(i + 1, k) * (ValorCriFal / 100) Then
+                                        QtdFalNo(i) += 1
+                                    End If
+                                End If
                             End If
-                        End If
 
-                    Next k
+                        Next k
 
-                Next i
+                    Next i
 
-                With QualPlanSheet
+                    With QualPlanSheet
 
-                    For j = 1 To AcqTkG.AcqHorizonte * 12
-                        If Not AcqResulSist Then
-                            .Cells(j - 1, ContResul - 1).BackColor =
-                                Color.FromArgb(AcqVarResul(ContResul).AcqCorR, AcqVarResul(ContResul).AcqCorG,
-                                               AcqVarResul(ContResul).AcqCorB)
+                        For j = 1 To AcqTkG.AcqHorizonte * 12
+                            If Not AcqResulSist Then
+                                .Cells(j - 1, ContResul - 1).BackColor =
+                                    Color.FromArgb(AcqVarResul(ContResul).AcqCorR, AcqVarResul(ContResul).AcqCorG,
+                                                   AcqVarResul(ContResul).AcqCorB)
 
-                            ' Share of runs that failed, as a percentage. For example, 3 failures
-                            ' over 20 runs gives 15. The sheet is zero-based while the arrays
-                            ' start at 1, hence the -1 on both indices.
-                            .Cells(j - 1, ContResul - 1).Value = (QtdFalNo(j) /
-                                    (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)) * 100
-                        Else
-                            .Cells(j - 1, AcqVarResul(ContResul).AcqOrdemResul - 1).BackColor =
-                                Color.FromArgb(AcqVarResul(ContResul).AcqCorR, AcqVarResul(ContResul).AcqCorG,
-                                               AcqVarResul(ContResul).AcqCorB)
+                                ' Share of runs that failed, as a percentage. For example, 3 failures
+                                ' over 20 runs gives 15. The sheet is zero-based while the arrays
+                                ' start at 1, hence the -1 on both indices.
+                                .Cells(j - 1, ContResul - 1).Value = (QtdFalNo(j) /
+                                        (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)) * 100
+                            Else
+                                .Cells(j - 1, AcqVarResul(ContResul).AcqOrdemResul - 1).BackColor =
+                                    Color.FromArgb(AcqVarResul(ContResul).AcqCorR, AcqVarResul(ContResul).AcqCorG,
+                                                   AcqVarResul(ContResul).AcqCorB)
 
-                            .Cells(j - 1, AcqVarResul(ContResul).AcqOrdemResul - 1).Value = (QtdFalNo(j) /
-                                    (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)) * 100
-                        End If
-                    Next j
+                                .Cells(j - 1, AcqVarResul(ContResul).AcqOrdemResul - 1).Value = (QtdFalNo(j) /
+                                        (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)) * 100
+                            End If
+                        Next j
 
-                End With
+                    End With
 
-                QtdFal = 0
-                ' ReDim without Preserve zeroes both arrays, so the next group starts its sums
-                ' from nothing.
-                ReDim DemSolMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
-                ReDim DefMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
+                    QtdFal = 0
+                    ' ReDim without Preserve zeroes both arrays, so the next group starts its sums
+                    ' from nothing.
+                    ReDim DemSolMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
+                    ReDim DefMes(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
 
-            End If
+                End If
 
-        Next ContResul
+            Next ContResul
 
         Finally
             If DtrLocal IsNot Nothing Then DtrLocal.Close()

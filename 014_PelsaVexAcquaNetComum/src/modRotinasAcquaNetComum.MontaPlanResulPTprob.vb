@@ -173,206 +173,206 @@ Partial Public Module modRotinasAcquaNetComum
         AcqBcoVarTrab.Open()
         Try
 
-        'variavel contendo o total acumulado maximo da rede
-        ValMaxGraf = 0
-        ValMinGraf = 0
-        TotalResulRel = 0
+            'variavel contendo o total acumulado maximo da rede
+            ValMaxGraf = 0
+            ValMinGraf = 0
+            TotalResulRel = 0
 
-        QualGrupo = 1
-        For QualLinha = 1 To AcqTotResulPT
+            QualGrupo = 1
+            For QualLinha = 1 To AcqTotResulPT
 
-            ' Probability results are divided by VolMax. In system mode VolMax is summed over the
-            ' group's members. If no row is found the total stays 0, and the Single division below
-            ' gives infinity or NaN rather than an error.
-            Select Case AcqResultadoPT
-                Case AcqResulPT.AcqResProbVfim, AcqResulPT.AcqResProbMIN
-                    If AcqEstaComparando = False Then
-                        With AcqVarResul(QualLinha)
-                            CommBcoV = New OleDbCommand("SELECT VolMax FROM Tk_Res_FEA WHERE NumPonto = ?", AcqBcoVarTrab)
-                            CommBcoV.Parameters.AddWithValue("@NumPonto", .AcqNumElemento)
-                        End With
-                    Else
-                        With AcqVarResul(QualLinha)
-                            CommBcoV = New OleDbCommand("SELECT VolMax FROM Tk_Res_FEA WHERE NumPonto = ?", AcqVarAnaComp(.AcqNumRede).CnxTrab)
-                            CommBcoV.Parameters.AddWithValue("@NumPonto", .AcqNumElemento)
-                        End With
-                    End If
-
-                    ReadBcoV = CommBcoV.ExecuteReader
-                    'varrendo o banco de dados
-                    If ReadBcoV.Read Then
-                        If AcqResulSist = False Then
-                            TotalResulRel = ReadBcoV.GetFloat(ReadBcoV.GetOrdinal("VolMax"))
+                ' Probability results are divided by VolMax. In system mode VolMax is summed over the
+                ' group's members. If no row is found the total stays 0, and the Single division below
+                ' gives infinity or NaN rather than an error.
+                Select Case AcqResultadoPT
+                    Case AcqResulPT.AcqResProbVfim, AcqResulPT.AcqResProbMIN
+                        If AcqEstaComparando = False Then
+                            With AcqVarResul(QualLinha)
+                                CommBcoV = New OleDbCommand("SELECT VolMax FROM Tk_Res_FEA WHERE NumPonto = ?", AcqBcoVarTrab)
+                                CommBcoV.Parameters.AddWithValue("@NumPonto", .AcqNumElemento)
+                            End With
                         Else
-                            TotalResulRel = TotalResulRel + ReadBcoV.GetFloat(ReadBcoV.GetOrdinal("VolMax"))
+                            With AcqVarResul(QualLinha)
+                                CommBcoV = New OleDbCommand("SELECT VolMax FROM Tk_Res_FEA WHERE NumPonto = ?", AcqVarAnaComp(.AcqNumRede).CnxTrab)
+                                CommBcoV.Parameters.AddWithValue("@NumPonto", .AcqNumElemento)
+                            End With
+                        End If
+
+                        ReadBcoV = CommBcoV.ExecuteReader
+                        'varrendo o banco de dados
+                        If ReadBcoV.Read Then
+                            If AcqResulSist = False Then
+                                TotalResulRel = ReadBcoV.GetFloat(ReadBcoV.GetOrdinal("VolMax"))
+                            Else
+                                TotalResulRel = TotalResulRel + ReadBcoV.GetFloat(ReadBcoV.GetOrdinal("VolMax"))
+                            End If
+                        End If
+                        ReadBcoV.Close()
+                        ReadBcoV = Nothing
+                        CommBcoV.Dispose()
+                End Select
+
+                If AcqEstaComparando = False Then
+                    With AcqVarResul(QualLinha)
+                        ' Table and column names come from AcqVarResul and are concatenated into the
+                        ' SQL, because only the element number can be a parameter.
+                        CommBcoV = New OleDbCommand("SELECT Rodada, NumValor, " & .AcqNomeResul & " AS xxx FROM " & .AcqNomeTab & " WHERE " & .AcqTipoResul & " = ? ORDER BY Rodada, NumValor;", AcqBcoVarTrab)
+                        CommBcoV.Parameters.AddWithValue("@NumElemento", .AcqNumElemento)
+                    End With
+                Else
+                    With AcqVarResul(QualLinha)
+                        CommBcoV = New OleDbCommand("SELECT Rodada, NumValor, " & .AcqNomeResul & " AS xxx FROM " & .AcqNomeTab & " WHERE " & .AcqTipoResul & " = ? ORDER BY Rodada, NumValor;", AcqVarAnaComp(.AcqNumRede).CnxTrab)
+                        CommBcoV.Parameters.AddWithValue("@NumElemento", .AcqNumElemento)
+                    End With
+                End If
+
+                ReadBcoV = CommBcoV.ExecuteReader
+
+                'varrendo o banco de dados
+                If AcqResulSist = False Then
+                    ' The matrix is indexed by (NumValor, Rodada) starting at 1, so index 0 is unused.
+                    ' A NumValor above Horizonte*12 or a Rodada above the row count throws.
+                    ReDim MatrixResultV(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
+                Else
+                    ' In system mode the matrix is only reallocated after a flush, so every member of
+                    ' a group adds into the same cells.
+                    If QualLinha = 1 Then
+                        ReDim MatrixResultV(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
+                    End If
+                End If
+
+                While ReadBcoV.Read
+                    ' The values are late-bound Objects, and duplicate (Rodada, NumValor) rows are
+                    ' summed.
+                    MatrixResultV(ReadBcoV.GetValue(ReadBcoV.GetOrdinal("NumValor")), ReadBcoV.GetValue(ReadBcoV.GetOrdinal("Rodada"))) += ReadBcoV.GetValue(ReadBcoV.GetOrdinal("xxx"))
+                End While
+                'fechando
+                ReadBcoV.Close()
+                ReadBcoV = Nothing
+                CommBcoV.Dispose()
+
+                FimColuna = False
+
+                ' Only while comparing does a group end when the next result has a higher
+                ' AcqOrdemResul. Otherwise system mode flushes once, at the last result, into the
+                ' block of that result's AcqOrdemResul.
+                If AcqEstaComparando = True And AcqResulSist = True Then
+                    If QualLinha < AcqTotResulPT Then
+                        If AcqVarResul(QualLinha + 1).AcqOrdemResul > QualGrupo Then
+                            QualGrupo = QualGrupo + 1
+                            FimColuna = True
                         End If
                     End If
-                    ReadBcoV.Close()
-                    ReadBcoV = Nothing
-                    CommBcoV.Dispose()
-            End Select
+                End If
 
-            If AcqEstaComparando = False Then
-                With AcqVarResul(QualLinha)
-                    ' Table and column names come from AcqVarResul and are concatenated into the
-                    ' SQL, because only the element number can be a parameter.
-                    CommBcoV = New OleDbCommand("SELECT Rodada, NumValor, " & .AcqNomeResul & " AS xxx FROM " & .AcqNomeTab & " WHERE " & .AcqTipoResul & " = ? ORDER BY Rodada, NumValor;", AcqBcoVarTrab)
-                    CommBcoV.Parameters.AddWithValue("@NumElemento", .AcqNumElemento)
-                End With
-            Else
-                With AcqVarResul(QualLinha)
-                    CommBcoV = New OleDbCommand("SELECT Rodada, NumValor, " & .AcqNomeResul & " AS xxx FROM " & .AcqNomeTab & " WHERE " & .AcqTipoResul & " = ? ORDER BY Rodada, NumValor;", AcqVarAnaComp(.AcqNumRede).CnxTrab)
-                    CommBcoV.Parameters.AddWithValue("@NumElemento", .AcqNumElemento)
-                End With
-            End If
+                If AcqResulSist = False Or (AcqResulSist = True And QualLinha = AcqTotResulPT) Or (AcqResulSist = True And FimColuna = True) Then
+                    With QualPlanSheet
 
-            ReadBcoV = CommBcoV.ExecuteReader
+                        'preenchendo a planilha em questao
+                        If AcqResulSist = False Then
+                            For Mes = 1 To AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1
+                                QualLinhaInd = Mes - 1
+                                For QualColuna = 1 To QteCol
+                                    ' For example, result 2 with Horizonte 2 fills columns 25 to 48.
+                                    QualColunaInd = (QualLinha - 1) * QteCol + QualColuna
+                                    If QualColunaInd = 1 Then
+                                        ' The percentage is written only while filling the first data
+                                        ' column. With 9 rows, row 1 gets 11.1 and row 9 gets 100.
+                                        .Cells(QualLinhaInd, 0).Value = Mes / (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1) * 100
+                                    End If
+                                    ' Result types not listed here leave their cells at the 0 written
+                                    ' during formatting.
+                                    Select Case AcqResultadoPT
+                                        'para relatorios temporais, a checagem de valores extremos é feito de forma individual
+                                        Case AcqResulPT.AcqResGarVfim, AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
+                                            'relatorios normais
+                                            .Cells(QualLinhaInd, QualColunaInd).Value = MatrixResultV(QualColuna, Mes)
+                                        Case AcqResulPT.AcqResProbVfim
+                                            'casos especiais (probabilidades)
+                                            .Cells(QualLinhaInd, QualColunaInd).Value = MatrixResultV(QualColuna, Mes) / TotalResulRel * 100
+                                        Case Else
+                                End Select
+                                Next QualColuna
+                            Next Mes
+                        Else
+                            For Mes = 1 To AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1
+                                QualLinhaInd = Mes - 1
+                                For QualColuna = 1 To QteCol
+                                    QualColunaInd = (AcqVarResul(QualLinha).AcqOrdemResul - 1) * QteCol + QualColuna
+                                    If QualColunaInd = 1 Then
+                                        .Cells(QualLinhaInd, 0).Value = Mes / (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1) * 100
+                                    End If
+                                    Select Case AcqResultadoPT
+                                        'para relatorios temporais, a checagem de valores extremos é feito de forma individual
+                                        Case AcqResulPT.AcqResGarVfim, AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
+                                            'relatorios normais
+                                            .Cells(QualLinhaInd, QualColunaInd).Value = MatrixResultV(QualColuna, Mes)
+                                        Case AcqResulPT.AcqResProbVfim
+                                            'casos especiais (probabilidades)
+                                            .Cells(QualLinhaInd, QualColunaInd).Value = MatrixResultV(QualColuna, Mes) / TotalResulRel * 100
+                                        Case Else
+                                End Select
+                                Next QualColuna
+                            Next Mes
+                        End If
+                    End With
+                    'resetando vetores para resultados PrecTempoTotal e PrecTempoFEA
+                    If AcqResultadoPT = AcqResulPT.AcqResProbVfim And TotalResulRel > ValMaxGraf Then
+                        ValMaxGraf = TotalResulRel
+                    End If
+                    ' The total is cleared so the next result or group starts from 0.
+                    TotalResulRel = 0
 
-            'varrendo o banco de dados
-            If AcqResulSist = False Then
-                ' The matrix is indexed by (NumValor, Rodada) starting at 1, so index 0 is unused.
-                ' A NumValor above Horizonte*12 or a Rodada above the row count throws.
-                ReDim MatrixResultV(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
-            Else
-                ' In system mode the matrix is only reallocated after a flush, so every member of
-                ' a group adds into the same cells.
-                If QualLinha = 1 Then
+                    'preparando para uma nova leitura
                     ReDim MatrixResultV(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
                 End If
-            End If
 
-            While ReadBcoV.Read
-                ' The values are late-bound Objects, and duplicate (Rodada, NumValor) rows are
-                ' summed.
-                MatrixResultV(ReadBcoV.GetValue(ReadBcoV.GetOrdinal("NumValor")), ReadBcoV.GetValue(ReadBcoV.GetOrdinal("Rodada"))) += ReadBcoV.GetValue(ReadBcoV.GetOrdinal("xxx"))
-            End While
-            'fechando
-            ReadBcoV.Close()
-            ReadBcoV = Nothing
-            CommBcoV.Dispose()
+            Next QualLinha
 
-            FimColuna = False
-
-            ' Only while comparing does a group end when the next result has a higher
-            ' AcqOrdemResul. Otherwise system mode flushes once, at the last result, into the
-            ' block of that result's AcqOrdemResul.
-            If AcqEstaComparando = True And AcqResulSist = True Then
-                If QualLinha < AcqTotResulPT Then
-                    If AcqVarResul(QualLinha + 1).AcqOrdemResul > QualGrupo Then
-                        QualGrupo = QualGrupo + 1
-                        FimColuna = True
-                    End If
-                End If
-            End If
-
-            If AcqResulSist = False Or (AcqResulSist = True And QualLinha = AcqTotResulPT) Or (AcqResulSist = True And FimColuna = True) Then
-                With QualPlanSheet
-
-                    'preenchendo a planilha em questao
-                    If AcqResulSist = False Then
-                        For Mes = 1 To AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1
-                            QualLinhaInd = Mes - 1
-                            For QualColuna = 1 To QteCol
-                                ' For example, result 2 with Horizonte 2 fills columns 25 to 48.
-                                QualColunaInd = (QualLinha - 1) * QteCol + QualColuna
-                                If QualColunaInd = 1 Then
-                                    ' The percentage is written only while filling the first data
-                                    ' column. With 9 rows, row 1 gets 11.1 and row 9 gets 100.
-                                    .Cells(QualLinhaInd, 0).Value = Mes / (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1) * 100
+            'definindo dois dos valores como limite
+            Select Case AcqResultadoPT
+                ' Only these three types take their limits from the cell values, and column 0 is
+                ' excluded. AcqResGarVfim keeps both limits at 0.
+                Case AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
+                    With QualPlanSheet
+                        'varrendo a planilha e verificando extremos
+                        For QualLinha = 0 To .RowCount - 1
+                            For QualColuna = 1 To .ColumnCount - 1
+                                If CSng(.Cells(QualLinha, QualColuna).Value) < ValMinGraf Then
+                                    ValMinGraf = CSng(.Cells(QualLinha, QualColuna).Value)
+                                ElseIf CSng(.Cells(QualLinha, QualColuna).Value) > ValMaxGraf Then
+                                    ValMaxGraf = CSng(.Cells(QualLinha, QualColuna).Value)
                                 End If
-                                ' Result types not listed here leave their cells at the 0 written
-                                ' during formatting.
-                                Select Case AcqResultadoPT
-                                    'para relatorios temporais, a checagem de valores extremos é feito de forma individual
-                                    Case AcqResulPT.AcqResGarVfim, AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
-                                        'relatorios normais
-                                        .Cells(QualLinhaInd, QualColunaInd).Value = MatrixResultV(QualColuna, Mes)
-                                    Case AcqResulPT.AcqResProbVfim
-                                        'casos especiais (probabilidades)
-                                        .Cells(QualLinhaInd, QualColunaInd).Value = MatrixResultV(QualColuna, Mes) / TotalResulRel * 100
-                                    Case Else
-                            End Select
-                            Next QualColuna
-                        Next Mes
-                    Else
-                        For Mes = 1 To AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1
-                            QualLinhaInd = Mes - 1
-                            For QualColuna = 1 To QteCol
-                                QualColunaInd = (AcqVarResul(QualLinha).AcqOrdemResul - 1) * QteCol + QualColuna
-                                If QualColunaInd = 1 Then
-                                    .Cells(QualLinhaInd, 0).Value = Mes / (AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1) * 100
-                                End If
-                                Select Case AcqResultadoPT
-                                    'para relatorios temporais, a checagem de valores extremos é feito de forma individual
-                                    Case AcqResulPT.AcqResGarVfim, AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
-                                        'relatorios normais
-                                        .Cells(QualLinhaInd, QualColunaInd).Value = MatrixResultV(QualColuna, Mes)
-                                    Case AcqResulPT.AcqResProbVfim
-                                        'casos especiais (probabilidades)
-                                        .Cells(QualLinhaInd, QualColunaInd).Value = MatrixResultV(QualColuna, Mes) / TotalResulRel * 100
-                                    Case Else
-                            End Select
-                            Next QualColuna
-                        Next Mes
-                    End If
-                End With
-                'resetando vetores para resultados PrecTempoTotal e PrecTempoFEA
-                If AcqResultadoPT = AcqResulPT.AcqResProbVfim And TotalResulRel > ValMaxGraf Then
-                    ValMaxGraf = TotalResulRel
-                End If
-                ' The total is cleared so the next result or group starts from 0.
-                TotalResulRel = 0
-
-                'preparando para uma nova leitura
-                ReDim MatrixResultV(AcqTkG.AcqHorizonte * 12, AcqTkG.AcqDuracao - AcqTkG.AcqHorizonte + 1)
-            End If
-
-        Next QualLinha
-
-        'definindo dois dos valores como limite
-        Select Case AcqResultadoPT
-            ' Only these three types take their limits from the cell values, and column 0 is
-            ' excluded. AcqResGarVfim keeps both limits at 0.
-            Case AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
-                With QualPlanSheet
-                    'varrendo a planilha e verificando extremos
-                    For QualLinha = 0 To .RowCount - 1
-                        For QualColuna = 1 To .ColumnCount - 1
-                            If CSng(.Cells(QualLinha, QualColuna).Value) < ValMinGraf Then
-                                ValMinGraf = CSng(.Cells(QualLinha, QualColuna).Value)
-                            ElseIf CSng(.Cells(QualLinha, QualColuna).Value) > ValMaxGraf Then
-                                ValMaxGraf = CSng(.Cells(QualLinha, QualColuna).Value)
-                            End If
+                            Next
                         Next
-                    Next
-                End With
-        End Select
+                    End With
+            End Select
 
-        With QualPlanSheet
-            'ordenando os resultados
-            For QualColuna = 0 To .ColumnCount - 1
-                Dim SortKeys(0) As SortInfo
+            With QualPlanSheet
+                'ordenando os resultados
+                For QualColuna = 0 To .ColumnCount - 1
+                    Dim SortKeys(0) As SortInfo
 
-                If QualColuna = 0 Then
-                    Select Case AcqResultadoPT
-                        Case AcqResulPT.AcqResGarVfim, AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
-                            SortKeys(0) = New SortInfo(QualColuna, True)
-                        Case AcqResulPT.AcqResProbVfim
-                            SortKeys(0) = New SortInfo(QualColuna, False)
-                    End Select
-                Else
-                    Select Case AcqResultadoPT
-                        Case AcqResulPT.AcqResGarVfim, AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
-                            SortKeys(0) = New SortInfo(QualColuna, False)
-                        Case AcqResulPT.AcqResProbVfim
-                            SortKeys(0) = New SortInfo(QualColuna, True)
-                    End Select
-                End If
+                    If QualColuna = 0 Then
+                        Select Case AcqResultadoPT
+                            Case AcqResulPT.AcqResGarVfim, AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
+                                SortKeys(0) = New SortInfo(QualColuna, True)
+                            Case AcqResulPT.AcqResProbVfim
+                                SortKeys(0) = New SortInfo(QualColuna, False)
+                        End Select
+                    Else
+                        Select Case AcqResultadoPT
+                            Case AcqResulPT.AcqResGarVfim, AcqResulPT.AcqDemProbDef, AcqResulPT.AcqDemGarQfmes, AcqResulPT.AcqLnkGarQotm
+                                SortKeys(0) = New SortInfo(QualColuna, False)
+                            Case AcqResulPT.AcqResProbVfim
+                                SortKeys(0) = New SortInfo(QualColuna, True)
+                        End Select
+                    End If
 
-                ' This sorts by rows within a single column, from row 0 across all rows.
-                .SortRange(0, QualColuna, .RowCount, 1, True, SortKeys)
-            Next
-        End With
+                    ' This sorts by rows within a single column, from row 0 across all rows.
+                    .SortRange(0, QualColuna, .RowCount, 1, True, SortKeys)
+                Next
+            End With
 
         Finally
             If ReadBcoV IsNot Nothing AndAlso Not ReadBcoV.IsClosed Then ReadBcoV.Close()

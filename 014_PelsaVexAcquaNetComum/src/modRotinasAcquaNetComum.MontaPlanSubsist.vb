@@ -52,27 +52,27 @@ Public Module modRotinasAcquaNetComum
             "AcqBcoTrab.mdb;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER")
         Con.Open()
         Try
-        ' Ordering by Nome gives the rows an alphabetical order, and row i takes the i-th record.
-        SQLStmt = "SELECT Nome, Subsist FROM Tk_Res_FEA ORDER BY Nome"
-        Cmd = New OleDbCommand(SQLStmt, Con)
-        RSFEA = Cmd.ExecuteReader
+            ' Ordering by Nome gives the rows an alphabetical order, and row i takes the i-th record.
+            SQLStmt = "SELECT Nome, Subsist FROM Tk_Res_FEA ORDER BY Nome"
+            Cmd = New OleDbCommand(SQLStmt, Con)
+            RSFEA = Cmd.ExecuteReader
 
-        ' Coloca na lista
-        i = 0
-        With RSFEA
-            Do While .Read
-                ' TotRes is expected to equal the number of records in Tk_Res_FEA.
-                QualPlanSheet.RowHeader.Cells(i, 0).Text = .GetString(.GetOrdinal("Nome"))
-                ' Any non-zero Subsist value ticks the box, not only 1.
-                If CInt(.GetValue(.GetOrdinal("Subsist"))) = 0 Then
-                    QualPlanSheet.Cells(i, 0).Value = False
-                Else
-                    QualPlanSheet.Cells(i, 0).Value = True
-                End If
-                i = i + 1
-            Loop
-            .Close()
-        End With
+            ' Coloca na lista
+            i = 0
+            With RSFEA
+                Do While .Read
+                    ' TotRes is expected to equal the number of records in Tk_Res_FEA.
+                    QualPlanSheet.RowHeader.Cells(i, 0).Text = .GetString(.GetOrdinal("Nome"))
+                    ' Any non-zero Subsist value ticks the box, not only 1.
+                    If CInt(.GetValue(.GetOrdinal("Subsist"))) = 0 Then
+                        QualPlanSheet.Cells(i, 0).Value = False
+                    Else
+                        QualPlanSheet.Cells(i, 0).Value = True
+                    End If
+                    i = i + 1
+                Loop
+                .Close()
+            End With
         Finally
             If RSFEA IsNot Nothing Then RSFEA.Close()
             If Cmd IsNot Nothing Then Cmd.Dispose()

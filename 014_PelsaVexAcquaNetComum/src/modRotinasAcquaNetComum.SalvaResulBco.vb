@@ -726,16 +726,16 @@ Partial Public Module modRotinasAcquaNetComum
         End With
 
         Try
-        'Executa insert
-        CmBcoTrab.ExecuteNonQuery()
+            'Executa insert
+            CmBcoTrab.ExecuteNonQuery()
 
-        'Finaliza atualizações
-        transBcoTrab.Commit()
+            'Finaliza atualizações
+            transBcoTrab.Commit()
         Finally
-        ' Commit comes before disposing of the command and closing the connection. Closing with
-        ' the transaction still pending would discard the update.
-        CmBcoTrab.Dispose()
-        BcoTrab.Close()
+            ' Commit comes before disposing of the command and closing the connection. Closing with
+            ' the transaction still pending would discard the update.
+            CmBcoTrab.Dispose()
+            BcoTrab.Close()
         End Try
 
     End Sub
@@ -765,39 +765,39 @@ Partial Public Module modRotinasAcquaNetComum
         BcoTrab.Open()
 
         Try
-        'Lê tabelas FEA em busca de algum item cadastrado
-        For i = 1 To 5
-            ' The table names come from AcqNomeTabela at positions 1 to 5, each with the suffix
-            ' _FEA.
-            SQLBanco = "SELECT COUNT (*) FROM  " & modVariaveisAcquaNetComum.AcqNomeTabela(i) & "_FEA"
-            CmLeBcoTrab = New OleDbCommand(SQLBanco, BcoTrab)
-            drLeTab = CmLeBcoTrab.ExecuteReader
+            'Lê tabelas FEA em busca de algum item cadastrado
+            For i = 1 To 5
+                ' The table names come from AcqNomeTabela at positions 1 to 5, each with the suffix
+                ' _FEA.
+                SQLBanco = "SELECT COUNT (*) FROM  " & modVariaveisAcquaNetComum.AcqNomeTabela(i) & "_FEA"
+                CmLeBcoTrab = New OleDbCommand(SQLBanco, BcoTrab)
+                drLeTab = CmLeBcoTrab.ExecuteReader
 
 
-            With drLeTab
-                If .Read Then
-                    ' Jet returns COUNT(*) as a 32-bit integer, which is why GetInt32 is used.
-                    If .GetInt32(0) > 0 Then
-                        AcqTemElementoAcquaNet = True
-                        drLeTab.Close()
-                        drLeTab = Nothing
-                        CmLeBcoTrab.Dispose()
+                With drLeTab
+                    If .Read Then
+                        ' Jet returns COUNT(*) as a 32-bit integer, which is why GetInt32 is used.
+                        If .GetInt32(0) > 0 Then
+                            AcqTemElementoAcquaNet = True
+                            drLeTab.Close()
+                            drLeTab = Nothing
+                            CmLeBcoTrab.Dispose()
 
-                        ' The connection is closed before leaving the loop and closed again after
-                        ' it. A second Close on an OleDbConnection has no effect.
-                        BcoTrab.Close()
+                            ' The connection is closed before leaving the loop and closed again after
+                            ' it. A second Close on an OleDbConnection has no effect.
+                            BcoTrab.Close()
 
-                        Exit For
+                            Exit For
+                        End If
                     End If
-                End If
-            End With
-            drLeTab.Close()
-            drLeTab = Nothing
-            CmLeBcoTrab.Dispose()
-        Next i
+                End With
+                drLeTab.Close()
+                drLeTab = Nothing
+                CmLeBcoTrab.Dispose()
+            Next i
 
         Finally
-        BcoTrab.Close()
+            BcoTrab.Close()
         End Try
 
         Return AcqTemElementoAcquaNet

@@ -120,6 +120,8 @@ Partial Public Module modRotinasAcquanet
         tsmnuAcqRes_Click(sender, e)
       Case tsmnuAcqDem_mnu.Text
         tsmnuAcqDem_Click(sender, e)
+      Case tsmnuAcqRsl_mnu.Text
+        tsmnuAcqRsl_Click(sender, e)
       Case tsmnuAcqLnk_mnu.Text
         tsmnuAcqLnk_Click(sender, e)
       Case tsmnuAcqRio_mnu.Text

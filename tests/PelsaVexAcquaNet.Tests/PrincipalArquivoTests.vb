@@ -293,6 +293,11 @@ Public Class PrincipalArquivoTests
                 Assert.Equal(ferramenta, P.Janela.tsslblGeralGIS.Text)
                 Dim mensagens = Responde(Sub() P.Clica(MouseButtons.Left, 100, 100))
                 Assert.True(mensagens.Count > 0 AndAlso mensagens(0).StartsWith("Erro na rotina", StringComparison.OrdinalIgnoreCase), ferramenta & ": " & String.Join(" | ", mensagens))
+
+                ' The toolbar's split button takes up again the tool it shows.
+                Responde(Sub() Botao("Encerrar traçado e entrada/edição de dados").PerformClick())
+                tsAcqAcquaNet.Items.OfType(Of ToolStripSplitButton)().Single().PerformButtonClick()
+                Assert.Equal(ferramenta, P.Janela.tsslblGeralGIS.Text)
             Next
 
             ' Erasing asks first; closing the question leaves the tool as it was.

@@ -15,7 +15,7 @@ Public Class FuncoesVar
         'Redimensiona matriz de pontos
         If DT = enmDT.Mensal Then
             N = NANOS * 12
-        ElseIf DT = enmDT.Diario Then
+        Else
             N = NANOS
         End If
 

@@ -150,4 +150,16 @@ Public Class PcxTests
         Assert.Empty(Consulta(Variaveis.ArqProjCaminho, "SELECT NumLnk FROM AcqResulLnkSC"))
     End Sub
 
+    <Fact>
+    Public Sub PCX_PassoHorarioDaUmPeriodoPorHora()
+        ' An hourly run of 3 hours has 3 periods, as a daily run of 3 days has.
+        Variaveis.DT = Variaveis.enmDT.Horario
+        Dim Ponto() As Variaveis.Ponto = Nothing
+        Dim Link() As Variaveis.Link = Nothing
+        Dim Mps As Variaveis.Mps
+        FuncoesVar.DimensionVar(Ponto, Link, Mps, 3, 1, 1, 0, 0, 0, 0, 0, 1, 0, 0, 0, Variaveis.TipoOtm.PL)
+        Assert.Equal(3, Ponto(0).Dem.Length)
+        Assert.Equal(3, Link(0).CMax.Length)
+    End Sub
+
 End Class

@@ -8,6 +8,15 @@ namespace LorlaRel.Tests
   /// <summary>The kernel's own runtime: the query parser of a layer's FindFirst and the BCD arithmetic of database fields.</summary>
   public class RuntimeTests
   {
+    /// <summary>A data set of one managed record: it keeps what a field stores and gives it back.</summary>
+    private class OneRecord : TDataSet
+    {
+      private object stored;
+      public OneRecord() : base(null) { IsManaged = true; }
+      protected override void SetFieldData(TField Field, object Buffer, bool NativeFormat) { stored = Buffer; }
+      public override bool GetFieldData(TField Field, out object Buffer, bool NativeFormat) { Buffer = stored; return stored != null; }
+    }
+
     private static List<int> found(TGIS_LayerVector _layer, string _query)
     {
       List<int> numbers = new List<int>();
@@ -36,6 +45,18 @@ namespace LorlaRel.Tests
       Assert.Equal(0.25, (double)((TBcd)1 / (TBcd)4));
       Assert.Equal(2, TBcd.op_IntDivide((TBcd)10, (TBcd)4));
       Assert.Equal(1e-20, (double)(TBcd)1e-20);
+    }
+
+    [Fact]
+    public void FmtBcdFieldKeepsTheDecimalsAndSizeOfAFloat()
+    {
+      TFMTBCDField field = new TFMTBCDField(null);
+      field.FieldName = "Vazao";
+      field.DataSet = new OneRecord();
+      field.AsFloat = 0.123456;
+      Assert.Equal(0.123456, field.AsFloat);
+      field.AsFloat = 1e16;
+      Assert.Equal(1e16, field.AsFloat);
     }
   }
 }

@@ -903,7 +903,7 @@ namespace Elrevia.Vcl {
 		}
 		
         protected internal override void SetAsFloat(double Value) {
-            this.SetAsCurrency((Currency)Value);
+            this.SetAsBCD(Value);
         }
 
         protected internal override void SetAsInteger(int Value) {

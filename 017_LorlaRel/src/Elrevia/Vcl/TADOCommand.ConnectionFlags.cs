@@ -27,13 +27,17 @@ namespace Elrevia.Vcl
 
     public partial class TADOCommand
     {
-        /// <summary>Sets or clears one operation flag; returns whether it was set before.</summary>
+        /// <summary>Sets or clears one operation flag; returns whether it was set before. Setting one first
+        /// gives the command its active connection, opened from Connection or ConnectionString.</summary>
         protected internal bool SetConnectionFlag(int Flag, bool Value)
         {
             ConnectionFlagsHolder.ConnectionFlagMask Bit = (ConnectionFlagsHolder.ConnectionFlagMask)(1 << Flag);
             bool Result = (FConnectionFlags & Bit) != 0;
             if (Value)
+            {
+                OpenConnection();
                 FConnectionFlags |= Bit;
+            }
             else
                 FConnectionFlags &= ~Bit;
             return Result;

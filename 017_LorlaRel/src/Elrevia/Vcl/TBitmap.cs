@@ -152,6 +152,7 @@ namespace Elrevia.Vcl
 				e = new TMemoryStream();
 				e.SetSize(c);
 				e.CopyFrom(b, c);
+				e.Position = 0;
 				LoadFromImageStream(e, (uint) c);
 			}
 		}

@@ -5,7 +5,8 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The kernel's own runtime: the query parser of a layer's FindFirst and the BCD arithmetic of database fields.</summary>
+  /// <summary>The kernel's own runtime: the query parser of a layer's FindFirst, the BCD arithmetic of database fields
+  /// and class references.</summary>
   public class RuntimeTests
   {
     /// <summary>A data set of one managed record: it keeps what a field stores and gives it back.</summary>
@@ -57,6 +58,14 @@ namespace LorlaRel.Tests
       Assert.Equal(0.123456, field.AsFloat);
       field.AsFloat = 1e16;
       Assert.Equal(1e16, field.AsFloat);
+    }
+
+    [Fact]
+    public void AProxyWithoutAClassGivesNoClassReference()
+    {
+      // The proxy is internal to the kernel: it is made as ClassReference.CreateInstance() makes it.
+      object proxy = System.Activator.CreateInstance(typeof(TGIS_LayerVector).Assembly.GetType("App.ClassReflection.ObjectProxy"), true);
+      Assert.Null(proxy.GetType().GetMethod("GetClassRef").Invoke(proxy, null));
     }
   }
 }

@@ -46,9 +46,13 @@ namespace App.ClassReflection
     public Elrevia.Delphi.ClassRef GetClassRef()
     {
       Elrevia.Delphi.ClassRef Result = default(Elrevia.Delphi.ClassRef);
-      if (this.classRef == null)
+      if (this.classRef == null && this.typeName != null)
       {
-        this.classRef = Elrevia.Delphi.Units.System.bbs(System.Type.GetType(this.typeName, false).TypeHandle);
+        System.Type type = System.Type.GetType(this.typeName, false);
+        if (type != null)
+        {
+          this.classRef = Elrevia.Delphi.Units.System.bbs(type.TypeHandle);
+        }
       }
 
       Result = this.classRef;

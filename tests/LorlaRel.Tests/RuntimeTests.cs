@@ -18,6 +18,12 @@ namespace LorlaRel.Tests
       public override bool GetFieldData(TField Field, out object Buffer, bool NativeFormat) { Buffer = stored; return stored != null; }
     }
 
+    private class Overloads
+    {
+      public void Put(int _value) { }
+      public void Put(string _value) { }
+    }
+
     private static List<int> found(TGIS_LayerVector _layer, string _query)
     {
       List<int> numbers = new List<int>();
@@ -58,6 +64,14 @@ namespace LorlaRel.Tests
       Assert.Equal(0.123456, field.AsFloat);
       field.AsFloat = 1e16;
       Assert.Equal(1e16, field.AsFloat);
+    }
+
+    [Fact]
+    public void MethodAddressFindsAMethodItsClassDeclaresAsOverloads()
+    {
+      System.Reflection.MemberInfo method = Elrevia.Delphi.TObjectHelper.MethodAddress(Elrevia.Delphi.Units.System.TypeHandleToClass(typeof(Overloads).TypeHandle), "Put");
+      Assert.Equal("Put", method.Name);
+      Assert.Null(Elrevia.Delphi.Units.System.CurrentException);
     }
 
     [Fact]

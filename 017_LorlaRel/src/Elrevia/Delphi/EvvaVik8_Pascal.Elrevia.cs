@@ -100,8 +100,8 @@ namespace Elrevia.Delphi
           {
             Units.System.CurrentException = ex;
             // Overloads make GetMethod ambiguous, so search each class alone from the most derived
-            // upward; the first class declaring the name wins.
-            for (_Type = Self.InstanceType(); _Result == null && _Type != null; _Result = _Type.GetMethod(AName, BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.DeclaredOnly | BindingFlags.InvokeMethod), _Type = _Type.BaseType)
+            // upward; the first class declaring the name wins, with the first of its overloads.
+            for (_Type = Self.InstanceType(); _Result == null && _Type != null; _Result = Array.Find(_Type.GetMethods(BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.DeclaredOnly | BindingFlags.InvokeMethod), m => m.Name == AName), _Type = _Type.BaseType)
             { }
             Units.System.CurrentException = null;
           }

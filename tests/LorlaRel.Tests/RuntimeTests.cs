@@ -5,8 +5,8 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The kernel's own runtime: the query parser of a layer's FindFirst, the BCD arithmetic of database fields
-  /// and class references.</summary>
+  /// <summary>The kernel's own runtime: the query parser of a layer's FindFirst, the BCD arithmetic of database fields,
+  /// class references and metafiles.</summary>
   public class RuntimeTests
   {
     /// <summary>A data set of one managed record: it keeps what a field stores and gives it back.</summary>
@@ -80,6 +80,12 @@ namespace LorlaRel.Tests
       // The proxy is internal to the kernel: it is made as ClassReference.CreateInstance() makes it.
       object proxy = System.Activator.CreateInstance(typeof(TGIS_LayerVector).Assembly.GetType("App.ClassReflection.ObjectProxy"), true);
       Assert.Null(proxy.GetType().GetMethod("GetClassRef").Invoke(proxy, null));
+    }
+
+    [Fact]
+    public void AMetafileWithoutAHandleIsEmpty()
+    {
+      Assert.True(new TMetafile().Empty);
     }
   }
 }

@@ -197,7 +197,7 @@ n = y;
 		}
 		protected internal override bool GetEmpty()
 		{
-			bool b = Image == null;
+			bool b = Image == null || THandleHelper.op_Equality(Image.MetafileHandle, 0L);
 			return b;
 		}
 		protected internal override int GetHeight()

@@ -700,6 +700,15 @@ Partial Public Module modRotinasAcquaNetComum
                     AcqComQuery.Dispose()
                     AcqFlagComp = False
 
+                    If AcqEstaComparando And AcqResulSist Then
+                        If AcqItem < AcqTotResumSC Then
+                            If AcqVarResum(AcqItem + 1).AcqOrdemResul > AcqOrdemResul Then
+                                AcqOrdemResul += 1
+                                AcqFlagComp = True
+                            End If
+                        End If
+                    End If
+
                     If Not AcqResulSist Or _
                         AcqResulSist And AcqItem = AcqTotResumSC Or _
                         (AcqResulSist And AcqFlagComp) Then

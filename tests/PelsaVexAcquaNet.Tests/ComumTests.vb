@@ -161,6 +161,39 @@ Public Class ComumTests
     End Sub
 
     <Fact>
+    Public Sub ResumSC_ComparandoEmSistemaDaUmaLinhaAoReservatorioLigadoDeCadaAlternativa()
+        Rede("AcqBcoTrab.mdb")
+        ' Alternative A is below its target volume in the first 3 months, B in the first 6.
+        ReDim AcqVarAnaComp(2), AcqVarResum(2)
+        For i = 1 To 2
+            Dim meses = 3 * i
+            AcqVarAnaComp(i).CnxTrab = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" &
+                Rede("Alt" & i & ".mdb", Enumerable.Range(1, 12).Select(Function(m) String.Format(
+                     "INSERT INTO AcqResulResSC (NumPto, Data, VolFim, VolMeta) VALUES (1, '2000-{0:00}-01', {1}, 100)", m, If(m <= meses, 50, 150))).ToArray()))
+            AcqVarAnaComp(i).CnxTrab.Open()
+            With AcqVarResum(i)
+                .AcqNumRede = i : .AcqNumElemento = 1 : .AcqOrdemResul = i : .AcqNomeRede = "Alt" & i
+            End With
+        Next
+        AcqTotResumSC = 2
+        AcqTotResumSCsist = 2
+        AcqEstaComparando = True
+        AcqResulSist = True
+        Dim planilha As New FarPoint.Win.Spread.SheetView()
+
+        Try
+            AcqMontaPlanResumSC(planilha, AcqResumVolResLnkSC)
+        Finally
+            AcqVarAnaComp(1).CnxTrab.Close()
+            AcqVarAnaComp(2).CnxTrab.Close()
+        End Try
+
+        ' Longest run below target and the percent of months below it, one row per alternative.
+        Assert.Equal({3.0, 25.0}, {CDbl(planilha.Cells(1, 1).Value), CDbl(planilha.Cells(1, 2).Value)})
+        Assert.Equal({6.0, 50.0}, {CDbl(planilha.Cells(2, 1).Value), CDbl(planilha.Cells(2, 2).Value)})
+    End Sub
+
+    <Fact>
     Public Sub TkGeraisResul_LeDoBancoDeTrabalhoSeOModeloTemResultados()
         Rede("AcqBcoTrab.mdb", "UPDATE Tk_Gerais SET TemResulAloca = 1, TemResulQual = 0")
 

@@ -6,7 +6,7 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>The kernel's own runtime: the query parser of a layer's FindFirst, the BCD arithmetic of database fields,
-  /// class references and metafiles.</summary>
+  /// class references, metafiles, the bucket list, run-time type information and field values.</summary>
   public class RuntimeTests
   {
     /// <summary>A data set of one managed record: it keeps what a field stores and gives it back.</summary>
@@ -86,6 +86,14 @@ namespace LorlaRel.Tests
     public void AMetafileWithoutAHandleIsEmpty()
     {
       Assert.True(new TMetafile().Empty);
+    }
+
+    [Fact]
+    public void BucketListRaisesListErrorsForObjectItems()
+    {
+      TBucketList list = new TBucketList(TBucketListSizes.bl16);
+      object item = new object();
+      Assert.Throws<EListError>(() => list[item]);
     }
   }
 }

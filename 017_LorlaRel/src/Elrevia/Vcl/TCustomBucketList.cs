@@ -98,7 +98,7 @@ namespace Elrevia.Vcl {
       int bucket;
       int index;
       if( FindItem(AItem, out bucket, out index) == false  ) {
-        throw EListError.CreateFmt( EListError.ic.bhx,Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts),cs.akt("")),new object[]{SysUtils.HexDisplayPrefix, (int)AItem} );
+        throw EListError.CreateFmt( EListError.ic.bhx,Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts),cs.akt("")),new object[]{SysUtils.HexDisplayPrefix, AItem.GetHashCode()} );
       }
       result = Buckets[bucket].Items[index].Data;
     return result;

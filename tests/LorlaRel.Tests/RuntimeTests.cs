@@ -94,6 +94,9 @@ namespace LorlaRel.Tests
       TBucketList list = new TBucketList(TBucketListSizes.bl16);
       object item = new object();
       Assert.Throws<EListError>(() => list[item]);
+      Assert.Throws<EListError>(() => list[item] = null);
+      list.Add(item, null);
+      Assert.Throws<EListError>(() => list.Add(item, null));
     }
   }
 }

@@ -120,7 +120,7 @@ namespace Elrevia.Vcl {
       int bucket;
       int index;
       if( FindItem(AItem, out bucket, out index) == false  ) {
-        throw EListError.CreateFmt( EListError.ic.bhx,Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts),cs.akt("")),new object[]{SysUtils.HexDisplayPrefix, (int)AItem} );
+        throw EListError.CreateFmt( EListError.ic.bhx,Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts),cs.akt("")),new object[]{SysUtils.HexDisplayPrefix, AItem.GetHashCode()} );
       }
       Buckets[bucket].Items[index].Data = AData;
     }
@@ -345,7 +345,7 @@ namespace Elrevia.Vcl {
         throw new EListError(Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts),cs.akt("QgBvAHIAbABhAG4AZAAuAFYAYwBsAC4AUgBUAEwAQwBvAG4AcwB0AHMAOgBTAEIAdQBjAGsAZQB0AEwAaQBzAHQATABvAGMAawBlAGQA")));
       }
       if( FindItem(AItem, out bucket, out index) == true  ) {
-        throw EListError.CreateFmt( EListError.ic.bhx,Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts),cs.akt("")),new object[]{(int)AItem} );
+        throw EListError.CreateFmt( EListError.ic.bhx,Elrevia.Delphi.Units.System.bah(typeof(Elrevia.Vcl.Units.RTLConsts),cs.akt("")),new object[]{AItem.GetHashCode()} );
       }
       result = AddItem(bucket,AItem,AData);
     return result;

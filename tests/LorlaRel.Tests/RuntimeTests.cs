@@ -98,5 +98,13 @@ namespace LorlaRel.Tests
       list.Add(item, null);
       Assert.Throws<EListError>(() => list.Add(item, null));
     }
+
+    [Fact]
+    public void AssignValueHandsALargeInt64ToTheFloatField()
+    {
+      TFloatField field = new TFloatField(null);
+      field.MaxValue = 1e9;
+      Assert.Throws<EDatabaseError>(() => field.AssignValue(3000000000L));
+    }
   }
 }

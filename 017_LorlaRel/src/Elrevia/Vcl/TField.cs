@@ -1146,10 +1146,12 @@ namespace Elrevia.Vcl {
         case 16:
         case 17:
         case 18:
+          AsInteger = Convert.ToInt32(Value);
+          break;
         case 19:
         case 20:
         case 21:
-          AsInteger = Convert.ToInt32(Value);
+          AsVariant = Value;
           break;
         case 4:
         case 5:

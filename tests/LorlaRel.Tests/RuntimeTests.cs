@@ -100,6 +100,12 @@ namespace LorlaRel.Tests
     }
 
     [Fact]
+    public void OrdinalOfATrueBooleanPropertyIsOne()
+    {
+      Assert.Equal(1, Elrevia.Vcl.Units.TypInfo.GetOrdProp(new System.IO.MemoryStream(), "CanRead"));
+    }
+
+    [Fact]
     public void AssignValueHandsALargeInt64ToTheFloatField()
     {
       TFloatField field = new TFloatField(null);

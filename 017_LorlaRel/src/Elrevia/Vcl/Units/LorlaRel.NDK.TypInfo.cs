@@ -74,7 +74,7 @@ namespace Elrevia.Vcl.Units {
             ProxyTypInfoSupport = (Elrevia.Vcl.Units.IProxyTypInfoSupport) ( null );
             int[] c = new int[2];
             c[0] = 0;
-            c[1] = -1;
+            c[1] = 1;
 
             BooleanOrdinals = c;
             System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(typeof(Elrevia.Delphi.Units.System).TypeHandle);

@@ -86,7 +86,7 @@ namespace Elrevia.Vcl.Units {
 
 		static internal void InitializeCoWait() {
 			Initialized = true;
-			IntPtr module = GraphicsNative.Api.GetModuleHandle("kernel32");
+			IntPtr module = GraphicsNative.Api.GetModuleHandle("ole32");
 			if (module != IntPtr.Zero) {
 				UseCoWait = GraphicsNative.Api.GetProcAddress(module, "CoWaitForMultipleHandles") != System.IntPtr.Zero;
 			}

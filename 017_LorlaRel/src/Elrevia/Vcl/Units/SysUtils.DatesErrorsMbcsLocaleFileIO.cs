@@ -357,7 +357,7 @@ namespace Elrevia.Vcl.Units
       P = System.Runtime.InteropServices.Marshal.StringToHGlobalAnsi(Elrevia.Delphi.Units.System.bed(S.Data));
       try
       {
-        PNext = new System.IntPtr(P.ToInt64() + Index - 1L);
+        PNext = new System.IntPtr(P.ToInt64() + Index);
         Result = (int)(((System.IntPtr)WindowsUnitCalls.dq.apa(PNext)).ToInt64() - PNext.ToInt64());
       }
       finally

@@ -1874,7 +1874,7 @@ namespace Elrevia.Vcl
 
 							if ( Elrevia.Delphi.Units.System.Pos(TextHelpers.DecodeBase64Unicode("IAA="), keyField.FieldName) > 0)
 							{
-								sortText = Units.SysUtils.Format("%s%s", new object[] { sortText, keyField.FieldName });
+								sortText = Units.SysUtils.Format("%s[%s],", new object[] { sortText, keyField.FieldName });
 							}
 							else
 							{

@@ -383,7 +383,7 @@ try {
 							worldXAtMin = worldX;
 							minPixelX = pixelX;
 						}
-						else if ( (pixelX) > (maxPixelX) ) 
+						if ( (pixelX) > (maxPixelX) ) 
 						{
 							worldXAtMax = worldX;
 							maxPixelX = pixelX;
@@ -393,7 +393,7 @@ try {
 							worldYAtMin = worldY;
 							minPixelY = pixelY;
 						}
-						else if ( (pixelY) > (maxPixelY) ) 
+						if ( (pixelY) > (maxPixelY) ) 
 						{
 							worldYAtMax = worldY;
 							maxPixelY = pixelY;

@@ -5,9 +5,10 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>
-  ///   Forward and inverse on plain points of the kernel's other projections. Expected values come
-  ///   from the published formulas (Snyder, Map Projections: A Working Manual, USGS Prof. Paper
-  ///   1395), worked out apart from the kernel.
+  ///   Forward and inverse on plain points of the kernel's other projections, and the datum shift
+  ///   of a point carried across the antimeridian. Expected values come from the published
+  ///   formulas (Snyder, Map Projections: A Working Manual, USGS Prof. Paper 1395), worked out
+  ///   apart from the kernel.
   /// </summary>
   public class ProjectionTests
   {
@@ -42,6 +43,19 @@ namespace LorlaRel.Tests
       TGIS_ProjectionTransverseMercator tm = new TGIS_ProjectionTransverseMercator();
       setUp(tm, 0, 0, 0, 0);
       Assert.Equal(tm.Projected(lonLat(-90, 10)).X, tm.Projected(lonLat(-100, 10)).X, 3);
+    }
+
+    [Fact]
+    public void MolodenskyShiftPastTheAntimeridianComesBackWest()
+    {
+      // On the equator at 179.9999 E, a shift of -100 m in Y moves the point 100 m east, that is
+      // 100 / 6378137 rad (0.000898 degrees): past 180, to 179.999202 W.
+      TGIS_Datum wgs84 = TGIS_Utils.DatumList.DatumWGS84;
+      TGIS_Coordinate delta = new TGIS_Coordinate();
+      delta.Y = -100;
+      TGIS_Coordinate p = wgs84.Molodensky(lonLat(179.9999, 0), wgs84.Ellipsoid, wgs84.Ellipsoid, delta);
+      Assert.Equal(-179.999202, p.X / Deg, 6);
+      Assert.Equal(0.0, p.Y / Deg, 9);
     }
 
     [Fact]

@@ -477,7 +477,7 @@ namespace LorlaRel.NDK
             ret.Z = _coords.Z + delta.Z;
 
             // Ensure longitude is in the range -180.0 to 180.0 degrees
-            if ( ret.X > 6.283185307179586 ) {
+            if ( ret.X > 3.141592653589793 ) {
                 ret.X = ret.X - 6.283185307179586;
             }
 

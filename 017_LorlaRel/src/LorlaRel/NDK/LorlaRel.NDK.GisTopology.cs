@@ -201,7 +201,7 @@ private static void ClassifyRingEdges(
                       b.Node.LeftType = EdgeKindModel.ArcLabel.SharedReverse;
                       b.Node.Sibling.RightType = EdgeKindModel.ArcLabel.SharedReverse;
                       e.RightType = EdgeKindModel.ArcLabel.SharedReverse;
-                      e.Last.RightType = EdgeKindModel.ArcLabel.SharedReverse;
+                      e.Last.LeftType = EdgeKindModel.ArcLabel.SharedReverse;
                     }
                 }
             } } /*for (i...*/

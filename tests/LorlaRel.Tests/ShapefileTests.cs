@@ -6,7 +6,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The layer export (tsmnuAcqLayExporta) and the layer import (tsmnuAcqLayImp) of the main window.</summary>
+  /// <summary>The layer export (tsmnuAcqLayExporta) and the layer import (tsmnuAcqLayImp) of the main window, also of a shapefile that comes without its index file.</summary>
   public class ShapefileTests : IDisposable
   {
     private readonly string dir = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + Guid.NewGuid().ToString("N"));
@@ -66,6 +66,18 @@ namespace LorlaRel.Tests
       back.Open();
       Assert.Equal(1, Convert.ToInt32(back.GetShape(1).GetField("Marcado")));
       Assert.Equal(2, back.GetLastUid());
+    }
+
+    [Fact]
+    public void AShapeOfALayerWithoutItsIndexFileIsFoundByItsUid()
+    {
+      // Without the .shx, GetShape reads the records in turn, over the whole layer.
+      string path = exportedAndOpened().Path;
+      File.Delete(Path.ChangeExtension(path, ".shx"));
+      TGIS_LayerSHP back = new TGIS_LayerSHP();
+      back.Path = path;
+      back.Open();
+      Assert.Equal(310000, back.GetShape(2).GetPoint(0, 0).X);
     }
 
     [Fact]

@@ -831,7 +831,7 @@ namespace LorlaRel.NDK
                   }
                   else
                   {
-                      MoveFirst( Viewer.Extent, "");
+                      MoveFirst( GisWholeWorld(), "");
                       while ( !Eof() )
                       {
                         if ( Shape().Uid == _uid )

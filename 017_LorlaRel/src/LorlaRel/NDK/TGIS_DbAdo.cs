@@ -321,7 +321,7 @@ namespace LorlaRel.NDK
 		/// </param>
 		public override void sqlQueryAppend([System.Runtime.InteropServices.In] string _query)
 		{
-			if (Elrevia.Delphi.Units.System.bdb(adoCommand.CommandText, "") == 0)
+			if (Elrevia.Delphi.Units.System.bdb(adoCommand.CommandText, _query) != 0)
 			{
 				adoCommand.CommandText = _query;
 				adoCommand.CommandType = 1;

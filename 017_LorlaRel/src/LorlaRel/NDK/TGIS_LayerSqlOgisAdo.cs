@@ -642,7 +642,7 @@ namespace LorlaRel.NDK {
                             adoTables[_id].Fields[OleVariantHelper.op_Implicit(cs.akt("WAA=") + System.Convert.ToString(point % 16))].Value = GisDefs.ConvertVar(VariantHelper.op_Implicit(ptg.X));
                             adoTables[_id].Fields[OleVariantHelper.op_Implicit(cs.akt("WQA=") + System.Convert.ToString(point % 16))].Value = GisDefs.ConvertVar(VariantHelper.op_Implicit(ptg.Y));
                         }
-                        if (point % 16 == 0) {
+                        if (point % 16 == 0 || (point == partSize && pointCount < _shp.GetNumPoints())) {
                             sqlTablePost(0);
                             if (pointCount < _shp.GetNumPoints()) {
                                 sqlTableAppend(0, strName);

@@ -255,7 +255,7 @@ namespace    LorlaRel.NDK
                     catch( Exception ) {
                         string _cmd ;
 
-                        _cmd = getCmdGEOUID( 1 ) ;
+                        _cmd = getCmdGEOMETRY( 1 ) ;
 
                         fCURRSHA =
                             oQuery.Fields[_cmd];

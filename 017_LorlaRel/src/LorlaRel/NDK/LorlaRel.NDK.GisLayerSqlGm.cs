@@ -95,7 +95,11 @@ namespace LorlaRel.NDK {
       }
 
       for (i = 0, FObject = Fields.Count - 1;i <= FObject;i++) {
-        if ((!FieldInfo(i).Deleted && !FieldInfo(i).FileFormat) && (Elrevia.Delphi.Units.System.bdb(ls, "") != 0)) {
+        if (!FieldInfo(i).Deleted && !FieldInfo(i).FileFormat) {
+          if (Elrevia.Delphi.Units.System.bdb(ls, "") != 0) {
+            ls += cs.akt("LAA=");
+          }
+
           ls = ls + FieldInfo(i).ExportName + cs.akt("PQA6AA==") + FieldInfo(i).ExportName;
         }
       }

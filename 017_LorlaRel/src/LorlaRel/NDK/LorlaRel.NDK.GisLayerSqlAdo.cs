@@ -745,7 +745,10 @@ namespace LorlaRel.NDK {
                break;
             }
             case 11: {
-               if (this.FTables[_id].Fields[OleVariantHelper.op_Implicit(_name)].Type_ == 11U) {
+               if (this.isPostgreSQL
+                  ? (this.FindField(_name) >= 0)
+                     && (this.FieldInfo(this.FindField(_name)).FieldType == TGIS_FieldType.gisFieldTypeBoolean)
+                  : this.FTables[_id].Fields[OleVariantHelper.op_Implicit(_name)].Type_ == 11U) {
                   if (this.isPostgreSQL) {
                      this.FParams[_id].set_Values(_name,
                         quoteValue(SysUtils.BoolToStr(VariantHelper.op_Implicit(_val), true), -1));

@@ -5,10 +5,10 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>
-  ///   Forward and inverse on plain points of the kernel's other projections, and the datum shift
-  ///   of a point carried across the antimeridian. Expected values come from the published
-  ///   formulas (Snyder, Map Projections: A Working Manual, USGS Prof. Paper 1395), worked out
-  ///   apart from the kernel.
+  ///   Forward and inverse on plain points of the kernel's other projections, the datum shift
+  ///   of a point carried across the antimeridian, and a datum read from an ini. Expected values
+  ///   come from the published formulas (Snyder, Map Projections: A Working Manual, USGS Prof.
+  ///   Paper 1395), worked out apart from the kernel.
   /// </summary>
   public class ProjectionTests
   {
@@ -115,6 +115,20 @@ namespace LorlaRel.Tests
       TGIS_Coordinate beyond = pole;
       beyond.Y += 500000;
       Assert.Equal(prj.Unprojected(pole).Y, prj.Unprojected(beyond).Y, 9);
+    }
+
+    [Fact]
+    public void DatumListGivesBackADatumThatItLoadsFromAnIni()
+    {
+      // A three-parameter shift whose code is new to the list.
+      TGIS_Ini ini = new TGIS_Ini(null, "");
+      ini.WriteString(TGIS_LangConsts.Et19SGQwH, "ACQ-SHIFT");
+      ini.WriteString(TGIS_LangConsts.y3TWfhBT3, "WE");
+      ini.WriteFloat(TGIS_LangConsts.oBWZDnQpY, -57.0);
+
+      TGIS_Datum datum = TGIS_Utils.DatumList.LoadFromIni(ini);
+      Assert.Equal("ACQ-SHIFT", datum.Code);
+      Assert.Equal(-57.0, datum.Delta.X);
     }
   }
 }

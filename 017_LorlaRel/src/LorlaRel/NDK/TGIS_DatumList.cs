@@ -321,7 +321,7 @@ namespace LorlaRel.NDK
                 {
                     GisDatums.DatumList.AddEx(TGIS_DatumType.gisDatumTypeDATUM7, text2, text3, text1, text4, coordinate3.X, coordinate3.Y, coordinate3.Z, coordinate5.X, coordinate5.Y, coordinate5.Z, num1, 0.0, 0.0, 0.0);
                 }
-                return datum1;
+                return GisDatums.DatumList.FindEx(text2);
             }
             finally
             {

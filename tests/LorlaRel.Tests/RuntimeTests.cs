@@ -6,7 +6,7 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>The kernel's own runtime: the query parser of a layer's FindFirst, the BCD arithmetic of database fields,
-  /// class references, metafiles, the bucket list, run-time type information and field values.</summary>
+  /// class references, metafiles, the bucket list, run-time type information, field values and the rectangles of the kernel's utilities.</summary>
   public class RuntimeTests
   {
     /// <summary>A data set of one managed record: it keeps what a field stores and gives it back.</summary>
@@ -111,6 +111,13 @@ namespace LorlaRel.Tests
       TFloatField field = new TFloatField(null);
       field.MaxValue = 1e9;
       Assert.Throws<EDatabaseError>(() => field.AssignValue(3000000000L));
+    }
+
+    [Fact]
+    public void RectTakesItsEdges()
+    {
+      System.Drawing.Rectangle rect = TGIS_Utils.Rect(10, 10, 100, 50);
+      Assert.Equal(new[] { 10, 10, 100, 50 }, new[] { rect.Left, rect.Top, rect.Right, rect.Bottom });
     }
   }
 }

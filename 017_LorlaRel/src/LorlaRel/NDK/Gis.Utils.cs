@@ -41,7 +41,7 @@ namespace LorlaRel.NDK {
               int _right,
               int _bottom
       ) {
-      return new Rectangle(_left, _top, _right, _bottom);
+      return Rectangle.FromLTRB(_left, _top, _right, _bottom);
     }
     /// <summary>
     /// Creates 2D point.

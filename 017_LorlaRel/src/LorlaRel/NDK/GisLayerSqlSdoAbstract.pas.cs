@@ -77,7 +77,7 @@ namespace LorlaRel.NDK
 					GisDefs.ReadSQLParamsFromPath(Path, b, false);
 					for (c = b.Count - 1, e = 0; e <= c; e++)
 					{
-						f = b[e];
+						f = b.get_Names(e);
 						if (string.IsNullOrEmpty(FSQLParameters.get_Values(f)))
 						{
 							FSQLParameters.set_Values(f, b.get_Values(f));

@@ -6,7 +6,7 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>The kernel's own runtime: the query parser of a layer's FindFirst, the BCD arithmetic of database fields,
-  /// class references, metafiles, the bucket list, run-time type information, field values and the rectangles of the kernel's utilities.</summary>
+  /// class references, metafiles, the bucket list, run-time type information, field values, the rectangles of the kernel's utilities and the class finder's groups.</summary>
   public class RuntimeTests
   {
     /// <summary>A data set of one managed record: it keeps what a field stores and gives it back.</summary>
@@ -118,6 +118,15 @@ namespace LorlaRel.Tests
     {
       System.Drawing.Rectangle rect = TGIS_Utils.Rect(10, 10, 100, 50);
       Assert.Equal(new[] { 10, 10, 100, 50 }, new[] { rect.Left, rect.Top, rect.Right, rect.Bottom });
+    }
+
+    [Fact]
+    public void ClassFinderTakesAnActiveGroupThatKnowsTheClassOnce()
+    {
+      // The root group knows every MarshalByRefObject and is the active one until a current class is set.
+      TClassFinder finder = new TClassFinder(Elrevia.Delphi.Units.System.TypeHandleToClass(typeof(System.IO.MemoryStream).TypeHandle), true);
+      TList groups = (TList)typeof(TClassFinder).GetField("matchingGroups", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(finder);
+      Assert.Equal(1, groups.Count);
     }
   }
 }

@@ -324,13 +324,13 @@ namespace Elrevia.Vcl
 					if (G.IsKnownClass(AClass))
 						matchingGroups.Add(G);
 				}
-				// A hidden group that also knows the class is added a second time here.
+				// Then the Hidden (active) groups that are not in the list yet.
 				if (AIncludeActiveGroups)
 				{
 					for (int C = 0; C < Elrevia.Vcl.Units.Classes.ClassRegistry.entries.Count; C++)
 					{
 						ClassRegistry2 G = Elrevia.Vcl.Units.Classes.ClassRegistry.entries[C] as ClassRegistry2;
-						if (G.Hidden)
+						if (G.Hidden && matchingGroups.IndexOf(G) == -1)
 							matchingGroups.Add(G);
 					}
 				}

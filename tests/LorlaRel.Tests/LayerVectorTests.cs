@@ -1,9 +1,12 @@
 using System.Collections.Generic;
+using System.IO;
+using System.Reflection;
 using LorlaRel.NDK;
 using Xunit;
 
 namespace LorlaRel.Tests
 {
+  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, and the 80-column records a GDF layer reads.</summary>
   public class LayerVectorTests
   {
     // Map coordinates (UTM metres) as the program's networks have them: the square and points below are offsets from (X0, Y0).
@@ -77,6 +80,37 @@ namespace LorlaRel.Tests
       TGIS_LayerVector layer = network();
 
       Assert.Equal(new[] { 1, 3 }, numbers(layer, layer.FindFirst(layer.Extent, "Marcado = 1", null, "", true)));
+    }
+
+    [Fact]
+    public void AGdfFieldGoingOnInTheNextLineIsReadWholeAndTheNextFieldFromItsOwnColumns()
+    {
+      // A record line has 80 columns and a '1' in column 80 when the record goes on in the next line, whose data starts in
+      // column 3. Two coordinates 10 wide: the first starts in column 76, so 4 of its columns are on the first line.
+      string path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + System.Guid.NewGuid().ToString("N") + ".gdf");
+      File.WriteAllText(path, ("00345678" + "1111111111").PadRight(80) + "\r\n");
+      try
+      {
+        using (TGIS_BufferedFileStream next = new TGIS_BufferedFileStream(path, false, null, null))
+        {
+          TGIS_LayerGDF gdf = new TGIS_LayerGDF();
+          BindingFlags inner = BindingFlags.NonPublic | BindingFlags.Instance;
+          typeof(TGIS_LayerGDF).GetField("DataStream", inner).SetValue(gdf, next);
+          typeof(TGIS_LayerGDF).GetField("LineEndLength", inner).SetValue(gdf, 2);
+          typeof(TGIS_LayerGDF).GetField("CurrentLine", inner).SetValue(gdf, new string(' ', 75) + "  12" + "1");
+          MethodInfo readInt64 = typeof(TGIS_LayerGDF).GetMethod("ReadInt64", inner);
+          object[] args = { 76, 10, -1 };
+
+          Assert.Equal(12345678L, readInt64.Invoke(gdf, args));
+          Assert.Equal(9, args[0]);
+          Assert.Equal(1111111111L, readInt64.Invoke(gdf, args));
+          Assert.Equal(19, args[0]);
+        }
+      }
+      finally
+      {
+        File.Delete(path);
+      }
     }
   }
 }

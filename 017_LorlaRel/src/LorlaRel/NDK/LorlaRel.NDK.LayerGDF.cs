@@ -985,16 +985,17 @@ namespace LorlaRel.NDK
          string e, f;
          if( b + c > 80 && this.IsLineContinued(this.CurrentLine) )
          {
-            f = SysUtils.Trim( Elrevia.Delphi.Units.System.CopyString(this.CurrentLine, b, 80 - b) );
+            f = Elrevia.Delphi.Units.System.CopyString(this.CurrentLine, b, 80 - b);
             this.ReadLine();
+            c = c - ( 80 - b );
             b = 3;
-            if( Elrevia.Delphi.Units.System.CompareStrings(f, "") == 0 )
+            if( Elrevia.Delphi.Units.System.CompareStrings(SysUtils.Trim(f), "") == 0 )
             {
                e = SysUtils.Trim( Elrevia.Delphi.Units.System.CopyString(this.CurrentLine, b, c) );
             }
             else
             {
-               e = SysUtils.Trim( f + Elrevia.Delphi.Units.System.CopyString(this.CurrentLine, b, c - (f?.Length ?? 0)) )
+               e = SysUtils.Trim( f + Elrevia.Delphi.Units.System.CopyString(this.CurrentLine, b, c) )
                   ;
             }
          }

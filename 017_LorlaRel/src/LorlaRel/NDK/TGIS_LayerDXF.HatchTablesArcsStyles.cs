@@ -248,7 +248,7 @@ namespace LorlaRel.NDK
   
           int stage = 1;
           ReadToken () ;
-          while ( ! IsTokenCode (0, TextHelpers.DecodeBase64Unicode ( "RQBOAEQAVABBAEIA" ))) {
+          while ( ! EndOfFile && ! IsTokenCode (0, TextHelpers.DecodeBase64Unicode ( "RQBOAEQAVABBAEIA" ))) {
             if (IsTokenCode (2, "")) {
               ltype = currentValue ;
             }
@@ -306,7 +306,7 @@ namespace LorlaRel.NDK
         if (IsTokenCode (0, TextHelpers.DecodeBase64Unicode ( "TABUAFkAUABFAA==" ))) {
           ltype = "" ;
           ReadToken () ;
-          while ( ! IsTokenCode (0, TextHelpers.DecodeBase64Unicode ( "TABUAFkAUABFAA==" ))) {
+          while ( ! EndOfFile && ! IsTokenCode (0, TextHelpers.DecodeBase64Unicode ( "TABUAFkAUABFAA==" ))) {
             if (IsTokenCode (2, "")) {
               ltype = currentValue ;
             }

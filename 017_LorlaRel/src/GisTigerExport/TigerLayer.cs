@@ -434,8 +434,8 @@ namespace GisTigerExport
 							b.AddField(TextHelpers.DecodeBase64Unicode("QwBPAFUAUwBVAEIAUgA="), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeString, 5, 0);
 							b.AddField(TextHelpers.DecodeBase64Unicode("UwBVAEIATQBDAEQATAA="), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeNumber, 5, 0);
 							b.AddField(TextHelpers.DecodeBase64Unicode("UwBVAEIATQBDAEQAUgA="), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeNumber, 5, 0);
-							b.AddField(TextHelpers.DecodeBase64Unicode("UABMAEEAQwBFAEwA"), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeNumber, 5, 0);
-							b.AddField(TextHelpers.DecodeBase64Unicode("UABMAEEAQwBFAFIA"), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeNumber, 5, 0);
+							b.AddField(TextHelpers.DecodeBase64Unicode("UABMAEEAQwBFAEwA"), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeString, 5, 0);
+							b.AddField(TextHelpers.DecodeBase64Unicode("UABMAEEAQwBFAFIA"), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeString, 5, 0);
 							b.AddField(TextHelpers.DecodeBase64Unicode("VABSAEEAQwBUAEwA"), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeNumber, 6, 0);
 							b.AddField(TextHelpers.DecodeBase64Unicode("VABSAEEAQwBUAFIA"), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeNumber, 6, 0);
 							b.AddField(TextHelpers.DecodeBase64Unicode(""), LorlaRel.NDK.TGIS_FieldType.gisFieldTypeString, 4, 0);

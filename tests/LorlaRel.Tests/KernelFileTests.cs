@@ -5,7 +5,8 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The buffered file stream under the kernel's file layers (DBF, TAB, DXF, GDF).</summary>
+  /// <summary>The buffered file stream under the kernel's file layers (DBF, TAB, DXF, GDF), and the lines and
+  /// tokens that the text layers read from it.</summary>
   public class KernelFileTests : IDisposable
   {
     private readonly string path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + Guid.NewGuid().ToString("N") + ".dat");
@@ -49,6 +50,21 @@ namespace LorlaRel.Tests
         Assert.Equal(expected, target);
         Assert.Equal(10, hookPosition);
         Assert.Equal(4110, file.Position);
+      }
+    }
+
+    [Fact]
+    public void LinesAndTokensAreReadBackAsTheyStandInTheFile()
+    {
+      File.WriteAllText(path, "  0\r\nSECTION\nA\n  2 HEADER");
+      using (TGIS_BufferedFileStream file = new TGIS_BufferedFileStream(path, false, null, null))
+      {
+        Assert.Equal("  0", file.ReadLine());
+        Assert.Equal("SECTION", file.ReadLine());
+        // A shorter line after a longer one keeps nothing of it.
+        Assert.Equal("A", file.ReadLine());
+        Assert.Equal("2", file.ReadToken());
+        Assert.Equal("HEADER", file.ReadToken());
       }
     }
   }

@@ -307,11 +307,11 @@ namespace Elrevia.Delphi.Units
             while (n < count && c[start + n] != '\0') n++;
             return new string(c, start, n);
         }
-        /// <summary>A new dynamic array of the element type and length, keeping the old elements (SetLength).</summary>
-        public static Array bbk(Array source, RuntimeTypeHandle elementType, int dimensions, int length)
+        /// <summary>A new dynamic array of at most count elements of source, from index start on (Copy).</summary>
+        public static Array bbk(Array source, RuntimeTypeHandle elementType, int start, int count)
         {
-            Array result = Array.CreateInstance(Type.GetTypeFromHandle(elementType), Math.Max(0, length));
-            if (source != null) Array.Copy(source, result, Math.Min(source.Length, result.Length));
+            Array result = Array.CreateInstance(Type.GetTypeFromHandle(elementType), source == null ? 0 : Math.Max(0, Math.Min(count, source.Length - start)));
+            if (result.Length > 0) Array.Copy(source, start, result, 0, result.Length);
             return result;
         }
 
@@ -467,7 +467,7 @@ namespace Elrevia.Delphi.Units
         /// <summary>GetDir: the current directory (drive 0 is the current drive).</summary>
         public static void bbp(int drive, ref string dir) { dir = global::System.IO.Directory.GetCurrentDirectory(); }
         public static string beh(char[] chars) { return chars == null ? "" : CharArrayToString(chars, 0, chars.Length); }
-        public static Array CopyArray(Array source, RuntimeTypeHandle elementType, int dimensions, int length) { return bbk(source, elementType, dimensions, length); }
+        public static Array CopyArray(Array source, RuntimeTypeHandle elementType, int start, int count) { return bbk(source, elementType, start, count); }
         public static void ChDir(string path) { global::System.IO.Directory.SetCurrentDirectory(path); }
 
         public static global::System.Exception CreateRangeError() { return new ERangeError("Range check error"); }

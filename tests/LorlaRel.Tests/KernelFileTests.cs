@@ -1,12 +1,13 @@
 using System;
 using System.IO;
+using System.Reflection;
 using LorlaRel.NDK;
 using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The buffered file stream under the kernel's file layers (DBF, TAB, DXF, GDF), and the lines and
-  /// tokens that the text layers read from it.</summary>
+  /// <summary>The buffered file stream under the kernel's file layers (DBF, TAB, DXF, GDF), the lines and tokens
+  /// that the text layers read from it, and the decoding of a CADRG frame.</summary>
   public class KernelFileTests : IDisposable
   {
     private readonly string path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + Guid.NewGuid().ToString("N") + ".dat");
@@ -65,6 +66,31 @@ namespace LorlaRel.Tests
         Assert.Equal("A", file.ReadLine());
         Assert.Equal("2", file.ReadToken());
         Assert.Equal("HEADER", file.ReadToken());
+      }
+    }
+
+    [Fact]
+    public void AFrameBitmapHoldsEachPixelWhereTheFrameRowPutsIt()
+    {
+      // A frame in the decoder's cache: 6 x 6 subframes of 64 x 64 codes, each code a 4 x 4 block.
+      TGIS_FileCADRGDecoder decoder = new TGIS_FileCADRGDecoder();
+      TGIS_FileCADRG_Frame[] frames = (TGIS_FileCADRG_Frame[])typeof(TGIS_FileCADRGDecoder)
+        .GetField("Frames", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(decoder);
+      frames[0].FrameFileIndexID = 5;
+      frames[0].IsFrameValid = true;
+      for (int i = 0; i < frames[0].SubFrameData.Length; i++) frames[0].SubFrameData[i] = (byte)(i * 7 + 3);
+      for (int i = 0; i < frames[0].CompressionTable.Length; i++) frames[0].CompressionTable[i] = (byte)(i * 13 % 216);
+      for (int i = 0; i < 216; i++) frames[0].ColorTable[i].Red = (byte)i;
+
+      TGIS_FileCADRG_RGBMRec[] bitmap = new TGIS_FileCADRG_RGBMRec[1536 * 1536];
+      decoder.GetFrameBitmap(5, ref bitmap);
+      byte[] row = new byte[1536 * 3];
+      for (uint line = 0; line < 1536; line++)
+      {
+        decoder.GetFrameRowRGB(5, line, 0, row.Length, row, 0);
+        for (int x = 0; x < 1536; x++)
+          if (bitmap[line * 1536 + x].Red != row[3 * x + 2])
+            Assert.True(false, "pixel " + x + ", " + line);
       }
     }
   }

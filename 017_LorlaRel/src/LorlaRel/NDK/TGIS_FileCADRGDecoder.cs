@@ -1242,15 +1242,13 @@ namespace LorlaRel.NDK
                                         colorIndex = Frames[Frame].CompressionTable[tableOffset + pixel];
                                         if (colorIndex < 217)
                                         {
-                                            pixelIndex = rowOffset + column;
+                                            pixelIndex = rowOffset + (((codeRow << 2) + 4 - tableRows) * 1536) + column + (codeColumn << 2) + pixel;
                                             _bitmap[pixelIndex].Red = Frames[Frame].ColorTable[colorIndex].Red;
                                             _bitmap[pixelIndex].Green = Frames[Frame].ColorTable[colorIndex].Green;
                                             _bitmap[pixelIndex].Blue = Frames[Frame].ColorTable[colorIndex].Blue;
                                             _bitmap[pixelIndex].Monochrome = Frames[Frame].ColorTable[colorIndex].Monochrome;
                                         }
 
-                                        column++;
-                                        rowOffset += 1536;
                                         pixel++;
                                     }
                                     while (pixel != 4);

@@ -3,15 +3,46 @@ using System.Windows.Forms;
 using LorlaRel.NDK;
 using Xunit;
 
+// The grid wizard test runs a modal window: test classes can't run side by side with it.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace LorlaRel.Tests
 {
-  /// <summary>The main window's viewer (ttkvwGis): a TGIS_ViewerWnd on a form, run under Xvfb.</summary>
+  /// <summary>The main window's viewer (ttkvwGis): a TGIS_ViewerWnd on a form, and the legend's grid wizard, run under Xvfb.</summary>
   public class ViewerTests
   {
     private static void assertCentredOn(TGIS_Extent _visible, double _x, double _y, double _tol)
     {
       Assert.InRange((_visible.XMin + _visible.XMax) / 2, _x - _tol, _x + _tol);
       Assert.InRange((_visible.YMin + _visible.YMax) / 2, _y - _tol, _y + _tol);
+    }
+
+    private class Grid : TGIS_LayerPixel
+    {
+      public Grid() { FIsGridImage = true; FMinZ = 0; FMaxZ = 100; }
+    }
+
+    [Fact]
+    public void ApplyInTheGridWizardBuildsColouredZonesLabelledAtEachLegendStep()
+    {
+      // The button texts that a loaded localization gives; the wizard takes the '&' off two of them.
+      if (LorlaRel.NDK.Units.GisResource.GIS_RS_BTN_NEXT == null) LorlaRel.NDK.Units.GisResource.GIS_RS_BTN_NEXT = "&Next";
+      if (LorlaRel.NDK.Units.GisResource.GIS_RS_BTN_PREVIOUS == null) LorlaRel.NDK.Units.GisResource.GIS_RS_BTN_PREVIOUS = "&Previous";
+      TGIS_ParamsSectionPixel section = new TGIS_ParamsSectionPixel();
+      using (TGIS_ControlLegendGridWiz wizard = new TGIS_ControlLegendGridWiz())
+      {
+        // Apply is pressed once the wizard shows; a failure closes it rather than leave it open.
+        Exception failure = null;
+        wizard.Shown += (_s, _e) => { try { wizard.AcceptButton.PerformClick(); } catch (Exception ex) { failure = ex; wizard.Close(); } };
+        DialogResult result = wizard.Execute(new Grid(), section, null);
+        Assert.Null(failure);
+        Assert.Equal(DialogResult.OK, result);
+      }
+      // Heights 0 to 100: steps of 1, a label every 10; a zone is "min,max,colour[,label]".
+      Elrevia.Vcl.TStringList zones = section.Pixel.AltitudeMapZones;
+      Assert.Equal("0,1," + LorlaRel.NDK.Units.GisParams.ConstructParamColor(Elrevia.Vcl.TColor.clBlue) + ",0", zones.get_Strings(0));
+      Assert.Equal(3, zones.get_Strings(1).Split(',').Length);
+      Assert.Equal(4, zones.get_Strings(9).Split(',').Length);
     }
 
     [Fact]

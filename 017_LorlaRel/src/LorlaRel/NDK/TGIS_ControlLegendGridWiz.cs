@@ -307,11 +307,11 @@ namespace LorlaRel.NDK
                     _pMax = RoundToDecimals(ref _ds, _pMin + speStep.Value ); 
                     if ( _pMax >= _mpos ) 			            				
                     {
-                      _colformat = @"L{0}-L{1}|OUTLINE=BLACK|SIZE=1" ; 
+                      _colformat = @"%s,%s,%s,%s" ; 
                       _mpos = _mpos + speLegendStep.Value ; 
                     }
                     else			            				
-                      _colformat = @"L{0}-L{1}|OUTLINE=TRANSPARENT|SIZE=1" ; 
+                      _colformat = @"%s,%s,%s" ; 
                     p.Pixel.AltitudeMapZones.Add( Elrevia.Vcl.Units.SysUtils.Format( _colformat,
                                                             new object[]{
                                                               GisDefs.DotFloatToStr( _pMin ),
@@ -334,11 +334,11 @@ namespace LorlaRel.NDK
                     _pMax = RoundToDecimals(ref _ds, _pMin + speStep.Value ); 
                     if ( _pMax >= _mpos ) 			            				
                     {
-                      _colformat = @"L{0}-L{1}|OUTLINE=BLACK|SIZE=1" ; 
+                      _colformat = @"%s,%s,%s,%s" ; 
                       _mpos = _mpos + speLegendStep.Value ; 
                     }
                     else			            				
-                      _colformat = @"L{0}-L{1}|OUTLINE=TRANSPARENT|SIZE=1" ; 
+                      _colformat = @"%s,%s,%s" ; 
                     p.Pixel.AltitudeMapZones.Add( Elrevia.Vcl.Units.SysUtils.Format( _colformat,
                                                               new object[]{
                                                                 GisDefs.DotFloatToStr( _pMin ),
@@ -355,7 +355,7 @@ namespace LorlaRel.NDK
                                                               } ) ) ;
                     _pMin = _pMax ;
                   }
-                  _colformat = @"L{0}-L{1}|OUTLINE=BLACK|SIZE=1" ; 
+                  _colformat = @"%s,%s,%s,%s" ; 
                   p.Pixel.AltitudeMapZones.Add( Elrevia.Vcl.Units.SysUtils.Format( _colformat,
                                                             new object[]{
                                                               GisDefs.DotFloatToStr( _pMin ),
@@ -381,11 +381,11 @@ namespace LorlaRel.NDK
                     _pMax = RoundToDecimals(ref _ds, _pMin + speStep.Value ); 
                     if ( _pMax >= _mpos ) 			            				
                     {
-                      _colformat = @"L{0}-L{1}|OUTLINE=BLACK|SIZE=1" ; 
+                      _colformat = @"%s,%s,%s,%s" ; 
                       _mpos = _mpos + speLegendStep.Value ; 
                     }
                     else			            				
-                      _colformat = @"L{0}-L{1}|OUTLINE=TRANSPARENT|SIZE=1" ; 
+                      _colformat = @"%s,%s,%s" ; 
                     p.Pixel.AltitudeMapZones.Add( Elrevia.Vcl.Units.SysUtils.Format( _colformat,
                                                               new object[]{
                                                                 GisDefs.DotFloatToStr( _pMin ),
@@ -399,7 +399,7 @@ namespace LorlaRel.NDK
                                                               } ) ) ;
                     _pMin = _pMax ;
                   }
-                  _colformat = @"L{0}-L{1}|OUTLINE=BLACK|SIZE=1" ; 
+                  _colformat = @"%s,%s,%s,%s" ; 
                   p.Pixel.AltitudeMapZones.Add( Elrevia.Vcl.Units.SysUtils.Format( _colformat,
                                                             new object[]{
                                                               GisDefs.DotFloatToStr( _pMin ),

@@ -3,7 +3,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The kernel's line geometry: TGIS_Topology's cleaning and a link clipped to an extent.</summary>
+  /// <summary>The kernel's line and area geometry: TGIS_Topology's cleaning, a link clipped to an extent and two areas combined.</summary>
   public class TopologyTests
   {
     private const double X0 = 300000, Y0 = 7000000;
@@ -15,6 +15,15 @@ namespace LorlaRel.Tests
       for (int i = 0; i < _xy.Length; i += 2)
         arc.AddPoint(TGIS_Utils.GisPoint(X0 + _xy[i], Y0 + _xy[i + 1]));
       return arc;
+    }
+
+    private static TGIS_ShapePolygon area(params double[] _xy)
+    {
+      TGIS_ShapePolygon polygon = new TGIS_ShapePolygon(null, null, false, -1, null);
+      polygon.AddPart();
+      for (int i = 0; i < _xy.Length; i += 2)
+        polygon.AddPoint(TGIS_Utils.GisPoint(X0 + _xy[i], Y0 + _xy[i + 1]));
+      return polygon;
     }
 
     [Fact]
@@ -41,6 +50,20 @@ namespace LorlaRel.Tests
       for (int part = 0; part < clip.GetNumParts(); part++)
         for (int pt = 0; pt < clip.GetPartSize(part); pt++)
           Assert.InRange(clip.GetPoint(part, pt).X, X0, X0 + 50);
+    }
+
+    [Fact]
+    public void SymmetricalDifferenceOfTwoUprightSquaresIsTheirOutlineWithTheOverlapAsAHole()
+    {
+      // Two 10 x 10 squares overlapping in the 5 x 5 square between them; their sides are upright.
+      TGIS_Shape both = new TGIS_Topology().Combine(area(0, 0, 10, 0, 10, 10, 0, 10), area(5, 5, 15, 5, 15, 15, 5, 15),
+                                                    TGIS_TopologyCombineType.gisTopologyCombineTypeSymmetricalDifference, false);
+
+      // As for squares whose sides lean a little: the outline of both (8 corners), then the overlap.
+      Assert.Equal(2, both.GetNumParts());
+      Assert.Equal(8, both.GetPartSize(0));
+      Assert.Equal(4, both.GetPartSize(1));
+      Assert.Equal(150, both.Area(), 6);
     }
   }
 }

@@ -310,11 +310,11 @@ namespace LorlaRel.NDK
 				}
 				if (neighbour.StartPoint.X == vertex.StartPoint.X)
 				{
-					if (vertex.StartPoint.Y > neighbour.StartPoint.Y)
+					if (vertex.StartPoint.Y < neighbour.StartPoint.Y)
 					{
 						angle = 1.5707963267948966;
 					}
-					else if (vertex.StartPoint.Y < neighbour.StartPoint.Y)
+					else if (vertex.StartPoint.Y > neighbour.StartPoint.Y)
 					{
 						angle = 4.71238898038469;
 					}

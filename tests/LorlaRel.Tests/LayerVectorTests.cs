@@ -6,7 +6,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, and the 80-column records a GDF layer reads.</summary>
+  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads, and a route over a layer's links.</summary>
   public class LayerVectorTests
   {
     // Map coordinates (UTM metres) as the program's networks have them: the square and points below are offsets from (X0, Y0).
@@ -28,6 +28,16 @@ namespace LorlaRel.Tests
       link.Unlock();
       layer.SaveAll(); // as AcqTracaRede does after each edit
       return layer;
+    }
+
+    private static void addLink(TGIS_LayerVector _layer, double _x1, double _y1, double _x2, double _y2)
+    {
+      TGIS_Shape link = _layer.CreateShape(TGIS_ShapeType.Arc);
+      link.Lock(TGIS_Lock.Extent);
+      link.AddPart();
+      link.AddPoint(TGIS_Utils.GisPoint(X0 + _x1, Y0 + _y1));
+      link.AddPoint(TGIS_Utils.GisPoint(X0 + _x2, Y0 + _y2));
+      link.Unlock();
     }
 
     private static List<int> numbers(TGIS_LayerVector _layer, TGIS_Shape _first)
@@ -80,6 +90,26 @@ namespace LorlaRel.Tests
       TGIS_LayerVector layer = network();
 
       Assert.Equal(new[] { 1, 3 }, numbers(layer, layer.FindFirst(layer.Extent, "Marcado = 1", null, "", true)));
+    }
+
+    [Fact]
+    public void ALinkDrawnAfterTheRouteMapWasLoadedJoinsItOnUpdate()
+    {
+      // The links layer is on a viewer; the route map is loaded from it, then one more link is drawn.
+      TGIS_ViewerWnd viewer = new TGIS_ViewerWnd();
+      TGIS_LayerVector layer = Network.Nodes("AcqTrecho");
+      viewer.Add(layer);
+      addLink(layer, 0, 0, 100, 0);
+      TGIS_ShortestPath route = new TGIS_ShortestPath(viewer);
+      route.LoadTheData(layer);
+      addLink(layer, 100, 0, 100, 100);
+      route.UpdateTheData();
+
+      // The route from the first link's start to the new link's end takes both.
+      route.StartPos(TGIS_Utils.GisPoint(X0, Y0), 1);
+      route.StopPos(TGIS_Utils.GisPoint(X0 + 100, Y0 + 100), 1);
+      Assert.Equal(2, route.ItemsCount);
+      Assert.Equal(200, route.TotalCost, 6);
     }
 
     [Fact]

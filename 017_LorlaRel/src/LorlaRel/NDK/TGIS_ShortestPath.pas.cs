@@ -606,9 +606,13 @@ namespace LorlaRel.NDK
                         }
 
                         if (shp is TGIS_ShapeArc)
+                        {
                             AddLink(
                                 shp as TGIS_ShapeArc
                             );
+                            // marked as probed, so UpdateTheData below does not add it again
+                            shp.TagInternal = 999;
+                        }
 
                         Layer.MoveNext();
                     }
@@ -644,7 +648,7 @@ namespace LorlaRel.NDK
             {
                 // find all shapes not probed to insert into the map
                 if (viewer != null)
-                    lLayer = viewer.Get(Consts.EMPTY_STRING) as TGIS_LayerVector;
+                    lLayer = layer;
                 else
                     lLayer = null;
 

@@ -8,7 +8,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The main window's viewer (ttkvwGis): a TGIS_ViewerWnd on a form, and the legend's grid wizard, run under Xvfb.</summary>
+  /// <summary>The main window's viewer (ttkvwGis): a TGIS_ViewerWnd on a form, its project saved as a file, and the legend's grid wizard, run under Xvfb.</summary>
   public class ViewerTests
   {
     private static void assertCentredOn(TGIS_Extent _visible, double _x, double _y, double _tol)
@@ -86,6 +86,29 @@ namespace LorlaRel.Tests
         Assert.Equal(Math.Min(cw / 200.0, ch / 100.0), viewer.Zoom, 9);
         assertCentredOn(part, 1100, 550, 1 / viewer.Zoom);
         form.Close();
+      }
+    }
+
+    [Fact]
+    public void SavingTheProjectWhereItCannotBeWrittenFailsAndKeepsItUnsaved()
+    {
+      string dir = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "LorlaRel.Tests." + Guid.NewGuid().ToString("N"));
+      System.IO.Directory.CreateDirectory(dir);
+      try
+      {
+        TGIS_ViewerWnd viewer = new TGIS_ViewerWnd();
+        viewer.Add(Network.Nodes("AcqPto01"));
+        // As the program's Save As: a new file in a folder that exists is written.
+        viewer.SaveProjectAs(System.IO.Path.Combine(dir, "a.ttkgp"), true);
+        Assert.True(System.IO.File.Exists(System.IO.Path.Combine(dir, "a.ttkgp")));
+        // A folder that does not exist: the caller hears of it and the change stays to be saved.
+        viewer.Add(Network.Nodes("AcqPto02"));
+        Assert.ThrowsAny<Exception>(() => viewer.SaveProjectAs(System.IO.Path.Combine(dir, "none", "b.ttkgp"), true));
+        Assert.True(viewer.MustSave());
+      }
+      finally
+      {
+        System.IO.Directory.Delete(dir, true);
       }
     }
   }

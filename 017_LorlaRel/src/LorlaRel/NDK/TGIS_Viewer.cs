@@ -404,6 +404,7 @@ namespace LorlaRel.NDK
                     catch (System.Exception)
                     {
                         ProjectFileOverride = iPrev;
+                        throw;
                     }
                 }
                 finally
@@ -417,6 +418,7 @@ namespace LorlaRel.NDK
             }
             catch (System.Exception)
             {
+                throw;
             }
             IsModified = false;
         }

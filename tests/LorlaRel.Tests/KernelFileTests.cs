@@ -7,7 +7,7 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>The buffered file stream under the kernel's file layers (DBF, TAB, DXF, GDF), the lines and tokens
-  /// that the text layers read from it, and the decoding of a CADRG frame.</summary>
+  /// that the text layers read from it, the decoding of a CADRG frame, and the byte order of an SDTS binary value.</summary>
   public class KernelFileTests : IDisposable
   {
     private readonly string path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + Guid.NewGuid().ToString("N") + ".dat");
@@ -92,6 +92,14 @@ namespace LorlaRel.Tests
           if (bitmap[line * 1536 + x].Red != row[3 * x + 2])
             Assert.True(false, "pixel " + x + ", " + line);
       }
+    }
+
+    [Fact]
+    public void AnSdtsBinaryValueComesBackWithItsBytesReversed()
+    {
+      MethodInfo swap = typeof(LorlaRel.NDK.Units.GisFileSDTS).GetMethod("SwapInt32ByteOrder", BindingFlags.NonPublic | BindingFlags.Static);
+      // The file's most significant byte first becomes the machine's least significant.
+      Assert.Equal(0x04030201, (int)swap.Invoke(null, new object[] { 0x01020304 }));
     }
   }
 }

@@ -21,7 +21,7 @@ namespace LorlaRel.NDK.Units {
     swap = swapped[1];
     swapped[1] = swapped[2];
     swapped[2] = swap;
-    result = (swapped[3]|(((swapped[2]|(((swapped[1]|((swapped[0])<<8)))<<8)))<<8));
+    result = (swapped[0]|(((swapped[1]|(((swapped[2]|((swapped[3])<<8)))<<8)))<<8));
     return result;
 
 

@@ -80,7 +80,7 @@ internal static string FormatAttributeValue([System.Runtime.InteropServices.In]s
                     if (( Elrevia.Delphi.Units.System.bdb(typeCode, TextHelpers.DecodeBase64Unicode("QgBJADIANAA=")) == 0 )||( Elrevia.Delphi.Units.System.bdb( typeCode, @"") == 0 ))
                     {
                         packed = (byte)value[0]|((byte)value[1]<<8)|((byte)value[2]<<16);
-                        result = Convert.ToString(SwapInt32ByteOrder(packed>>8));
+                        result = Convert.ToString(SwapInt32ByteOrder(packed)>>8);
                     }
                     else
                     {

@@ -7,7 +7,8 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>The buffered file stream under the kernel's file layers (DBF, TAB, DXF, GDF), the lines and tokens
-  /// that the text layers read from it, the decoding of a CADRG frame, and the byte order of an SDTS binary value.</summary>
+  /// that the text layers read from it, the decoding of a CADRG frame, the byte order of an SDTS binary value, and
+  /// the reading of a WMS capabilities response.</summary>
   public class KernelFileTests : IDisposable
   {
     private readonly string path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + Guid.NewGuid().ToString("N") + ".dat");
@@ -100,6 +101,20 @@ namespace LorlaRel.Tests
       MethodInfo swap = typeof(LorlaRel.NDK.Units.GisFileSDTS).GetMethod("SwapInt32ByteOrder", BindingFlags.NonPublic | BindingFlags.Static);
       // The file's most significant byte first becomes the machine's least significant.
       Assert.Equal(0x04030201, (int)swap.Invoke(null, new object[] { 0x01020304 }));
+    }
+
+    [Fact]
+    public void TheUpperCornerOfALayerBoxIsNoCoordinateSystem()
+    {
+      TGIS_LayerWMS layer = new TGIS_LayerWMS();
+      Type type = typeof(TGIS_LayerWMS).Assembly.GetType("WmsCapabilities.WmsCapabilitiesHandler");
+      object handler = Activator.CreateInstance(type, layer);
+      // The handler stands inside the upper corner of a layer's bounding box, as its start tag leaves it.
+      type.GetField("ParseState", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(handler, 1003);
+      type.GetMethod("characters").Invoke(handler, new object[] { "\n  10.5 20.25\n" });
+      Elrevia.Vcl.TStringList srs = (Elrevia.Vcl.TStringList)typeof(TGIS_LayerWMS)
+        .GetField("FSrsList", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(layer);
+      Assert.Equal(0, srs.Count);
     }
   }
 }

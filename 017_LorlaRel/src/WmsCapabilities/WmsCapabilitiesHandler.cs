@@ -127,7 +127,7 @@ namespace WmsCapabilities {
                             CurrentValue = trimmed;
                             break;
                         case 1003:
-                            Layer.FSrsList.Add(text);
+                            CurrentValue = trimmed;
                             break;
                         case 1102:
                             Layer.FFoundLayers.Add(trimmed);

@@ -8,7 +8,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The main window's viewer (ttkvwGis): a TGIS_ViewerWnd on a form, its project saved as a file, and the legend's grid wizard, run under Xvfb.</summary>
+  /// <summary>The main window's viewer (ttkvwGis): a TGIS_ViewerWnd on a form, its project saved as a file, the fonts it writes with, and the legend's grid wizard, run under Xvfb.</summary>
   public class ViewerTests
   {
     private static void assertCentredOn(TGIS_Extent _visible, double _x, double _y, double _tol)
@@ -110,6 +110,20 @@ namespace LorlaRel.Tests
       {
         System.IO.Directory.Delete(dir, true);
       }
+    }
+
+    [Fact]
+    public void AFreedFontGivesUpItsSharedDataAndItsHandle()
+    {
+      Elrevia.Vcl.TFont font = new Elrevia.Vcl.TFont();
+      font.Name = "LorlaRel.Tests " + Guid.NewGuid().ToString("N");
+      Elrevia.Vcl.TFontData data = (Elrevia.Vcl.TFontData)typeof(Elrevia.Vcl.TGraphicsObject)
+        .GetField("FData", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(font);
+      Assert.NotEqual(IntPtr.Zero, font.Handle);
+      // The only font with this name: once it is freed, nothing uses the data or its handle.
+      font.Dispose();
+      Assert.Equal(0, data.RefCount);
+      Assert.Equal(IntPtr.Zero, data.Handle);
     }
   }
 }

@@ -306,6 +306,7 @@ Unlock();
     public virtual void Dispose() {
       if (!Disposed_)
       {
+        Elrevia.Vcl.Units.Graphics.FontCache.Release(FData);
         Disposed_ = true;
       }
     }

@@ -427,7 +427,7 @@ namespace LorlaRel.NDK
 			{
 				// The old handle is kept aside and deleted only after the new font has been
 				// selected into the device context, because GDI should not delete a font that a
-				// context still has selected.
+				// context still has selected; with no context it is deleted all the same.
 				lprev = fontHandle;
 				setLogFont(this, ref lf);
 				this.fontHandle = GdiInterop.GdiNative.CreateFontIndirect(ref lf.Font);
@@ -438,9 +438,9 @@ namespace LorlaRel.NDK
 				// The text color is applied on every select, because it is a property of the
 				// device context rather than of the GDI font.
 				GdiInterop.GdiNative.SetTextColor(((nint)(int)_dc), ((uint)(Elrevia.Vcl.Units.Graphics.ColorToRGB(LorlaRel.NDK.Units.GisDefs.GisSafeColor(Color)))));
-				if (Elrevia.Vcl.THandleHelper.op_Inequality(lprev, 0L))
-					GdiInterop.GdiNative.DeleteObject(lprev);
 			}
+			if (Elrevia.Vcl.THandleHelper.op_Inequality(lprev, 0L))
+				GdiInterop.GdiNative.DeleteObject(lprev);
 			res = (System.IntPtr)((int)(System.IntPtr)fontHandle);
 			// Clearing the dirty flag here means the next call reuses the same handle until a
 			// setter changes a value.

@@ -6,9 +6,9 @@ namespace LorlaRel.Tests
 {
   /// <summary>
   ///   Forward and inverse on plain points of the kernel's other projections, the datum shift
-  ///   of a point carried across the antimeridian, and a datum read from an ini. Expected values
-  ///   come from the published formulas (Snyder, Map Projections: A Working Manual, USGS Prof.
-  ///   Paper 1395), worked out apart from the kernel.
+  ///   of a point carried across the antimeridian or past the polar limit, and a datum read
+  ///   from an ini. Expected values come from the published formulas (Snyder, Map Projections:
+  ///   A Working Manual, USGS Prof. Paper 1395), worked out apart from the kernel.
   /// </summary>
   public class ProjectionTests
   {
@@ -115,6 +115,28 @@ namespace LorlaRel.Tests
       TGIS_Coordinate beyond = pole;
       beyond.Y += 500000;
       Assert.Equal(prj.Unprojected(pole).Y, prj.Unprojected(beyond).Y, 9);
+    }
+
+    [Fact]
+    public void ThreeParameterDatumPastThePolarLimitShiftsEachWay()
+    {
+      // Clarke 1866 (the ellipsoid of AMA), shift (100, 0, 100) m, valid everywhere.
+      TGIS_Utils.DatumList.AddEx(TGIS_DatumType.gisDatumTypeDATUM3, "ACQ-POLAR", "", "",
+        TGIS_Utils.DatumList.FindEx("AMA").EllipsoidCode, 100, 0, 0, 0, 100, 0, -90, 90, -180, 180);
+      TGIS_Datum datum = TGIS_Utils.DatumList.FindEx("ACQ-POLAR");
+
+      // The WGS84 pole, (0, 0, 6356752.314) geocentric, less the shift lies 100 m toward
+      // 180 E and 68.5 m above Clarke 1866 (semi-minor axis 6356583.800).
+      TGIS_Coordinate p = datum.GeodeticFromWGS84(lonLat(0, 90));
+      Assert.Equal(180.0, p.X / Deg, 6);
+      Assert.Equal(89.999105, p.Y / Deg, 6);
+      Assert.Equal(68.5, p.Z, 1);
+
+      // The Clarke 1866 pole plus the shift lies 100 m toward 0 E and 68.5 m below WGS84.
+      TGIS_Coordinate q = datum.GeodeticToWGS84(lonLat(0, 90));
+      Assert.Equal(0.0, q.X / Deg, 6);
+      Assert.Equal(89.999105, q.Y / Deg, 6);
+      Assert.Equal(-68.5, q.Z, 1);
     }
 
     [Fact]

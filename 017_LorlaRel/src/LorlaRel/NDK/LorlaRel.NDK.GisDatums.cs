@@ -283,8 +283,8 @@ namespace LorlaRel.NDK
                     // tested only after CheckValidity has passed.
                     if ( (_coords.Y < -1.5664330036649108) ||
                          (_coords.Y >  1.5664330036649108)  ) {
-                        delta = Ellipsoid.Geocentric(_coords);
-                        delta = GeocentricToWGS84(delta);
+                        delta = EllipsoidWGS84.Geocentric(_coords);
+                        delta = GeocentricFromWGS84(delta);
                         ret = Ellipsoid.Geodetic(delta);
                     } else {
                         // Molodensky takes the shift from its source to its destination ellipsoid,
@@ -352,8 +352,8 @@ namespace LorlaRel.NDK
                          (_coords.Y >  1.5664330036649108) )
                     {
                         delta = Ellipsoid.Geocentric(_coords);
-                        delta = GeocentricFromWGS84(delta);
-                        ret = Ellipsoid.Geodetic(delta);
+                        delta = GeocentricToWGS84(delta);
+                        ret = EllipsoidWGS84.Geodetic(delta);
                     } else {
                         // Toward WGS84 Delta is passed unchanged, with the datum's ellipsoid as
                         // the source.

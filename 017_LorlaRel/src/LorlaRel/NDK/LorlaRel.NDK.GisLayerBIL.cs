@@ -78,6 +78,7 @@ namespace LorlaRel.NDK
                     {
                         if (Elrevia.Delphi.Units.System.CompareStrings(state.Tokens[1], TextHelpers.DecodeBase64Unicode("QgBJAEwA")) != 0)
                         {
+                            Elrevia.Delphi.Units.System.CloseFile(state.Reader);
                             return false;
                         }
                     }
@@ -132,6 +133,7 @@ namespace LorlaRel.NDK
                     }
                 }
                  while (Elrevia.Delphi.Units.System.CompareStrings(state.Tokens[0], "") != 0);
+                Elrevia.Delphi.Units.System.CloseFile(state.Reader);
                 if (this.realBitCount == 16)
                 {
                     this.realBitCount = 8;

@@ -38,5 +38,15 @@ namespace LorlaRel.Tests
       // Nothing holds the header any more: it can be opened for writing alone.
       using (new FileStream(Path.Combine(dir, "grid.hdr"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)) { }
     }
+
+    [Fact]
+    public void ABilLayerSpansItsCellsFromTheUpperLeftCorner()
+    {
+      TGIS_Extent extent = openBil().Extent;
+      // Three columns of 10 to the right of 100; the top edge stays at 200.
+      Assert.Equal(100.0, extent.XMin);
+      Assert.Equal(130.0, extent.XMax);
+      Assert.Equal(200.0, extent.YMax);
+    }
   }
 }

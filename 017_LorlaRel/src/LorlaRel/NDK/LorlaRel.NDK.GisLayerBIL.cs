@@ -141,8 +141,8 @@ namespace LorlaRel.NDK
                 }
                 
                 extent.XMin = originX;
-                extent.XMax = originX;
-                extent.YMin = originY;
+                extent.XMax = originX + this.headerWidth * this.scaleX;
+                extent.YMin = originY + this.headerHeight * this.scaleY;
                 extent.YMax = originY;
                 if (this.rowByteCount == 0)
                 {

@@ -1,13 +1,14 @@
 using System;
 using System.IO;
+using System.Reflection;
 using LorlaRel.NDK;
 using Xunit;
 
 namespace LorlaRel.Tests
 {
   /// <summary>
-  ///   The kernel's raster layers opened on small files that each test writes: a BIL grid and
-  ///   its header.
+  ///   The kernel's raster layers read from small files that each test writes: a BIL grid and
+  ///   its header, and the compressed blocks of an IMG image.
   /// </summary>
   public class RasterLayerTests : IDisposable
   {
@@ -48,5 +49,45 @@ namespace LorlaRel.Tests
       Assert.Equal(130.0, extent.XMax);
       Assert.Equal(200.0, extent.YMax);
     }
+
+    [Fact]
+    public void AnImgBandReadAgainAfterAnotherBandOfTheTileGivesItsOwnPixels()
+    {
+      // One tile of 2 x 1 pixels in two bands, each a compressed block of one run of two pixels
+      // (minimum, run count, data offset, bits, run length, value): band 0 is 10, band 1 is 20.
+      string img = Path.Combine(dir, "image.img");
+      File.WriteAllBytes(img, new byte[] {
+        10, 0, 0, 0, 1, 0, 0, 0, 14, 0, 0, 0, 8, 2, 0, 0,
+        20, 0, 0, 0, 1, 0, 0, 0, 14, 0, 0, 0, 8, 2, 0, 0 });
+      TGIS_LayerIMG layer = new TGIS_LayerIMG();
+      set(layer, "BlockWidth", 2);
+      set(layer, "BlockHeight", 1);
+      set(layer, "FBandsCount", 2);
+      TGIS_FileIMG_Edms_VirtualBlockInfo band0 = new TGIS_FileIMG_Edms_VirtualBlockInfo();
+      band0.Size = 16;
+      band0.CompressionType = 1;
+      TGIS_FileIMG_Edms_VirtualBlockInfo band1 = band0;
+      band1.Offset = 16;
+      set(layer, "VirtualBlocks", new[] { new[] { band0 }, new[] { band1 } });
+      Elrevia.Vcl.TFileStream stream = new Elrevia.Vcl.TFileStream(img, 0);
+      set(layer, "fileStream", stream);
+
+      // Band 0, band 1, then band 0 again, all of tile 0, as the grid lines and a located value ask.
+      MethodInfo decompress = typeof(TGIS_LayerIMG).GetMethod("DecompressBlockShorts", BindingFlags.NonPublic | BindingFlags.Instance);
+      decompress.Invoke(layer, new object[] { 0, 0 });
+      decompress.Invoke(layer, new object[] { 1, 0 });
+      decompress.Invoke(layer, new object[] { 0, 0 });
+      stream.Dispose();
+      Assert.Equal(new short[] { 10, 10 }, (short[])get(layer, "DecodedShorts"));
+    }
+
+    private static FieldInfo field(string _name)
+    {
+      return typeof(TGIS_LayerIMG).GetField(_name, BindingFlags.NonPublic | BindingFlags.Instance);
+    }
+
+    private static void set(object _layer, string _name, object _value) { field(_name).SetValue(_layer, _value); }
+
+    private static object get(object _layer, string _name) { return field(_name).GetValue(_layer); }
   }
 }

@@ -390,6 +390,11 @@ namespace LorlaRel.NDK
             {
                 return ;
             }
+            // The one buffer holds one band: no other band of the tile stays loaded.
+            for( i = 0 ; i < FBandsCount ; i++ )
+            {
+                BlockLoaded[i] = false ;
+            }
 
             lti = VirtualBlocks[_layer][_block].Offset ;
             fileStream.Seek((Int64)lti, TSeekOrigin.soBeginning) ;

@@ -7,8 +7,8 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>
-  ///   The kernel's raster layers read from small files that each test writes: a BIL grid and
-  ///   its header, and the compressed blocks of an IMG image.
+  ///   The kernel's raster layers read from small files that each test writes (a BIL grid and
+  ///   its header, the compressed blocks of an IMG image), and a WMS layer before its first image.
   /// </summary>
   public class RasterLayerTests : IDisposable
   {
@@ -79,6 +79,15 @@ namespace LorlaRel.Tests
       decompress.Invoke(layer, new object[] { 0, 0 });
       stream.Dispose();
       Assert.Equal(new short[] { 10, 10 }, (short[])get(layer, "DecodedShorts"));
+    }
+
+    [Fact]
+    public void AWmsLayerWithNoImageYetAnswersAliveAndABitmap()
+    {
+      // Nothing has been downloaded: there is no image to keep alive or to draw from.
+      TGIS_LayerWMS layer = new TGIS_LayerWMS();
+      layer.Alive();
+      Assert.False(layer.GetBitmapInternal(new TGIS_Extent(), null));
     }
 
     private static FieldInfo field(string _name)

@@ -370,12 +370,13 @@ namespace LorlaRel.NDK
 
     public override bool GetBitmapInternal([System.Runtime.InteropServices.In] global::LorlaRel.NDK.TGIS_Extent _extent, [System.Runtime.InteropServices.In] global::Elrevia.Vcl.TBitmap _bitmap)
     {
-      return FImageLayer.GetBitmapInternal(_extent, _bitmap);
+      return FImageLayer != null && FImageLayer.GetBitmapInternal(_extent, _bitmap);
     }
 
     public override void Alive()
     {
-      FImageLayer.Alive();
+      if (FImageLayer != null)
+        FImageLayer.Alive();
     }
 
     [System.ComponentModel.Browsable(false)]

@@ -484,6 +484,10 @@ public class TGIS_PixelStore
       LorlaRel.NDK.Units.GisDefs.ConvertVar(
         Elrevia.Vcl.VariantHelper.op_Implicit( this.PixelHeight )
       );
+      this.recordset.Update(
+        LorlaRel.NDK.Units.GisUtils.EmptyParam,
+        LorlaRel.NDK.Units.GisUtils.EmptyParam
+      );
     }
     finally {
       if (this.recordset.State != Elrevia.Vcl.Units.ADOInt.adStateClosed )

@@ -203,7 +203,8 @@ namespace LorlaRel.NDK {
 
     [return: Elrevia.Vcl.Variant]
     protected internal override object sqlTableGetField ( [In] string _name ) {
-      object result = TableRecordset.Fields[Elrevia.Vcl.OleVariantHelper.op_Implicit (_name)];
+      object result = LorlaRel.NDK.Units.GisDefs.ConvertADOFieldCP (
+        TableRecordset.Fields[Elrevia.Vcl.OleVariantHelper.op_Implicit (_name)], 0, 0);
       return result ;
     }
 

@@ -18,6 +18,18 @@ namespace LorlaRel.Tests
       public override bool GetFieldData(TField Field, out object Buffer, bool NativeFormat) { Buffer = stored; return stored != null; }
     }
 
+    /// <summary>A data set of one unmanaged record: it keeps the bytes of the buffer a field stores.</summary>
+    private class OneBuffer : TDataSet
+    {
+      public byte[] stored;
+      public OneBuffer() : base(null) { }
+      protected override void SetFieldData(TField Field, System.IntPtr Buffer)
+      {
+        stored = new byte[Field.DataSize];
+        System.Runtime.InteropServices.Marshal.Copy(Buffer, stored, 0, stored.Length);
+      }
+    }
+
     private class Overloads
     {
       public void Put(int _value) { }
@@ -64,6 +76,19 @@ namespace LorlaRel.Tests
       Assert.Equal(0.123456, field.AsFloat);
       field.AsFloat = 1e16;
       Assert.Equal(1e16, field.AsFloat);
+    }
+
+    [Fact]
+    public void BytesFieldOfAnUnmanagedDataSetStoresAnEmptyArrayAsZeros()
+    {
+      TBytesField field = new TBytesField(null);
+      field.FieldName = "Chave";
+      field.Size = 4;
+      OneBuffer data = new OneBuffer();
+      field.DataSet = data;
+      // An empty variant array holds no byte array: the field's bytes are stored empty.
+      field.Value = new object[0];
+      Assert.Equal(new byte[4], data.stored);
     }
 
     [Fact]

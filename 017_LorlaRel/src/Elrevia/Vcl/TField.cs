@@ -897,7 +897,9 @@ namespace Elrevia.Vcl {
         IntPtr Buffer = Marshal.AllocHGlobal(DataSize);
         try
         {
-          Marshal.Copy(Value, 0, Buffer, ValueLength);
+          Marshal.Copy(new byte[DataSize], 0, Buffer, DataSize);
+          if (Value != null)
+            Marshal.Copy(Value, 0, Buffer, ValueLength);
           SetData(Buffer, false);
         }
         finally

@@ -5041,12 +5041,12 @@ namespace Elrevia.Vcl
 
 					if ( args.N8mP82pP2)
 					{
-						temp = Marshal.AllocHGlobal(bytes.Length);
+						temp = Marshal.AllocHGlobal(args.i2ObgHMb2.DataSize);
 
 						try
 						{
-							Marshal.Copy(temp, bytes, 0, bytes.Length);
 							dataSet.DataConvert(args.i2ObgHMb2, args.o7yn25EnX, temp, true);
+							Marshal.Copy(temp, bytes, 0, bytes.Length);
 						}
 						finally
 						{
@@ -5057,19 +5057,19 @@ namespace Elrevia.Vcl
 					{
 						// copy bytes from native dataset buffer to array
 						Marshal.Copy(args.o7yn25EnX, bytes, 0, bytes.Length);
+					}
 
-						// set variant buffer
-						temp = Marshal.AllocHGlobal(sizeof(TOleVarData));
+					// set variant buffer
+					temp = Marshal.AllocHGlobal(sizeof(TOleVarData));
 
-						try
-						{
-							Marshal.GetNativeVariantForObject((object)bytes, temp);
-							data = (TOleVarData)Marshal.PtrToStructure(temp, typeof(TOleVarData));
-						}
-						finally
-						{
-							Marshal.FreeHGlobal(temp);
-						}
+					try
+					{
+						Marshal.GetNativeVariantForObject((object)bytes, temp);
+						data = (TOleVarData)Marshal.PtrToStructure(temp, typeof(TOleVarData));
+					}
+					finally
+					{
+						Marshal.FreeHGlobal(temp);
 					}
 					break;
 

@@ -164,7 +164,7 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
         /// </summary>
         private Boolean ValidateData()
         {
-            // The extent test runs only when both latitude and longitude have text.
+            // Both latitude and longitude must have text, and the extent test then runs on them.
             if (_latitudeTextBox.Text.Trim().Length > 0 && _longitudeTextBox.Text.Trim().Length > 0)
             {
                 double latitude = Convert.ToDouble(_latitudeTextBox.Value, CultureInfo.CurrentCulture.NumberFormat);
@@ -201,8 +201,22 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                     _longitude = Convert.ToDouble(_longitudeTextBox.Value, CultureInfo.CurrentCulture.NumberFormat);
                 }
             }
+            else
+            {
+                // An empty field would be read as zero, a center never entered, so the first empty
+                // one gets the error icon and OK is turned away.
+                if (_latitudeTextBox.Text.Trim().Length == 0)
+                {
+                    _errorProvider.SetError(_latitudeTextBox, Strings.LatitudeOutOfMapExtent);
+                }
+                else
+                {
+                    _errorProvider.SetError(_longitudeTextBox, Strings.LongitudeOutOfMapExtent);
+                }
+                return false;
+            }
 
-            // An empty radius passes this check and leaves _radius unchanged.
+            // An empty radius is turned away as well, since it would give a pivot of radius 0.
             if (_radiusTextBox.Text.Trim().Length > 0)
             {
                 // The box accepts -5000 to 5000, so this check is what turns away zero and
@@ -218,6 +232,11 @@ namespace RallaRia.RaldaLin.GIS.Spatial.GISBase
                     // Radius is stored in the units shown beside the box, with no conversion here.
                     _radius = Convert.ToDouble(_radiusTextBox.Text, CultureInfo.CurrentCulture.NumberFormat);
                 }
+            }
+            else
+            {
+                _errorProvider.SetError(_radiusTextBox, Strings.NotAValidRadius);
+                return false;
             }
             return true;
         }

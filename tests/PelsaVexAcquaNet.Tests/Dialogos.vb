@@ -89,6 +89,7 @@ Friend Module Dialogos
                         End If
                         Select Case f.GetType().Name
                             Case "MessageBoxForm"
+                                If Apertadas.Any(Function(t) TextoDaCaixa(f).Contains(t)) Then Continue For
                                 mensagens.Add(TextoDaCaixa(f))
                                 f.Close()
                             Case "DialogForm"
@@ -119,10 +120,12 @@ Friend Module Dialogos
 
     ''' <summary>
     ''' acao, with each message box whose text holds one of textos answered, as a user would, by
-    ''' its button of that text (Yes, No): a box that Responde closes answers neither.
+    ''' its button of that text (Yes, No); Responde leaves such a box to it, as closing it would
+    ''' answer neither.
     ''' </summary>
     Function Aperta(botao As String, acao As Action, ParamArray textos() As String) As Action
         Return Sub()
+                   Apertadas.AddRange(textos)
                    Dim responde As EventHandler =
                        Sub()
                            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
@@ -135,9 +138,13 @@ Friend Module Dialogos
                        acao()
                    Finally
                        RemoveHandler Application.Idle, responde
+                       Apertadas.RemoveAll(Function(t) textos.Contains(t))
                    End Try
                End Sub
     End Function
+
+    ''' <summary>The texts of the boxes that a running Aperta answers.</summary>
+    Private ReadOnly Apertadas As New List(Of String)
 
     Private Function TextoDaCaixa(caixa As Form) As String
         Return CStr(caixa.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(caixa))

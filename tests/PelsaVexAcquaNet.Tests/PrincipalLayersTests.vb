@@ -170,11 +170,15 @@ Public Class PrincipalLayersTests
         NovaCamada("Rascunho", TGIS_ShapeType.Polygon, 506000)
         Seleciona("Rascunho")
 
-        ' Confirmed, and not kept in the database (the second question is answered No).
-        Assert.Equal({"Inclui este layer no banco de dados?"},
-                     Responde(Aperta("Yes", Sub() P.Item("Retirar do Mapa").PerformClick(),
-                                     "O layer selecionado não está no banco de dados. Deseja retirar o layer da legenda?")))
-        Assert.Null(Mapa.Get("Rascunho"))
+        Try
+            ' Confirmed, and not kept in the database (the second question is answered No).
+            Assert.Equal({"Inclui este layer no banco de dados?"},
+                         Responde(Aperta("Yes", Sub() P.Item("Retirar do Mapa").PerformClick(),
+                                         "O layer selecionado não está no banco de dados. Deseja retirar o layer da legenda?")))
+            Assert.Null(Mapa.Get("Rascunho"))
+        Finally
+            Mapa.Delete("Rascunho")
+        End Try
     End Sub
 
     <Fact>

@@ -8,7 +8,8 @@ namespace LorlaRel.Tests
 {
   /// <summary>
   ///   The kernel's raster layers read from small files that each test writes (a BIL grid and
-  ///   its header, the compressed blocks of an IMG image), and a WMS layer before its first image.
+  ///   its header, the compressed blocks of an IMG image, a DTED height), and a WMS layer before
+  ///   its first image.
   /// </summary>
   public class RasterLayerTests : IDisposable
   {
@@ -82,6 +83,24 @@ namespace LorlaRel.Tests
     }
 
     [Fact]
+    public void ADtedHeightOf8192MetresOrMoreStaysPositive()
+    {
+      // One column of one post: the header records (3428 bytes), the column's 8 header bytes, then
+      // the height most significant byte first, its sign in the top bit: 8192 is 0x20 0x00.
+      string dt = Path.Combine(dir, "peak.dt1");
+      byte[] data = new byte[3438];
+      data[3436] = 0x20;
+      File.WriteAllBytes(dt, data);
+      TGIS_LayerDTED layer = new TGIS_LayerDTED();
+      set(layer, "FBitHeight", 1);
+      Elrevia.Vcl.TFileStream stream = new Elrevia.Vcl.TFileStream(dt, 0);
+      set(layer, "fileStream", stream);
+      double height = nativeValue(layer, 0, 0);
+      stream.Dispose();
+      Assert.Equal(8192.0, height);
+    }
+
+    [Fact]
     public void AWmsLayerWithNoImageYetAnswersAliveAndABitmap()
     {
       // Nothing has been downloaded: there is no image to keep alive or to draw from.
@@ -90,13 +109,22 @@ namespace LorlaRel.Tests
       Assert.False(layer.GetBitmapInternal(new TGIS_Extent(), null));
     }
 
-    private static FieldInfo field(string _name)
+    // The value that a layer's getNativeValue gives for the pixel at (_x, _y).
+    private static double nativeValue(object _layer, int _x, int _y)
     {
-      return typeof(TGIS_LayerIMG).GetField(_name, BindingFlags.NonPublic | BindingFlags.Instance);
+      double[] values = new double[1];
+      _layer.GetType().GetMethod("getNativeValue", BindingFlags.NonPublic | BindingFlags.Instance)
+        .Invoke(_layer, new object[] { Elrevia.Vcl.TPoint.Create(_x, _y), values });
+      return values[0];
     }
 
-    private static void set(object _layer, string _name, object _value) { field(_name).SetValue(_layer, _value); }
+    private static FieldInfo field(object _layer, string _name)
+    {
+      return _layer.GetType().GetField(_name, BindingFlags.NonPublic | BindingFlags.Instance);
+    }
 
-    private static object get(object _layer, string _name) { return field(_name).GetValue(_layer); }
+    private static void set(object _layer, string _name, object _value) { field(_layer, _name).SetValue(_layer, _value); }
+
+    private static object get(object _layer, string _name) { return field(_layer, _name).GetValue(_layer); }
   }
 }

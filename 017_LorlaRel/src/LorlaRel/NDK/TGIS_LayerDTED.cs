@@ -423,9 +423,9 @@ namespace LorlaRel.NDK
         ) + 3428 + 8 + _pt.X * RowStride;
         fileStream.Seek(offset, Elrevia.Vcl.TSeekOrigin.soBeginning);
         fileStream.Read(ref raw, (int)2);
-        // The first file byte lands in the low byte of raw. When it has any bit of mask 160 set,
+        // The first file byte lands in the low byte of raw. When its sign bit (128) is set,
         // its lower seven bits become the high byte of the magnitude and the result is negated.
-        if (((raw) & (160)) != 0) {
+        if (((raw) & (128)) != 0) {
           value = (short)((short)((raw) & (127)) << 8);
           negative = true;
         }

@@ -8,7 +8,7 @@ namespace LorlaRel.Tests
 {
   /// <summary>
   ///   The kernel's raster layers read from small files that each test writes (a BIL grid and
-  ///   its header, the compressed blocks of an IMG image, a DTED height), and a WMS layer before
+  ///   its header, the blocks of an IMG image, a DTED height), and a WMS layer before
   ///   its first image.
   /// </summary>
   public class RasterLayerTests : IDisposable
@@ -80,6 +80,30 @@ namespace LorlaRel.Tests
       decompress.Invoke(layer, new object[] { 0, 0 });
       stream.Dispose();
       Assert.Equal(new short[] { 10, 10 }, (short[])get(layer, "DecodedShorts"));
+    }
+
+    [Fact]
+    public void AnImgGridOfSigned32BitCellsGivesTheCellValueAtAPixel()
+    {
+      // One uncompressed tile of 2 x 1 signed 32-bit cells, 7 and 100000.
+      string img = Path.Combine(dir, "grid.img");
+      File.WriteAllBytes(img, new byte[] { 7, 0, 0, 0, 0xA0, 0x86, 1, 0 });
+      TGIS_LayerIMG layer = new TGIS_LayerIMG();
+      set(layer, "BlockWidth", 2);
+      set(layer, "BlockHeight", 1);
+      set(layer, "BlocksAcross", 1);
+      set(layer, "FIsNativeGridImage", true);
+      set(layer, "SampleBits", 32);
+      set(layer, "BytesPerSample", 4.0);
+      set(layer, "PixelType", T_IMGPixelType.imgS32);
+      set(layer, "VirtualBlocks", new[] { new[] { new TGIS_FileIMG_Edms_VirtualBlockInfo() } });
+      set(layer, "IntLine", new int[2]);
+      set(layer, "FloatLine", new float[2]);
+      Elrevia.Vcl.TFileStream stream = new Elrevia.Vcl.TFileStream(img, 0);
+      set(layer, "fileStream", stream);
+      double value = nativeValue(layer, 1, 0);
+      stream.Dispose();
+      Assert.Equal(100000.0, value);
     }
 
     [Fact]

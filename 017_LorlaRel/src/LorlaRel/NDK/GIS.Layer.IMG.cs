@@ -1672,6 +1672,10 @@ namespace LorlaRel.NDK
                             _ar[0] = (int)( UShortLine[wtc3] ) ;
                         }
                     }
+                    else if( PixelType == T_IMGPixelType.imgS32 )
+                    {
+                        _ar[0] = IntLine[wtc3] ;
+                    }
                     else
                     {
                         _ar[0] = FloatLine[wtc3] ;

@@ -8,8 +8,8 @@ namespace LorlaRel.Tests
 {
   /// <summary>
   ///   The kernel's raster layers read from small files that each test writes (a BIL grid and
-  ///   its header, the blocks of an IMG image, a DTED height), and a WMS layer before
-  ///   its first image.
+  ///   its header, the blocks of an IMG image, a BT terrain line, a DTED height), and a WMS
+  ///   layer before its first image.
   /// </summary>
   public class RasterLayerTests : IDisposable
   {
@@ -104,6 +104,35 @@ namespace LorlaRel.Tests
       double value = nativeValue(layer, 1, 0);
       stream.Dispose();
       Assert.Equal(100000.0, value);
+    }
+
+    [Fact]
+    public void ABtLineOfTwoByteHeightsDrawnFirstGivesItsHeightsAsNativeValues()
+    {
+      // A 256-byte header, then 2 x 1 two-byte heights stored column by column: 5 and 9.
+      string bt = Path.Combine(dir, "terrain.bt");
+      byte[] data = new byte[260];
+      data[256] = 5;
+      data[258] = 9;
+      File.WriteAllBytes(bt, data);
+      TGIS_LayerBT layer = new TGIS_LayerBT();
+      set(layer, "bytesPerSample", (ushort)2);
+      set(layer, "FBitWidth", 2);
+      set(layer, "FBitHeight", 1);
+      set(layer, "shortRow", new short[2]);
+      set(layer, "fileScale", 1.0);
+      set(layer, "cachedScale", 1.0);
+      set(layer, "cachedLineNo", -1);
+      Elrevia.Vcl.TFileStream stream = new Elrevia.Vcl.TFileStream(bt, 0);
+      set(layer, "fileStream", stream);
+
+      // The line is drawn, then its values are asked for at the same scale.
+      BindingFlags flags = BindingFlags.NonPublic | BindingFlags.Instance;
+      typeof(TGIS_LayerBT).GetMethod("ReadLineBytes", flags).Invoke(layer, new object[] { new byte[6], 0, 0, 0, 6 });
+      object[] args = { new float[2], 0, 0, 2 };
+      typeof(TGIS_LayerBT).GetMethod("getNativeLine", flags).Invoke(layer, args);
+      stream.Dispose();
+      Assert.Equal(new float[] { 5, 9 }, (float[])args[0]);
     }
 
     [Fact]

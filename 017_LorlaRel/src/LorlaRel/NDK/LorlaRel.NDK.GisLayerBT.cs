@@ -492,14 +492,17 @@ namespace LorlaRel.NDK
 							}
 							position += this.FBitHeight << 1 ;
 						}
-						
-						for ( i = 0 ; i < count ; i++ )
-						{
-							this.floatRow[ i ] = (System.Single)this.shortRow[ i ] ;
-						}
 					}
 					this.cachedScale = this.fileScale ;
 					this.cachedLineNo = line ;
+				}
+				// ReadLineBytes caches the same line in shortRow alone
+				if ( this.bytesPerSample == 2 )
+				{
+					for ( i = 0 ; i < count ; i++ )
+					{
+						this.floatRow[ i ] = (System.Single)this.shortRow[ i ] ;
+					}
 				}
 				for ( i = 0 ; i < count ; i++ )
 				{

@@ -103,7 +103,7 @@ namespace LorlaRel.NDK {
 
       if (isMySql) {
         data = LorlaRel.NDK.Units.GisDefs.ConvertVar (field.Value);
-        size = Elrevia.Vcl.Units.Variants.VarArrayHighBound (data, 1);
+        size = Elrevia.Vcl.Units.Variants.VarArrayHighBound (data, 1) + 1 ;
       }
       else {
         size = field.ActualSize ;

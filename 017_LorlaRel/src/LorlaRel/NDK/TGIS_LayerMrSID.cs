@@ -148,7 +148,7 @@ namespace LorlaRel.NDK
                         password = FOnPassword.Invoke( this, new TGIS_TemplateProducerEventArgs( "" ) ) ;
 
                     ImageHandle = GisLayerMrSID.fnInit( GisDefs.GetShortPath( Path ), password ) ;
-                    if ( !string.IsNullOrEmpty( password ) )
+                    if ( ImageHandle >= 0 && !string.IsNullOrEmpty( password ) )
                         GisDefs.GisPasswordList().Add( Name, "", password ) ;
                 }
             }

@@ -1127,7 +1127,7 @@ namespace LorlaRel.NDK {
         try {
           oGisDb.sqlConnect( FSQLParameters ) ;
 
-          String dialectName =  FSQLParameters.get_Values( cs.a18 ) ;
+          String dialectName =  dialectParam ;
           String dl = !String.IsNullOrEmpty( dialectName ) ? dialectName.ToUpper() : "" ;
 
           if ( String.IsNullOrEmpty( dl ) ) {

@@ -6,7 +6,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads, and a route over a layer's links.</summary>
+  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads, an SDE layer's dialect synonyms, and a route over a layer's links.</summary>
   public class LayerVectorTests
   {
     // Map coordinates (UTM metres) as the program's networks have them: the square and points below are offsets from (X0, Y0).
@@ -141,6 +141,18 @@ namespace LorlaRel.Tests
       {
         File.Delete(path);
       }
+    }
+
+    [Fact]
+    public void AnSdeDialectTakesTheAllowableSynonymsAndDropsTheOthers()
+    {
+      // The layer's library is not here, so the layer is taken without its constructor (which loads it).
+      TGIS_LayerSqlSdeAbstract sde = (TGIS_LayerSqlSdeAbstract)System.Runtime.Serialization.FormatterServices.GetUninitializedObject(typeof(TGIS_LayerSqlSdeAdo));
+      BindingFlags inner = BindingFlags.NonPublic | BindingFlags.Instance;
+      Elrevia.Vcl.TStringList dialect = new Elrevia.Vcl.TStringList();
+      typeof(TGIS_LayerSqlSdeAbstract).GetField("FSQLDialectList", inner).SetValue(sde, dialect);
+      typeof(TGIS_LayerSqlSdeAbstract).GetMethod("updateDialectListWithSynonyms", inner).Invoke(sde, new object[] { "LAYERS\r\nCOLUMNS", "OTHER=X;LAYERS=DBO.LAYERS" });
+      Assert.Equal("LAYERS=DBO.LAYERS", dialect.Text.Trim());
     }
   }
 }

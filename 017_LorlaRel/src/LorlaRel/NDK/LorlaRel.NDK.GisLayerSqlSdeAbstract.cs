@@ -1767,14 +1767,14 @@ namespace LorlaRel.NDK {
           if ( !String.IsNullOrEmpty( _allowable ) ) {
               for ( i = tokenizer.Result.Count - 1; i >= 0 ; i-- )
               {
-                if ( allowable.IndexOf( tokenizer.Result[ i ] ) == -1 )
+                if ( allowable.IndexOf( tokenizer.Result.get_Names( i ) ) == -1 )
                   // value is not allowable - remove
-                  tokenizer.Result.Delete( tokenizer.Result.IndexOfName( tokenizer.Result[ i ] ) ) ;
+                  tokenizer.Result.Delete( i ) ;
                 else
                   //try to replace existing, defined dialect parameter with a synonym
                   updateDialectList(
-                    tokenizer.Result[ i ]  ,
-                    tokenizer.Result.get_Values( tokenizer.Result[ i ] )
+                    tokenizer.Result.get_Names( i )  ,
+                    tokenizer.Result.get_ValueFromIndex( i )
                   );
               }
           }

@@ -113,6 +113,7 @@ namespace LorlaRel.NDK {
             byte brushIndex = 0;
             byte symbolIndex = 0;
             currentRecord = mapFile.ReadRecord();
+            currentShape = null;
             switch ( currentRecord.RecordType ) {
                 case 0: 
                     break;

@@ -81,6 +81,13 @@ namespace LorlaRel.Tests
     }
 
     [Fact]
+    public void TheDbfOfAShapefileIsReadAlsoWithoutALayerToTakeItsFields()
+    {
+      string dbf = Path.ChangeExtension(exportedAndOpened().Path, ".dbf");
+      new TGIS_FileDBF(dbf, null, false, null, null).Dispose();
+    }
+
+    [Fact]
     public void AddingALayerWhoseFileIsMissingFailsAndLeavesTheViewerEmpty()
     {
       using (TGIS_ViewerWnd viewer = new TGIS_ViewerWnd())

@@ -307,7 +307,7 @@ namespace LorlaRel.NDK
             p = (int)base.Position ;
           }
           while ( p <= ( dhdrHeaderDBF as THeaderDBF ).todd_HdrBytesInFile - 32 );
-          var j = ownerLayer. FindFieldInternal(
+          var j = ownerLayer == null ? -1 : ownerLayer. FindFieldInternal(
               cs.akt("")
           ) ;
           if ( j >= 0 )

@@ -6,7 +6,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads, an SDE layer's dialect synonyms, and a route over a layer's links.</summary>
+  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads and its disposal after a failed open, an SDE layer's dialect synonyms, and a route over a layer's links.</summary>
   public class LayerVectorTests
   {
     // Map coordinates (UTM metres) as the program's networks have them: the square and points below are offsets from (X0, Y0).
@@ -141,6 +141,15 @@ namespace LorlaRel.Tests
       {
         File.Delete(path);
       }
+    }
+
+    [Fact]
+    public void AGdfLayerWhoseFileCouldNotBeOpenedIsDisposedWithoutError()
+    {
+      TGIS_LayerGDF gdf = new TGIS_LayerGDF();
+      gdf.Path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + System.Guid.NewGuid().ToString("N") + ".gdf");
+      Assert.ThrowsAny<System.Exception>(() => gdf.Open());
+      gdf.Dispose();
     }
 
     [Fact]

@@ -1142,10 +1142,12 @@ namespace LorlaRel.NDK
       {
          if( !this.Disposed_ )
          {
+            if( this.ShapeParts != null )
             for( int k = 0 ; k <= this.ShapeParts.Count - 1 ; k++ )
             {
                Elrevia.Delphi.TObjectHelper.Free( this.ShapeParts.get_Objects(k) );
             }
+            if( this.AttributeRecords != null )
             for( int k = 0 ; k <= this.AttributeRecords.Count - 1 ; k++ )
             {
                Elrevia.Delphi.TObjectHelper.Free( this.AttributeRecords.get_Objects(k) );

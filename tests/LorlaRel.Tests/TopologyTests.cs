@@ -3,7 +3,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The kernel's line and area geometry: TGIS_Topology's cleaning, a link clipped to an extent and two areas combined.</summary>
+  /// <summary>The kernel's line and area geometry: TGIS_Topology's cleaning, a link clipped to an extent, a link split by another and two areas combined.</summary>
   public class TopologyTests
   {
     private const double X0 = 300000, Y0 = 7000000;
@@ -64,6 +64,23 @@ namespace LorlaRel.Tests
       Assert.Equal(8, both.GetPartSize(0));
       Assert.Equal(4, both.GetPartSize(1));
       Assert.Equal(150, both.Area(), 6);
+    }
+
+    [Fact]
+    public void ALinkSplitAtItsFirstPartsEndLeavesItsSecondPartWhole()
+    {
+      // Two parts; the cutting link crosses only the first part's end.
+      TGIS_ShapeArc arc = link(0, 0, 10, 0);
+      arc.AddPart();
+      arc.AddPoint(TGIS_Utils.GisPoint(X0, Y0 + 10));
+      arc.AddPoint(TGIS_Utils.GisPoint(X0 + 20, Y0 + 10));
+
+      System.Collections.ArrayList pieces = new TGIS_Topology().SplitByArc(arc, link(10, -5, 10, 5));
+
+      Assert.Equal(2, pieces.Count);
+      TGIS_Shape second = (TGIS_Shape)pieces[1];
+      Assert.Equal(2, second.GetPartSize(0));
+      Assert.Equal(Y0 + 10, second.GetPoint(0, 0).Y);
     }
   }
 }

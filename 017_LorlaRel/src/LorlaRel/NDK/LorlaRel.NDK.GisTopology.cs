@@ -686,6 +686,13 @@ private static void BuildTopology(
                   p.Reset();
                   p.AddPart();
                   f = 0;
+                }
+              else
+                {
+                  // A junction left as the ring's last point starts no arc of the next ring.
+                  p.Reset();
+                  p.AddPart();
+                  f = 0;
                 } } /*for (y...*/
           // The graphs are freed only after the walk, because the arc points are read from their
           // nodes. The leftover p holds at most one point and is never added to Results.

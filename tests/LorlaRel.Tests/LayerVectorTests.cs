@@ -113,6 +113,20 @@ namespace LorlaRel.Tests
     }
 
     [Fact]
+    public void LinkEndsGivenTheSameNodeIdShareOneRouteNode()
+    {
+      TGIS_LayerVector layer = Network.Nodes("AcqTrecho");
+      addLink(layer, 0, 0, 100, 0);
+      TGIS_ShortestPath route = new TGIS_ShortestPath(null);
+      route.LoadTheData(layer);
+
+      // As AddLink asks for the node of a link end that carries node id 7.
+      MethodInfo node = typeof(TGIS_ShortestPath).GetMethod("FindOrCreateNode", BindingFlags.NonPublic | BindingFlags.Instance);
+      object first = node.Invoke(route, new object[] { TGIS_Utils.GisPoint(X0, Y0 + 50), 7 });
+      Assert.Same(first, node.Invoke(route, new object[] { TGIS_Utils.GisPoint(X0 + 100, Y0 + 50), 7 }));
+    }
+
+    [Fact]
     public void AGdfFieldGoingOnInTheNextLineIsReadWholeAndTheNextFieldFromItsOwnColumns()
     {
       // A record line has 80 columns and a '1' in column 80 when the record goes on in the next line, whose data starts in

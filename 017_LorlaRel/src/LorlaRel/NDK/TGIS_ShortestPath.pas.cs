@@ -249,7 +249,7 @@ namespace LorlaRel.NDK
             // create new entry
             nNode = new DelphiObject();
 
-            nNode.Kind = NextNodeId();
+            nNode.Kind = _node_uid;
             nNode.Location = _ptg;
 
             nodes.Add(nNode);

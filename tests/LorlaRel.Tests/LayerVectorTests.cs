@@ -127,6 +127,20 @@ namespace LorlaRel.Tests
     }
 
     [Fact]
+    public void ARouteStartsAtANodeMadeForANodeId()
+    {
+      TGIS_LayerVector layer = Network.Nodes("AcqTrecho");
+      addLink(layer, 0, 0, 100, 0);
+      TGIS_ShortestPath route = new TGIS_ShortestPath(null);
+      route.LoadTheData(layer);
+
+      BindingFlags inner = BindingFlags.NonPublic | BindingFlags.Instance;
+      object node = typeof(TGIS_ShortestPath).GetMethod("FindOrCreateNode", inner).Invoke(route, new object[] { TGIS_Utils.GisPoint(X0, Y0 + 50), 7 });
+      route.StartPos(TGIS_Utils.GisPoint(X0, Y0 + 50), 1);
+      Assert.Same(node, typeof(TGIS_ShortestPath).GetField("startNode", inner).GetValue(route));
+    }
+
+    [Fact]
     public void AGdfFieldGoingOnInTheNextLineIsReadWholeAndTheNextFieldFromItsOwnColumns()
     {
       // A record line has 80 columns and a '1' in column 80 when the record goes on in the next line, whose data starts in

@@ -253,6 +253,13 @@ namespace LorlaRel.NDK
             nNode.Location = _ptg;
 
             nodes.Add(nNode);
+            spatialIndex.Insert(
+                GisDefs.GisExtent(
+                    nNode.Location.X, nNode.Location.Y,
+                    nNode.Location.X, nNode.Location.Y
+                ),
+                nodes.Count - 1          // store the map index in the 'rtree'
+            );
             ++nNode.Tag;
 
             return nNode as object;

@@ -6,7 +6,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads and its disposal after a failed open, an SDE layer's dialect synonyms, and a route over a layer's links.</summary>
+  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads and its disposal after a failed open, an SDE layer's dialect synonyms, a route over a layer's links, and the busy report of a layer's data table.</summary>
   public class LayerVectorTests
   {
     // Map coordinates (UTM metres) as the program's networks have them: the square and points below are offsets from (X0, Y0).
@@ -138,6 +138,18 @@ namespace LorlaRel.Tests
       object node = typeof(TGIS_ShortestPath).GetMethod("FindOrCreateNode", inner).Invoke(route, new object[] { TGIS_Utils.GisPoint(X0, Y0 + 50), 7 });
       route.StartPos(TGIS_Utils.GisPoint(X0, Y0 + 50), 1);
       Assert.Same(node, typeof(TGIS_ShortestPath).GetField("startNode", inner).GetValue(route));
+    }
+
+    [Fact]
+    public void ADataTableReportsAnAbortItsBusyHandlerAsksFor()
+    {
+      // As LoadRecords reports its progress while loading, and stops on a true result.
+      TGIS_DataTable table = new TGIS_DataTable();
+      table.OnBusy += (_sender, _e) => _e.Abort = true;
+      BindingFlags inner = BindingFlags.NonPublic | BindingFlags.Instance;
+      typeof(TGIS_DataTable).GetMethod("BeginBusy", inner).Invoke(table, null);
+
+      Assert.True((bool)typeof(TGIS_DataTable).GetMethod("ReportProgress", inner).Invoke(table, new object[] { 1000, 2000 }));
     }
 
     [Fact]

@@ -98,7 +98,9 @@ public class TGIS_DataTable : DataTable, IDisposable
             bool zz = false;
             if (busyHandler != null)
             {
-                busyHandler(this, new TGIS_BusyEventArgs(position, total, zz));
+                TGIS_BusyEventArgs e = new TGIS_BusyEventArgs(position, total, zz);
+                busyHandler(this, e);
+                zz = e.Abort;
             }
             else
             {

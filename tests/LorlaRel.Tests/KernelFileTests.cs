@@ -7,8 +7,8 @@ using Xunit;
 namespace LorlaRel.Tests
 {
   /// <summary>The buffered file stream under the kernel's file layers (DBF, TAB, DXF, GDF), the lines and tokens
-  /// that the text layers read from it, the decoding of a CADRG frame, the byte order of an SDTS binary value, and
-  /// the reading of a WMS capabilities response.</summary>
+  /// that the text layers read from it, the decoding of a CADRG frame, the byte order of an SDTS binary value, the
+  /// repeated values of an SDTS record field, and the reading of a WMS capabilities response.</summary>
   public class KernelFileTests : IDisposable
   {
     private readonly string path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + Guid.NewGuid().ToString("N") + ".dat");
@@ -101,6 +101,23 @@ namespace LorlaRel.Tests
       MethodInfo swap = typeof(LorlaRel.NDK.Units.GisFileSDTS).GetMethod("SwapInt32ByteOrder", BindingFlags.NonPublic | BindingFlags.Static);
       // The file's most significant byte first becomes the machine's least significant.
       Assert.Equal(0x04030201, (int)swap.Invoke(null, new object[] { 0x01020304 }));
+    }
+
+    private static object sdtsRepeated(string _method, char _type, string _text, Array _values, int _count)
+    {
+      // One subfield of the given type, its _count values ended by unit terminators, as the field of a module record.
+      byte[] data = System.Text.Encoding.ASCII.GetBytes(_text.Replace(';', (char)31));
+      TGIS_FileSDTS_DirEntry entry = new TGIS_FileSDTS_DirEntry { Data = data, Length = data.Length };
+      TGIS_FileSDTS_DDAField[] fields = { new TGIS_FileSDTS_DDAField { DataType = (Elrevia.Delphi.AnsiChar)_type, Format = "" } };
+      object[] args = { entry, fields, _values, _count };
+      typeof(TGIS_FileSDTS).GetMethod(_method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(new TGIS_FileSDTS(), args);
+      return _values;
+    }
+
+    [Fact]
+    public void TheLabelsOfAnSdtsRasterAxisAreReadIntoItsArray()
+    {
+      Assert.Equal(new double[] { 1.5, -20, 300.25 }, sdtsRepeated("ParseRepeatedDoubles", 'R', "1.5;-20;300.25;", new double[3], 3));
     }
 
     [Fact]

@@ -292,6 +292,7 @@ namespace LorlaRel.NDK
 				{
 					ExtractFieldValues(ref b, i.Fields, p);
 					NormalizeDoubleValues(ref i);
+					e[p] = LorlaRel.NDK.Units.GisDefs.DotStrToFloat(i.Fields[0].Value);
 					p ++;
 				}
 				while (p != n);

@@ -121,6 +121,15 @@ namespace LorlaRel.Tests
     }
 
     [Fact]
+    public void TheTextCellValuesOfAnSdtsCellRecordFillItsBuffer()
+    {
+      byte[] ints = (byte[])sdtsRepeated("ParseRepeatedRecord", 'I', "7;-3;", new byte[8], 2);
+      Assert.Equal(new[] { 7, -3 }, new[] { BitConverter.ToInt32(ints, 0), BitConverter.ToInt32(ints, 4) });
+      byte[] reals = (byte[])sdtsRepeated("ParseRepeatedRecord", 'R', "2.5;", new byte[8], 1);
+      Assert.Equal(2.5, BitConverter.ToDouble(reals, 0));
+    }
+
+    [Fact]
     public void TheUpperCornerOfALayerBoxIsNoCoordinateSystem()
     {
       TGIS_LayerWMS layer = new TGIS_LayerWMS();

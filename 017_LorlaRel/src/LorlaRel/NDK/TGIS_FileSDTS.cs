@@ -248,6 +248,14 @@ namespace LorlaRel.NDK
 				{
 					ExtractFieldValues(ref b, i.Fields, p);
 					NormalizeHolderValues(ref i);
+					if (i.Fields[0].DataType == ((Elrevia.Delphi.AnsiChar)73))
+					{
+						System.Buffer.BlockCopy(new int[] { Elrevia.Vcl.Units.SysUtils.StrToIntDef(Elrevia.Vcl.Units.SysUtils.Trim(i.Fields[0].Value), 0) }, 0, e, p * 4, 4);
+					}
+					else if (((byte)i.Fields[0].DataType >= 82) && ((byte)i.Fields[0].DataType < 84))
+					{
+						System.Buffer.BlockCopy(new double[] { LorlaRel.NDK.Units.GisDefs.DotStrToFloat(i.Fields[0].Value) }, 0, e, p * 8, 8);
+					}
 					p ++;
 				}
 				while (p != n);

@@ -130,6 +130,12 @@ namespace LorlaRel.Tests
     }
 
     [Fact]
+    public void TheDimensionIndexesOfAnSdtsCellRecordAreReadIntoItsArray()
+    {
+      Assert.Equal(new[] { 4, 9 }, sdtsRepeated("ParseRepeatedIntegers", 'I', "4;9;", new int[2], 2));
+    }
+
+    [Fact]
     public void TheUpperCornerOfALayerBoxIsNoCoordinateSystem()
     {
       TGIS_LayerWMS layer = new TGIS_LayerWMS();

@@ -278,6 +278,7 @@ namespace LorlaRel.NDK
 				{
 					ExtractFieldValues(ref b, i.Fields, p);
 					NormalizeIntValues(ref i);
+					e[p] = Elrevia.Vcl.Units.SysUtils.StrToIntDef(Elrevia.Vcl.Units.SysUtils.Trim(i.Fields[0].Value), 0);
 					p ++;
 				}
 				while (p != n);

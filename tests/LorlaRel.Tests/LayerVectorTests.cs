@@ -6,7 +6,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads and its disposal after a failed open, an SDE layer's dialect synonyms, a route over a layer's links, and the busy report of a layer's data table.</summary>
+  /// <summary>Vector layers: shapes found by extent, by a relation and by a field query, the 80-column records a GDF layer reads and its disposal after a failed open, the linetype table a DXF layer reads, an SDE layer's dialect synonyms, a route over a layer's links, and the busy report of a layer's data table.</summary>
   public class LayerVectorTests
   {
     // Map coordinates (UTM metres) as the program's networks have them: the square and points below are offsets from (X0, Y0).
@@ -150,6 +150,30 @@ namespace LorlaRel.Tests
       typeof(TGIS_DataTable).GetMethod("BeginBusy", inner).Invoke(table, null);
 
       Assert.True((bool)typeof(TGIS_DataTable).GetMethod("ReportProgress", inner).Invoke(table, new object[] { 1000, 2000 }));
+    }
+
+    [Fact]
+    public void ADxfLinetypeWhoseDescriptionStartsWithAnEmptyQuotedWordIsReadWithTheTables()
+    {
+      string path = Path.Combine(Path.GetTempPath(), "LorlaRel.Tests." + System.Guid.NewGuid().ToString("N") + ".dxf");
+      File.WriteAllText(path, string.Join("\n", "0", "TABLE", "2", "LTYPE", "0", "LTYPE", "2", "TRACO", "3", "\"\" __ __",
+        "73", "2", "49", "0.5", "49", "-0.25", "0", "ENDTAB", "0", "ENDSEC", "0", "EOF") + "\n");
+      try
+      {
+        // The tables section as setUp hands it to ReadTables, from its first table on.
+        using (TGIS_BufferedFileStream file = new TGIS_BufferedFileStream(path, false, null, null))
+        {
+          TGIS_LayerDXF layer = new TGIS_LayerDXF();
+          BindingFlags inner = BindingFlags.NonPublic | BindingFlags.Instance;
+          typeof(TGIS_LayerDXF).GetField("FileReader", inner).SetValue(layer, file);
+          typeof(TGIS_LayerDXF).GetMethod("ReadTables", inner).Invoke(layer, null);
+          Assert.Equal(0, ((Elrevia.Vcl.TStringList)typeof(TGIS_LayerDXF).GetField("filters", inner).GetValue(layer)).IndexOf("TRACO"));
+        }
+      }
+      finally
+      {
+        File.Delete(path);
+      }
     }
 
     [Fact]

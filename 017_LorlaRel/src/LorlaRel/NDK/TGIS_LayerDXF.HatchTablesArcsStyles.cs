@@ -347,9 +347,9 @@ namespace LorlaRel.NDK
                       }
                     }
                   }
-                  if (System.String.CompareOrdinal ((tokenizer.Result.get_Strings
-                                                   ( 0 ).Substring (0, 1))
-                                                    , TextHelpers.DecodeBase64Unicode ( "XwA=" )) == 0) {
+                  if (System.String.CompareOrdinal (tokenizer.Result.get_Strings
+                                                   ( 0 ), 0
+                                                    , TextHelpers.DecodeBase64Unicode ( "XwA=" ), 0, 1) == 0) {
                     ltp = (int)(2);
                   }
                   if (System.String.CompareOrdinal (

@@ -8,7 +8,7 @@ using Xunit;
 
 namespace LorlaRel.Tests
 {
-  /// <summary>The main window's viewer (ttkvwGis): a TGIS_ViewerWnd on a form, its project saved as a file, the fonts it writes with, and the legend's grid wizard, run under Xvfb.</summary>
+  /// <summary>The main window's viewer (ttkvwGis): a TGIS_ViewerWnd on a form, its project saved as a file, the fonts it writes with, and the legend's grid and vector wizards, run under Xvfb.</summary>
   public class ViewerTests
   {
     private static void assertCentredOn(TGIS_Extent _visible, double _x, double _y, double _tol)
@@ -43,6 +43,39 @@ namespace LorlaRel.Tests
       Assert.Equal("0,1," + LorlaRel.NDK.Units.GisParams.ConstructParamColor(Elrevia.Vcl.TColor.clBlue) + ",0", zones.get_Strings(0));
       Assert.Equal(3, zones.get_Strings(1).Split(',').Length);
       Assert.Equal(4, zones.get_Strings(9).Split(',').Length);
+    }
+
+    [Fact]
+    public void TickingTheAverageInTheVectorWizardShowsItsValueToEdit()
+    {
+      if (LorlaRel.NDK.Units.GisResource.GIS_RS_BTN_NEXT == null) LorlaRel.NDK.Units.GisResource.GIS_RS_BTN_NEXT = "&Next";
+      if (LorlaRel.NDK.Units.GisResource.GIS_RS_BTN_PREVIOUS == null) LorlaRel.NDK.Units.GisResource.GIS_RS_BTN_PREVIOUS = "&Previous";
+      TGIS_LayerVector layer = Network.Nodes("AcqPto01");
+      Network.AddNode(layer, 0, 0, 1, 0);
+      Network.AddNode(layer, 10, 10, 3, 0);
+      bool shown = false;
+      Exception failure = null;
+      using (TGIS_ControlLegendVectorWiz wizard = new TGIS_ControlLegendVectorWiz())
+      {
+        Func<string, Control> control = _name => (Control)typeof(TGIS_ControlLegendVectorWiz)
+          .GetField(_name, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(wizard);
+        // A numeric field takes the wizard to continuous values, where the average is ticked.
+        wizard.Shown += (_s, _e) =>
+        {
+          try
+          {
+            control("cbField").Text = "NumPonto";
+            ((Button)control("btnNext")).PerformClick();
+            ((CheckBox)control("chkAvg")).Checked = true;
+            shown = control("seAvg").Visible;
+          }
+          catch (Exception ex) { failure = ex; }
+          wizard.Close();
+        };
+        wizard.Execute(layer, TGIS_ShapeType.Point, new TGIS_ParamsList(), null);
+      }
+      Assert.Null(failure);
+      Assert.True(shown);
     }
 
     [Fact]

@@ -193,6 +193,7 @@ namespace LorlaRel.NDK
 			this.chkAvg.Size = new System.Drawing.Size(137, 17);
 			this.chkAvg.TabIndex = 8;
 			this.chkAvg.Text = TextHelpers.DecodeBase64Unicode("YwBoAGsAQQBuAGEAbAB5AHoAZQBBAHYAZwA=");
+			this.chkAvg.CheckedChanged += new System.EventHandler(this.chkAvg_CheckedChanged);
 			// 
 			// lblMax
 			// 
@@ -734,6 +735,21 @@ namespace LorlaRel.NDK
 		/// event data
 		/// </param>
 		private void rdbContinous_Click(object Sender, 
+			System.EventArgs e)
+		{
+			UpdateControlStates();
+		}
+
+		/// <summary>
+		/// Handle component's event.
+		/// </summary>
+		/// <param name="Sender">
+		/// event invoker
+		/// </param>
+		/// <param name="e">
+		/// event data
+		/// </param>
+		private void chkAvg_CheckedChanged(object Sender, 
 			System.EventArgs e)
 		{
 			UpdateControlStates();

@@ -113,7 +113,7 @@ namespace LorlaRel.Tests
     }
 
     [Fact]
-    public void LinkEndsGivenTheSameNodeIdShareOneRouteNode()
+    public void LinkEndsGivenTheSameNodeIdShareOneRouteNodeThatARouteCanStartAt()
     {
       TGIS_LayerVector layer = Network.Nodes("AcqTrecho");
       addLink(layer, 0, 0, 100, 0);
@@ -121,23 +121,12 @@ namespace LorlaRel.Tests
       route.LoadTheData(layer);
 
       // As AddLink asks for the node of a link end that carries node id 7.
-      MethodInfo node = typeof(TGIS_ShortestPath).GetMethod("FindOrCreateNode", BindingFlags.NonPublic | BindingFlags.Instance);
+      BindingFlags inner = BindingFlags.NonPublic | BindingFlags.Instance;
+      MethodInfo node = typeof(TGIS_ShortestPath).GetMethod("FindOrCreateNode", inner);
       object first = node.Invoke(route, new object[] { TGIS_Utils.GisPoint(X0, Y0 + 50), 7 });
       Assert.Same(first, node.Invoke(route, new object[] { TGIS_Utils.GisPoint(X0 + 100, Y0 + 50), 7 }));
-    }
-
-    [Fact]
-    public void ARouteStartsAtANodeMadeForANodeId()
-    {
-      TGIS_LayerVector layer = Network.Nodes("AcqTrecho");
-      addLink(layer, 0, 0, 100, 0);
-      TGIS_ShortestPath route = new TGIS_ShortestPath(null);
-      route.LoadTheData(layer);
-
-      BindingFlags inner = BindingFlags.NonPublic | BindingFlags.Instance;
-      object node = typeof(TGIS_ShortestPath).GetMethod("FindOrCreateNode", inner).Invoke(route, new object[] { TGIS_Utils.GisPoint(X0, Y0 + 50), 7 });
       route.StartPos(TGIS_Utils.GisPoint(X0, Y0 + 50), 1);
-      Assert.Same(node, typeof(TGIS_ShortestPath).GetField("startNode", inner).GetValue(route));
+      Assert.Same(first, typeof(TGIS_ShortestPath).GetField("startNode", inner).GetValue(route));
     }
 
     [Fact]
